@@ -1,0 +1,1 @@
+Imports IxdaLio.BHMDefineRoom

@@ -1,0 +1,150 @@
+Partial Class frmHeThongTaiKhoan
+#Region " Windows Form Designer generated code "
+    Inherits System.Windows.Forms.Form
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Public WithEvents txtMa As System.Windows.Forms.TextBox
+    Public WithEvents cmdOK As System.Windows.Forms.Button
+    Public WithEvents txtTen As System.Windows.Forms.TextBox
+
+    Public WithEvents txtGhiChu As System.Windows.Forms.TextBox
+    Public WithEvents cmdCancel As System.Windows.Forms.Button
+    Public WithEvents cmdNone As System.Windows.Forms.Button
+
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.txtMa = New System.Windows.Forms.TextBox()
+        Me.lblMa = New System.Windows.Forms.Label()
+        Me.lblTen = New System.Windows.Forms.Label()
+        Me.cmdOK = New System.Windows.Forms.Button()
+        Me.txtTen = New System.Windows.Forms.TextBox()
+        Me.cmdCancel = New System.Windows.Forms.Button()
+        Me.cmdNone = New System.Windows.Forms.Button()
+        Me.txtGhiChu = New System.Windows.Forms.TextBox()
+        Me.SuspendLayout()
+        '
+        'txtMa
+        '
+        Me.txtMa.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtMa.Location = New System.Drawing.Point(66, 9)
+        Me.txtMa.Name = "txtMa"
+        Me.txtMa.Size = New System.Drawing.Size(158, 22)
+        Me.txtMa.TabIndex = 0
+        Me.txtMa.Text = ""
+        '
+        'lblMa
+        '
+        Me.lblMa.AutoSize = True
+        Me.lblMa.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblMa.Location = New System.Drawing.Point(5, 10)
+        Me.lblMa.Name = "lblMa"
+        Me.lblMa.Size = New System.Drawing.Size(23, 18)
+        Me.lblMa.TabIndex = 2
+        Me.lblMa.Text = "Mã"
+        '
+        'lblTen
+        '
+        Me.lblTen.AutoSize = True
+        Me.lblTen.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblTen.Location = New System.Drawing.Point(5, 37)
+        Me.lblTen.Name = "lblTen"
+        Me.lblTen.Size = New System.Drawing.Size(32, 18)
+        Me.lblTen.TabIndex = 3
+        Me.lblTen.Text = "Tên:"
+        '
+        'cmdOK
+        '
+        Me.cmdOK.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdOK.Location = New System.Drawing.Point(152, 76)
+        Me.cmdOK.Name = "cmdOK"
+        Me.cmdOK.Size = New System.Drawing.Size(88, 25)
+        Me.cmdOK.TabIndex = 2
+        Me.cmdOK.Text = "&Nhận"
+        '
+        'txtTen
+        '
+        Me.txtTen.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtTen.Location = New System.Drawing.Point(66, 36)
+        Me.txtTen.Name = "txtTen"
+        Me.txtTen.Size = New System.Drawing.Size(347, 22)
+        Me.txtTen.TabIndex = 1
+        Me.txtTen.Text = ""
+        '
+        'cmdCancel
+        '
+        Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.cmdCancel.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdCancel.Location = New System.Drawing.Point(242, 76)
+        Me.cmdCancel.Name = "cmdCancel"
+        Me.cmdCancel.Size = New System.Drawing.Size(88, 25)
+        Me.cmdCancel.TabIndex = 3
+        Me.cmdCancel.Text = "&Bỏ qua"
+        '
+        'cmdNone
+        '
+        Me.cmdNone.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdNone.Location = New System.Drawing.Point(333, 76)
+        Me.cmdNone.Name = "cmdNone"
+        Me.cmdNone.Size = New System.Drawing.Size(80, 25)
+        Me.cmdNone.TabIndex = 4
+        Me.cmdNone.Text = "&Dừng"
+        '
+        'txtGhiChu
+        '
+        Me.txtGhiChu.Enabled = False
+        Me.txtGhiChu.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtGhiChu.Location = New System.Drawing.Point(16, 88)
+        Me.txtGhiChu.Name = "txtGhiChu"
+        Me.txtGhiChu.Size = New System.Drawing.Size(46, 22)
+        Me.txtGhiChu.TabIndex = 8
+        Me.txtGhiChu.Text = ""
+        Me.txtGhiChu.Visible = False
+        '
+        'frmHeThongTaiKhoan
+        '
+        Me.AcceptButton = Me.cmdOK
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.CancelButton = Me.cmdCancel
+        Me.ClientSize = New System.Drawing.Size(418, 109)
+        Me.Controls.Add(Me.txtGhiChu)
+        Me.Controls.Add(Me.txtTen)
+        Me.Controls.Add(Me.lblTen)
+        Me.Controls.Add(Me.lblMa)
+        Me.Controls.Add(Me.txtMa)
+        Me.Controls.Add(Me.cmdNone)
+        Me.Controls.Add(Me.cmdCancel)
+        Me.Controls.Add(Me.cmdOK)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Name = "frmMaTenParent"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "frmMaTenParent"
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents lblMa As System.Windows.Forms.Label
+    Friend WithEvents lblTen As System.Windows.Forms.Label
+#End Region
+
+End Class

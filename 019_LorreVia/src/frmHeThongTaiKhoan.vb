@@ -1,0 +1,91 @@
+Friend Class frmHeThongTaiKhoan
+    Inherits System.Windows.Forms.Form
+
+    Private mvarCol As BLColHeThongTaiKhoan
+
+    Public Property Col() As BLColHeThongTaiKhoan
+        Set(ByVal Value As BLColHeThongTaiKhoan)
+            mvarCol = Value
+        End Set
+        Get
+            Col = mvarCol
+        End Get
+    End Property
+
+    Private mvarInputData As Boolean
+    Public Property InputData() As Boolean
+        Get
+            InputData = mvarInputData
+        End Get
+        Set(ByVal Value As Boolean)
+            mvarInputData = Value
+        End Set
+    End Property
+
+    Private mvarObjParent As BLHeThongTaiKhoan
+
+    Public Property mObject() As BLHeThongTaiKhoan
+        Get
+            Return mvarObjParent
+        End Get
+        Set(ByVal value As BLHeThongTaiKhoan)
+            mvarObjParent = Value
+        End Set
+    End Property
+
+    Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)    Handles cmdOK.Click
+        If mvarInputData Then
+            Dim objNew As New BLHeThongTaiKhoan
+            objNew.SetControlToObject(Me)
+            objNew.TakeObject()
+            ' The new account saves to the same database and table as the list.
+            objNew.DBWork = mvarCol.DBWork
+            objNew.TableName = mvarCol.TableName
+            If mObject IsNot Nothing Then
+                objNew.Parent = mObject.ID
+            End If
+            ' The account joins the list only if Save succeeds; otherwise the typed values stay
+            ' for another try.
+            If objNew.Save() Then
+                mvarCol.Add(objNew)
+                objNew.ResetControls(Me)
+                ' After a save the dialog stays open for the next account; typing re-enables OK,
+                ' but Cancel stays disabled.
+                cmdOK.Enabled = False
+                cmdCancel.Enabled = False
+                txtMa.Select()
+            End If
+            objNew = Nothing
+        Else
+            Me.DialogResult = DialogResult.OK
+        End If
+    End Sub
+    Private Sub cmdNone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)    Handles cmdNone.Click
+        ' In entry mode this ends the entry session.
+        Me.DialogResult = DialogResult.OK
+    End Sub
+
+    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)    Handles cmdCancel.Click
+        Me.DialogResult = DialogResult.Cancel
+    End Sub
+
+
+    Private Sub frmHeThongTaiKhoan_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)    Handles MyBase.Load
+        cmdOK.NotifyDefault(True)
+        If mvarInputData Then
+            cmdNone.Enabled = True
+            cmdNone.Visible = True
+        Else
+            cmdNone.Enabled = False
+            cmdNone.Visible = False
+            ' With the stop button hidden, OK takes Cancel's slot before Cancel takes the stop
+            ' button's, so the pair stays right-aligned.
+            cmdOK.Location = cmdCancel.Location
+            cmdCancel.Location = cmdNone.Location
+        End If
+    End Sub
+    Private Sub txtMa_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)    Handles txtTen.TextChanged, txtMa.TextChanged
+        ' OK needs a code or a name that is not blank.
+        cmdOK.Enabled = txtMa.Text.Trim <> "" Or txtTen.Text.Trim <> ""
+    End Sub
+End Class
