@@ -94,6 +94,7 @@ Public Class frmDecompressor
         Application.DoEvents()
         'Sleep in 10 seconds
         System.Threading.Thread.Sleep(10000)
+        Me.Close()
     End Sub
 
     Private Sub KillProcess()
@@ -208,12 +209,13 @@ Public Class frmDecompressor
                             Else
                                 ' File.Create truncates an existing file. A file still locked by a
                                 ' running copy fails here and is logged.
+                                Directory.CreateDirectory(Path.GetDirectoryName(targetPath))
                                 Using unzippedFileStream As FileStream = File.Create(targetPath, 16384)
 
                                     Dim size As Integer = CInt(entry.Size)
 
                                     Dim readSize As Integer
-                                    Dim writeBuf(size) As Byte 'buffer for holding the bytes
+                                    Dim writeBuf(Math.Max(size, 4096)) As Byte 'buffer for holding the bytes (Size is -1 when the local header does not hold it)
                                     readSize = zipInStream.Read(writeBuf, 0, writeBuf.Length)
                                     While readSize > 0
                                         unzippedFileStream.Write(writeBuf, 0, readSize)
