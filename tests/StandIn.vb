@@ -49,4 +49,9 @@ Public Class StandIn
         Return cn
     End Function
 
+    ''' <summary>The seeded user 1, loaded on the connection as the start loads it.</summary>
+    Public Shared Function User(ByVal cn As SqlConnection) As BNH_SECURYTY05.BSNguoiDung
+        Return Start.Jobs.LoadUser(cn, 1)
+    End Function
+
 End Class

@@ -119,6 +119,54 @@ Public Class BSTraceInHouse
         ChangFixChargeFromSP = 1011
         SyncRateDetails = 1012
 
+        ''' <summary>
+        ''' The same codes under the names the in-house and scanner screens use.
+        ''' </summary>
+        None = CreateInHouse
+        [Error] = CreateInHouse
+        AgentChange = ChangeAgent
+        ArrivalDateChange = ChangeArrival
+        AudultsChange = ChangeAdult
+        CheckInTimeChange = ChangeCheckInTime
+        CheckOutTimeChange = ChangeCheckOutTime
+        ChildrentChange = ChangeChildren
+        CommentsChange = ChangeComment
+        CompanyAgentChange = ChangeCompanyOrAgent
+        CompanyChange = ChangeCompany
+        ComplimentaryChange = SetComplimentary
+        ConfirmChange = ChangeConfirmed
+        DepartureDateChange = ChangeDeparture
+        DepositChange = ChangeDeposit
+        DiscountChange = ChangeDiscount
+        FixRateChange = SetFixedRate
+        FlyChange = ChangeFlightDeparture
+        GroupCodeChange = ChangeGroupCode
+        GroupMaster = ChangeGroupMaster
+        GuestFirstNameChange = ChangeGuestFirstName
+        GuestIDChange = ChangeGuestID
+        GuestLastNameChange = ChangeGuestLastName
+        GuestPassportChange = ChangeGuestPassport
+        GuestTitleChange = ChangeGuestTitle
+        HouseUse = SetHouseUse
+        NoPost = SetNoPost
+        PackageChange = ChangePackages
+        ParentMe = ChangeParentMe
+        PaymentMethodChange = ChangePaymentMethod
+        PrintRateChange = SetPrintRate
+        RateChange = ChangeRate
+        RateChangeRef = ChangeRateRef
+        RateCodeChange = ChangeRateCode
+        ReservationByChange = ChangeResBookBy
+        ReservationChanelChange = ChangeResChanel
+        ReservationEmailChange = ChangeResBookEmail
+        ReservationMarketChange = ChangeResMarket
+        ReservationSourceChange = ChangeResSouce
+        ReservationTelChange = ChangeResBookTel
+        ReservationTypeChange = ChangeResType
+        RoomChange = ChangeRoom
+        RoomTypeChange = ChangeRoomType
+        SpecialsChange = ChangeSpecials
+        UPDATE_INHOUSE_GUEST = UpdateGuestScanPassport
 
     End Enum
 
@@ -542,12 +590,12 @@ Public Class BSTraceInHouse
                 Me.mvarNewInteger = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 Me.mvarOldDouble = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
                 Me.mvarNewDouble = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
-                Me.mvarOldDate = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                Me.mvarNewDate = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
+                Me.mvarOldDate = IIf(myReader.IsDBNull(9), ZENLETEC_MIN_DATE, myReader.GetValue(9))
+                Me.mvarNewDate = IIf(myReader.IsDBNull(10), ZENLETEC_MIN_DATE, myReader.GetValue(10))
                 Me.mvarOldString = IIf(myReader.IsDBNull(11), "", myReader.GetValue(11))
                 Me.mvarNewString = IIf(myReader.IsDBNull(12), "", myReader.GetValue(12))
                 Me.mvarUserName = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
-                Me.mvarTGTN = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
+                Me.mvarTGTN = IIf(myReader.IsDBNull(14), ZENLETEC_MIN_DATE, myReader.GetValue(14))
             End If
 
             myReader.Close()
@@ -580,12 +628,12 @@ Public Class BSTraceInHouse
                 Me.mvarNewInteger = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 Me.mvarOldDouble = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
                 Me.mvarNewDouble = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
-                Me.mvarOldDate = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                Me.mvarNewDate = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
+                Me.mvarOldDate = IIf(myReader.IsDBNull(9), ZENLETEC_MIN_DATE, myReader.GetValue(9))
+                Me.mvarNewDate = IIf(myReader.IsDBNull(10), ZENLETEC_MIN_DATE, myReader.GetValue(10))
                 Me.mvarOldString = IIf(myReader.IsDBNull(11), "", myReader.GetValue(11))
                 Me.mvarNewString = IIf(myReader.IsDBNull(12), "", myReader.GetValue(12))
                 Me.mvarUserName = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
-                Me.mvarTGTN = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
+                Me.mvarTGTN = IIf(myReader.IsDBNull(14), ZENLETEC_MIN_DATE, myReader.GetValue(14))
             End If
 
             myReader.Close()

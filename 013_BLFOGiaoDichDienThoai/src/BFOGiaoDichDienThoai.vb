@@ -597,8 +597,15 @@ Public Class BFOGiaoDichDienThoai
         End If
     End Sub
     ''' <summary>
+    ''' The texts of a stay's list of calls, column by column: date, number called, start, end,
+    ''' duration, amount. A list with fewer columns shows the first ones.
+    ''' </summary>
+    Private Function ColumnTexts() As String()
+        Return New String() {mvarBatDau.ToShortDateString, mvarSoDuocGoi, mvarBatDau.ToShortTimeString, mvarKetThuc.ToShortTimeString, mvarDuration.ToString, mvarThanhTien.ToString}
+    End Function
+    ''' <summary>
     ''' Adds a new row for this object and stores the object in Tag so the list can hand it back.
-    ''' The call must be given a ListView.
+    ''' Lv is a ListView, or one of its rows to refill.
     ''' </summary>
     Public Function ShowToListView(ByRef Lv As Object) As Boolean
         Try
@@ -611,10 +618,14 @@ Public Class BFOGiaoDichDienThoai
                 Next
             Else
                 lvi = Lv
+                lvs = lvi.ListView
             End If
             With lvi
                 .Tag = Me
-                i = lvs.Columns.Count
+                Dim v() As String = ColumnTexts()
+                For i = 0 To Math.Min(lvs.Columns.Count, v.Length) - 1
+                    .SubItems(i).Text = v(i)
+                Next
             End With
             lvi = Nothing
             lvs = Nothing
@@ -635,10 +646,14 @@ Public Class BFOGiaoDichDienThoai
                 lvi = lvs.Items(nPos)
             Else
                 lvi = Lv
+                lvs = lvi.ListView
             End If
             With lvi
                 .Tag = Me
-                i = lvs.Columns.Count
+                Dim v() As String = ColumnTexts()
+                For i = 0 To Math.Min(lvs.Columns.Count, v.Length) - 1
+                    .SubItems(i).Text = v(i)
+                Next
             End With
             lvi = Nothing
             lvs = Nothing

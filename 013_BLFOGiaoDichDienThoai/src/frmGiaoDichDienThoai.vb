@@ -54,9 +54,8 @@ Partial Friend Class frmGiaoDichDienThoai
         CheckValid = True
         Exit Function
 ExitProc:
-        ' Col must be set before validation, because its Title is used as the caption of the error
-        ' box.
-        System.Windows.Forms.MessageBox.Show(msg, Me.Col.Title, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
+        ' The edited call's Title captions the error box; Col is set in input mode only.
+        System.Windows.Forms.MessageBox.Show(msg, Me.mObject.Title, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
         CheckValid = False
     End Function
 #End Region

@@ -57,8 +57,7 @@ Public Class BLColThongTinGiayTo
 		End Try
 	End Sub
 	''' <summary>
-	''' KeyID only selects this overload and its value is not read. Items added here can be
-	''' found by Remove(mObj), which removes by ID.
+	''' KeyID only selects this overload and its value is not read.
 	''' </summary>
 	Public Sub Add(ByRef mObj As BLThongTinGiayTo, ByRef KeyID As Boolean)
 
@@ -701,11 +700,11 @@ Public Class BLColThongTinGiayTo
 		GetEnumerator = mCol.Values.GetEnumerator
 	End Function
 	''' <summary>
-	''' Removes by the ID key, so it only finds items stored under their ID. SortedList ignores
-	''' a key that is not present.
+	''' Removes the entry that holds this object, whatever key it was added under. An object
+	''' not in the list changes nothing.
 	''' </summary>
 	Public Sub Remove(ByRef mObj As BLThongTinGiayTo)
-		mCol.Remove(mObj.ID)
+		If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
 	End Sub
 
 	Public Sub Remove(ByRef Key As Object)
@@ -839,7 +838,8 @@ Public Class BLColThongTinGiayTo
 	Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
 		Try
 			Dim mObj As BLThongTinGiayTo
-			For Each mObj In Me
+			' The values are copied first, since removing from mCol would end a walk over it.
+			For Each mObj In New ArrayList(mCol.Values)
 				mObj.Delete(IsAccess)
 				Me.Remove(mObj)
 			Next

@@ -41,7 +41,7 @@ Friend Class frmThongTinGiayTo
 
     ''' <summary>
     ''' The date must parse with CDate under the current culture, so an empty or unreadable entry
-    ''' fails. Col must be set, since the error message takes its title.
+    ''' fails. The error message takes the edited paper's title.
     ''' </summary>
     Private Function CheckValid() As Boolean
         Dim strError As String
@@ -57,7 +57,7 @@ Friend Class frmThongTinGiayTo
         CheckValid = True
         Exit Function
 CatchError:
-        System.Windows.Forms.MessageBox.Show(strError, Col.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        System.Windows.Forms.MessageBox.Show(strError, mObject.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Return False
     End Function
     Dim mvarCol As BLColThongTinGiayTo

@@ -521,13 +521,12 @@ Public Class BFOColGiaoDichSLGiaVatTu1
     End Function
 
     ''' <summary>
-    ''' Removes the entry keyed by mObj.ID, so it finds only items added with their ID as key.
-    ''' When no entry has that key, SortedList leaves the list unchanged. There is no catch
-    ''' here.
+    ''' Removes the entry that holds this object, whatever key it was added under. An object
+    ''' not in the list changes nothing. There is no catch here.
     ''' </summary>
     Public Sub Remove(ByRef mObj As BFOGiaoDichSLGiaVatTu1)
         'used when removing an element from the collection
-        mCol.Remove(mObj.ID)
+        If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
     End Sub
     Public Sub Remove(ByRef Key As Object)
         'used when removing an element from the collection

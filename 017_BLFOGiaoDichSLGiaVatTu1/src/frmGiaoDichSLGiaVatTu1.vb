@@ -47,7 +47,7 @@ Friend Class frmGiaoDichSLGiaVatTu1
 		CheckValid = True
 		Exit Function
 ExitLine:
-		MessageBox.Show(mMsg, Col.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+		MessageBox.Show(mMsg, mObject.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
 		CheckValid = False
 	End Function
 
@@ -185,13 +185,12 @@ ExitLine:
 		txtThanhTien.Text = CStr(dblThanhTien)
 
 		dblTyLeGiamTru = CDbl(txtTyLeGiamTru.Text.Trim)
-		dblSoTienGiamTru = 0
-		' The discount is worked out only when the rate box raised the event; any other box gives
-		' discount 0, so total equals amount.
-		If sender Is txtTyLeGiamTru Then dblSoTienGiamTru = dblThanhTien * dblTyLeGiamTru / 100
-		' Setting this text re-enters the handler with discount 0. The total written below runs
-		' after that, so it is the value that stays.
-		If dblSoTienGiamTru <> 0 Then txtSoTienGiamTru.Text = CStr(dblSoTienGiamTru)
+		dblSoTienGiamTru = CDbl(txtSoTienGiamTru.Text.Trim)
+		' The rate works the discount out when it is typed, or when quantity or price change under
+		' a rate; a discount typed by hand is taken as it stands.
+		If sender Is txtTyLeGiamTru Or (sender IsNot txtSoTienGiamTru And dblTyLeGiamTru <> 0) Then dblSoTienGiamTru = dblThanhTien * dblTyLeGiamTru / 100
+		' Setting this text re-enters the handler, which takes the discount as it now stands.
+		If sender IsNot txtSoTienGiamTru Then txtSoTienGiamTru.Text = CStr(dblSoTienGiamTru)
 
 		dblTongSoTien = dblThanhTien - dblSoTienGiamTru
 		txtTongSoTien.Text = CStr(dblTongSoTien)

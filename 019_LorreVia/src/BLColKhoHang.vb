@@ -92,7 +92,7 @@ Public Class BLColKhoHang
                 oCol.DataIOMethod = Me.DataIOMethod
 
                 ' Indexes 0-19 must follow the procedure's column order. A DBNull in a CType, CInt
-                ' or CDouble column throws, loading ends there, rows already added stay, and the
+                ' or CDbl column throws, loading ends there, rows already added stay, and the
                 ' result is False.
                 oCol.ID = CType(vntData(0), Integer)
                 oCol.GeoCode = CType(vntData(1), Integer)
@@ -113,7 +113,7 @@ Public Class BLColKhoHang
                 oCol.Store1 = vntData(16)
                 oCol.Store2 = vntData(17)
                 oCol.Store3 = CInt(vntData(18))
-                oCol.Store4 = CDouble(vntData(19))
+                oCol.Store4 = CDbl(vntData(19))
                 oCol.DiaChi.DBWork = DBWork
                 oCol.DiaChi.TableName = TableNameDiaChi
                 ' TableNameDiaChi must be set before loading, since each address loads from that
@@ -188,7 +188,7 @@ Public Class BLColKhoHang
                 oCol.Store1 = vntData(16)
                 oCol.Store2 = vntData(17)
                 oCol.Store3 = CInt(vntData(18))
-                oCol.Store4 = CDouble(vntData(19))
+                oCol.Store4 = CDbl(vntData(19))
                 oCol.DiaChi.ACCWork = ACCWork
                 oCol.DiaChi.TableName = TableNameDiaChi
                 oCol.DiaChi.Load(True)
@@ -259,7 +259,7 @@ Public Class BLColKhoHang
                 oCol.Store1 = vntData(16)
                 oCol.Store2 = vntData(17)
                 oCol.Store3 = CInt(vntData(18))
-                oCol.Store4 = CDouble(vntData(19))
+                oCol.Store4 = CDbl(vntData(19))
                 oCol.DiaChi.DBWork = DBWork
                 oCol.DiaChi.TableName = TableNameDiaChi
                 oCol.DiaChi.Load()
@@ -327,7 +327,7 @@ Public Class BLColKhoHang
                 oCol.Store1 = vntData(16)
                 oCol.Store2 = vntData(17)
                 oCol.Store3 = CInt(vntData(18))
-                oCol.Store4 = CDouble(vntData(19))
+                oCol.Store4 = CDbl(vntData(19))
                 oCol.DiaChi.ACCWork = ACCWork
                 oCol.DiaChi.TableName = TableNameDiaChi
                 oCol.DiaChi.Load(True)

@@ -237,8 +237,8 @@ Friend Class frmListview
     End Sub
 
     ''' <summary>
-    ''' Returns True on success. After an exception it returns the default False. Types with no case
-    ''' here, such as ClassLyDoXuatNhap and ClassPhuongThuc*, get no columns.
+    ''' Returns True on success. After an exception it returns the default False. The reasons and
+    ''' the four methods (10 to 14) list their name in one column, as ClassIndex does.
     ''' </summary>
     Public Function CreateColumnHeader() As Boolean
         Dim mWidth As Integer = lvList.Width
@@ -256,7 +256,7 @@ Friend Class frmListview
                     lvList.Columns.Add("Mã", CInt(2 * (mWidth / 10)), HorizontalAlignment.Left)
                     lvList.Columns.Add("Tên", CInt(7 * (mWidth / 10) - 10), HorizontalAlignment.Left)
 
-                Case mvarTypeShow = TypeClassShowInForm.ClassIndex
+                Case mvarTypeShow = TypeClassShowInForm.ClassIndex, mvarTypeShow >= TypeClassShowInForm.ClassLyDoXuatNhap
                     lvList.Columns.Add("Tên", (mWidth - 10), HorizontalAlignment.Left)
 
                 Case mvarTypeShow = TypeClassShowInForm.ClassData1

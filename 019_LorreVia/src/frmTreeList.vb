@@ -33,7 +33,11 @@ Partial Friend Class frmTreeList
             Return (mvarColSelected)
         End Get
     End Property
-    Private mvarColNhomHang, mvarColSelected As BLColNhomHang
+    ''' <summary>
+    ''' The catalogue shown: the group collection or, late bound, the account, quality class or
+    ''' reserve time collection its caller set (they share the tree members).
+    ''' </summary>
+    Private mvarColNhomHang, mvarColSelected As Object
     Friend ColThoiGianDuTruVatTu As BLColThoiGianDuTruVatTu
     Friend ColHeThongTaiKhoan As BLColHeThongTaiKhoan
     Public Property ColNhomHang() As BLColNhomHang
@@ -96,9 +100,9 @@ Partial Friend Class frmTreeList
                 ' The selected tree node's group becomes the parent, so this needs a tree
                 ' selection. The new groups are also added to mvarColNhomHang, so later tree
                 ' selections find them.
-                Dim mCol As BLColNhomHang = Me.CreateInputNhomHang(tvTree.SelectedNode.Tag, mvarColNhomHang)
+                Dim mCol As Object = Me.CreateInputNhomHang(tvTree.SelectedNode.Tag, mvarColNhomHang)
                 If Not mCol Is Nothing Then
-                    For Each c As BLNhomHang In mCol
+                    For Each c As Object In mCol
                         c.ShowToListView(lvListview)
                     Next
                 End If
@@ -107,7 +111,7 @@ Partial Friend Class frmTreeList
             Else
                 ' muc nay la sua chua
                 If sender Is mnuAddObject Then Exit Sub
-                Dim c As BLNhomHang = DirectCast(lvListview.SelectedItems(0).Tag, BLNhomHang)
+                Dim c As Object = lvListview.SelectedItems(0).Tag
                 ' The group is saved only when its dialog is confirmed, and its row is redrawn in
                 ' place only when Save returns True.
                 If c.Show(c.Title) Then
@@ -132,7 +136,7 @@ Partial Friend Class frmTreeList
             Dim nod As TreeNode = tvTree.SelectedNode
             If Not nod Is Nothing Then
                 ' may be have a col
-                Dim mColCur As BLColNhomHang = mvarColNhomHang.FindAllChildOfObject(nod.Tag)
+                Dim mColCur As Object = mvarColNhomHang.FindAllChildOfObject(nod.Tag)
                 If Not mColCur Is Nothing Then
                     Me.lvListview.Items.Clear()
                     mColCur.ShowToListView(lvListview, True)
@@ -149,7 +153,7 @@ Partial Friend Class frmTreeList
         Try
             If lvListview.SelectedItems.Count = 0 Then Exit Sub
             If TypeOf lvListview.SelectedItems(0).Tag Is String Then Exit Sub
-            Dim Col As New BLColNhomHang
+            Dim Col As Object = Activator.CreateInstance(mvarColNhomHang.GetType)
             Dim i As Integer
             For Each a As ListViewItem In lvListview.SelectedItems
                 ' Items are read by position i, in the order SelectedItems returns them.
@@ -170,7 +174,7 @@ Partial Friend Class frmTreeList
             If lvListview.SelectedItems.Count = 0 Then Exit Sub
             Dim mTag As Object = lvListview.SelectedItems(0).Tag
             If TypeOf mTag Is String Then Exit Sub
-            Dim Col As New BLColNhomHang
+            Dim Col As Object = Activator.CreateInstance(mvarColNhomHang.GetType)
             Dim i As Integer
             ' reset the ID
             For Each a As ListViewItem In lvListview.SelectedItems
@@ -198,17 +202,17 @@ Partial Friend Class frmTreeList
             MessageBox.Show(ex.Message.ToString, "Demo Base Class", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
-    Private Function CreateInputNhomHang(ByRef mObjParent As BLNhomHang, Optional ByRef mColAdd As BLColNhomHang = Nothing) As BLColNhomHang
+    Private Function CreateInputNhomHang(ByRef mObjParent As Object, Optional ByRef mColAdd As Object = Nothing) As Object
 
         Try
-            Dim col As New BLColNhomHang
-            col.DBWork = col.DBWork
+            Dim col As Object = Activator.CreateInstance(mvarColNhomHang.GetType)
+            col.DBWork = mvarColNhomHang.DBWork
             col.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.UserCustomData
             col.InputData(col.Title, "", "", mObjParent)
             ' When mColAdd is given, every new group is also added to it, so the caller's
             ' collection stays in step.
             If Not mColAdd Is Nothing Then
-                For Each c As BLNhomHang In col
+                For Each c As Object In col
                     mColAdd.Add(c)
                     c = Nothing
                 Next
@@ -245,8 +249,9 @@ Partial Friend Class frmTreeList
 
         Try
             Me.tvTree.Nodes.Clear()
+            If mvarColNhomHang Is Nothing Then mvarColNhomHang = If(CObj(ColHeThongTaiKhoan), If(CObj(ColThoiGianDuTruVatTu), mvarColPhanLoaiSanPham))
             ' find the First object
-            For Each c As BLNhomHang In mvarColNhomHang
+            For Each c As Object In mvarColNhomHang
                 ' Parent = 0 marks a top-level group. With bFistOnly, only the first such group is
                 ' added to the tree.
                 If c.Parent = 0 Then
@@ -269,7 +274,7 @@ Partial Friend Class frmTreeList
         Try
             ' The selection is reset first, so an empty selection leaves an empty collection and
             ' the dialog stays open.
-            mvarColSelected = New BLColNhomHang
+            mvarColSelected = Activator.CreateInstance(mvarColNhomHang.GetType)
             If lvListview.SelectedItems.Count = 0 Then Exit Sub
             If Not TypeOf lvListview.SelectedItems(0).Tag Is String Then
                 Dim i As Integer

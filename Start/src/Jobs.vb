@@ -3,9 +3,13 @@
 ''' </summary>
 Partial Public Module Jobs
     ''' <summary>
-    ''' The user the program works as, as the parts expect it; security is wired in LoadUser.
+    ''' The user the program works as, loaded on the open connection the way the parts load users.
     ''' </summary>
-    Public Function LoadUser(ByVal cn As SqlConnection) As Object
-        Return Nothing
+    Public Function LoadUser(ByVal cn As SqlConnection, ByVal UserID As Integer) As BNH_SECURYTY05.BSNguoiDung
+        Dim u As New BNH_SECURYTY05.BSNguoiDung
+        u.DBWork = cn
+        u.ID = UserID
+        u.Load()
+        Return u
     End Function
 End Module

@@ -5,7 +5,7 @@
 Public Module Program
 
     Public DBWork As SqlConnection
-    Public UserLogin As Object
+    Public UserLogin As BNH_SECURYTY05.BSNguoiDung
     Public ConnectionString As String = My.Settings.ConnectionString
 
     <STAThread()> _
@@ -25,7 +25,7 @@ Public Module Program
         If a2.NeedsDatabase Then
             DBWork = New SqlConnection(ConnectionString)
             DBWork.Open()
-            UserLogin = LoadUser(DBWork)
+            UserLogin = LoadUser(DBWork, My.Settings.UserID)
         End If
         Dim rest(Math.Max(args.Length - 2, -1)) As String
         If args.Length > 1 Then Array.Copy(args, 1, rest, 0, args.Length - 1)
