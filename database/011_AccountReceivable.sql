@@ -160,22 +160,6 @@ BEGIN
     WHERE AccountName = @mvarAccountName AND NgayThang >= @mvarNgayDau AND NgayThang < DATEADD(day, 1, @mvarNgayCuoi) ORDER BY NgayThang, ID
 END
 GO
--- Front-office folio lines that AR imports: the lines transferred to AR (TransferToAR = 1), charged to a
--- company or agent (Debitor) that has an AR account (DATA_ARAcountName.ParentMe). The folio table belongs
--- to 020 QuaveTec; until that part's schema lands, it stands here with the columns this import reads.
-CREATE TABLE [dbo].[DATA_FOFolio] (
-    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    [Parent] int NOT NULL DEFAULT 0,
-    [NgayThang] datetime NOT NULL DEFAULT GETDATE(),
-    [InHouse] int NOT NULL DEFAULT 0,
-    [Ma] nvarchar(50) NOT NULL DEFAULT N'',
-    [DienGiai] nvarchar(255) NOT NULL DEFAULT N'',
-    [ThanhTien] float NOT NULL DEFAULT 0,
-    [Guest] nvarchar(255) NOT NULL DEFAULT N'',
-    [TransferToAR] int NOT NULL DEFAULT 0,
-    [Debitor] int NOT NULL DEFAULT 0
-)
-GO
 CREATE PROCEDURE [dbo].[AR_Details_ImportFromFO] @mvarNgayDau datetime = '1900-01-01', @mvarNgayCuoi datetime = '1900-01-01' AS
 BEGIN
     SELECT a.AccountName, a.AccountNumber, f.Guest, f.ID, f.InHouse, f.Debitor, f.NgayThang, f.ThanhTien, f.Ma, a.ID

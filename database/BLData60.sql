@@ -1,6 +1,6 @@
 -- BLData60: the lookup tables of the data framework (BLIndex, BLMaTenParent, BLDiaChi) and their procedures,
 -- named from the TableName each caller passes: T_Load (@mvarID), T_Load_All, T_Insert (@mvarID OUTPUT), T_Update, T_Delete.
--- ID/name tables (BLIndex, BLColIndex): columns 0 ID, 1 Ten.
+-- ID/name tables (BLIndex, BLColIndex): columns 0 ID, 1 Ten. (DMUC_CHPhanLoaiGiayTo is in 016_ThongTinGiayTo.sql.)
 CREATE TABLE [dbo].[DMUC_CHDonViTienTe] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [Ten] nvarchar(255) NOT NULL DEFAULT N''
@@ -185,37 +185,6 @@ GO
 CREATE PROCEDURE [dbo].[DMUC_CHPhanLoaiKhachHang_Delete] @mvarID int AS
 BEGIN
     DELETE FROM [dbo].[DMUC_CHPhanLoaiKhachHang] WHERE ID = @mvarID
-END
-GO
-CREATE TABLE [dbo].[DMUC_CHPhanLoaiGiayTo] (
-    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    [Ten] nvarchar(255) NOT NULL DEFAULT N''
-)
-GO
-CREATE PROCEDURE [dbo].[DMUC_CHPhanLoaiGiayTo_Load] @mvarID int AS
-BEGIN
-    SELECT ID, Ten FROM [dbo].[DMUC_CHPhanLoaiGiayTo] WHERE ID = @mvarID
-END
-GO
-CREATE PROCEDURE [dbo].[DMUC_CHPhanLoaiGiayTo_Load_All] AS
-BEGIN
-    SELECT ID, Ten FROM [dbo].[DMUC_CHPhanLoaiGiayTo] ORDER BY ID
-END
-GO
-CREATE PROCEDURE [dbo].[DMUC_CHPhanLoaiGiayTo_Insert] @mvarID int OUTPUT, @mvarTen nvarchar(255) AS
-BEGIN
-    INSERT INTO [dbo].[DMUC_CHPhanLoaiGiayTo] (Ten) VALUES (@mvarTen)
-    SET @mvarID = SCOPE_IDENTITY()
-END
-GO
-CREATE PROCEDURE [dbo].[DMUC_CHPhanLoaiGiayTo_Update] @mvarID int, @mvarTen nvarchar(255) AS
-BEGIN
-    UPDATE [dbo].[DMUC_CHPhanLoaiGiayTo] SET Ten = @mvarTen WHERE ID = @mvarID
-END
-GO
-CREATE PROCEDURE [dbo].[DMUC_CHPhanLoaiGiayTo_Delete] @mvarID int AS
-BEGIN
-    DELETE FROM [dbo].[DMUC_CHPhanLoaiGiayTo] WHERE ID = @mvarID
 END
 GO
 -- code/name/parent tables (BLMaTenParent, BLColMaTenParent): columns 0 ID, 1 Parent, 2 Ma, 3 Ten; GhiChu for
@@ -597,9 +566,9 @@ GO
 CREATE TABLE [dbo].[DATA_FOLogNight] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [Parent] int NOT NULL DEFAULT 0,
-    [Ma] nvarchar(50) NOT NULL DEFAULT N'',
-    [Ten] nvarchar(255) NOT NULL DEFAULT N'',
-    [GhiChu] nvarchar(255) NOT NULL DEFAULT N''
+    [Ma] nvarchar(50) NULL DEFAULT N'',
+    [Ten] nvarchar(4000) NULL DEFAULT N'',
+    [GhiChu] nvarchar(255) NULL DEFAULT N''
 )
 GO
 CREATE PROCEDURE [dbo].[DATA_FOLogNight_Load] @mvarID int AS
@@ -612,13 +581,13 @@ BEGIN
     SELECT ID, Parent, Ma, Ten FROM [dbo].[DATA_FOLogNight] ORDER BY ID
 END
 GO
-CREATE PROCEDURE [dbo].[DATA_FOLogNight_Insert] @mvarID int OUTPUT, @mvarParent int, @mvarMa nvarchar(50), @mvarTen nvarchar(255) AS
+CREATE PROCEDURE [dbo].[DATA_FOLogNight_Insert] @mvarID int OUTPUT, @mvarParent int, @mvarMa nvarchar(50), @mvarTen nvarchar(4000) AS
 BEGIN
     INSERT INTO [dbo].[DATA_FOLogNight] (Parent, Ma, Ten) VALUES (@mvarParent, @mvarMa, @mvarTen)
     SET @mvarID = SCOPE_IDENTITY()
 END
 GO
-CREATE PROCEDURE [dbo].[DATA_FOLogNight_Update] @mvarID int, @mvarParent int, @mvarMa nvarchar(50), @mvarTen nvarchar(255) AS
+CREATE PROCEDURE [dbo].[DATA_FOLogNight_Update] @mvarID int, @mvarParent int, @mvarMa nvarchar(50), @mvarTen nvarchar(4000) AS
 BEGIN
     UPDATE [dbo].[DATA_FOLogNight] SET Parent = @mvarParent, Ma = @mvarMa, Ten = @mvarTen WHERE ID = @mvarID
 END

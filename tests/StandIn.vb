@@ -20,7 +20,7 @@ Public Class StandIn
         l.Stop()
         mDataDir = Path.Combine(Path.GetTempPath(), "hotel-tests-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(mDataDir)
-        Dim psi As New ProcessStartInfo("dotnet", String.Format("""{0}"" --port {1} --schema ""{2}"" --data ""{3}""",
+        Dim psi As New ProcessStartInfo("dotnet", String.Format("""{0}"" --port {1} --catalogs master,Hotel,MELREMEX --schema ""{2}"" --data ""{3}""",
             Path.Combine(Root, "bin", "SqlServer", "SqlServer.dll"), port, Path.Combine(Root, "database"), mDataDir))
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True

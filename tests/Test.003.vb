@@ -63,8 +63,7 @@ Public Class Test_003
     <Test()> _
     Public Sub SeedUserHasItsRightsOnly()
         Using cn As SqlConnection = StandIn.Open()
-            Dim u As New BNH_SECURYTY05.BSNguoiDung With {.DBWork = cn, .ID = 1}
-            Assert.IsTrue(u.Load())
+            Dim u As BNH_SECURYTY05.BSNguoiDung = StandIn.User(cn)
             Assert.AreEqual("admin", u.ToString())
             Assert.IsTrue(u.CheckRight(75, False))
             Assert.IsFalse(u.CheckRight(49, False))

@@ -5,23 +5,24 @@
 <TestFixture()> _
 Public Class Test_019
 
-    Private mLoi As New List(Of String)
-    Private mCanh As Timer
+    Private Shared mLoi As New List(Of String)
+    Private Shared mDongHo As New List(Of Timer)
 
     <SetUp()> _
     Public Sub MoKetNoi()
         Start.Program.DBWork = StandIn.Open()
         mLoi.Clear()
         ' A message box would wait for a user: it is noted and closed, and fails the test.
-        mCanh = Khi("MessageBoxForm", Sub(f)
-                                            mLoi.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                                            f.Close()
-                                        End Sub, True)
+        Khi("MessageBoxForm", Sub(f)
+                                  mLoi.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                  f.Close()
+                              End Sub, True)
     End Sub
 
     <TearDown()> _
     Public Sub DongKetNoi()
-        mCanh.Dispose()
+        mDongHo.ForEach(Sub(t) t.Dispose())
+        mDongHo.Clear()
         Start.Program.DBWork.Close()
         Assert.IsEmpty(mLoi)
     End Sub
@@ -29,6 +30,8 @@ Public Class Test_019
     <Test()> _
     Public Sub J019_1_NhomConThemTuCayHienTrongCay()
         Dim aCon As New List(Of String)
+        ' The tree starts empty: groups other tests entered are taken out first.
+        Doc("DELETE FROM DMUC_CHNhomHang WHERE Ma <> @p", "")
         Khi("frmNhomHang", Sub(f) Go(f, "txtMa", "NH1", "txtTen", "Thực phẩm", "cmdOK", "cmdNone"))
         Khi("frmTreeList", Sub(f)
                                Dim tv As TreeView = O(f, "tvTree"), lv As ListView = O(f, "lvListview")
@@ -131,20 +134,25 @@ Public Class Test_019
 #Region " Helpers "
     ''' <summary>
     ''' Runs action on the next visible form whose class is named sForm (the forms of 019 are
-    ''' Friend); bLap keeps watching after that.
+    ''' Friend); bLap keeps watching after that. A failing action is noted and closes the form.
     ''' </summary>
-    Private Shared Function Khi(ByVal sForm As String, ByVal action As Action(Of Form), Optional ByVal bLap As Boolean = False) As Timer
+    Private Shared Sub Khi(ByVal sForm As String, ByVal action As Action(Of Form), Optional ByVal bLap As Boolean = False)
         Dim t As New Timer()
         t.Interval = 50
         AddHandler t.Tick, Sub()
                                Dim f As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = sForm)
                                If f Is Nothing Then Return
                                If Not bLap Then t.Stop()
-                               action(f)
+                               Try
+                                   action(f)
+                               Catch ex As Exception
+                                   mLoi.Add(sForm & ": " & ex.Message)
+                                   f.Close()
+                               End Try
                            End Sub
+        mDongHo.Add(t)
         t.Start()
-        Return t
-    End Function
+    End Sub
 
     Private Shared Function O(ByVal f As Form, ByVal sTen As String) As Control
         Return f.Controls.Find(sTen, True)(0)

@@ -26,6 +26,11 @@ End Class
 ''' The same settings under their other name.
 ''' </summary>
 Public Class ZENLETECDefineApps
+    ''' <summary>Outlet an invoice is written for (0 = front office); the invoice form takes any number.</summary>
+    Public Enum TypeOutetCode
+        FrontOffice = 0
+    End Enum
+
     ''' <summary>The UI culture name chosen by the user, as BNHDefineApps.ReadRegistryKeyLangauge.</summary>
     Public Shared Function ReadRegistryKeyLangauge() As String
         Return BNHDefineApps.ReadRegistryKeyLangauge()

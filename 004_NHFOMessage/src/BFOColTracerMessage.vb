@@ -532,10 +532,9 @@ Public Class BFOColTracerMessage
         GetEnumerator = mCol.Values.GetEnumerator()
     End Function
     Public Sub Remove(ByRef mObj As BFOTracerMessage)
-        ' Removes the entry whose key equals mObj.ID. That is the object itself only for items
-        ' added by ID; for count-keyed items it is whichever entry has that position key.
-        ' SortedList ignores a key that is absent.
-        mCol.Remove(mObj.ID)
+        ' Removes the entry that holds mObj, whatever its key; an object not in the list is
+        ' ignored.
+        If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
     End Sub
     Public Sub Remove(ByRef Key As Object)
         Try
@@ -622,7 +621,8 @@ Public Class BFOColTracerMessage
     Public Overloads Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
             Dim mObj As BFOTracerMessage
-            For Each mObj In Me
+            ' The walk goes over a copy, since each item is removed from the list as it goes.
+            For Each mObj In New ArrayList(mCol.Values)
                 mObj.Delete(IsAccess)
                 Me.Remove(mObj)
             Next

@@ -79,6 +79,7 @@ Public Class BLColDonGiaVatTu
 
             dr.Close()
             mCommand = Nothing
+            isLoadAll = True
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -114,6 +115,7 @@ Public Class BLColDonGiaVatTu
 
     Public Sub New()
         mCol = New SortedList
+        TableName = "DMUC_CHDonGiaVatTu"
     End Sub
 
     Public Function InputData(Optional ByRef frmCaption As String = "") As Boolean

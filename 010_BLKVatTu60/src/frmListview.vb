@@ -20,10 +20,10 @@ Friend Class frmListview
             mObjAddNew.DataIOMethod = Me.mColShow.DataIOMethod
             mObjAddNew.DBWork = Me.mColShow.DBWork
             mObjAddNew.ACCWork = Me.mColShow.ACCWork
-            ' Saves and adds to the collection only when Show returns True. Save(True) is used
-            ' here whatever the DataIOMethod.
+            ' Saves and adds to the collection only when Show returns True: Access items with
+            ' Save(True), the others with Save().
             If (mObjAddNew.Show("")) Then
-                mObjAddNew.Save(True)
+                If mObjAddNew.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.fAccess Then mObjAddNew.Save(True) Else mObjAddNew.Save()
                 Me.mColShow.Add(mObjAddNew)
             End If
         Catch ex As Exception
@@ -151,7 +151,7 @@ Friend Class frmListview
                 Case "cmdOK"
                     ' With no row selected, SelectedItems(0) throws and the Catch shows the
                     ' message, so DialogResult stays unset and the dialog stays open.
-                    Me.mObjSelected = Me.lvListview.SelectedItems(0).Tag
+                    SelectObject(Me.lvListview.SelectedItems(0).Tag)
                     Me.DialogResult = DialogResult.OK
                 Case "cmdCancel"
                     Me.DialogResult = DialogResult.Cancel
@@ -191,7 +191,7 @@ Friend Class frmListview
     ''' </summary>
     Private Sub lvListview_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvListview.DoubleClick
         Try
-            Me.mObjSelected = Me.lvListview.SelectedItems(0).Tag
+            SelectObject(Me.lvListview.SelectedItems(0).Tag)
             Me.DialogResult = DialogResult.OK
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -205,12 +205,20 @@ Friend Class frmListview
             ' the previous selection and name are kept.
             Dim ItemX As ListViewItem = Me.SearchObjectInListview(sender.Text.trim, lvListview, 0)
             If Not ItemX Is Nothing Then
-                Me.mObjSelected = ItemX.Tag
-                Me.txtTen.Text = Me.mObjSelected.Ten
+                SelectObject(ItemX.Tag)
+                Me.txtTen.Text = ItemX.Tag.Ten
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the picked row's object in the field of its kind: mObjSelected1 for the goods of
+    ''' BLColVatTu1, mObjSelected for the materials of BLColVatTu.
+    ''' </summary>
+    Private Sub SelectObject(ByVal mObj As Object)
+        If TypeOf mObj Is BLVatTu1 Then mObjSelected1 = mObj Else mObjSelected = mObj
     End Sub
 
     Private Sub txtMa_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMa.KeyPress

@@ -594,7 +594,7 @@ Public Class BFOColGiaoDichSLGiaVatTu1
             Dim Column As Integer
             Dim ObjLVItem As New ListViewItem
 
-            ObjLVItem.Text = "<Thêm m?i...>"
+            ObjLVItem.Text = "<Thêm mới...>"
             ' Callers tell the placeholder row apart from data rows by this Tag.
             ObjLVItem.Tag = "BNH_ADDNEW"
 

@@ -74,7 +74,7 @@ Public Class frmDinhMucSanPham
     Private Function CheckValid() As Boolean
         ' Rejects a read-only object before any field is touched. The date boxes are only parsed
         ' to test them, and empty text passes. The parsed value is not kept, because TakeObject
-        ' stamps TGTN and TGTN2 with the current time.
+        ' sets the stamps itself.
         Dim errDescription As String
         Try
             If mvarObjCurrent.IsReadOnly = True Then
@@ -267,10 +267,10 @@ RaiseError:
             mvarObjCurrent.ThanhTien = IIf(txtThanhTien.Text.Trim <> "", CDbl(txtThanhTien.Text.Trim), CDbl(0))
             mvarObjCurrent.Status = IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), CInt(0))
             mvarObjCurrent.FlagType = IIf(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), CInt(0))
-            ' The TGTN and TGTN2 boxes are ignored here; both stamps take the current time on
-            ' every accept.
+            ' The TGTN and TGTN2 boxes are ignored here; TGTN takes the current time on every
+            ' accept, TGTN2 (the creation stamp, like NguoiDung2) only on a new line.
             mvarObjCurrent.TGTN = System.DateTime.Now
-            mvarObjCurrent.TGTN2 = System.DateTime.Now
+            If mvarObjCurrent.ID = 0 Then mvarObjCurrent.TGTN2 = System.DateTime.Now
             mvarObjCurrent.CapDo = IIf(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), CInt(0))
             mvarObjCurrent.GhiChu = (txtGhiChu.Text.Trim)
 

@@ -118,7 +118,7 @@ Public Class BFOColFolio
             mObj.Title = Me.Title
             ' The report file name is passed on only when this collection has one set.
             If ReportFileNameDraft IsNot Nothing Then mObj.ReportFileNameDraft = ReportFileNameDraft
-            If ReportFileNameFolio IsNot Nothing Then mObj.ReportFileNameDraft = ReportFileNameFolio
+            If ReportFileNameFolio IsNot Nothing Then mObj.ReportFileNameFolio = ReportFileNameFolio
             ' Columns are read by position, so the stored procedure must keep this exact column
             ' order. A reordered or inserted column shifts every later field. DBNull becomes 0,
             ' "", False or Guid.Empty. IIf evaluates both branches, which only reads the row here.
@@ -224,7 +224,7 @@ Public Class BFOColFolio
             mObj.DataIOMethod = Me.DataIOMethod
             mObj.Title = Me.Title
             If ReportFileNameDraft IsNot Nothing Then mObj.ReportFileNameDraft = ReportFileNameDraft
-            If ReportFileNameFolio IsNot Nothing Then mObj.ReportFileNameDraft = ReportFileNameFolio
+            If ReportFileNameFolio IsNot Nothing Then mObj.ReportFileNameFolio = ReportFileNameFolio
             mObj.ID = IIf(IsDBNull(mRow(0)) = False, mRow(0), 0)
             mObj.Parent = IIf(IsDBNull(mRow(1)) = False, mRow(1), 0)
             mObj.NgayThang = IIf(IsDBNull(mRow(2)) = False, mRow(2), 0)
@@ -264,7 +264,7 @@ Public Class BFOColFolio
             mObj.InHouseOrigin = IIf(IsDBNull(mRow(36)) = False, mRow(36), 0)
             Try
                 mObj.GUID = IIf(IsDBNull(mRow(37)) = False, mRow(37), System.Guid.Empty)
-                mObj.ParentGUID = IIf(IsDBNull(mRow(38)) = False, mRow(39), System.Guid.Empty)
+                mObj.ParentGUID = IIf(IsDBNull(mRow(38)) = False, mRow(38), System.Guid.Empty)
                 mObj.InHouseOriginGUID = IIf(IsDBNull(mRow(40)) = False, mRow(40), System.Guid.Empty)
                 mObj.InHouseGUID = IIf(IsDBNull(mRow(41)) = False, mRow(41), System.Guid.Empty)
                 mObj.InHouseFromGUID = IIf(IsDBNull(mRow(42)) = False, mRow(42), System.Guid.Empty)

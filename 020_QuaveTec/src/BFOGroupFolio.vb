@@ -1623,4 +1623,10 @@ Public Class BFOGroupFolio : Inherits BLData60.BNHBaseDataClass
             MessageBox.Show(ex.Message.ToString, "Get InHouse By Folio ID", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
+    ''' <summary>
+    ''' How many bills CreateGroupFolio makes for a stay (its Value): SINGLE_FOLIO, one.
+    ''' </summary>
+    Public Enum enumGroupFolioType
+        SINGLE_FOLIO = 1
+    End Enum
 End Class

@@ -1028,7 +1028,7 @@ GiaiPhong:
         Try
             Dim myConn As New SqlClient.SqlCommand
             myConn.Connection = DBW
-            myConn.CommandText = "DATA_FOGroupFolioPayment_Load_ByParentRootAndLocation"
+            myConn.CommandText = "DATA_FOGroupFolioPayment_Delete_ByParentRootAndLocation"
             myConn.Parameters.Add(New SqlClient.SqlParameter("@mvarParentRoot", nParentRoot))
             myConn.Parameters.Add(New SqlClient.SqlParameter("@mvarLocation", nLocation))
             myConn.CommandType = CommandType.StoredProcedure

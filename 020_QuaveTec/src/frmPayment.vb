@@ -455,9 +455,7 @@ Friend Class frmPayment
                 .SoTien = IIf(txtSoTien.Text.Trim <> "", CDbl(txtSoTien.Text.Trim), 0)
                 .FlagType = IIf(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
                 .Status = IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
-                ' CInt stores the rate as a whole number, with a fraction rounded to the nearest
-                ' integer and ties going to even.
-                .ExchangeRate = IIf(txtExchangeRate.Text.Trim <> "", CInt(txtExchangeRate.Text.Trim), 0)
+                .ExchangeRate = IIf(txtExchangeRate.Text.Trim <> "", CDbl(txtExchangeRate.Text.Trim), 0)
             End With
             Return True
         Catch ex As Exception

@@ -6,7 +6,6 @@ Imports System.Math
 Partial Public Class BFOColInHouseMini
     Inherits BLData60.BNHBaseDataClass
     Implements System.Collections.IEnumerable
-    Public Property ConnectStringPRIRELORServer As String = ""
     Private mCol As SortedList = New SortedList
     ''' <summary>
     ''' Counts every main entry (ParentMe = 0) including "PM" entries, unlike nRoom in

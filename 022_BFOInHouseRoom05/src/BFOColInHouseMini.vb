@@ -8,7 +8,7 @@ Partial Public Class BFOColInHouseMini
     Private mvarIsSaveInput As Boolean
 
     '--- Khai bao bien du lieu
-    Private _ConnectStringPRIRELORServer As String
+    Private _ConnectStringPRIRELORServer As String = ""
     ''' <summary>
     ''' Inner joins on room, guest and room type drop any transaction that lacks one of them. The
     ''' other lookups are left joins, so their columns come back as NULL. Comments is Comments + ' '

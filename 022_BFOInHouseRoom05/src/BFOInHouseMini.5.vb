@@ -160,7 +160,7 @@ Partial Public Class BFOInHouseMini
     ''' Collects every stay row whose Parent equals nParent. The positive-only and append rules
     ''' of GetIDByText apply, and the function returns False after an error.
     ''' </summary>
-    Public Shared Function GetIDByParent(ByRef DBW As SqlClient.SqlConnection, nParent As Integer, ByRef arrID As ArrayList) As Boolean
+    Public Overloads Shared Function GetIDByParent(ByRef DBW As SqlClient.SqlConnection, nParent As Integer, ByRef arrID As ArrayList) As Boolean
         Try
             Dim myOLEDBCommand As New SqlClient.SqlCommand
             Dim sSQL As String

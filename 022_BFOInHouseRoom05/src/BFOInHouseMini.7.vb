@@ -20,6 +20,7 @@ Partial Public Class BFOInHouseMini
         Reservation = 0
         CheckIn = 1
         CheckOut = 2
+        OutHouse = 2
         Cancel = 3
         NoShow = 4
         WaitingList = 5

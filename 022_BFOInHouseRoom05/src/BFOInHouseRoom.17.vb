@@ -4,7 +4,7 @@ Imports BLFOPhong05
 
 
 Partial Class  BFOInHouseRoom
-    Inherits ZENLETECBaseDataClass
+    Inherits BNHBaseDataClass
 #Region "Things that set/get"
 
 #End Region

@@ -257,7 +257,7 @@ Partial Public Class BFOInHouseRoom
           If groupFolioID = 0 Then
             Dim objGroupFolio As New BFOGroupFolio
             objGroupFolio.DBWork = DBWork
-            objGroupFolio.DataIOMethod = BNHDatabeseIOMethod.SqlDadabase
+            objGroupFolio.DataIOMethod = BNHEnumData.BNHDatabeseIOMethod.SqlDadabase
             objGroupFolio.NguoiDung = mvarNguoiDung2
             objGroupFolio.CreateGroupFolio(mvarID, mvarGUID, 6, Nothing)
           End If

@@ -632,7 +632,7 @@ Partial Public Class BFOInHouseRoom
                 objSpy.ActionID = 14
                 objSpy.TableID = 21
                 ' The audit time is taken from the database server, not the local clock.
-                objSpy.NgayThang = GetServeDate(objSpy.NgayThang, DBWork)
+                GetServeDate(objSpy.NgayThang, DBWork)
                 objSpy.Save()
 
             End If

@@ -9,7 +9,6 @@ Partial Public Class BFOInHouseRoom
 #End Region
 
 #Region "Properties "
-    Public Property ID() As Integer
 #End Region
 
 #Region "Methods Of Class"

@@ -2,7 +2,7 @@ Option Compare Text
 Imports ZENLETECTrace
 Imports ZENLETECImportant
 Partial Public Class BFOColInHouseRooms
-    Inherits BLData60.ZENLETECBaseDataClass
+    Inherits BLData60.BNHBaseDataClass
     Implements System.Collections.IEnumerable
     ''' <summary>
     ''' Count :  Dem so Guest

@@ -33,6 +33,7 @@ Partial Public Class BFOInHouseRoom
 
     Public Enum TypeStatusAssign
         UnAssign = 0
+        NOASSIGN = 0
         Assigned = 1
         All_StatusAssign = -1
     End Enum
@@ -52,6 +53,7 @@ Partial Public Class BFOInHouseRoom
     Public Enum TypeStatusRoom
         Reservation = 0
         CheckIn = 1
+        CHECKED_IN = 1
         CheckOut = 2
         Cancel = 3
         NoShow = 4

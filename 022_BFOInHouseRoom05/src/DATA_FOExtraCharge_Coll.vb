@@ -17,7 +17,7 @@ Public Class DATA_FOExtraCharge_Coll
     ''' Each Add overload chooses its own key, so mixing overloads on one collection can make keys
     ''' collide or fail to compare.
     ''' </summary>
-    Private mCol As New Collections.SortedList
+    Private mCol As New SortedList
     Dim mvarIsSaveInput As Boolean
     Dim mvarNguoiDung As BSNguoiDung
     Dim mvarReportFileName As String

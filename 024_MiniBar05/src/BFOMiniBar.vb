@@ -423,8 +423,6 @@ Public Class BFOMiniBar
                 mvarParent = IIf(mDataReader.IsDBNull(1), 0, mDataReader.GetValue(1))
                 mvarSo = IIf(mDataReader.IsDBNull(2), "", mDataReader.GetValue(2))
                 mvarGhiChu = IIf(mDataReader.IsDBNull(3), "", mDataReader.GetValue(3))
-                mDataReader.Close()
-                Return True
             End If   'If mDataReader.Read Then
 
             mDataReader.Close()
@@ -473,8 +471,6 @@ Public Class BFOMiniBar
                 mvarParent = IIf(mDataReader.IsDBNull(1), 0, mDataReader.GetValue(1))
                 mvarSo = IIf(mDataReader.IsDBNull(2), "", mDataReader.GetValue(2))
                 mvarGhiChu = IIf(mDataReader.IsDBNull(3), "", mDataReader.GetValue(3))
-                mDataReader.Close()
-                Return True
             End If   'If mDataReader.Read Then
 
             mDataReader.Close()

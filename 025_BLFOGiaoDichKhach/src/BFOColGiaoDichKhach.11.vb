@@ -5,7 +5,7 @@ Partial Public Class BFOColGiaoDichKhach
 
     Private mCol As New SortedList
 
-    Public Function LoadByNgayThang(ByRef NgayDau As Date, ByRef NgayCuoi As Date, ByRef IsAccess As Boolean) As Boolean
+    Public Overloads Function LoadByNgayThang(ByRef NgayDau As Date, ByRef NgayCuoi As Date, ByRef IsAccess As Boolean) As Boolean
         Dim cmd As New OleDb.OleDbCommand   'Command
         Dim rdr As OleDb.OleDbDataReader    'Reader
         Dim strSQL As String                'Chuỗi SQL

@@ -14,7 +14,7 @@ Partial Public Class BFOColGiaoDichKhach
     Implements System.Collections.IEnumerable
 #Region " General Public Function"
 
-    Public Shadows Function LoadByParent(ByRef Parent As Integer, ByRef IsAccess As Boolean) As Boolean
+    Public Function LoadByParent(ByRef Parent As Integer, ByRef IsAccess As Boolean) As Boolean
         Dim ACmd As New OleDbCommand
         Dim ADR As OleDbDataReader
         Dim StrSQL As String

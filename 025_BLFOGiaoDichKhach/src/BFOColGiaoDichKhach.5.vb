@@ -10,7 +10,7 @@ Imports GiaoDichNhaHang
 
 
 Partial Public Class BFOColGiaoDichKhach
-    Inherits ZENLETECBaseDataClass
+    Inherits BNHBaseDataClass
     Implements IEnumerable
 
     Public Function LoadByMa(ByRef Ma As String) As Boolean

@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports System.Windows.Forms
 Partial Public Class BFOColGiaoDichKhach
-    Inherits BLData60.ZENLETECBaseDataClass
+    Inherits BLData60.BNHBaseDataClass
 
     ''' <summary>
     ''' Returns True only when every row and all its details load. On any error it shows a message

@@ -249,8 +249,8 @@ Public Class BFOGiaoDichKhach
                ' Reading FlagType has a side effect. It calls UpdateTrangThaiPhong with DaTra on
                ' every entry in ChiTietPhong each time the value is read, so code that only wants
                ' to check the state still triggers a room status update.
-               For Each mPhong As BLFOPhong05.BFOPhong In ChiTietPhong
-                   mPhong.UpdateTrangThaiPhong(BFOPhong.TypeTrangThaiPhong.DaTra)
+               For Each mPhong As BLFOGiaoDichPhong.BFOGiaoDichPhong In ChiTietPhong
+                   mPhong.Phong.UpdateTrangThaiPhong(BFOPhong.TypeTrangThaiPhong.DaTra)
                Next
            End Get
            Set(ByVal Value As TypeFlag)

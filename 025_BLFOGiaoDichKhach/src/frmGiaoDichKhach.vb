@@ -366,12 +366,15 @@ Invalid:
                 oObj.DBWork = mvarObjCurrent.DBWork
                 oObj.DataIOMethod = mvarObjCurrent.DataIOMethod
             End If
+            oObj.Ma = Me.txtMaKH.Text.Trim
             oObj.LoadByMa()
             If oObj.ID = 0 Then
                 MessageBox.Show("Không tìm thấy khách hàng này trong cơ sở dữ liệu!", "Tìm khách hàng", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Me.txtMaKH.Select()
                 Exit Sub
             End If
+            mvarObjCurrent.KhachHang = oObj
+            cboKhachHang.Text = oObj.Ten.Trim
         Catch oE As Exception
             MessageBox.Show(oE.Message.ToString, mObject.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

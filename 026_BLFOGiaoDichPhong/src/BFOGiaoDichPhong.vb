@@ -1232,7 +1232,7 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
         Get
             Dim a As TimeSpan = mvarNgayTra.Subtract(mvarNgayDat)
             If a.Days = 0 Then
-                a = New TimeSpan(24, 0, 0, 0)
+                a = New TimeSpan(24, 0, 0)
             End If
             mvarSoNgayThue = a.Days
             Return mvarSoNgayThue

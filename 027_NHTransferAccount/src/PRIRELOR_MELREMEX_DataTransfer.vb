@@ -989,6 +989,7 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
                 Dim sSoCT_N2 As String = "PXK"
                 PhieuNhap_XuatInsertHeader(arrQuery2, PRIRELOR_MELREMEX_ma_ct.PhieuXuatKho, RecID2, sSoCT_N2, To_ShortDate(dCurdateRef2), sMaBoPhan, soghichuThucAn, sMaDVCS, "", "", Nothing, "VND", 0, "", "", Nothing, "", sUserLogin)
                 Dim objCol As New BFOColChiTietGiaoDichNhaHang
+                objCol.DBWork = DBW
                 Call objCol.LoadByParent(mObjGiaoDichNhaHang.ID)
                 For Each objCT As BFOChiTietGiaoDichNhaHang In objCol
                     ' Seri supplies the material code and Pos the dish code. Accounts come
@@ -1166,7 +1167,7 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
 
             .addParam("madvcs", madvcs)
             .addParam("RecID", RecID)
-            .CreateUpdateQuery("RecID=" & RecID, True)
+            arrQuery.Add(.CreateUpdateQuery("RecID=" & RecID, True))
         End With
         Return True
     End Function
@@ -1377,7 +1378,7 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
             .addParam("dien_giai", dien_giai)
             .addParam("ma_kh", ma_kh)
             .addParam("RecID", RecID)
-            .CreateUpdateQuery("RecID=" & RecID, True)
+            arrQuery.Add(.CreateUpdateQuery("RecID=" & RecID, True))
         End With
     End Sub
     Public Function PhieuNhap_XuatDeleteHeader(ByRef SQLOpenMELREMEX As SqlClient.SqlConnection, ByVal RecID As Double) As Boolean
@@ -1436,6 +1437,7 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
             End If
 
             .addParam("ma_bo_phan", ma_bo_phan)
+            .addParam("ma_lo_hang", ma_lo_hang)
             .addParam("nv_bh", NhanVienBanHang)
 
             If MaChungTu = PRIRELOR_MELREMEX_ma_ct.HoaDonBanHang Then
@@ -1507,7 +1509,7 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
 
             .addParam("madvcs", madvcs)
             .addParam("RecID", RecID)
-            .CreateUpdateQuery("RecID=" & RecID, True)
+            arrQuery.Add(.CreateUpdateQuery("RecID=" & RecID, True))
         End With
         Return True
     End Function
@@ -1583,7 +1585,7 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
             .addParam("ma_vv", ma_vu_viec)
             .addParam("ma_km", ma_khoan_muc)
             .addParam("RecID", RecID)
-            .CreateUpdateQuery("RecID=" & RecID, True)
+            arrQuery.Add(.CreateUpdateQuery("RecID=" & RecID, True))
         End With
         Return True
     End Function

@@ -89,7 +89,7 @@ Public Class frmTreeDinhMucAmenities
                 DMUC_CHDoTieuHaoPhong_Ctrl.InputData(DBW, mConts.mColAllNguyenLieu, Ctr, ColNew, UserLogin, "", True)
                 If Not ColNew Is Nothing And ColNew.Count > 0 Then
                     For Each ItemAdd In ColNew
-                        DMUC_CHDoTieuHaoPhong_Ctrl.ShowToListView(ColNew, Me.lvListview, False)
+                        DMUC_CHDoTieuHaoPhong_Ctrl.ShowToListView(ItemAdd, Me.lvListview)
                     Next
                 End If
             End If
@@ -153,7 +153,7 @@ Public Class frmTreeDinhMucAmenities
                     DMUC_CHDoTieuHaoPhong_Ctrl.InputData(DBW, mConts.mColAllNguyenLieu, Ctr, mcol, UserLogin, "", True)
                     If Not mcol Is Nothing And mcol.Count > 0 Then
                         For Each Item In mcol
-                            DMUC_CHDoTieuHaoPhong_Ctrl.ShowToListView(mcol, Me.lvListview, False)
+                            DMUC_CHDoTieuHaoPhong_Ctrl.ShowToListView(Item, Me.lvListview)
                         Next
                     End If
                 End If

@@ -20,9 +20,7 @@ Public Class frmPreview
                 mReport = mObjPara.ReportObject
                 If mReport Is Nothing Then NewReport(mObjPara.ReportFileName)
             End If
-            If mObjPara.AllowGetPara Then
-                If Not mObjPara.GETPARA() Then Exit Sub
-            End If
+            If mObjPara.AllowGetPara Then mObjPara.GETPARA()
             mReport.SetDataSource(mObjPara.LOADDATA())
             cboTable.Items.Clear()
             If mReport.DataSource IsNot Nothing Then

@@ -1,5 +1,5 @@
 // Stand-in for SQL Server used for running and testing the program: the entry of the TDS server.
-// dotnet SqlServer.dll --port N --schema DIR --data DIR ; listens on 127.0.0.1, prints READY.
+// dotnet SqlServer.dll --port N --schema DIR --data DIR [--catalogs A,B] ; listens on 127.0.0.1, prints READY.
 using System.Net;
 using System.Net.Sockets;
 using System.Text;
@@ -20,7 +20,8 @@ namespace SqlServerStandIn
                     case "--port": port = int.Parse(args[i + 1]); break;
                     case "--schema": schemaDir = args[i + 1]; break;
                     case "--data": dataDir = args[i + 1]; break;
-                    default: Console.Error.WriteLine("usage: SqlServer --port N --schema DIR --data DIR"); return 2;
+                    case "--catalogs": foreach (var c in args[i + 1].Split(',')) Engine.Catalogs.Add(c.Trim()); break;
+                    default: Console.Error.WriteLine("usage: SqlServer --port N --schema DIR --data DIR [--catalogs A,B]"); return 2;
                 }
             }
             Encoding.RegisterProvider(CodePagesEncodingProvider.Instance);

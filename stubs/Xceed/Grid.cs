@@ -51,6 +51,8 @@ namespace Xceed.Grid
         internal Cell(CellRow row, Column column) { ParentRow = row; ParentColumn = column; }
         public CellRow ParentRow { get; private set; }
         public Column ParentColumn { get; private set; }
+        public HorizontalAlignment HorizontalAlignment { get; set; }
+        public VerticalAlignment VerticalAlignment { get; set; }
         public event EventHandler ValueChanged;
         public event EventHandler<ValueChangingEventArgs> ValueChanging;
         public event EventHandler EditEntered;
@@ -156,13 +158,18 @@ namespace Xceed.Grid
         IEnumerator IEnumerable.GetEnumerator() { return GetEnumerator(); }
     }
 
-    public class RowList : List<Row> { }
+    public class RowList : List<Row>
+    {
+        internal GridControl Grid;
+        /// <summary>A fixed row added to a grid belongs to it, so its cells follow the grid's columns.</summary>
+        public new void Add(Row row) { row.ParentGrid = Grid; base.Add(row); }
+    }
 
     /// <summary>
     /// The grid: columns, fixed header rows and data rows shown in a DataGridView that a user can select
     /// and edit; edits write back into the cells.
     /// </summary>
-    public class GridControl : UserControl
+    public class GridControl : UserControl, ISupportInitialize
     {
         readonly DataGridView mView = new DataGridView();
         bool mFilling;
@@ -171,6 +178,7 @@ namespace Xceed.Grid
         {
             Columns = new ColumnList(this);
             DataRows = new DataRowList(this);
+            FixedHeaderRows.Grid = this;
             mView.Dock = DockStyle.Fill;
             mView.AllowUserToAddRows = false;
             mView.AllowUserToDeleteRows = false;
@@ -180,6 +188,8 @@ namespace Xceed.Grid
             Controls.Add(mView);
         }
 
+        public void BeginInit() { }
+        public void EndInit() { RefreshView(); }
         public ColumnList Columns { get; private set; }
         public DataRowList DataRows { get; private set; }
         public RowList FixedHeaderRows { get; } = new RowList();
@@ -268,7 +278,8 @@ namespace Xceed.Grid
 
         void View_CurrentCellChanged(object sender, EventArgs e)
         {
-            if (mFilling) return;
+            // A cell being left gives no current cell for a moment: the grid keeps its current row.
+            if (mFilling || mView.CurrentCell == null) return;
             var vc = mView.CurrentCell;
             Row row = vc != null && vc.RowIndex < DataRows.Count ? DataRows[vc.RowIndex] : null;
             Column col = vc != null && vc.ColumnIndex < Columns.Count ? Columns[vc.ColumnIndex] : null;

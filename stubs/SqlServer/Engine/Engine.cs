@@ -71,6 +71,9 @@ namespace SqlServerStandIn
 
         public static void Init(string schemaDir, string dataDir) { Engine.schemaDir = schemaDir; Engine.dataDir = dataDir; Directory.CreateDirectory(dataDir); }
 
+        /// <summary>The catalogs this server holds (--catalogs); any other name is refused at login.</summary>
+        public static HashSet<string> Catalogs = new(StringComparer.OrdinalIgnoreCase) { "master", "Hotel" };
+
         public static ISession Open(string catalog)
         {
             if (string.IsNullOrEmpty(catalog)) catalog = "master";
@@ -79,6 +82,7 @@ namespace SqlServerStandIn
             {
                 if (!catalogs.TryGetValue(catalog, out cat))
                 {
+                    if (!Catalogs.Contains(catalog)) throw new InvalidOperationException("The database does not exist.");
                     cat = new Catalog { Name = catalog, File = Path.Combine(dataDir, catalog + ".db") };
                     foreach (var f in new[] { cat.File, cat.File + "-wal", cat.File + "-shm", cat.File + "-journal" }) if (File.Exists(f)) File.Delete(f);
                     using (var s = new Session(cat))
@@ -89,8 +93,7 @@ namespace SqlServerStandIn
                                 foreach (var batch in Lexer.SplitGo(File.ReadAllText(f)))
                                 {
                                     if (string.IsNullOrWhiteSpace(batch)) continue;
-                                    var r = s.ExecuteBatch(batch);
-                                    if (r.Error != null) Console.Error.WriteLine($"schema {Path.GetFileName(f)}: {r.Error}\n  in: {Snip(batch)}");
+                                    foreach (var err in s.LoadBatch(batch)) Console.Error.WriteLine($"schema {Path.GetFileName(f)}: {err}\n  in: {Snip(batch)}");
                                 }
                     }
                     catalogs[catalog] = cat;

@@ -78,10 +78,10 @@ namespace SqlServerStandIn
             var sb = new StringBuilder(); i++;
             while (i < s.Length)
             {
-                if (s[i] == '\'') { if (i + 1 < s.Length && s[i + 1] == '\'') { sb.Append('\''); i += 2; continue; } i++; break; }
+                if (s[i] == '\'') { if (i + 1 < s.Length && s[i + 1] == '\'') { sb.Append('\''); i += 2; continue; } i++; return new Tok { K = TK.Str, V = sb.ToString(), N = nat }; }
                 sb.Append(s[i++]);
             }
-            return new Tok { K = TK.Str, V = sb.ToString(), N = nat };
+            throw new TsqlError($"Unclosed quotation mark after the character string '{sb}'.");
         }
 
         /// <summary>Splits a script on GO lines.</summary>

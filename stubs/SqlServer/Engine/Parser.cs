@@ -24,10 +24,10 @@ namespace SqlServerStandIn
     sealed class CtlStmt : Stmt { public string What; }
     sealed class NoopStmt : Stmt { }
     sealed class CreateTableStmt : Stmt { public TableDef Def; public bool IsType; }
-    sealed class CreateProcStmt : Stmt { public ProcDef Def; }
+    sealed class CreateProcStmt : Stmt { public ProcDef Def; public bool Alter; }
     sealed class CreateViewStmt : Stmt { public string Name; public List<Tok> Select; }
     sealed class DropStmt : Stmt { public string Kind; public List<string> Names = new(); public bool IfExists; }
-    sealed class AlterAddStmt : Stmt { public string Table; public List<ColDef> Cols = new(); }
+    sealed class AlterAddStmt : Stmt { public string Table, DefaultFor; public List<ColDef> Cols = new(); public List<Tok> Default; }
     sealed class AliasTypeStmt : Stmt { public string Name; public TypeSpec Type; }
 
     sealed class Parser
@@ -298,7 +298,7 @@ namespace SqlServerStandIn
 
         Stmt Create(bool alter)
         {
-            if (Accept("OR")) Expect("ALTER");
+            if (Accept("OR")) { Expect("ALTER"); alter = true; }
             var what = Cur.V.ToUpperInvariant(); p++;
             switch (what)
             {
@@ -306,6 +306,15 @@ namespace SqlServerStandIn
                     if (alter)
                     {
                         var s = new AlterAddStmt { Table = Name() };
+                        if (Cur.Is("WITH") && (Peek().Is("CHECK") || Peek().Is("NOCHECK"))) p += 2;
+                        if (Cur.Is("ADD") && Peek().Is("CONSTRAINT") && Peek(3).Is("DEFAULT"))
+                        {
+                            p += 4; int st = p;
+                            if (Cur.IsOp("-") || Cur.IsOp("+")) p++;
+                            if (Cur.IsOp("(")) Group(); else { p++; if (Cur.IsOp("(")) Group(); }
+                            s.Default = Sub(t, st, p); Expect("FOR"); s.DefaultFor = Cur.V; p++;
+                            return s;
+                        }
                         if (Accept("ADD") && !Cur.Is("CONSTRAINT") && !Cur.Is("PRIMARY") && !Cur.Is("UNIQUE") && !Cur.Is("FOREIGN") && !Cur.Is("CHECK"))
                         {
                             var td = new TableDef();
@@ -339,7 +348,7 @@ namespace SqlServerStandIn
                         Accept("FOR"); Accept("REPLICATION");
                         Expect("AS");
                         while (Cur.K != TK.EOF && !ObjectCreateAhead()) { var s = Stmt(); if (s != null) pd.Body.Add(s); }
-                        return new CreateProcStmt { Def = pd };
+                        return new CreateProcStmt { Def = pd, Alter = alter };
                     }
                 case "FUNCTION":
                     {
@@ -362,7 +371,7 @@ namespace SqlServerStandIn
                             while (!Cur.Is("END")) { var s = Stmt() ?? throw Syntax(); pd.Body.Add(s); }
                             p++;
                         }
-                        return new CreateProcStmt { Def = pd };
+                        return new CreateProcStmt { Def = pd, Alter = alter };
                     }
                 case "VIEW":
                     {
@@ -433,7 +442,7 @@ namespace SqlServerStandIn
             while (!Cur.IsOp(",") && !Cur.IsOp(")") && Cur.K != TK.EOF)
             {
                 if (Accept("IDENTITY")) { cd.Identity = true; if (Cur.IsOp("(")) { var g = Group(); if (g.Count > 1 && g[0].K == TK.Num) cd.Seed = long.Parse(g[0].V); } }
-                else if (Accept("NOT")) { Expect("NULL"); cd.NotNull = true; }
+                else if (Accept("NOT")) { if (Accept("FOR")) Expect("REPLICATION"); else { Expect("NULL"); cd.NotNull = true; } }
                 else if (Accept("NULL")) { }
                 else if (Accept("CONSTRAINT")) Name();
                 else if (Accept("DEFAULT"))

@@ -24,6 +24,7 @@ namespace SqlServerStandIn
         BatchResult cur;
         readonly Dictionary<string, TableDef> temps = new(StringComparer.OrdinalIgnoreCase);
         static readonly CultureInfo Inv = CultureInfo.InvariantCulture;
+        static readonly bool Trace = Environment.GetEnvironmentVariable("TSQL_TRACE") == "1";
 
         public Session(Catalog cat)
         {
@@ -31,7 +32,7 @@ namespace SqlServerStandIn
             conn = new SqliteConnection(new SqliteConnectionStringBuilder { DataSource = cat.File, DefaultTimeout = 60, Pooling = false }.ToString());
             conn.Open();
             Functions.Register(conn);
-            Exec("PRAGMA busy_timeout=60000");
+            Exec("PRAGMA busy_timeout=15000");
         }
 
         public void Dispose()
@@ -66,6 +67,21 @@ namespace SqlServerStandIn
             });
         }
 
+        /// <summary>Runs a schema script batch statement by statement, going on after a failing statement; returns the errors.</summary>
+        public List<string> LoadBatch(string sql)
+        {
+            var errors = new List<string>(); List<Stmt> stmts;
+            try { stmts = Parser.ParseBatch(sql); } catch (TsqlError e) { errors.Add(e.Message); return errors; }
+            frame = new Frame();
+            foreach (var st in stmts)
+            {
+                var r = Run(new BatchResult(), () => ExecStmt(st));
+                if (r.Error != null) errors.Add(r.Error);
+            }
+            frame = new Frame();
+            return errors;
+        }
+
         public BatchResult ExecuteProcedure(string name, List<Param> args)
         {
             var r = new BatchResult();
@@ -98,7 +114,8 @@ namespace SqlServerStandIn
             var saved = cur; cur = r;
             try { a(); }
             catch (ReturnSignal) { }
-            catch (Exception e) when (e is not LoopSignal) { r.Error = Message(e); }
+            catch (LoopSignal) { }
+            catch (Exception e) { r.Error = Message(e); }
             finally { cur = saved; }
             return r;
         }
@@ -113,6 +130,7 @@ namespace SqlServerStandIn
                 if (m.StartsWith("no such column: ")) return $"Invalid column name '{m.Substring(16).Split('.').Last()}'.";
                 if (m.StartsWith("UNIQUE constraint failed: ")) { var tbl = m.Substring(26).Split('.')[0]; return $"Violation of PRIMARY KEY constraint 'PK_{tbl}'. Cannot insert duplicate key in object 'dbo.{tbl}'."; }
                 if (m.StartsWith("NOT NULL constraint failed: ")) { var x = m.Substring(28).Split('.'); return $"Cannot insert the value NULL into column '{x.Last()}', table 'dbo.{x[0]}'; column does not allow nulls. INSERT fails."; }
+                if (m.Contains("database is locked")) return "Lock request time out period exceeded.";
                 if (m.Contains("ambiguous column name")) return "Ambiguous column name '" + m.Split(':').Last().Trim() + "'.";
                 return m;
             }
@@ -129,7 +147,8 @@ namespace SqlServerStandIn
             foreach (var a in args)
                 if (a.IsOutput)
                 {
-                    var key = string.IsNullOrEmpty(a.Name) ? pd.Params[args.IndexOf(a)].Name : a.Name;
+                    int ix = args.IndexOf(a);
+                    var key = !string.IsNullOrEmpty(a.Name) ? a.Name : ix < pd.Params.Count ? pd.Params[ix].Name : "";
                     var p = pd.Params.FirstOrDefault(x => x.Name.Equals(key, StringComparison.OrdinalIgnoreCase));
                     var ts = p?.Type;
                     r.Outputs.Add(new Param { Name = a.Name, IsOutput = true, Type = ts != null && ts.Known ? ts.Type : a.Type, Precision = ts?.Prec > 0 ? ts.Prec : a.Precision, Scale = ts?.Scale ?? a.Scale, Size = a.Size,
@@ -141,6 +160,7 @@ namespace SqlServerStandIn
         /// <summary>Binds the arguments to the parameters and runs the body in a fresh frame; returns the parameters' final values.</summary>
         Dictionary<string, object> Invoke(ProcDef pd, List<(string name, object value, bool output, ResultSet tv, TableDef tvar)> args, out int ret)
         {
+            if (depth >= 32) throw new TsqlError("Maximum stored procedure, function, trigger, or view nesting level exceeded (limit 32).");
             var f = new Frame(); var given = new Dictionary<ParamDef, (object value, ResultSet tv, TableDef tvar, bool isDefault)>();
             int pos = 0;
             foreach (var a in args)
@@ -153,6 +173,7 @@ namespace SqlServerStandIn
                 }
                 else p = pd.Params.FirstOrDefault(x => x.Name.Equals(a.name.StartsWith("@") ? a.name : "@" + a.name, StringComparison.OrdinalIgnoreCase))
                     ?? throw new TsqlError($"{a.name} is not a parameter for procedure {pd.Name}.");
+                if (a.output && !p.Output) throw new TsqlError($"The formal parameter \"{p.Name}\" was not declared as an OUTPUT parameter, but the actual parameter passed in requested output.");
                 given[p] = (a.value, a.tv, a.tvar, a.value is DefaultMarker);
             }
             var saved = frame;
@@ -254,7 +275,7 @@ namespace SqlServerStandIn
                             ex = new List<Tok> { new Tok { K = TK.Var, V = sv.Var }, new Tok { K = TK.Op, V = sv.Op.Substring(0, 1) }, new Tok { K = TK.Op, V = "(" } };
                             ex.AddRange(sv.Expr.Take(sv.Expr.Count - 1)); ex.Add(new Tok { K = TK.Op, V = ")" }); ex.Add(new Tok { K = TK.EOF, V = "" });
                         }
-                        v.Value = Assign(v.Type, Eval(ex).v);
+                        v.Value = Assign(v.Type, Eval(ex).v); RowCount = 1;
                         break;
                     }
                 case SetOptStmt so: if (so.Opt == "NOCOUNT") nocount = so.On; break;
@@ -285,13 +306,30 @@ namespace SqlServerStandIn
                 case RaiseStmt rz: Raise(rz); break;
                 case CtlStmt c: throw new LoopSignal { Break = c.What == "BREAK" };
                 case CreateTableStmt ct: CreateTable(ct.Def, ct.IsType); break;
-                case CreateProcStmt cp: lock (Cat) { if (cp.Def.IsFunction) Cat.Funcs[cp.Def.Name] = cp.Def; else Cat.Procs[cp.Def.Name] = cp.Def; } break;
+                case CreateProcStmt cp:
+                    lock (Cat)
+                    {
+                        var dict = cp.Def.IsFunction ? Cat.Funcs : Cat.Procs;
+                        if (!cp.Alter && dict.ContainsKey(cp.Def.Name)) throw new TsqlError($"There is already an object named '{cp.Def.Name}' in the database.");
+                        dict[cp.Def.Name] = cp.Def;
+                    }
+                    break;
                 case CreateViewStmt cv: lock (Cat) Cat.Views[cv.Name] = cv.Select; break;
                 case AliasTypeStmt at: lock (Cat) Cat.Aliases[at.Name] = at.Type; break;
                 case DropStmt dr: Drop(dr); break;
                 case AlterAddStmt aa:
                     {
                         var td = FindTable(aa.Table) ?? throw new TsqlError($"Invalid object name '{aa.Table}'.");
+                        if (aa.DefaultFor != null)
+                        {
+                            var col = td.Col(aa.DefaultFor) ?? throw new TsqlError($"Invalid column name '{aa.DefaultFor}'.");
+                            col.Default = aa.Default;
+                            var old = Tx.Q(td.Name + "__old");
+                            Exec($"ALTER TABLE {td.SqlName} RENAME TO {old}");
+                            CreateSqlTable(td, false);
+                            Exec($"INSERT INTO {td.SqlName} SELECT * FROM {old}; DROP TABLE {old}");
+                            break;
+                        }
                         foreach (var c in aa.Cols) { Exec($"ALTER TABLE {td.SqlName} ADD COLUMN {ColSql(c, td)}"); lock (Cat) td.Cols.Add(c); }
                         break;
                     }
@@ -329,6 +367,7 @@ namespace SqlServerStandIn
             ProcDef pd;
             lock (Cat) pd = Cat.Procs.GetValueOrDefault(ex.Proc);
             var args = new List<(string, object, bool, ResultSet, TableDef)>();
+            if (ex.Proc.Equals("sp_addextendedproperty", StringComparison.OrdinalIgnoreCase)) return;
             if (ex.Proc.Equals("sp_executesql", StringComparison.OrdinalIgnoreCase))
             {
                 var sql = Convert.ToString(Eval(ex.Args[0].Value).v, Inv);
@@ -341,7 +380,7 @@ namespace SqlServerStandIn
             {
                 if (a.Value.Count == 2 && a.Value[0].Is("DEFAULT")) { args.Add((a.Name, DefaultMarker.I, false, null, null)); continue; }
                 if (a.Value.Count == 2 && a.Value[0].K == TK.Var && !a.Value[0].V.StartsWith("@@") && GetVar(a.Value[0].V).Table is TableDef tv) { args.Add((a.Name, null, false, null, tv)); continue; }
-                object v = a.Value.Count == 2 && a.Value[0].K == TK.Ident ? a.Value[0].V : Eval(a.Value).v;
+                object v = a.Value.Count == 2 && a.Value[0].K == TK.Ident && !a.Value[0].Is("NULL") ? a.Value[0].V : Eval(a.Value).v;
                 args.Add((a.Name, v, a.Output, null, null));
             }
             var outs = Invoke(pd, args, out int ret);
@@ -382,6 +421,7 @@ namespace SqlServerStandIn
         SqliteCommand Cmd(string sql, Dictionary<string, object> binds)
         {
             var c = conn.CreateCommand(); c.CommandText = sql;
+            if (Trace) Console.Error.WriteLine("sqlite: " + sql + "  " + string.Join(", ", binds.Select(kv => kv.Key + "=" + kv.Value)));
             foreach (var kv in binds) c.Parameters.AddWithValue(kv.Key, kv.Value ?? DBNull.Value);
             return c;
         }
@@ -457,8 +497,15 @@ namespace SqlServerStandIn
             foreach (var r in raw)
             {
                 var row = new object[cols.Count];
-                for (int i = 0; i < cols.Count; i++) row[i] = Conv.ToClr(r[i], rs.Columns[i].Type, rs.Columns[i].Scale);
+                for (int i = 0; i < cols.Count; i++)
+                {
+                    row[i] = Conv.ToClr(r[i], rs.Columns[i].Type, rs.Columns[i].Scale);
+                    if (row[i] is string str && cols[i].T is TypeSpec ct && ct.Size > 0 && (ct.Name.Equals("char", StringComparison.OrdinalIgnoreCase) || ct.Name.Equals("nchar", StringComparison.OrdinalIgnoreCase)))
+                        row[i] = str.PadRight(ct.Size);
+                }
                 rs.Rows.Add(row);
+                for (int i = 0; i < cols.Count; i++)
+                    if (row[i] is decimal m && rs.Columns[i].Type == ColType.Decimal && Math.Truncate(Math.Abs(m)).ToString(Inv).Length + rs.Columns[i].Scale > rs.Columns[i].Precision) rs.Columns[i].Precision = 38;
             }
             return rs;
         }

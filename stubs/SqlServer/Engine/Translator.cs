@@ -451,6 +451,8 @@ namespace SqlServerStandIn
                     def = new TableDef(); foreach (var c in s.cols) def.Cols.Add(new ColDef { Name = c.Name, Type = c.T });
                     sql = "(" + s.sql + ")"; alias = name;
                 }
+                else if (parts.Count > 1 && (parts[^2].Equals("sys", StringComparison.OrdinalIgnoreCase) || parts[^2].Equals("INFORMATION_SCHEMA", StringComparison.OrdinalIgnoreCase)))
+                { sql = SysView(parts[^2].ToLowerInvariant(), name.ToLowerInvariant(), out def); alias = name; }
                 else { def = TableByName(name); sql = def.SqlName; table = def.Name; alias = name.StartsWith("@") ? name : def.Name; }
             }
             SkipHints();
@@ -460,6 +462,51 @@ namespace SqlServerStandIn
             SkipHints();
             sc.Srcs.Add(new Src { Alias = alias, Table = table, Def = def });
             return sql + " AS " + Q(alias);
+        }
+
+        public static int ObjectId(string name) => (StringComparer.OrdinalIgnoreCase.GetHashCode(name) & 0x3FFFFFFF) + 1;
+
+        /// <summary>The catalog views a schema script may query (sys.objects, INFORMATION_SCHEMA.TABLES ...), built from the catalog.</summary>
+        string SysView(string schema, string view, out TableDef def)
+        {
+            var rows = new List<object[]>(); string[] names; ColType[] types;
+            var cat = S.Cat; List<(string n, string t)> objs;
+            lock (cat) objs = cat.Tables.Keys.Select(n => (n, "U")).Concat(cat.Procs.Keys.Select(n => (n, "P"))).Concat(cat.Views.Keys.Select(n => (n, "V")))
+                .Concat(cat.Funcs.Values.Select(f => (f.Name, f.Select != null ? "IF" : "FN"))).ToList();
+            switch (schema + "." + view)
+            {
+                case "sys.objects": case "sys.tables": case "sys.procedures": case "sys.views": case "sys.all_objects":
+                    names = new[] { "name", "object_id", "type", "schema_id" }; types = new[] { ColType.NVarChar, ColType.Int, ColType.NVarChar, ColType.Int };
+                    foreach (var o in objs)
+                        if (view is "objects" or "all_objects" || (view == "tables" && o.t == "U") || (view == "procedures" && o.t == "P") || (view == "views" && o.t == "V"))
+                            rows.Add(new object[] { o.n, ObjectId(o.n), o.t, 1 });
+                    break;
+                case "sys.types": case "sys.table_types":
+                    names = new[] { "name", "is_table_type", "user_type_id" }; types = new[] { ColType.NVarChar, ColType.Bit, ColType.Int };
+                    lock (cat) foreach (var n in cat.Types.Keys) rows.Add(new object[] { n, 1, ObjectId(n) });
+                    break;
+                case "sys.columns":
+                    names = new[] { "object_id", "name", "column_id" }; types = new[] { ColType.Int, ColType.NVarChar, ColType.Int };
+                    lock (cat) foreach (var td in cat.Tables.Values) for (int i = 0; i < td.Cols.Count; i++) rows.Add(new object[] { ObjectId(td.Name), td.Cols[i].Name, i + 1 });
+                    break;
+                case "information_schema.tables": case "information_schema.routines":
+                    names = new[] { "TABLE_CATALOG", "TABLE_SCHEMA", "TABLE_NAME", "TABLE_TYPE", "ROUTINE_NAME", "ROUTINE_TYPE" }; types = Enumerable.Repeat(ColType.NVarChar, 6).ToArray();
+                    foreach (var o in objs)
+                        if (view == "tables" ? o.t is "U" or "V" : o.t is "P" or "FN" or "IF")
+                            rows.Add(new object[] { cat.Name, "dbo", o.n, o.t == "U" ? "BASE TABLE" : "VIEW", o.n, o.t == "P" ? "PROCEDURE" : "FUNCTION" });
+                    break;
+                case "information_schema.columns":
+                    names = new[] { "TABLE_CATALOG", "TABLE_SCHEMA", "TABLE_NAME", "COLUMN_NAME", "ORDINAL_POSITION", "DATA_TYPE" };
+                    types = new[] { ColType.NVarChar, ColType.NVarChar, ColType.NVarChar, ColType.NVarChar, ColType.Int, ColType.NVarChar };
+                    lock (cat) foreach (var td in cat.Tables.Values) for (int i = 0; i < td.Cols.Count; i++) rows.Add(new object[] { cat.Name, "dbo", td.Name, td.Cols[i].Name, i + 1, td.Cols[i].Type.Name.ToLowerInvariant() });
+                    break;
+                default: throw new TsqlError($"Invalid object name '{schema}.{view}'.");
+            }
+            def = new TableDef(); for (int i = 0; i < names.Length; i++) def.Cols.Add(new ColDef { Name = names[i], Type = TS(types[i]) });
+            string V(object v) => v is string x ? Lit(x) : System.Convert.ToString(v, CultureInfo.InvariantCulture);
+            var sel = "SELECT " + string.Join(", ", names.Select((n, i) => "column" + (i + 1) + " AS " + Q(n)));
+            return rows.Count == 0 ? "(SELECT " + string.Join(", ", names.Select(n => "NULL AS " + Q(n))) + " WHERE 0)"
+                : "(" + sel + " FROM (VALUES " + string.Join(", ", rows.Select(r => "(" + string.Join(", ", r.Select(V)) + ")")) + "))";
         }
 
         /// <summary>Translates an inline function body with its parameters replaced by the argument expressions.</summary>
@@ -535,6 +582,8 @@ namespace SqlServerStandIn
         {
             if (other.IsDate && !e.IsDate && (e.IsText || e.T == null && e.StrLit)) return new E("tsql_dt(" + e.Sql + ")", other.T);
             if (other.T != null && other.T.Type == ColType.UniqueIdentifier && e.IsText) return new E("upper(" + e.Sql + ")", other.T);
+            if (other.IsNum && e.IsText && (e.StrLit || e.Sql.StartsWith("@p")))
+                return new E(other.T.Type == ColType.Bit ? "tsql_conv(" + e.Sql + ", 'bit', 0, 0, NULL, NULL)" : "CAST(" + e.Sql + " AS NUMERIC)", other.T);
             return e;
         }
 
@@ -567,12 +616,12 @@ namespace SqlServerStandIn
                         return new E("(" + l.Sql + " || " + r.Sql + ")", l.IsText ? (r.IsText && r.T.Type == ColType.NVarChar ? r.T : l.T) : r.T);
                     if (l.IsDate && !r.IsDate) return new E("tsql_dateadd('day', " + r.Sql + ", " + l.Sql + ")", l.T);
                     if (r.IsDate && !l.IsDate) return new E("tsql_dateadd('day', " + l.Sql + ", " + r.Sql + ")", r.T);
-                    if (l.IsNum && r.IsNum) return new E("(" + l.Sql + " + " + r.Sql + ")", Wider(l.T, r.T));
+                    if (l.IsNum && r.IsNum) return new E("(" + l.Sql + " + " + r.Sql + ")", NumType(l, op, r));
                     return new E("tsql_add(" + l.Sql + ", " + r.Sql + ")", l.IsText && r.IsText ? l.T : l.IsNum ? Wider(l.T, r.T) : l.T ?? r.T);
                 case "-":
                     if (l.IsDate && !r.IsDate) return new E("tsql_dateadd('day', -(" + r.Sql + "), " + l.Sql + ")", l.T);
                     if (l.IsDate && r.IsDate) return new E("tsql_datediff('day', " + r.Sql + ", " + l.Sql + ")", TS(ColType.Int));
-                    return new E("(" + l.Sql + " - " + r.Sql + ")", Wider(l.T, r.T));
+                    return new E("(" + l.Sql + " - " + r.Sql + ")", NumType(l, op, r));
                 case "^": return new E("((" + l.Sql + " | " + r.Sql + ") - (" + l.Sql + " & " + r.Sql + "))", Wider(l.T, r.T));
                 case "||": return new E("(" + l.Sql + " || " + r.Sql + ")", l.T);
                 case "/":
@@ -581,8 +630,17 @@ namespace SqlServerStandIn
                         if (w != null && w.Type is ColType.Decimal or ColType.Money) return new E("(CAST(" + l.Sql + " AS REAL) / " + r.Sql + ")", TS(ColType.Decimal).With(38, 6));
                         return new E("(" + l.Sql + " / " + r.Sql + ")", w);
                     }
-                default: return new E("(" + l.Sql + " " + op + " " + r.Sql + ")", Wider(l.T, r.T));
+                default: return new E("(" + l.Sql + " " + op + " " + r.Sql + ")", NumType(l, op, r));
             }
+        }
+
+        /// <summary>Result type of numeric arithmetic; exact decimals keep the scale SQL Server gives them.</summary>
+        static TypeSpec NumType(E l, string op, E r)
+        {
+            var w = Wider(l.T, r.T);
+            if (w == null || w.Type != ColType.Decimal || !l.IsNum || !r.IsNum || l.T.Type is ColType.Float or ColType.Real || r.T.Type is ColType.Float or ColType.Real) return w;
+            int sl = l.T.Type is ColType.Decimal or ColType.Money ? l.T.Scale : 0, sr = r.T.Type is ColType.Decimal or ColType.Money ? r.T.Scale : 0;
+            return TS(ColType.Decimal).With(38, Math.Min(op == "*" ? sl + sr : Math.Max(sl, sr), 12));
         }
         static bool IsDyn(E e) => e.Sql.StartsWith("@") || e.Sql.StartsWith("tsql_add(");
 
@@ -802,7 +860,7 @@ namespace SqlServerStandIn
                                 {
                                     var nm = a.Count > 0 && a[0].StrLit ? a[0].Sql.Trim('\'').Split('.').Last().Trim('[', ']') : null;
                                     bool exists = nm != null && (S.FindTable(nm) != null || S.Cat.Procs.ContainsKey(nm) || S.Cat.Funcs.ContainsKey(nm) || S.Cat.Views.ContainsKey(nm));
-                                    r = new E(exists ? "1" : "NULL", TS(ColType.Int)); break;
+                                    r = new E(exists ? ObjectId(nm).ToString(CultureInfo.InvariantCulture) : "NULL", TS(ColType.Int)); break;
                                 }
                             case "DB_NAME": r = new E(Lit(S.Cat.Name), TS(ColType.NVarChar)); break;
                             case "USER_NAME": case "SUSER_SNAME": case "SUSER_NAME": case "CURRENT_USER": r = new E("'dbo'", TS(ColType.NVarChar)); break;

@@ -2,7 +2,6 @@
 // TDS server (pre-login, login, SQL batches, RPC, transaction manager requests, attention), each on
 // its own thread, with one engine session.
 using System.Net.Sockets;
-using System.Text;
 
 namespace SqlServerStandIn.Tds
 {

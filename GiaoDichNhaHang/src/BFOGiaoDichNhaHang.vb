@@ -1,0 +1,220 @@
+''' <summary>
+''' One restaurant bill charged to a guest transaction (Parent): its date, restaurant, price and
+''' amount, in TableName (default DATA_NHGiaoDichNhaHang). Each database method has a SQL Server form
+''' (DBWork) and an IsAccess form (ACCWork).
+''' </summary>
+Public Class BFOGiaoDichNhaHang
+    Inherits BLData60.BNHBaseDataClass
+
+    Private mvarID As Integer
+    Private mvarParent As Integer
+    Private mvarNgayThang As Date = Date.Today
+    Private mvarNhaHang As New BFONhaHang
+    Private mvarDonGia As Double
+    Private mvarTongSoTien As Double
+
+    Public Sub New()
+        MyBase.New()
+        TableName = "DATA_NHGiaoDichNhaHang"
+    End Sub
+
+#Region "Properties"
+    Public Property ID() As Integer
+        Get
+            ID = mvarID
+        End Get
+        Set(ByVal Value As Integer)
+            mvarID = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The guest transaction the bill is charged to.
+    ''' </summary>
+    Public Property Parent() As Integer
+        Get
+            Parent = mvarParent
+        End Get
+        Set(ByVal Value As Integer)
+            mvarParent = Value
+        End Set
+    End Property
+
+    Public Property NgayThang() As Date
+        Get
+            NgayThang = mvarNgayThang
+        End Get
+        Set(ByVal Value As Date)
+            mvarNgayThang = Value
+        End Set
+    End Property
+
+    Public Property NhaHang() As BFONhaHang
+        Get
+            NhaHang = mvarNhaHang
+        End Get
+        Set(ByVal Value As BFONhaHang)
+            mvarNhaHang = Value
+        End Set
+    End Property
+
+    Public Property DonGia() As Double
+        Get
+            DonGia = mvarDonGia
+        End Get
+        Set(ByVal Value As Double)
+            mvarDonGia = Value
+        End Set
+    End Property
+
+    Public Property TongSoTien() As Double
+        Get
+            TongSoTien = mvarTongSoTien
+        End Get
+        Set(ByVal Value As Double)
+            mvarTongSoTien = Value
+        End Set
+    End Property
+#End Region
+
+#Region "Interface methods"
+    ''' <summary>
+    ''' Opens the bill dialog with the restaurants of mColNhaHang; the fields are taken only on OK,
+    ''' and True is returned then.
+    ''' </summary>
+    Public Function Show(ByRef mColNhaHang As BFOColNhaHang, Optional ByRef frmCaption As String = "") As Boolean
+        Dim frm As New frmGiaoDichNhaHang
+        Try
+            If Trim(frmCaption) <> "" Then frm.Text = frmCaption
+            If Not mColNhaHang Is Nothing Then
+                For Each oNhaHang As BFONhaHang In mColNhaHang
+                    frm.cboNhaHang.Items.Add(oNhaHang)
+                    If oNhaHang.ID = mvarNhaHang.ID Then frm.cboNhaHang.SelectedItem = oNhaHang
+                Next
+            End If
+            frm.txtNgayThang.Text = CStr(mvarNgayThang)
+            frm.txtDonGia.Text = CStr(mvarDonGia)
+            frm.txtTongSoTien.Text = CStr(mvarTongSoTien)
+            If frm.ShowDialog() = DialogResult.OK Then
+                mvarNgayThang = CDate(frm.txtNgayThang.Text.Trim)
+                If Not frm.cboNhaHang.SelectedItem Is Nothing Then mvarNhaHang = frm.cboNhaHang.SelectedItem
+                mvarDonGia = Val(frm.txtDonGia.Text)
+                mvarTongSoTien = Val(frm.txtTongSoTien.Text)
+                Show = True
+            End If
+            frm.Dispose()
+        Catch e As Exception
+            MessageBox.Show(e.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Show = False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Lv is a ListView (a row is appended) or one of its rows (rewritten). Three columns: date,
+    ''' restaurant, amount.
+    ''' </summary>
+    Public Function ShowToListView(ByRef Lv As Object) As Boolean
+        Dim ItemLv As ListViewItem
+        If TypeOf Lv Is ListView Then
+            ItemLv = CType(Lv, ListView).Items.Add("")
+            ItemLv.SubItems.Add("")
+            ItemLv.SubItems.Add("")
+        Else
+            ItemLv = Lv
+        End If
+        ItemLv.Tag = Me
+        ItemLv.Text = CStr(mvarNgayThang)
+        ItemLv.SubItems(1).Text = mvarNhaHang.Ten
+        ItemLv.SubItems(2).Text = CStr(mvarTongSoTien)
+        ShowToListView = True
+    End Function
+
+    ''' <summary>
+    ''' Rewrites row nPos of Lv.
+    ''' </summary>
+    Public Function ShowToListView(ByRef Lv As Object, ByVal nPos As Integer) As Boolean
+        If TypeOf Lv Is ListView Then
+            ShowToListView = ShowToListView(CType(Lv, ListView).Items(nPos))
+        Else
+            ShowToListView = ShowToListView(Lv)
+        End If
+    End Function
+#End Region
+
+#Region "Database method"
+    ''' <summary>
+    ''' Inserts when ID is 0 (the new ID comes back in @mvarID), otherwise updates.
+    ''' </summary>
+    Public Overrides Function Save() As Boolean
+        Dim adoCommand As New SqlClient.SqlCommand
+        adoCommand.Connection = DBWork
+        adoCommand.Parameters.AddWithValue("@mvarID", mvarID)
+        If mvarID = 0 Then
+            adoCommand.CommandText = TableName & "_Insert"
+            adoCommand.Parameters("@mvarID").Direction = ParameterDirection.Output
+        Else
+            adoCommand.CommandText = TableName & "_Update"
+        End If
+        Save = Ghi(adoCommand)
+        If Save And mvarID = 0 Then mvarID = CInt(adoCommand.Parameters("@mvarID").Value)
+    End Function
+
+    Public Overrides Function Save(ByRef IsAccess As Boolean) As Boolean
+        Dim adoCommand As New OleDb.OleDbCommand
+        adoCommand.Connection = ACCWork
+        If mvarID = 0 Then
+            adoCommand.CommandText = TableName & "_Insert"
+        Else
+            adoCommand.Parameters.AddWithValue("@mvarID", mvarID)
+            adoCommand.CommandText = TableName & "_Update"
+        End If
+        Save = Ghi(adoCommand)
+        If Save And mvarID = 0 Then
+            adoCommand = New OleDb.OleDbCommand("SELECT @@IDENTITY", ACCWork)
+            mvarID = CInt(adoCommand.ExecuteScalar())
+        End If
+    End Function
+
+    Private Function Ghi(ByVal adoCommand As Object) As Boolean
+        Try
+            adoCommand.CommandType = CommandType.StoredProcedure
+            adoCommand.Parameters.AddWithValue("@mvarParent", mvarParent)
+            adoCommand.Parameters.AddWithValue("@mvarNgayThang", mvarNgayThang)
+            adoCommand.Parameters.AddWithValue("@mvarNhaHang", mvarNhaHang.ID)
+            adoCommand.Parameters.AddWithValue("@mvarDonGia", mvarDonGia)
+            adoCommand.Parameters.AddWithValue("@mvarTongSoTien", mvarTongSoTien)
+            adoCommand.ExecuteNonQuery()
+            Ghi = True
+        Catch e As Exception
+            MessageBox.Show(e.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Function
+
+    Public Overrides Function Delete() As Boolean
+        If mvarID = 0 Then Return True
+        Delete = Xoa(New SqlClient.SqlCommand(TableName & "_Delete", DBWork), "@mvarID", mvarID)
+    End Function
+
+    ''' <summary>
+    ''' Deletes every bill of this bill's Parent.
+    ''' </summary>
+    Public Function DeleteByParent() As Boolean
+        DeleteByParent = Xoa(New SqlClient.SqlCommand(TableName & "_Delete_ByParent", DBWork), "@mvarParent", mvarParent)
+    End Function
+
+    Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
+        DeleteByParent = Xoa(New OleDb.OleDbCommand(TableName & "_Delete_ByParent", ACCWork), "@mvarParent", mvarParent)
+    End Function
+
+    Private Function Xoa(ByVal adoCommand As Object, ByVal sParameter As String, ByVal nValue As Integer) As Boolean
+        Try
+            adoCommand.CommandType = CommandType.StoredProcedure
+            adoCommand.Parameters.AddWithValue(sParameter, nValue)
+            adoCommand.ExecuteNonQuery()
+            Xoa = True
+        Catch e As Exception
+            MessageBox.Show(e.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Function
+#End Region
+End Class

@@ -1,0 +1,45 @@
+<TestFixture()> _
+Public Class Test_017
+
+    <Test()> _
+    Public Sub J017_1_LineTotalTakesEitherDiscountAndIsSaved()
+        Using cn As SqlConnection = StandIn.Open()
+            Dim cmd As New SqlCommand("INSERT INTO DMUC_CHHangHoaDichVu (Ma, Ten) VALUES (N'NUOC17', N'Nước suối')", cn)
+            cmd.ExecuteNonQuery()
+            Start.Program.DBWork = cn
+            Dim totals As New List(Of String)
+            Dim refused As Boolean
+            UI.WhenShown(Of Form)(Sub(f)
+                                      f.Controls("txtMa").Text = "nuoc17"
+                                      f.Controls("txtSoLuong").Text = "3"
+                                      f.Controls("txtDonGia").Text = "10"
+                                      f.Controls("txtSoTienGiamTru").Text = "5"
+                                      totals.Add(f.Controls("txtTongSoTien").Text)
+                                      f.Controls("txtTyLeGiamTru").Text = "10"
+                                      totals.Add(f.Controls("txtTongSoTien").Text)
+                                      refused = TypeKey(f.Controls("txtDonGia"), "a"c) And Not TypeKey(f.Controls("txtDonGia"), "5"c)
+                                      CType(f.Controls("cmdOk"), Button).PerformClick()
+                                      CType(f.Controls("cmdNone"), Button).PerformClick()
+                                  End Sub)
+            Start.Jobs.J017_1(New String() {"DATA_GiaoDichHangHoaDichVuKhac", "701", "new"})
+            Assert.AreEqual(New String() {"25", "27"}, totals.ToArray())
+            Assert.IsTrue(refused)
+            Dim mCol As New BLFOGiaoDichSLGiaVatTu1.BFOColGiaoDichSLGiaVatTu1("DATA_GiaoDichHangHoaDichVuKhac") With {.DBWork = cn, .TableNameHangHoa = "DMUC_CHHangHoaDichVu"}
+            Assert.IsTrue(mCol.LoadByParent(701))
+            Dim mLine As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1 = mCol.Cast(Of BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1)().Single()
+            Assert.AreEqual("Nước suối", mLine.HangHoa.Ten)
+            Assert.AreEqual(3, mLine.SoTienGiamTru)
+            Assert.AreEqual(27, mCol.TinhTongSoTien())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Presses a key in a box as the keyboard does; True when the box refuses it.
+    ''' </summary>
+    Private Function TypeKey(ByVal box As Control, ByVal c As Char) As Boolean
+        Dim e As New KeyPressEventArgs(c)
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, New Object() {e})
+        Return e.Handled
+    End Function
+
+End Class

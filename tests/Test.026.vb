@@ -1,0 +1,54 @@
+''' <summary>
+''' 026_BLFOGiaoDichPhong: the room-stay commands of Start, the dialog worked as a user works it; the
+''' stays are then read back through the part's own collection. Helpers: Test_024.
+''' </summary>
+<TestFixture()> _
+Public Class Test_026
+
+    <SetUp()> _
+    Public Sub MoKetNoi()
+        Test_024.MoKetNoi()
+    End Sub
+
+    <TearDown()> _
+    Public Sub DongKetNoi()
+        Test_024.DongKetNoi()
+    End Sub
+
+    <Test()> _
+    Public Sub J026_1_LuuXoaVaLietKeGiaoDichPhong()
+        Test_024.Chay("INSERT INTO DMUC_FOPhong (So) VALUES (N'201')")
+        Start.Jobs.J026_1(New String() {"77", "add", "201", "2026-12-10 14:00", "2026-12-12 12:00", "400000"})
+        Dim mCol As New BLFOGiaoDichPhong.BFOColGiaoDichPhong With {.DBWork = Start.Program.DBWork}
+        mCol.LoadByParent(77)
+        Assert.AreEqual("201", mCol.DanhSachPhong)
+        Assert.AreEqual(400000, mCol.TinhTienPhong())
+        Dim mObj As BLFOGiaoDichPhong.BFOGiaoDichPhong = mCol.Cast(Of BLFOGiaoDichPhong.BFOGiaoDichPhong)().Single()
+        Start.Jobs.J026_1(New String() {"77", "delete", mObj.ID.ToString()})
+        mCol.RemoveAll()
+        mCol.LoadByParent(77)
+        Assert.AreEqual(0, mCol.Count)
+    End Sub
+
+    <Test()> _
+    Public Sub J026_2_PhongMoiTinhTienVaGhiMiniBar()
+        Test_024.Chay("INSERT INTO DMUC_FOPhong (So) VALUES (N'202')")
+        Test_024.Chay("INSERT INTO DMUC_CHHangHoaDichVu (Ma, Ten, DonGia) VALUES (N'BI', N'Bia', 20000)")
+        Test_024.Khi("frmGiaoDichPhong", Sub(f)
+                                             Test_024.Go(f, "txtSoPhong", "202")
+                                             Test_024.SuKien(Test_024.O(f, "txtSoPhong"), "OnLeave")
+                                             Test_024.Go(f, "txtNgayDat", "2026-12-10", "txtNgayTra", "2026-12-13", "txtDonGia", "500000", "txtTyLeGiamTru", "10")
+                                             Test_024.Khi("frmGiaoDichSLGiaVatTu1", Sub(g) Test_024.Go(g, "cboHangHoa", "Bia", "txtSoLuong", "3", "cmdOk", "cmdNone"))
+                                             Test_024.KichDup(Test_024.O(f, "lvCacGiaoDichMiniBar"), 0)
+                                             Test_024.Go(f, "cmdOk", "cmdNone")
+                                         End Sub)
+        Start.Jobs.J026_2(New String() {})
+        Dim mCol As New BLFOGiaoDichPhong.BFOColGiaoDichPhong With {.DBWork = Start.Program.DBWork}
+        mCol.LoadByParent(0)
+        Dim mObj As BLFOGiaoDichPhong.BFOGiaoDichPhong = mCol.Cast(Of BLFOGiaoDichPhong.BFOGiaoDichPhong)().Single(Function(x) x.Phong.So = "202")
+        Assert.AreEqual(New Double() {1500000, 150000, 1350000}, New Double() {mObj.ThanhTien, mObj.SoTienGiam, mObj.TongSoTien})
+        Assert.AreEqual(BLFOPhong05.BFOPhong.TypeTrangThaiPhong.Key, mObj.Phong.TrangThai)
+        CollectionAssert.AreEqual(New String() {"Bia x 3"}, mObj.CacGiaoDichMiniBar.Cast(Of BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1)().Select(Function(d) d.HangHoa.Ten & " x " & d.SoLuong))
+    End Sub
+
+End Class
