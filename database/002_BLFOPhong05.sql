@@ -38,7 +38,7 @@ CREATE TABLE [dbo].[DMUC_FOPhong] (
     [CleanDirty] int NOT NULL DEFAULT 0,
     [Parent] int NOT NULL DEFAULT 0,
     [IsDeleted] bit NOT NULL DEFAULT 0,
-    [Floor] nvarchar(10) NOT NULL DEFAULT N'',
+    [Floor] nvarchar(10) NOT NULL DEFAULT N'0',
     [GUID] uniqueidentifier NOT NULL DEFAULT NEWID(),
     [DonViTienTe] int NOT NULL DEFAULT 0,
     [NguoiDung] int NOT NULL DEFAULT 0

@@ -447,6 +447,17 @@ GO
 CREATE PROCEDURE [dbo].[DATA_FOTransactionMini_LoadMainBySoPhongStatus] @mvarSo nvarchar(50), @mvarStatus int AS
     SELECT * FROM [dbo].[FOTransactionMini]() WHERE Room = @mvarSo AND Status = @mvarStatus AND ParentMe = 0 ORDER BY ID
 GO
+CREATE PROCEDURE [dbo].[DATA_FOTransactionMini_LoadBySoPhongStatus] @mvarSo nvarchar(50), @mvarStatus int, @mvarCom int = 0, @mvarAgent int = 0,
+    @mvarArrFrom datetime = NULL, @mvarArrTo datetime = NULL, @mvarDepFrom datetime = NULL, @mvarDepTo datetime = NULL AS
+    SELECT * FROM [dbo].[FOTransactionMini]() WHERE Room = @mvarSo AND Status = @mvarStatus
+        AND (@mvarCom = 0 OR CompanyID = @mvarCom) AND (@mvarAgent = 0 OR AgentID = @mvarAgent)
+        AND (@mvarArrFrom IS NULL OR ArrivalDate >= @mvarArrFrom) AND (@mvarArrTo IS NULL OR ArrivalDate <= @mvarArrTo)
+        AND (@mvarDepFrom IS NULL OR DepartureDate >= @mvarDepFrom) AND (@mvarDepTo IS NULL OR DepartureDate <= @mvarDepTo)
+    ORDER BY ID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_Load_SoPhong_InHouse] @mvarID int AS
+    SELECT P.So FROM [dbo].[DATA_FOTransactRooms] AS TS INNER JOIN [dbo].[DMUC_FOPhong] AS P ON TS.Room = P.ID WHERE TS.ID = @mvarID
+GO
 CREATE PROCEDURE [dbo].[DATA_FOTransactionMini_LoadByStatus_RoomPlan] AS
     SELECT * FROM [dbo].[FOTransactionMini]() WHERE Status IN (0, 1) ORDER BY ID
 GO
@@ -578,6 +589,21 @@ GO
 CREATE PROCEDURE [dbo].[DMUC_FOReservationType_Load] @mvarID int AS
     SELECT ID, Ten, IsConfirm, Ma FROM [dbo].[DMUC_FOReservationType] WHERE ID = @mvarID
 GO
+CREATE PROCEDURE [dbo].[DMUC_FOReservationType_Load_ByMa] @mvarMa nvarchar(50) AS
+    SELECT ID, Ten, IsConfirm, Ma FROM [dbo].[DMUC_FOReservationType] WHERE Ma = @mvarMa
+GO
+CREATE PROCEDURE [dbo].[DMUC_FOReservationType_Insert] @mvarID int OUTPUT, @mvarTen nvarchar(255), @mvarIsConfirm bit, @mvarMa nvarchar(50) AS
+BEGIN
+    INSERT INTO [dbo].[DMUC_FOReservationType] (Ten, IsConfirm, Ma) VALUES (@mvarTen, @mvarIsConfirm, @mvarMa)
+    SET @mvarID = SCOPE_IDENTITY()
+END
+GO
+CREATE PROCEDURE [dbo].[DMUC_FOReservationType_Update] @mvarID int, @mvarTen nvarchar(255), @mvarIsConfirm bit, @mvarMa nvarchar(50) AS
+    UPDATE [dbo].[DMUC_FOReservationType] SET Ten = @mvarTen, IsConfirm = @mvarIsConfirm, Ma = @mvarMa WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DMUC_FOReservationType_Delete] @mvarID int AS
+    DELETE FROM [dbo].[DMUC_FOReservationType] WHERE ID = @mvarID
+GO
 -- Extra charges of a stay (DATA_FOExtraCharge_Cls/_Coll, 20 columns).
 CREATE TABLE [dbo].[DATA_FOExtraCharge] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
@@ -667,4 +693,174 @@ GO
 CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_CountGuestsToNight] @mvarNgayThang datetime AS
     SELECT ISNULL(SUM(Audults + Childs), 0) FROM [dbo].[DATA_FOTransactRooms]
     WHERE Status IN (0, 1) AND ArrivalDate <= @mvarNgayThang AND DepartureDate > @mvarNgayThang
+GO
+-- Airport and car pickup of a stay (DATA_FOTransactRooms_Pickup_*, 19 columns; its load by GUID reads SELECT * by position)
+CREATE TABLE [dbo].[DATA_FOTransactRooms_Pickup] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [Parent] int NOT NULL DEFAULT 0,
+    [GUID] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000',
+    [Longtitude] float NOT NULL DEFAULT 0,
+    [Latitude] float NOT NULL DEFAULT 0,
+    [MaDiemDon] nvarchar(50) NULL DEFAULT N'',
+    [TenDiemDon] nvarchar(255) NULL DEFAULT N'',
+    [DienThoai] nvarchar(50) NULL DEFAULT N'',
+    [GhiChu] nvarchar(255) NULL DEFAULT N'',
+    [PickUpVehicle] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000',
+    [PickUpTime] datetime NOT NULL DEFAULT '1900-01-01',
+    [NguoiDung] int NOT NULL DEFAULT 0,
+    [TGTN] datetime NOT NULL DEFAULT '1900-01-01',
+    [NguoiDung2] int NOT NULL DEFAULT 0,
+    [TGTN2] datetime NOT NULL DEFAULT '1900-01-01',
+    [IsDeleted] bit NOT NULL DEFAULT 0,
+    [Status] int NOT NULL DEFAULT 0,
+    [DiemTraKhach] nvarchar(255) NULL DEFAULT N'',
+    [PickUpVehicleDeparture] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000'
+)
+GO
+CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_Pickup_Load] @mvarID int AS
+    SELECT ID, Parent, GUID, Longtitude, Latitude, MaDiemDon, TenDiemDon, DienThoai, GhiChu, PickUpVehicle, PickUpTime, NguoiDung, TGTN, NguoiDung2, TGTN2, IsDeleted, Status, DiemTraKhach, PickUpVehicleDeparture FROM [dbo].[DATA_FOTransactRooms_Pickup] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_Pickup_Load_All]  AS
+    SELECT ID, Parent, GUID, Longtitude, Latitude, MaDiemDon, TenDiemDon, DienThoai, GhiChu, PickUpVehicle, PickUpTime, NguoiDung, TGTN, NguoiDung2, TGTN2, IsDeleted, Status, DiemTraKhach, PickUpVehicleDeparture FROM [dbo].[DATA_FOTransactRooms_Pickup] ORDER BY ID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_Pickup_Load_ByParent] @mvarParent int AS
+    SELECT ID, Parent, GUID, Longtitude, Latitude, MaDiemDon, TenDiemDon, DienThoai, GhiChu, PickUpVehicle, PickUpTime, NguoiDung, TGTN, NguoiDung2, TGTN2, IsDeleted, Status, DiemTraKhach, PickUpVehicleDeparture FROM [dbo].[DATA_FOTransactRooms_Pickup] WHERE Parent = @mvarParent ORDER BY ID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_Pickup_Insert] @mvarID int OUTPUT,
+    @mvarParent int,
+    @mvarGUID uniqueidentifier,
+    @mvarLongtitude float,
+    @mvarLatitude float,
+    @mvarMaDiemDon nvarchar(50) = NULL,
+    @mvarTenDiemDon nvarchar(255) = NULL,
+    @mvarDienThoai nvarchar(50) = NULL,
+    @mvarGhiChu nvarchar(255) = NULL,
+    @mvarPickUpVehicle uniqueidentifier,
+    @mvarPickUpTime datetime,
+    @mvarNguoiDung int,
+    @mvarTGTN datetime,
+    @mvarNguoiDung2 int,
+    @mvarTGTN2 datetime,
+    @mvarIsDeleted bit,
+    @mvarStatus int,
+    @mvarDiemTraKhach nvarchar(255) = NULL,
+    @mvarPickUpVehicleDeparture uniqueidentifier AS
+BEGIN
+    INSERT INTO [dbo].[DATA_FOTransactRooms_Pickup] (Parent, GUID, Longtitude, Latitude, MaDiemDon, TenDiemDon, DienThoai, GhiChu, PickUpVehicle, PickUpTime, NguoiDung, TGTN, NguoiDung2, TGTN2, IsDeleted, Status, DiemTraKhach, PickUpVehicleDeparture)
+    VALUES (@mvarParent, @mvarGUID, @mvarLongtitude, @mvarLatitude, @mvarMaDiemDon, @mvarTenDiemDon, @mvarDienThoai, @mvarGhiChu, @mvarPickUpVehicle, @mvarPickUpTime, @mvarNguoiDung, @mvarTGTN, @mvarNguoiDung2, @mvarTGTN2, @mvarIsDeleted, @mvarStatus, @mvarDiemTraKhach, @mvarPickUpVehicleDeparture)
+    SET @mvarID = SCOPE_IDENTITY()
+END
+GO
+CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_Pickup_Update] @mvarID int,
+    @mvarParent int,
+    @mvarGUID uniqueidentifier,
+    @mvarLongtitude float,
+    @mvarLatitude float,
+    @mvarMaDiemDon nvarchar(50) = NULL,
+    @mvarTenDiemDon nvarchar(255) = NULL,
+    @mvarDienThoai nvarchar(50) = NULL,
+    @mvarGhiChu nvarchar(255) = NULL,
+    @mvarPickUpVehicle uniqueidentifier,
+    @mvarPickUpTime datetime,
+    @mvarNguoiDung int,
+    @mvarTGTN datetime,
+    @mvarNguoiDung2 int,
+    @mvarTGTN2 datetime,
+    @mvarIsDeleted bit,
+    @mvarStatus int,
+    @mvarDiemTraKhach nvarchar(255) = NULL,
+    @mvarPickUpVehicleDeparture uniqueidentifier AS
+    UPDATE [dbo].[DATA_FOTransactRooms_Pickup] SET Parent = @mvarParent, GUID = @mvarGUID, Longtitude = @mvarLongtitude, Latitude = @mvarLatitude, MaDiemDon = @mvarMaDiemDon, TenDiemDon = @mvarTenDiemDon, DienThoai = @mvarDienThoai, GhiChu = @mvarGhiChu, PickUpVehicle = @mvarPickUpVehicle, PickUpTime = @mvarPickUpTime, NguoiDung = @mvarNguoiDung, TGTN = @mvarTGTN, NguoiDung2 = @mvarNguoiDung2, TGTN2 = @mvarTGTN2, IsDeleted = @mvarIsDeleted, Status = @mvarStatus, DiemTraKhach = @mvarDiemTraKhach, PickUpVehicleDeparture = @mvarPickUpVehicleDeparture
+    WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_Pickup_Delete] @mvarID int AS
+    DELETE FROM [dbo].[DATA_FOTransactRooms_Pickup] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_Pickup_Delete_ByParent] @mvarParent int AS
+    DELETE FROM [dbo].[DATA_FOTransactRooms_Pickup] WHERE Parent = @mvarParent
+GO
+-- Pickup vehicles (DMUC_CHCarPickup_Cls, 19 columns)
+CREATE TABLE [dbo].[DMUC_CHCarPickup] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [Parent] int NOT NULL DEFAULT 0,
+    [Ma] nvarchar(50) NULL DEFAULT N'',
+    [BienSo] nvarchar(50) NULL DEFAULT N'',
+    [LaiXe] int NOT NULL DEFAULT 0,
+    [LaiXeTen] nvarchar(255) NULL DEFAULT N'',
+    [DienThoai] nvarchar(50) NULL DEFAULT N'',
+    [DienThoai2] nvarchar(50) NULL DEFAULT N'',
+    [ChuSoHuu] int NOT NULL DEFAULT 0,
+    [ChuSoHuuTen] nvarchar(255) NULL DEFAULT N'',
+    [GhiChu] nvarchar(255) NULL DEFAULT N'',
+    [GhiChu2] nvarchar(255) NULL DEFAULT N'',
+    [GUID] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000',
+    [IsDeleted] bit NOT NULL DEFAULT 0,
+    [NguoiDung] int NOT NULL DEFAULT 0,
+    [TGTN] datetime NOT NULL DEFAULT '1900-01-01',
+    [NguoiDung2] int NOT NULL DEFAULT 0,
+    [TGTN2] datetime NOT NULL DEFAULT '1900-01-01',
+    [Status] int NOT NULL DEFAULT 0
+)
+GO
+CREATE PROCEDURE [dbo].[DMUC_CHCarPickup_Load] @mvarID int AS
+    SELECT ID, Parent, Ma, BienSo, LaiXe, LaiXeTen, DienThoai, DienThoai2, ChuSoHuu, ChuSoHuuTen, GhiChu, GhiChu2, GUID, IsDeleted, NguoiDung, TGTN, NguoiDung2, TGTN2, Status FROM [dbo].[DMUC_CHCarPickup] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DMUC_CHCarPickup_Load_ByMa] @mvarMa nvarchar(50) AS
+    SELECT ID, Parent, Ma, BienSo, LaiXe, LaiXeTen, DienThoai, DienThoai2, ChuSoHuu, ChuSoHuuTen, GhiChu, GhiChu2, GUID, IsDeleted, NguoiDung, TGTN, NguoiDung2, TGTN2, Status FROM [dbo].[DMUC_CHCarPickup] WHERE Ma = @mvarMa
+GO
+CREATE PROCEDURE [dbo].[DMUC_CHCarPickup_LoadGUID] @mvarGUID nvarchar(50) AS
+    SELECT ID, Parent, Ma, BienSo, LaiXe, LaiXeTen, DienThoai, DienThoai2, ChuSoHuu, ChuSoHuuTen, GhiChu, GhiChu2, GUID, IsDeleted, NguoiDung, TGTN, NguoiDung2, TGTN2, Status FROM [dbo].[DMUC_CHCarPickup] WHERE GUID = CAST(@mvarGUID AS uniqueidentifier)
+GO
+CREATE PROCEDURE [dbo].[DMUC_CHCarPickup_Insert] @mvarID int OUTPUT,
+    @mvarParent int,
+    @mvarMa nvarchar(50) = NULL,
+    @mvarBienSo nvarchar(50) = NULL,
+    @mvarLaiXe int,
+    @mvarLaiXeTen nvarchar(255) = NULL,
+    @mvarDienThoai nvarchar(50) = NULL,
+    @mvarDienThoai2 nvarchar(50) = NULL,
+    @mvarChuSoHuu int,
+    @mvarChuSoHuuTen nvarchar(255) = NULL,
+    @mvarGhiChu nvarchar(255) = NULL,
+    @mvarGhiChu2 nvarchar(255) = NULL,
+    @mvarGUID uniqueidentifier,
+    @mvarIsDeleted bit,
+    @mvarNguoiDung int,
+    @mvarTGTN datetime,
+    @mvarNguoiDung2 int,
+    @mvarTGTN2 datetime,
+    @mvarStatus int AS
+BEGIN
+    INSERT INTO [dbo].[DMUC_CHCarPickup] (Parent, Ma, BienSo, LaiXe, LaiXeTen, DienThoai, DienThoai2, ChuSoHuu, ChuSoHuuTen, GhiChu, GhiChu2, GUID, IsDeleted, NguoiDung, TGTN, NguoiDung2, TGTN2, Status)
+    VALUES (@mvarParent, @mvarMa, @mvarBienSo, @mvarLaiXe, @mvarLaiXeTen, @mvarDienThoai, @mvarDienThoai2, @mvarChuSoHuu, @mvarChuSoHuuTen, @mvarGhiChu, @mvarGhiChu2, @mvarGUID, @mvarIsDeleted, @mvarNguoiDung, @mvarTGTN, @mvarNguoiDung2, @mvarTGTN2, @mvarStatus)
+    SET @mvarID = SCOPE_IDENTITY()
+END
+GO
+CREATE PROCEDURE [dbo].[DMUC_CHCarPickup_Update] @mvarID int,
+    @mvarParent int,
+    @mvarMa nvarchar(50) = NULL,
+    @mvarBienSo nvarchar(50) = NULL,
+    @mvarLaiXe int,
+    @mvarLaiXeTen nvarchar(255) = NULL,
+    @mvarDienThoai nvarchar(50) = NULL,
+    @mvarDienThoai2 nvarchar(50) = NULL,
+    @mvarChuSoHuu int,
+    @mvarChuSoHuuTen nvarchar(255) = NULL,
+    @mvarGhiChu nvarchar(255) = NULL,
+    @mvarGhiChu2 nvarchar(255) = NULL,
+    @mvarGUID uniqueidentifier,
+    @mvarIsDeleted bit,
+    @mvarNguoiDung int,
+    @mvarTGTN datetime,
+    @mvarNguoiDung2 int,
+    @mvarTGTN2 datetime,
+    @mvarStatus int AS
+    UPDATE [dbo].[DMUC_CHCarPickup] SET Parent = @mvarParent, Ma = @mvarMa, BienSo = @mvarBienSo, LaiXe = @mvarLaiXe, LaiXeTen = @mvarLaiXeTen, DienThoai = @mvarDienThoai, DienThoai2 = @mvarDienThoai2, ChuSoHuu = @mvarChuSoHuu, ChuSoHuuTen = @mvarChuSoHuuTen, GhiChu = @mvarGhiChu, GhiChu2 = @mvarGhiChu2, GUID = @mvarGUID, IsDeleted = @mvarIsDeleted, NguoiDung = @mvarNguoiDung, TGTN = @mvarTGTN, NguoiDung2 = @mvarNguoiDung2, TGTN2 = @mvarTGTN2, Status = @mvarStatus
+    WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DMUC_CHCarPickup_Delete] @mvarID int AS
+    DELETE FROM [dbo].[DMUC_CHCarPickup] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DMUC_CHCarPickup_Delete_ByParent] @mvarParent int AS
+    DELETE FROM [dbo].[DMUC_CHCarPickup] WHERE Parent = @mvarParent
 GO

@@ -214,7 +214,18 @@ CREATE TABLE [dbo].[DATA_FOGiaoDichNhaHang] (
     [MaTK] nvarchar(255) NOT NULL DEFAULT N'',
     [TongSoThucThu_VND] float NOT NULL DEFAULT 0,
     [RecID_PH11] float NOT NULL DEFAULT 0,
-    [RecID_PH15] float NOT NULL DEFAULT 0
+    [RecID_PH15] float NOT NULL DEFAULT 0,
+    [Parent] int NOT NULL DEFAULT 0,
+    [NhaHang] int NOT NULL DEFAULT 0,
+    [DonGia] float NOT NULL DEFAULT 0,
+    [TongSoTien] float NOT NULL DEFAULT 0,
+    [GUID] uniqueidentifier NULL,
+    [ParentGUID] uniqueidentifier NULL,
+    [KhachHang] nvarchar(255) NOT NULL DEFAULT N'',
+    [DienGiai] nvarchar(255) NOT NULL DEFAULT N'',
+    [TyGia] float NOT NULL DEFAULT 0,
+    [NguoiDung] int NOT NULL DEFAULT 0,
+    [TongSoThucThu] float NOT NULL DEFAULT 0
 )
 GO
 CREATE TABLE [dbo].[DATA_FOChiTietDinhMucNhaHang] (
@@ -223,7 +234,11 @@ CREATE TABLE [dbo].[DATA_FOChiTietDinhMucNhaHang] (
     [MaVT] nvarchar(255) NOT NULL DEFAULT N'',
     [SoLuong] float NOT NULL DEFAULT 0,
     [MaMonAn] nvarchar(255) NOT NULL DEFAULT N'',
-    [DaDinhLuong] int NOT NULL DEFAULT 0
+    [DaDinhLuong] int NOT NULL DEFAULT 0,
+    [HangHoa] int NOT NULL DEFAULT 0,
+    [DonGia] float NOT NULL DEFAULT 0,
+    [ThanhTien] float NOT NULL DEFAULT 0,
+    [ParentGUID] uniqueidentifier NULL
 )
 GO
 CREATE PROCEDURE [dbo].[PRIRELOR_MELREMEX_GetMaterialsFromPOS] @mvarNgayDau datetime, @mvarNgayCuoi datetime, @mvarMaTK nvarchar(255) AS
@@ -254,6 +269,16 @@ CREATE PROCEDURE [dbo].[DATA_FOGiaoDichNhaHang_Update_RecID_PH15] @mvarNgayDau d
 GO
 CREATE PROCEDURE [dbo].[DATA_FOGiaoDichNhaHang_Update_RecID_PH15_byID] @mvarID int, @RecID_PH15 float AS
     UPDATE [dbo].[DATA_FOGiaoDichNhaHang] SET RecID_PH15 = @RecID_PH15 WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOGiaoDichNhaHang_Update_RecID] @mvarID int, @RecID_PH11 float, @RecID_PH15 float AS
+    UPDATE [dbo].[DATA_FOGiaoDichNhaHang]
+    SET RecID_PH11 = CASE WHEN @RecID_PH11 = -1 THEN RecID_PH11 ELSE @RecID_PH11 END,
+        RecID_PH15 = CASE WHEN @RecID_PH15 = -1 THEN RecID_PH15 ELSE @RecID_PH15 END
+    WHERE ID = @mvarID
+GO
+-- A bill's material lines (GiaoDichNhaHang.BFOColChiTietGiaoDichNhaHang): 0 ID, 1 Parent, 2 material, 3 dish, 4 quantity.
+CREATE PROCEDURE [dbo].[DATA_FOChiTietDinhMucNhaHang_Load_ByParent] @mvarParent int AS
+    SELECT ID, Parent, MaVT, MaMonAn, SoLuong FROM [dbo].[DATA_FOChiTietDinhMucNhaHang] WHERE Parent = @mvarParent ORDER BY ID
 GO
 -- The first row of any table by ID (DatabaseHelper.GetRowById_SP); the ID goes in as a parameter.
 CREATE PROCEDURE [dbo].[GetRowByIdDynamic] @TableName nvarchar(128), @ID int AS

@@ -35,7 +35,7 @@ Public Class Test_025
         Dim nID As Integer = GiaoDichMoi("GD251")
         Test_024.Chay("INSERT INTO DMUC_FOPhong (So) VALUES (N'251')")
         Start.Jobs.J026_1(New String() {nID.ToString(), "add", "251", "2026-12-10 14:00", "2026-12-12 12:00", "400000"})
-        Test_024.Chay("INSERT INTO DATA_NHGiaoDichNhaHang (Parent, DonGia, TongSoTien) VALUES (" & nID & ", 120000, 120000)")
+        Test_024.Chay("INSERT INTO DATA_FOGiaoDichNhaHang (Parent, DonGia, TongSoTien) VALUES (" & nID & ", 120000, 120000)")
         Test_024.Chay("INSERT INTO DATA_GiaoDichHangHoaDichVu_KhachHang (Parent, SoLuong, TongSoTien) VALUES (" & nID & ", N'1', 30000)")
         Test_024.Chay("INSERT INTO DATA_CHThongTinGiayTo (Parent, So) VALUES (" & nID & ", N'P251')")
         Start.Jobs.J025_1(New String() {nID.ToString()})
@@ -43,7 +43,7 @@ Public Class Test_025
         Assert.AreEqual("Công ty GD251 | 251 | 1", mObj.KhachHang.Ten & " | " & mObj.ChiTietPhong.DanhSachPhong & " | " & mObj.ChiTietGiayTo.Count)
         Assert.AreEqual(550000, mObj.TongSoTien)
         Start.Jobs.J025_1(New String() {nID.ToString(), "delete"})
-        For Each sBang As String In New String() {"DATA_FOGiaoDichKhach WHERE ID", "DATA_FOGiaoDichPhong WHERE Parent", "DATA_NHGiaoDichNhaHang WHERE Parent", "DATA_GiaoDichHangHoaDichVu_KhachHang WHERE Parent", "DATA_CHThongTinGiayTo WHERE Parent"}
+        For Each sBang As String In New String() {"DATA_FOGiaoDichKhach WHERE ID", "DATA_FOGiaoDichPhong WHERE Parent", "DATA_FOGiaoDichNhaHang WHERE Parent", "DATA_GiaoDichHangHoaDichVu_KhachHang WHERE Parent", "DATA_CHThongTinGiayTo WHERE Parent"}
             Assert.AreEqual(0, Test_024.Chay("SELECT COUNT(*) FROM " & sBang & " = " & nID), sBang)
         Next
     End Sub
@@ -76,8 +76,8 @@ Public Class Test_025
     <Test()> _
     Public Sub J025_3_HoaDonCoCacDongVaTongTienBangChu()
         Dim nID As Integer = GiaoDichMoi("GD253")
-        Test_024.Chay("INSERT INTO DATA_NHGiaoDichNhaHang (Parent, DonGia, TongSoTien) VALUES (" & nID & ", 100000, 100000)")
-        Test_024.Chay("INSERT INTO DATA_NHGiaoDichNhaHang (Parent, DonGia, TongSoTien) VALUES (" & nID & ", 50000, 50000)")
+        Test_024.Chay("INSERT INTO DATA_FOGiaoDichNhaHang (Parent, DonGia, TongSoTien) VALUES (" & nID & ", 100000, 100000)")
+        Test_024.Chay("INSERT INTO DATA_FOGiaoDichNhaHang (Parent, DonGia, TongSoTien) VALUES (" & nID & ", 50000, 50000)")
         Dim sMau As String = IO.Path.GetTempFileName()
         Dim ds As DataSet = Nothing
         UI.WhenShown(Of PRINT_Reports.frmPreview)(Sub(f)

@@ -365,7 +365,7 @@ namespace LibWFXDemo_VB
 
         private void MainForm_Load(object sender, EventArgs e)
         {
-            if (mMain.SQLOpen != null && mMain.SQLOpen.State == System.Data.ConnectionState.Closed)
+            if (mMain.SQLOpen != null && mMain.SQLOpen.State == System.Data.ConnectionState.Open)
                 lblDBConect.Text = "Connected";
             else
                 lblDBConect.Text = "Not Connected";

@@ -256,8 +256,8 @@ Canh_Bao:
                 ' picks which of the two action codes below is logged.
                 Dim bLaInsert As Boolean
                 If mvarObjCurrent.ID = 0 Then
-                    bLaInsert = False
-                Else : bLaInsert = True
+                    bLaInsert = True
+                Else : bLaInsert = False
                 End If
                 ' 1/1/1900 is the "not set" value, so the business date overrides the transaction
                 ' date only when the caller supplied one.

@@ -52,8 +52,13 @@ Partial Public Class BFOInHouseRoom
     ''' </summary>
     Public Enum TypeStatusRoom
         Reservation = 0
+        ROOMASSIGNED = 0
+        WaitCheckIn = 0
         CheckIn = 1
         CHECKED_IN = 1
+        HIENTAI = 1
+        InHouseRoom = 1
+        Experiod = 1
         CheckOut = 2
         Cancel = 3
         NoShow = 4

@@ -172,9 +172,7 @@ Friend Class DATA_FOTransactRooms_Pickup_Frm
     'Purpose: Ok Click
     '------------------------------------------------------------------
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
-        ' The rights check reads mObjUserLogIn, not UserLogin, so the caller must set that field
-        ' before OK is pressed.
-        If Not mObjUserLogIn.CheckRight(BusinessValidate.ConCarPickup_Add, True) Then Exit Sub
+        If Not mvarUserLogin.CheckRight(BusinessValidate.ConCarPickup_Add, True) Then Exit Sub
         If Not CheckValid() Then Exit Sub
         If Not TakeObject() Then Exit Sub
         ' In input mode the dialog stays open for the next pickup. Otherwise it only closes with

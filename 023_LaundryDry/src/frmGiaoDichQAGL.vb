@@ -495,7 +495,7 @@ ErrHandler:
             End If
             Dim objFolio As New QuaveTec.BFOFolio
             objFolio.ParentRoot = mvarObjCurrent.ID
-            objFolio.FlagParent = IxdaLio.BHMDefineTypeObject.TypeFlagParent.Appication
+            objFolio.FlagParent = IxdaLio.BHMDefineTypeObject.TypeFlagParent.DatabaseTable
             objFolio.DBWork = mvarObjCurrent.DBWork
             objFolio.LoadByParentRootAndFlagParent()
             If objFolio.ID = 0 Then

@@ -39,6 +39,15 @@ Public Class DMUC_CHTaiKhoanThongKe_COLL
         mCol.Clear()
     End Sub
 
+    ''' <summary>Fills the combo with the accounts; each shows its name (Ten).</summary>
+    Public Function ShowToComboBox(ByRef cbShow As System.Windows.Forms.ComboBox) As Boolean
+        cbShow.Items.Clear()
+        For Each mObj As DMUC_CHTaiKhoanThongKe_Cls In mCol.Values
+            cbShow.Items.Add(mObj)
+        Next
+        Return True
+    End Function
+
     ''' <summary>The kind of object the list holds.</summary>
     Protected Overridable Function NewObject() As DMUC_CHTaiKhoanThongKe_Cls
         Return New DMUC_CHTaiKhoanThongKe_Cls(TableName)

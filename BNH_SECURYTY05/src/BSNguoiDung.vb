@@ -77,7 +77,7 @@ Public Class BSNguoiDung
     ''' True when the user holds the right (action) Quyen, by itself or through its group. When the
     ''' right is missing and ShowMessage is True, the user is told so.
     ''' </summary>
-    Public Function CheckRight(ByVal Quyen As Integer, ByVal ShowMessage As Boolean) As Boolean
+    Public Function CheckRight(ByRef Quyen As Integer, ByVal ShowMessage As Boolean) As Boolean
         Dim myCommand As New SqlClient.SqlCommand
         Try
             myCommand.CommandText = TableName & "_CheckRight"

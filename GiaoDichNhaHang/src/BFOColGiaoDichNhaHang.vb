@@ -9,7 +9,7 @@ Public Class BFOColGiaoDichNhaHang
 
     Public Sub New()
         MyBase.New()
-        TableName = "DATA_NHGiaoDichNhaHang"
+        TableName = "DATA_FOGiaoDichNhaHang"
     End Sub
 
     Public Sub Add(ByRef mObj As BFOGiaoDichNhaHang)
@@ -41,7 +41,7 @@ Public Class BFOColGiaoDichNhaHang
     End Function
 
     ''' <summary>
-    ''' Columns: ID, Parent, NgayThang, NhaHang, the restaurant's name, DonGia, TongSoTien.
+    ''' Columns: those of BFOGiaoDichNhaHang.TakeRecord.
     ''' </summary>
     Private Function LoadRows(ByVal cmd As IDbCommand, ByVal Parent As Integer) As Boolean
         Try
@@ -57,13 +57,7 @@ Public Class BFOColGiaoDichNhaHang
                 mObj.DataIOMethod = DataIOMethod
                 mObj.TableName = TableName
                 mObj.Title = Title
-                mObj.ID = rd.GetValue(0)
-                mObj.Parent = rd.GetValue(1)
-                mObj.NgayThang = rd.GetValue(2)
-                mObj.NhaHang.ID = rd.GetValue(3)
-                mObj.NhaHang.Ten = IIf(rd.IsDBNull(4), "", rd.GetValue(4))
-                mObj.DonGia = rd.GetValue(5)
-                mObj.TongSoTien = rd.GetValue(6)
+                mObj.TakeRecord(rd)
                 Add(mObj)
             End While
             rd.Close()

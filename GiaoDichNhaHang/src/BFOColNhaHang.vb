@@ -2,6 +2,8 @@
 ''' One restaurant (outlet) of the hotel, from DMUC_NHNhaHang.
 ''' </summary>
 Public Class BFONhaHang
+    Inherits BLData60.BNHBaseDataClass
+
     Private mvarID As Integer
     Private mvarTen As String = ""
 

@@ -1,7 +1,8 @@
 ''' <summary>
-''' One restaurant bill charged to a guest transaction (Parent): its date, restaurant, price and
-''' amount, in TableName (default DATA_NHGiaoDichNhaHang). Each database method has a SQL Server form
-''' (DBWork) and an IsAccess form (ACCWork).
+''' One restaurant bill charged to a guest transaction (Parent) or made for an event (ParentGuid): its
+''' date, restaurant, price and amount, customer, description, rate, user and amounts collected, in
+''' TableName (default DATA_FOGiaoDichNhaHang), with its lines ColChiTiet. Each database method has a
+''' SQL Server form (DBWork) and an IsAccess form (ACCWork).
 ''' </summary>
 Public Class BFOGiaoDichNhaHang
     Inherits BLData60.BNHBaseDataClass
@@ -12,10 +13,18 @@ Public Class BFOGiaoDichNhaHang
     Private mvarNhaHang As New BFONhaHang
     Private mvarDonGia As Double
     Private mvarTongSoTien As Double
+    Private mvarGUID As Guid = Guid.Empty
+    Private mvarParentGuid As Guid = Guid.Empty
+    Private mvarKhachHang As String = ""
+    Private mvarDienGiai As String = ""
+    Private mvarTyGia As Double
+    Private mvarNguoiDung As New BNH_SECURYTY05.BSNguoiDung
+    Private mvarTongSoThucThu As Double
+    Private mvarColChiTiet As New BFOColChiTietGiaoDichNhaHang
 
     Public Sub New()
         MyBase.New()
-        TableName = "DATA_NHGiaoDichNhaHang"
+        TableName = "DATA_FOGiaoDichNhaHang"
     End Sub
 
 #Region "Properties"
@@ -74,6 +83,90 @@ Public Class BFOGiaoDichNhaHang
         Set(ByVal Value As Double)
             mvarTongSoTien = Value
         End Set
+    End Property
+
+    ''' <summary>
+    ''' The bill's own GUID, given by the first Save.
+    ''' </summary>
+    Public Property GUID() As Guid
+        Get
+            GUID = mvarGUID
+        End Get
+        Set(ByVal Value As Guid)
+            mvarGUID = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The GUID of the object the bill was made for (an event).
+    ''' </summary>
+    Public Property ParentGuid() As Guid
+        Get
+            ParentGuid = mvarParentGuid
+        End Get
+        Set(ByVal Value As Guid)
+            mvarParentGuid = Value
+        End Set
+    End Property
+
+    Public Property KhachHang() As String
+        Get
+            KhachHang = mvarKhachHang
+        End Get
+        Set(ByVal Value As String)
+            mvarKhachHang = Value
+        End Set
+    End Property
+
+    Public Property DienGiai() As String
+        Get
+            DienGiai = mvarDienGiai
+        End Get
+        Set(ByVal Value As String)
+            mvarDienGiai = Value
+        End Set
+    End Property
+
+    Public Property TyGia() As Double
+        Get
+            TyGia = mvarTyGia
+        End Get
+        Set(ByVal Value As Double)
+            mvarTyGia = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The user who made the bill; its ID is stored.
+    ''' </summary>
+    Public Property NguoiDung() As BNH_SECURYTY05.BSNguoiDung
+        Get
+            NguoiDung = mvarNguoiDung
+        End Get
+        Set(ByVal Value As BNH_SECURYTY05.BSNguoiDung)
+            mvarNguoiDung = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The amount collected in foreign currency; TongSoThucThu_VND holds it in VND.
+    ''' </summary>
+    Public Property TongSoThucThu() As Double
+        Get
+            TongSoThucThu = mvarTongSoThucThu
+        End Get
+        Set(ByVal Value As Double)
+            mvarTongSoThucThu = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The bill's lines; Save stores those not yet saved and rewrites the others.
+    ''' </summary>
+    Public ReadOnly Property ColChiTiet() As BFOColChiTietGiaoDichNhaHang
+        Get
+            ColChiTiet = mvarColChiTiet
+        End Get
     End Property
 #End Region
 
@@ -143,7 +236,50 @@ Public Class BFOGiaoDichNhaHang
 
 #Region "Database method"
     ''' <summary>
-    ''' Inserts when ID is 0 (the new ID comes back in @mvarID), otherwise updates.
+    ''' Reads bill ID (TableName &amp; "_Load"); False when there is no such bill.
+    ''' </summary>
+    Public Overrides Function Load() As Boolean
+        Try
+            Dim adoCommand As New SqlClient.SqlCommand(TableName & "_Load", DBWork)
+            adoCommand.CommandType = CommandType.StoredProcedure
+            adoCommand.Parameters.AddWithValue("@mvarID", mvarID)
+            Dim rd As SqlClient.SqlDataReader = adoCommand.ExecuteReader()
+            If rd.Read() Then
+                TakeRecord(rd)
+                Load = True
+            End If
+            rd.Close()
+        Catch e As Exception
+            MessageBox.Show(e.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Columns: ID, Parent, NgayThang, NhaHang, the restaurant's name, DonGia, TongSoTien, GUID,
+    ''' ParentGUID, So, KhachHang, DienGiai, TyGia, NguoiDung, TongSoThucThu, TongSoThucThu_VND.
+    ''' </summary>
+    Friend Sub TakeRecord(ByVal rd As IDataRecord)
+        mvarID = rd.GetValue(0)
+        mvarParent = rd.GetValue(1)
+        mvarNgayThang = rd.GetValue(2)
+        mvarNhaHang.ID = rd.GetValue(3)
+        mvarNhaHang.Ten = IIf(rd.IsDBNull(4), "", rd.GetValue(4))
+        mvarDonGia = rd.GetValue(5)
+        mvarTongSoTien = rd.GetValue(6)
+        mvarGUID = IIf(rd.IsDBNull(7), Guid.Empty, rd.GetValue(7))
+        mvarParentGuid = IIf(rd.IsDBNull(8), Guid.Empty, rd.GetValue(8))
+        So = rd.GetValue(9)
+        mvarKhachHang = rd.GetValue(10)
+        mvarDienGiai = rd.GetValue(11)
+        mvarTyGia = rd.GetValue(12)
+        mvarNguoiDung.ID = rd.GetValue(13)
+        mvarTongSoThucThu = rd.GetValue(14)
+        TongSoThucThu_VND = rd.GetValue(15)
+    End Sub
+
+    ''' <summary>
+    ''' Inserts when ID is 0 (the new ID comes back in @mvarID, a new bill gets its GUID), otherwise
+    ''' updates; then saves the lines of ColChiTiet with the bill's ID and GUID.
     ''' </summary>
     Public Overrides Function Save() As Boolean
         Dim adoCommand As New SqlClient.SqlCommand
@@ -155,8 +291,17 @@ Public Class BFOGiaoDichNhaHang
         Else
             adoCommand.CommandText = TableName & "_Update"
         End If
+        If mvarGUID = Guid.Empty Then mvarGUID = Guid.NewGuid
         Save = Ghi(adoCommand)
         If Save And mvarID = 0 Then mvarID = CInt(adoCommand.Parameters("@mvarID").Value)
+        If Save Then
+            For Each mObj As BFOChiTietGiaoDichNhaHang In mvarColChiTiet
+                mObj.DBWork = DBWork
+                mObj.Parent = mvarID
+                mObj.ParentGUID = mvarGUID
+                If Not mObj.Save() Then Return False
+            Next
+        End If
     End Function
 
     Public Overrides Function Save(ByRef IsAccess As Boolean) As Boolean
@@ -183,6 +328,15 @@ Public Class BFOGiaoDichNhaHang
             adoCommand.Parameters.AddWithValue("@mvarNhaHang", mvarNhaHang.ID)
             adoCommand.Parameters.AddWithValue("@mvarDonGia", mvarDonGia)
             adoCommand.Parameters.AddWithValue("@mvarTongSoTien", mvarTongSoTien)
+            adoCommand.Parameters.AddWithValue("@mvarGUID", mvarGUID)
+            adoCommand.Parameters.AddWithValue("@mvarParentGUID", mvarParentGuid)
+            adoCommand.Parameters.AddWithValue("@mvarSo", So)
+            adoCommand.Parameters.AddWithValue("@mvarKhachHang", mvarKhachHang)
+            adoCommand.Parameters.AddWithValue("@mvarDienGiai", mvarDienGiai)
+            adoCommand.Parameters.AddWithValue("@mvarTyGia", mvarTyGia)
+            adoCommand.Parameters.AddWithValue("@mvarNguoiDung", mvarNguoiDung.ID)
+            adoCommand.Parameters.AddWithValue("@mvarTongSoThucThu", mvarTongSoThucThu)
+            adoCommand.Parameters.AddWithValue("@mvarTongSoThucThu_VND", TongSoThucThu_VND)
             adoCommand.ExecuteNonQuery()
             Ghi = True
         Catch e As Exception

@@ -46,7 +46,15 @@ namespace Xceed.Grid
         void Refresh() { if (Grid != null) Grid.RefreshView(); }
     }
 
-    public class Cell
+    /// <summary>A part of the grid that a user clicks: a row or a cell.</summary>
+    public abstract class VisualGridElement
+    {
+        public object Tag { get; set; }
+        public event EventHandler Click;
+        internal void OnClick() { Click?.Invoke(this, EventArgs.Empty); }
+    }
+
+    public class Cell : VisualGridElement
     {
         internal Cell(CellRow row, Column column) { ParentRow = row; ParentColumn = column; }
         public CellRow ParentRow { get; private set; }
@@ -92,7 +100,7 @@ namespace Xceed.Grid
         IEnumerator IEnumerable.GetEnumerator() { return GetEnumerator(); }
     }
 
-    public abstract class Row
+    public abstract class Row : VisualGridElement
     {
         public GridControl ParentGrid { get; internal set; }
         public int Height { get; set; } = 20;
@@ -109,7 +117,6 @@ namespace Xceed.Grid
 
     public class DataRow : CellRow
     {
-        public object Tag { get; set; }
         public Font Font { get; set; }
         public Color ForeColor { get; set; }
         public bool CanBeSelected { get; set; } = true;
@@ -185,6 +192,7 @@ namespace Xceed.Grid
             mView.CellValueChanged += View_CellValueChanged;
             mView.CellBeginEdit += (s, e) => { if (!mFilling) CurrentCell?.OnEditEntered(); };
             mView.CurrentCellChanged += View_CurrentCellChanged;
+            mView.CellClick += View_CellClick;
             Controls.Add(mView);
         }
 
@@ -274,6 +282,13 @@ namespace Xceed.Grid
         {
             if (mFilling || e.RowIndex < 0 || e.ColumnIndex < 0 || e.RowIndex >= DataRows.Count) return;
             DataRows[e.RowIndex].Cells[e.ColumnIndex].Value = mView.Rows[e.RowIndex].Cells[e.ColumnIndex].Value;
+        }
+
+        void View_CellClick(object sender, DataGridViewCellEventArgs e)
+        {
+            if (e.RowIndex < 0 || e.RowIndex >= DataRows.Count || e.ColumnIndex < 0 || e.ColumnIndex >= Columns.Count) return;
+            DataRows[e.RowIndex].Cells[e.ColumnIndex].OnClick();
+            DataRows[e.RowIndex].OnClick();
         }
 
         void View_CurrentCellChanged(object sender, EventArgs e)
