@@ -1,0 +1,246 @@
+''' <summary>
+''' 022_BFOInHouseRoom05: the stay commands of Start run against the stand-in; what they print and
+''' the rows they leave are read back.
+''' </summary>
+<TestFixture()> _
+Public Class Test_022
+
+    Private mLoi As New List(Of String)
+    Private mCanh As Timer
+    Private cn As SqlConnection
+
+    <SetUp()> _
+    Public Sub MoKetNoi()
+        cn = StandIn.Open()
+        Start.Program.DBWork = cn
+        Start.Program.UserLogin = StandIn.User(cn)
+        mLoi.Clear()
+        ' A message box would wait for a user: it is noted and closed, and fails the test.
+        mCanh = Test_024.Khi("MessageBoxForm", Sub(f)
+                                                    mLoi.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                                    f.Close()
+                                                End Sub, True)
+    End Sub
+
+    <TearDown()> _
+    Public Sub DongKetNoi()
+        mCanh.Dispose()
+        cn.Close()
+        Assert.IsEmpty(mLoi)
+    End Sub
+
+    ''' <summary>Runs a job and returns what it printed.</summary>
+    Private Function Run(ByVal job As Action(Of String()), ByVal ParamArray args() As String) As String
+        Dim sw As New IO.StringWriter, old As IO.TextWriter = Console.Out
+        Console.SetOut(sw)
+        Try
+            job(args)
+        Finally
+            Console.SetOut(old)
+        End Try
+        Return sw.ToString()
+    End Function
+
+    Private Function Scalar(ByVal sql As String) As Object
+        Return New SqlCommand(sql, cn).ExecuteScalar()
+    End Function
+
+    ''' <summary>A stay saved through the stay's own Save, in a new room So when one is given.</summary>
+    Private Function NewStay(ByVal sGuest As String, ByVal dArr As Date, ByVal dDep As Date, ByVal nStatus As BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom, Optional ByVal So As String = "") As BFOInHouseRoom05.BFOInHouseRoom
+        Dim s As New BFOInHouseRoom05.BFOInHouseRoom
+        s.DBWork = cn
+        s.NguoiDung = Start.Program.UserLogin
+        s.NguoiDung2 = Start.Program.UserLogin
+        s.Guest.GuestName = sGuest
+        s.Guest.FistName = "Lan"
+        s.ArrivalDate = dArr
+        s.DepartureDate = dDep
+        s.Rate = 80
+        s.Status = nStatus
+        If So <> "" Then s.Room.ID = Scalar("INSERT INTO DMUC_FOPhong (So, Floor) VALUES (N'" & So & "', N'2'); SELECT SCOPE_IDENTITY()")
+        Assert.IsTrue(s.Save())
+        Return s
+    End Function
+
+    <Test()> _
+    Public Sub J022_1_StaySavedWithGuestAndAuditLoadedBackAndDeleted()
+        Dim nAudit As Integer = Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE TableID = 21")
+        Dim nTrace As Integer = Scalar("SELECT COUNT(*) FROM DATA_FOTraceInHouse WHERE NewString = N'' AND OldString LIKE N'%Binh Tran'")
+        Dim out As String = Run(AddressOf Start.Jobs.J022_1, "Tran", "Binh", "2026/06/01", "2026/06/03", "120")
+        StringAssert.Contains("Loaded: Binh Tran, 2026/06/01 - 2026/06/03, rate 120, status " & BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation.ToString & ", by", out)
+        StringAssert.Contains("Deleted: True", out)
+        Dim nGuest As Integer = Scalar("SELECT MAX(ID) FROM DATA_FOGuest WHERE GuestName = N'Tran'")
+        Assert.AreEqual(nGuest, Scalar("SELECT IDFix FROM DATA_FOGuest WHERE ID = " & nGuest), "the guest's first record")
+        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOTransactRooms WHERE Guest = " & nGuest))
+        ' Insert and delete are both in the activity log; the insert also leaves a trace row.
+        Assert.AreEqual(nAudit + 2, Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE TableID = 21"))
+        Assert.AreEqual(nTrace + 1, Scalar("SELECT COUNT(*) FROM DATA_FOTraceInHouse WHERE NewString = N'' AND OldString LIKE N'%Binh Tran'"))
+    End Sub
+
+    <Test()> _
+    Public Sub SecondSaveUpdatesStayAndGuestInPlace()
+        Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Vu", #6/10/2026#, #6/12/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation)
+        Dim nID As Integer = s.ID, nGuest As Integer = s.Guest.ID
+        s.Rate = 150
+        s.Guest.GuestName = "Vo"
+        Assert.IsTrue(s.Save())
+        Assert.AreEqual(nID, s.ID)
+        Assert.AreEqual(nGuest, s.Guest.ID)
+        Dim back As New BFOInHouseRoom05.BFOInHouseRoom
+        back.DBWork = cn
+        back.ID = nID
+        back.Load()
+        Assert.AreEqual(150.0, back.Rate)
+        Assert.AreEqual("Vo", back.Guest.GuestName)
+        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOGuest WHERE GuestName = N'Vu'"))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_2_AdultSharerSavedUnderTheStayWithItsOwnGuest()
+        Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Bui", #11/1/2026#, #11/3/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn)
+        Dim out As String = Run(AddressOf Start.Jobs.J022_2, s.ID.ToString)
+        Dim nSharer As Integer = Scalar("SELECT MAX(ID) FROM DATA_FOTransactRooms WHERE ParentMe = " & s.ID)
+        StringAssert.Contains(nSharer & ": adults 1, rate 0, 2026/11/01 - 2026/11/03", out)
+        Assert.AreEqual(s.GUID, Scalar("SELECT ParentMeGUID FROM DATA_FOTransactRooms WHERE ID = " & nSharer))
+        Assert.AreNotEqual(s.Guest.ID, Scalar("SELECT Guest FROM DATA_FOTransactRooms WHERE ID = " & nSharer))
+        Assert.AreEqual(s.Guest.ID, Scalar("SELECT Guest FROM DATA_FOTransactRooms WHERE ID = " & s.ID))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_3_OneRateLineANightSyncedOnSaveAndRateUpdateReachesThem()
+        Dim out As String = Run(AddressOf Start.Jobs.J022_3, "2026/10/01", "2026/10/04", "110")
+        StringAssert.Contains("Preview lines: 3", out)
+        StringAssert.Contains("2026/10/03: 110", out)
+        Dim nID As Integer = CInt(Text.RegularExpressions.Regex.Match(out, "\(ID (\d+)\)").Groups(1).Value)
+        Assert.AreEqual(3, Scalar("SELECT COUNT(*) FROM DATA_FOTransactRoomsRateDetails WHERE Parent = " & nID))
+        Assert.IsTrue(BFOInHouseRoom05.BFOInHouseRoom.UpdateRate(cn, 130, nID, 1))
+        Assert.AreEqual(3, Scalar("SELECT COUNT(*) FROM DATA_FOTransactRoomsRateDetails WHERE Rate = 130 AND Parent = " & nID))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_4_ConfirmDepositAndRateWrittenAndReadBack()
+        Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Le", #6/20/2026#, #6/22/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation)
+        Dim out As String = Run(AddressOf Start.Jobs.J022_4, s.ID.ToString, "75", "95")
+        StringAssert.Contains("Deposit: 75", out)
+        StringAssert.Contains("Status: " & BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation.ToString, out)
+        Assert.AreEqual(True, Scalar("SELECT Confirmed FROM DATA_FOTransactRooms WHERE ID = " & s.ID))
+        Assert.AreEqual(95.0, Scalar("SELECT Rate FROM DATA_FOTransactRooms WHERE ID = " & s.ID))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_5_CountsTakeCheckedInStaysAndTheNightsStayedOver()
+        Dim sBefore As String = Run(AddressOf Start.Jobs.J022_5, "2026/09/02")
+        Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Ngo", #9/1/2026#, #9/3/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn)
+        s.Audults = 2
+        s.Childs = 1
+        s.Save()
+        NewStay("Ly", #9/2/2026#, #9/3/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Cancel)
+        Dim n() As Integer = Counts(sBefore), m() As Integer = Counts(Run(AddressOf Start.Jobs.J022_5, "2026/09/02"))
+        Assert.AreEqual(New Integer() {n(0) + 1, n(1) + 3, n(2) + 1, n(3) + 3}, m)
+        ' The departure night is not stayed over.
+        StringAssert.Contains("Rooms that night: 0", Run(AddressOf Start.Jobs.J022_5, "2026/09/03"))
+    End Sub
+
+    Private Shared Function Counts(ByVal sOut As String) As Integer()
+        Return sOut.Split(New Char() {ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) CInt(l.Substring(l.IndexOf(":") + 1))).ToArray()
+    End Function
+
+    <Test()> _
+    Public Sub J022_6_And_7_ListsShowTheStaysOfAStatusOnly()
+        Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Pham", #7/1/2026#, #7/3/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn, "601")
+        Dim r As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Hoang", #7/1/2026#, #7/3/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation)
+        Dim sMini As String = Run(AddressOf Start.Jobs.J022_6, "1")
+        StringAssert.Contains(s.ID & ": room 601 Lan Pham, 2026/07/01 - 2026/07/03, rate 80", sMini)
+        StringAssert.DoesNotContain("Hoang", sMini)
+        Dim sFull As String = Run(AddressOf Start.Jobs.J022_7, "1")
+        StringAssert.Contains(s.ID & ": Lan Pham, 2026/07/01 - 2026/07/03, rate 80", sFull)
+        StringAssert.DoesNotContain("Hoang", sFull)
+    End Sub
+
+    <Test()> _
+    Public Sub J022_8_RoomsTakenInThePeriodOnly()
+        Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Dang", #8/10/2026#, #8/12/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn, "801")
+        Dim c As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Do", #8/10/2026#, #8/12/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Cancel, "802")
+        Dim sIn As String = Run(AddressOf Start.Jobs.J022_8, "2026/08/11", "2026/08/12")
+        StringAssert.Contains("Stay " & s.ID & ": room " & s.Room.ID, sIn)
+        StringAssert.DoesNotContain("Stay " & c.ID & ":", sIn)
+        ' The room is free again from the departure day.
+        StringAssert.DoesNotContain("Stay " & s.ID & ":", Run(AddressOf Start.Jobs.J022_8, "2026/08/12", "2026/08/14"))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_13_RateCodeEnteredInTheDialogIsSavedAndAudited()
+        Dim nAudit As Integer = Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE TableID = 36 AND ActionID = 1")
+        Test_024.Khi("frmRateCode", Sub(f)
+                                        f.Controls.Find("txtMa", True)(0).Text = "RC13"
+                                        f.Controls.Find("txtTen", True)(0).Text = "Corporate"
+                                        f.Controls.Find("txtDiscountFB", True)(0).Text = "10"
+                                        f.Controls.Find("txtDiscountLaundry", True)(0).Text = "5"
+                                        CType(f.Controls.Find("cmdOk", True)(0), Button).PerformClick()
+                                        CType(f.Controls.Find("cmdNone", True)(0), Button).PerformClick()
+                                    End Sub)
+        Dim out As String = Run(AddressOf Start.Jobs.J022_13)
+        StringAssert.Contains("Entered: True", out)
+        StringAssert.Contains("RC13 Corporate: FB -10%, laundry -5%", out)
+        Assert.AreEqual(nAudit + 1, Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE TableID = 36 AND ActionID = 1"))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_19_PickupWithANewVehicleEnteredInTheDialogs()
+        Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Trinh", #12/1/2026#, #12/2/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation)
+        Test_024.Khi("DMUC_CHCarPickup_Frm", Sub(f)
+                                                 f.Controls.Find("txtMa", True)(0).Text = "C19"
+                                                 f.Controls.Find("txtBienSo", True)(0).Text = "29A-19019"
+                                                 f.Controls.Find("txtLaiXeTen", True)(0).Text = "Hung"
+                                                 CType(f.Controls.Find("cmdOk", True)(0), Button).PerformClick()
+                                             End Sub)
+        Test_024.Khi("DATA_FOTransactRooms_Pickup_Frm", Sub(f)
+                                                            f.Controls.Find("txtMaDiemDon", True)(0).Text = "NBA"
+                                                            f.Controls.Find("txtTenDiemDon", True)(0).Text = "Airport"
+                                                            f.Controls.Find("txtDienThoai", True)(0).Text = "0901"
+                                                            CType(f.Controls.Find("cmdNew", True)(0), Button).PerformClick()
+                                                            CType(f.Controls.Find("cmdOk", True)(0), Button).PerformClick()
+                                                        End Sub)
+        Dim out As String = Run(AddressOf Start.Jobs.J022_19, s.ID.ToString)
+        StringAssert.Contains("Saved: True", out)
+        StringAssert.Contains("NBA Airport, phone 0901, vehicle 29A-19019 (Hung)", out)
+    End Sub
+
+    <Test()> _
+    Public Sub J022_20_ReservationTypeEnteredInTheDialogIsFoundByCode()
+        Test_024.Khi("DMUC_FOReservationType_Frm", Sub(f)
+                                                       f.Controls.Find("txtMa", True)(0).Text = "GAR"
+                                                       f.Controls.Find("txtTen", True)(0).Text = "Guaranteed"
+                                                       CType(f.Controls.Find("chkIsConfirm", True)(0), CheckBox).Checked = True
+                                                       CType(f.Controls.Find("cmdOk", True)(0), Button).PerformClick()
+                                                       CType(f.Controls.Find("cmdNone", True)(0), Button).PerformClick()
+                                                   End Sub)
+        Dim out As String = Run(AddressOf Start.Jobs.J022_20)
+        StringAssert.IsMatch("GAR Guaranteed: ID [1-9][0-9]*, confirmed True", out)
+    End Sub
+
+    <Test()> _
+    Public Sub J022_23_TaxCodeLookedUpInTheStandInAndCodesMade()
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Dim psi As New Diagnostics.ProcessStartInfo("dotnet", String.Format("""{0}"" --port {1}", IO.Path.Combine(StandIn.Root, "bin", "TaxCode", "TaxCode.dll"), port))
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        Using p As Diagnostics.Process = Diagnostics.Process.Start(psi)
+            p.StandardOutput.ReadLine()
+            Try
+                Dim sUrl As String = "http://127.0.0.1:" & port & "/api/System/SearchTaxCodeV2?tax="
+                Dim out As String = Run(AddressOf Start.Jobs.J022_23, "0300000002", sUrl)
+                StringAssert.Contains("Company: Cong ty Co phan Du Lich Thu, 2 Duong Thu, TP Ho Chi Minh (Dang hoat dong)", out)
+                StringAssert.IsMatch("Ticket code: [0-9A-Z]{8}\s", out)
+                StringAssert.IsMatch("Random code: [0-9A-Za-z]{6}\s", out)
+                StringAssert.Contains("Company: ,  ()", Run(AddressOf Start.Jobs.J022_23, "0000000000", sUrl))
+            Finally
+                p.Kill()
+            End Try
+        End Using
+    End Sub
+
+End Class
