@@ -458,6 +458,12 @@ GO
 CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_Load_SoPhong_InHouse] @mvarID int AS
     SELECT P.So FROM [dbo].[DATA_FOTransactRooms] AS TS INNER JOIN [dbo].[DMUC_FOPhong] AS P ON TS.Room = P.ID WHERE TS.ID = @mvarID
 GO
+CREATE PROCEDURE [dbo].[DATA_FOTransactionMini_LoadByGroupCodeStatus] @mvarGroupCode nvarchar(50), @mvarStatus int AS
+    SELECT * FROM [dbo].[FOTransactionMini]() WHERE GroupCode = @mvarGroupCode AND Status = @mvarStatus ORDER BY ID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOTransactionMini_LoadByParentStatus_RoomingList_SoPhong] @mvarParent int, @mvarStatus int AS
+    SELECT * FROM [dbo].[FOTransactionMini]() WHERE Parent = @mvarParent AND Status = @mvarStatus ORDER BY Room, CapDo
+GO
 CREATE PROCEDURE [dbo].[DATA_FOTransactionMini_LoadByStatus_RoomPlan] AS
     SELECT * FROM [dbo].[FOTransactionMini]() WHERE Status IN (0, 1) ORDER BY ID
 GO

@@ -19,6 +19,7 @@ Partial Public Class BFOInHouseMini
         NoStatus = -1
         Reservation = 0
         CheckIn = 1
+        CHECK_IN = 1
         CheckOut = 2
         OutHouse = 2
         Cancel = 3
