@@ -870,3 +870,494 @@ GO
 CREATE PROCEDURE [dbo].[DMUC_CHCarPickup_Delete_ByParent] @mvarParent int AS
     DELETE FROM [dbo].[DMUC_CHCarPickup] WHERE Parent = @mvarParent
 GO
+-- J022.10 Group summary cache: one row for a reservation group (stays whose Parent is the group).
+-- Rooms are the main stays (ParentMe = 0), guests all adults and children, room revenue rate by nights,
+-- fixed charges the group's extra charges; the master is the stay marked GroupMaster, else the first.
+CREATE FUNCTION [dbo].[GetSummaryOfGroup] (@GroupID int)
+RETURNS TABLE AS RETURN (
+    SELECT S.Rms, S.Gsts, S.RoomRev, S.FixChargeRev, S.RoomRev + S.FixChargeRev AS TotalRev,
+        ISNULL(S.MasterID, 0) AS MasterID, ISNULL(M.StatusAssign, 0) AS MasterStatus, ISNULL(P.So, N'') AS MasterRmsNo, S.Deposit
+    FROM (SELECT SUM(CASE WHEN TS.ParentMe = 0 THEN 1 ELSE 0 END) AS Rms, ISNULL(SUM(TS.Audults + TS.Childs), 0) AS Gsts,
+            ISNULL(SUM(CASE WHEN TS.ParentMe = 0 THEN TS.Rate * TS.Nights ELSE 0 END), 0) AS RoomRev,
+            ISNULL((SELECT SUM(E.ThanhTien) FROM [dbo].[DATA_FOExtraCharge] AS E WHERE E.InHouse IN (SELECT X.ID FROM [dbo].[DATA_FOTransactRooms] AS X WHERE X.Parent = @GroupID)), 0) AS FixChargeRev,
+            ISNULL(MIN(CASE WHEN TS.GroupMaster <> 0 THEN TS.ID END), MIN(TS.ID)) AS MasterID, ISNULL(SUM(TS.Deposit), 0) AS Deposit
+        FROM [dbo].[DATA_FOTransactRooms] AS TS WHERE TS.Parent = @GroupID) AS S
+    LEFT JOIN [dbo].[DATA_FOTransactRooms] AS M ON M.ID = S.MasterID
+    LEFT JOIN [dbo].[DMUC_FOPhong] AS P ON P.ID = M.Room
+)
+GO
+-- J022.12 Night-audit runs (BFOCheckNightAuditor_WebAPI): 0 ID, 1 Parent, 2 NguoiDung, 3 NgayThang, 4 BatDau, 5 KetThuc,
+-- 6 ServerName, 7 Rermark, 8 Status, 9 FlagType, 10 TuNgay, 11 DenNgay. Status 0 is a finished run; the last run is the latest date.
+CREATE TABLE [dbo].[DATA_FONightAuditor] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [Parent] int NOT NULL DEFAULT 0, [NguoiDung] int NOT NULL DEFAULT 0, [NgayThang] datetime NOT NULL DEFAULT '1900-01-01',
+    [BatDau] datetime NOT NULL DEFAULT '1900-01-01', [KetThuc] datetime NOT NULL DEFAULT '1900-01-01',
+    [ServerName] nvarchar(255) NOT NULL DEFAULT N'', [Rermark] nvarchar(255) NOT NULL DEFAULT N'',
+    [Status] int NOT NULL DEFAULT 0, [FlagType] int NOT NULL DEFAULT 0,
+    [TuNgay] datetime NOT NULL DEFAULT '1900-01-01', [DenNgay] datetime NOT NULL DEFAULT '1900-01-01'
+)
+GO
+CREATE PROCEDURE [dbo].[DATA_FONightAuditor_Load] @mvarID int AS
+    SELECT ID, Parent, NguoiDung, NgayThang, BatDau, KetThuc, ServerName, Rermark, Status, FlagType, TuNgay, DenNgay
+    FROM [dbo].[DATA_FONightAuditor] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FONightAuditor_Load_LastNightRun] AS
+    SELECT TOP 1 ID, Parent, NguoiDung, NgayThang, BatDau, KetThuc, ServerName, Rermark, Status, FlagType, TuNgay, DenNgay
+    FROM [dbo].[DATA_FONightAuditor] WHERE Status = 0 ORDER BY NgayThang DESC, ID DESC
+GO
+CREATE PROCEDURE [dbo].[DATA_FONightAuditor_Load_ByNgayThangStatus] @mvarNgayThang datetime, @mvarStatus int AS
+    SELECT ID, Parent, NguoiDung, NgayThang, BatDau, KetThuc, ServerName, Rermark, Status, FlagType, TuNgay, DenNgay
+    FROM [dbo].[DATA_FONightAuditor]
+    WHERE Status = @mvarStatus AND NgayThang >= CAST(CONVERT(nvarchar(10), @mvarNgayThang, 120) AS datetime)
+        AND NgayThang < DATEADD(day, 1, CAST(CONVERT(nvarchar(10), @mvarNgayThang, 120) AS datetime))
+    ORDER BY ID
+GO
+-- J022.16 Extra charges of a stay (DATA_FOExtraCharge_Cls: _Load/_Insert/_Update/_Delete/_Delete_ByParent) and extra-bed
+-- statistics: an extra bed is an extra charge posted to the account code the hotel option ExtraBed names.
+-- TuNgay/DenNgay are whole day numbers in the class; the datetime columns hold them as days from 1900-01-01.
+CREATE PROCEDURE [dbo].[DATA_FOExtraCharge_Load] @mvarID int AS
+    SELECT ID, Parent, InHouse, TaiKhoan, MaTK, TenTK, SoLuong, DonGia, ThanhTien, FlagType, NguoiDung, TGTN, NguoiDung2, TGTN2,
+        GhiChu, NgayThang, KieuNgay, DATEDIFF(day, '1900-01-01', TuNgay), DATEDIFF(day, '1900-01-01', DenNgay), AutoPost
+    FROM [dbo].[DATA_FOExtraCharge] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOExtraCharge_Insert] @mvarID int OUTPUT, @mvarParent int, @mvarInHouse int, @mvarTaiKhoan int,
+    @mvarMaTK nvarchar(50), @mvarTenTK nvarchar(255), @mvarSoLuong float, @mvarDonGia float, @mvarThanhTien float, @mvarFlagType int,
+    @mvarNguoiDung int, @mvarTGTN datetime, @mvarNguoiDung2 int, @mvarTGTN2 datetime, @mvarGhiChu nvarchar(255), @mvarNgayThang datetime,
+    @mvarKieuNgay int, @mvarTuNgay int, @mvarDenNgay int, @mvarAutoPost bit AS
+BEGIN
+    INSERT INTO [dbo].[DATA_FOExtraCharge] (Parent, InHouse, TaiKhoan, MaTK, TenTK, SoLuong, DonGia, ThanhTien, FlagType, NguoiDung, TGTN,
+        NguoiDung2, TGTN2, GhiChu, NgayThang, KieuNgay, TuNgay, DenNgay, AutoPost)
+    VALUES (@mvarParent, @mvarInHouse, @mvarTaiKhoan, @mvarMaTK, @mvarTenTK, @mvarSoLuong, @mvarDonGia, @mvarThanhTien, @mvarFlagType,
+        @mvarNguoiDung, @mvarTGTN, @mvarNguoiDung2, @mvarTGTN2, @mvarGhiChu, @mvarNgayThang, @mvarKieuNgay,
+        DATEADD(day, @mvarTuNgay, '1900-01-01'), DATEADD(day, @mvarDenNgay, '1900-01-01'), @mvarAutoPost)
+    SET @mvarID = SCOPE_IDENTITY()
+END
+GO
+CREATE PROCEDURE [dbo].[DATA_FOExtraCharge_Update] @mvarID int, @mvarParent int, @mvarInHouse int, @mvarTaiKhoan int,
+    @mvarMaTK nvarchar(50), @mvarTenTK nvarchar(255), @mvarSoLuong float, @mvarDonGia float, @mvarThanhTien float, @mvarFlagType int,
+    @mvarNguoiDung int, @mvarTGTN datetime, @mvarNguoiDung2 int, @mvarTGTN2 datetime, @mvarGhiChu nvarchar(255), @mvarNgayThang datetime,
+    @mvarKieuNgay int, @mvarTuNgay int, @mvarDenNgay int, @mvarAutoPost bit AS
+    UPDATE [dbo].[DATA_FOExtraCharge] SET Parent = @mvarParent, InHouse = @mvarInHouse, TaiKhoan = @mvarTaiKhoan, MaTK = @mvarMaTK,
+        TenTK = @mvarTenTK, SoLuong = @mvarSoLuong, DonGia = @mvarDonGia, ThanhTien = @mvarThanhTien, FlagType = @mvarFlagType,
+        NguoiDung = @mvarNguoiDung, TGTN = @mvarTGTN, NguoiDung2 = @mvarNguoiDung2, TGTN2 = @mvarTGTN2, GhiChu = @mvarGhiChu,
+        NgayThang = @mvarNgayThang, KieuNgay = @mvarKieuNgay, TuNgay = DATEADD(day, @mvarTuNgay, '1900-01-01'),
+        DenNgay = DATEADD(day, @mvarDenNgay, '1900-01-01'), AutoPost = @mvarAutoPost WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOExtraCharge_Delete] @mvarID int AS
+    DELETE FROM [dbo].[DATA_FOExtraCharge] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOExtraCharge_Delete_ByParent] @mvarParent int AS
+    DELETE FROM [dbo].[DATA_FOExtraCharge] WHERE Parent = @mvarParent
+GO
+CREATE PROCEDURE [dbo].[ExtraBed_Count_InDay] @mvarNgayDau datetime, @mvarNgayCuoi datetime AS
+    SELECT ISNULL(SUM(SoLuong), 0) FROM [dbo].[DATA_FOExtraCharge]
+    WHERE NgayThang >= @mvarNgayDau AND NgayThang <= @mvarNgayCuoi
+        AND MaTK = (SELECT TOP 1 GiaTri FROM [dbo].[DMUC_CHHotelOptions] WHERE Ten = N'ExtraBed')
+GO
+-- J022.9 Reservation header and group booking (BFOReservation): load, insert, update, delete, status and code look-ups.
+CREATE PROCEDURE [dbo].[DATA_FOReservation_Load] @mvarID int AS
+    SELECT ID, Parent, ReservationDate, GroupsMaster, ReservCode, Guest, ArrivalDate, DepartureDate, Nighs, Audults, Childs, Market, ReservationType, ResevationSource, BookedBy, Discounts, DiscountReason, DiscountAuthorrity, ApproximateCode, Amounts, PaymentMethod, CCNo, CCExpDate, CCMadeBy, Packages, Special, Conf, Comments, Status, FlagType, NguoiDung, CapDo, TGTN, Confirmed, Flight, ArrivalTime, DepartureTime, StatusRecord, BookByPhone, BookByFax, BookByEmail, GUID, HotelID, HotelGUID, ConfirmNum, GroupName FROM [dbo].[DATA_FOReservation] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOReservation_Insert] @mvarID int OUTPUT, @mvarParent int, @mvarReservationDate datetime, @mvarGroupsMaster int, @mvarReservCode nvarchar(50), @mvarGuest int, @mvarArrivalDate datetime, @mvarDepartureDate datetime, @mvarNighs int, @mvarAudults int, @mvarChilds int, @mvarMarket int, @mvarReservationType int, @mvarResevationSource int, @mvarBookedBy nvarchar(255), @mvarDiscounts float, @mvarDiscountReason int, @mvarDiscountAuthorrity int, @mvarApproximateCode nvarchar(50), @mvarAmounts float, @mvarPaymentMethod int, @mvarCCNo nvarchar(50), @mvarCCExpDate datetime, @mvarCCMadeBy int, @mvarPackages int, @mvarSpecial int, @mvarConf nvarchar(50), @mvarComments nvarchar(1000), @mvarStatus int, @mvarFlagType int, @mvarNguoiDung int, @mvarCapDo int, @mvarTGTN datetime, @mvarConfirmed bit, @mvarFlight int, @mvarArrivalTime nvarchar(50), @mvarDepartureTime nvarchar(50), @mvarStatusRecord int, @mvarBookByPhone nvarchar(100), @mvarBookByFax nvarchar(100), @mvarBookByEmail nvarchar(255), @mvarGUID uniqueidentifier, @mvarHotelID int, @mvarHotelGUID uniqueidentifier, @mvarConfirmNum nvarchar(50), @mvarGroupName nvarchar(255) AS
+    INSERT INTO [dbo].[DATA_FOReservation] ([Parent], [ReservationDate], [GroupsMaster], [ReservCode], [Guest], [ArrivalDate], [DepartureDate], [Nighs], [Audults], [Childs], [Market], [ReservationType], [ResevationSource], [BookedBy], [Discounts], [DiscountReason], [DiscountAuthorrity], [ApproximateCode], [Amounts], [PaymentMethod], [CCNo], [CCExpDate], [CCMadeBy], [Packages], [Special], [Conf], [Comments], [Status], [FlagType], [NguoiDung], [CapDo], [TGTN], [Confirmed], [Flight], [ArrivalTime], [DepartureTime], [StatusRecord], [BookByPhone], [BookByFax], [BookByEmail], [GUID], [HotelID], [HotelGUID], [ConfirmNum], [GroupName]) VALUES (@mvarParent, @mvarReservationDate, @mvarGroupsMaster, @mvarReservCode, @mvarGuest, @mvarArrivalDate, @mvarDepartureDate, @mvarNighs, @mvarAudults, @mvarChilds, @mvarMarket, @mvarReservationType, @mvarResevationSource, @mvarBookedBy, @mvarDiscounts, @mvarDiscountReason, @mvarDiscountAuthorrity, @mvarApproximateCode, @mvarAmounts, @mvarPaymentMethod, @mvarCCNo, @mvarCCExpDate, @mvarCCMadeBy, @mvarPackages, @mvarSpecial, @mvarConf, @mvarComments, @mvarStatus, @mvarFlagType, @mvarNguoiDung, @mvarCapDo, @mvarTGTN, @mvarConfirmed, @mvarFlight, CASE WHEN @mvarArrivalTime = N'' THEN CAST('1900-01-01' AS datetime) ELSE CAST(@mvarArrivalTime AS datetime) END, CASE WHEN @mvarDepartureTime = N'' THEN CAST('1900-01-01' AS datetime) ELSE CAST(@mvarDepartureTime AS datetime) END, @mvarStatusRecord, @mvarBookByPhone, @mvarBookByFax, @mvarBookByEmail, @mvarGUID, @mvarHotelID, @mvarHotelGUID, @mvarConfirmNum, @mvarGroupName)
+    SET @mvarID = SCOPE_IDENTITY()
+GO
+CREATE PROCEDURE [dbo].[DATA_FOReservation_Update] @mvarID int, @mvarParent int, @mvarReservationDate datetime, @mvarGroupsMaster int, @mvarReservCode nvarchar(50), @mvarGuest int, @mvarArrivalDate datetime, @mvarDepartureDate datetime, @mvarNighs int, @mvarAudults int, @mvarChilds int, @mvarMarket int, @mvarReservationType int, @mvarResevationSource int, @mvarBookedBy nvarchar(255), @mvarDiscounts float, @mvarDiscountReason int, @mvarDiscountAuthorrity int, @mvarApproximateCode nvarchar(50), @mvarAmounts float, @mvarPaymentMethod int, @mvarCCNo nvarchar(50), @mvarCCExpDate datetime, @mvarCCMadeBy int, @mvarPackages int, @mvarSpecial int, @mvarConf nvarchar(50), @mvarComments nvarchar(1000), @mvarStatus int, @mvarFlagType int, @mvarNguoiDung int, @mvarCapDo int, @mvarTGTN datetime, @mvarConfirmed bit, @mvarFlight int, @mvarArrivalTime nvarchar(50), @mvarDepartureTime nvarchar(50), @mvarStatusRecord int, @mvarBookByPhone nvarchar(100), @mvarBookByFax nvarchar(100), @mvarBookByEmail nvarchar(255), @mvarGUID uniqueidentifier, @mvarHotelID int, @mvarHotelGUID uniqueidentifier, @mvarConfirmNum nvarchar(50), @mvarGroupName nvarchar(255) AS
+    UPDATE [dbo].[DATA_FOReservation] SET [Parent] = @mvarParent, [ReservationDate] = @mvarReservationDate, [GroupsMaster] = @mvarGroupsMaster, [ReservCode] = @mvarReservCode, [Guest] = @mvarGuest, [ArrivalDate] = @mvarArrivalDate, [DepartureDate] = @mvarDepartureDate, [Nighs] = @mvarNighs, [Audults] = @mvarAudults, [Childs] = @mvarChilds, [Market] = @mvarMarket, [ReservationType] = @mvarReservationType, [ResevationSource] = @mvarResevationSource, [BookedBy] = @mvarBookedBy, [Discounts] = @mvarDiscounts, [DiscountReason] = @mvarDiscountReason, [DiscountAuthorrity] = @mvarDiscountAuthorrity, [ApproximateCode] = @mvarApproximateCode, [Amounts] = @mvarAmounts, [PaymentMethod] = @mvarPaymentMethod, [CCNo] = @mvarCCNo, [CCExpDate] = @mvarCCExpDate, [CCMadeBy] = @mvarCCMadeBy, [Packages] = @mvarPackages, [Special] = @mvarSpecial, [Conf] = @mvarConf, [Comments] = @mvarComments, [Status] = @mvarStatus, [FlagType] = @mvarFlagType, [NguoiDung] = @mvarNguoiDung, [CapDo] = @mvarCapDo, [TGTN] = @mvarTGTN, [Confirmed] = @mvarConfirmed, [Flight] = @mvarFlight, [ArrivalTime] = CASE WHEN @mvarArrivalTime = N'' THEN CAST('1900-01-01' AS datetime) ELSE CAST(@mvarArrivalTime AS datetime) END, [DepartureTime] = CASE WHEN @mvarDepartureTime = N'' THEN CAST('1900-01-01' AS datetime) ELSE CAST(@mvarDepartureTime AS datetime) END, [StatusRecord] = @mvarStatusRecord, [BookByPhone] = @mvarBookByPhone, [BookByFax] = @mvarBookByFax, [BookByEmail] = @mvarBookByEmail, [GUID] = @mvarGUID, [HotelID] = @mvarHotelID, [HotelGUID] = @mvarHotelGUID, [ConfirmNum] = @mvarConfirmNum, [GroupName] = @mvarGroupName WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOReservation_Delete] @mvarID int AS
+    DELETE FROM [dbo].[DATA_FOReservation] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOReservation_Delete_ByParent] @mvarParent int AS
+    DELETE FROM [dbo].[DATA_FOReservation] WHERE Parent = @mvarParent
+GO
+CREATE PROCEDURE [dbo].[DATA_FOReservation_UpdateTrangThai] @mvarID int, @mvarTrangThai int AS
+    UPDATE [dbo].[DATA_FOReservation] SET Status = @mvarTrangThai WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOReservation_Check_ByReservCode] @mvarReservCode nvarchar(50) AS
+    SELECT COUNT(*) FROM [dbo].[DATA_FOReservation] WHERE ReservCode = @mvarReservCode
+GO
+CREATE PROCEDURE [dbo].[DATA_FOReservation_GetID_ByReservCode] @mvarReservCode nvarchar(50), @mvarStatus int AS
+    SELECT MAX(ID) FROM [dbo].[DATA_FOReservation] WHERE ReservCode = @mvarReservCode AND Status = @mvarStatus
+GO
+CREATE PROCEDURE [dbo].[DATA_FOReservation_GetMaxID] AS
+    SELECT ISNULL(MAX(ID), 0) FROM [dbo].[DATA_FOReservation]
+GO
+-- J022.18 Room queue: rooms waiting for assignment (DATA_FOQueueRooms_Cls, 20 columns).
+CREATE TABLE [dbo].[DATA_FOQueueRooms] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [Parent] int NOT NULL DEFAULT 0, [GUID] uniqueidentifier NOT NULL DEFAULT NEWID(),
+    [ParentGUID] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000', [NgayThang] datetime NOT NULL DEFAULT '1900-01-01',
+    [InHouse] int NOT NULL DEFAULT 0, [InHouseGUID] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000',
+    [GuestsFullName] nvarchar(255) NOT NULL DEFAULT N'', [RoomNo] nvarchar(50) NOT NULL DEFAULT N'', [RoomID] int NOT NULL DEFAULT 0,
+    [NgayGioDen] datetime NOT NULL DEFAULT '1900-01-01', [SegPriority] int NOT NULL DEFAULT 0, [CheckedIn] bit NOT NULL DEFAULT 0,
+    [GhiChu] nvarchar(255) NOT NULL DEFAULT N'', [Status] int NOT NULL DEFAULT 0, [StatusAssign] int NOT NULL DEFAULT 0,
+    [NguoiDung] int NOT NULL DEFAULT 0, [TGTN] datetime NOT NULL DEFAULT '1900-01-01', [NguoiDung2] int NOT NULL DEFAULT 0,
+    [TGTN2] datetime NOT NULL DEFAULT '1900-01-01'
+)
+GO
+CREATE PROCEDURE [dbo].[DATA_FOQueueRooms_Load] @mvarID int AS
+    SELECT ID, Parent, GUID, ParentGUID, NgayThang, InHouse, InHouseGUID, GuestsFullName, RoomNo, RoomID, NgayGioDen, SegPriority,
+        CheckedIn, GhiChu, Status, StatusAssign, NguoiDung, TGTN, NguoiDung2, TGTN2 FROM [dbo].[DATA_FOQueueRooms] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOQueueRooms_Insert] @mvarID int OUTPUT, @mvarParent int, @mvarGUID uniqueidentifier, @mvarParentGUID uniqueidentifier,
+    @mvarNgayThang datetime, @mvarInHouse int, @mvarInHouseGUID uniqueidentifier, @mvarGuestsFullName nvarchar(255), @mvarRoomNo nvarchar(50),
+    @mvarRoomID int, @mvarNgayGioDen datetime, @mvarSegPriority int, @mvarCheckedIn bit, @mvarGhiChu nvarchar(255), @mvarStatus int,
+    @mvarStatusAssign int, @mvarNguoiDung int, @mvarTGTN datetime, @mvarNguoiDung2 int, @mvarTGTN2 datetime AS
+BEGIN
+    INSERT INTO [dbo].[DATA_FOQueueRooms] (Parent, GUID, ParentGUID, NgayThang, InHouse, InHouseGUID, GuestsFullName, RoomNo, RoomID, NgayGioDen,
+        SegPriority, CheckedIn, GhiChu, Status, StatusAssign, NguoiDung, TGTN, NguoiDung2, TGTN2)
+    VALUES (@mvarParent, @mvarGUID, @mvarParentGUID, @mvarNgayThang, @mvarInHouse, @mvarInHouseGUID, @mvarGuestsFullName, @mvarRoomNo, @mvarRoomID,
+        @mvarNgayGioDen, @mvarSegPriority, @mvarCheckedIn, @mvarGhiChu, @mvarStatus, @mvarStatusAssign, @mvarNguoiDung, @mvarTGTN, @mvarNguoiDung2, @mvarTGTN2)
+    SET @mvarID = SCOPE_IDENTITY()
+END
+GO
+CREATE PROCEDURE [dbo].[DATA_FOQueueRooms_Update] @mvarID int, @mvarParent int, @mvarGUID uniqueidentifier, @mvarParentGUID uniqueidentifier,
+    @mvarNgayThang datetime, @mvarInHouse int, @mvarInHouseGUID uniqueidentifier, @mvarGuestsFullName nvarchar(255), @mvarRoomNo nvarchar(50),
+    @mvarRoomID int, @mvarNgayGioDen datetime, @mvarSegPriority int, @mvarCheckedIn bit, @mvarGhiChu nvarchar(255), @mvarStatus int,
+    @mvarStatusAssign int, @mvarNguoiDung int, @mvarTGTN datetime, @mvarNguoiDung2 int, @mvarTGTN2 datetime AS
+    UPDATE [dbo].[DATA_FOQueueRooms] SET Parent = @mvarParent, GUID = @mvarGUID, ParentGUID = @mvarParentGUID, NgayThang = @mvarNgayThang,
+        InHouse = @mvarInHouse, InHouseGUID = @mvarInHouseGUID, GuestsFullName = @mvarGuestsFullName, RoomNo = @mvarRoomNo, RoomID = @mvarRoomID,
+        NgayGioDen = @mvarNgayGioDen, SegPriority = @mvarSegPriority, CheckedIn = @mvarCheckedIn, GhiChu = @mvarGhiChu, Status = @mvarStatus,
+        StatusAssign = @mvarStatusAssign, NguoiDung = @mvarNguoiDung, TGTN = @mvarTGTN, NguoiDung2 = @mvarNguoiDung2, TGTN2 = @mvarTGTN2
+    WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOQueueRooms_Delete] @mvarID int AS
+    DELETE FROM [dbo].[DATA_FOQueueRooms] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOQueueRooms_Delete_ByParent] @mvarParent int AS
+    DELETE FROM [dbo].[DATA_FOQueueRooms] WHERE Parent = @mvarParent
+GO
+-- J022.21 Hotels of a licensee customer (ZENNOLIX_DATA_KhachSan_Cls/_Coll, table DATA_KhachSan, 18 columns).
+CREATE TABLE [dbo].[DATA_KhachSan] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [GUID] uniqueidentifier NOT NULL DEFAULT NEWID(), [Parent] int NOT NULL DEFAULT 0,
+    [ParentGUID] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000', [Sequency] int NOT NULL DEFAULT 0,
+    [Ma] nvarchar(50) NOT NULL DEFAULT N'', [HotelName] nvarchar(255) NOT NULL DEFAULT N'', [GhiChu] nvarchar(255) NOT NULL DEFAULT N'',
+    [DBName] nvarchar(255) NOT NULL DEFAULT N'', [IPAddress] nvarchar(255) NOT NULL DEFAULT N'', [IsDeleted] bit NOT NULL DEFAULT 0,
+    [CreateDate] datetime NOT NULL DEFAULT '1900-01-01', [UserID] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000',
+    [AutoID] int NOT NULL DEFAULT 0, [MELREMEX_DBName] nvarchar(255) NOT NULL DEFAULT N'', [MELREMEX_IPAddress] nvarchar(255) NOT NULL DEFAULT N'',
+    [NgayBatDau] datetime NOT NULL DEFAULT '1900-01-01', [NgayKetThuc] datetime NOT NULL DEFAULT '1900-01-01'
+)
+GO
+CREATE PROCEDURE [dbo].[DATA_KhachSan_Load] @mvarID int AS
+    SELECT ID, GUID, Parent, ParentGUID, Sequency, Ma, HotelName, GhiChu, DBName, IPAddress, IsDeleted, CreateDate, UserID, AutoID,
+        MELREMEX_DBName, MELREMEX_IPAddress, NgayBatDau, NgayKetThuc FROM [dbo].[DATA_KhachSan] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_KhachSan_Load_ByParent] @mvarParent int AS
+    SELECT ID FROM [dbo].[DATA_KhachSan] WHERE Parent = @mvarParent ORDER BY Sequency, ID
+GO
+CREATE PROCEDURE [dbo].[DATA_KhachSan_Insert] @mvarID int OUTPUT, @mvarGUID uniqueidentifier, @mvarParent int, @mvarParentGUID uniqueidentifier,
+    @mvarSequency int, @mvarMa nvarchar(50), @mvarHotelName nvarchar(255), @mvarGhiChu nvarchar(255), @mvarDBName nvarchar(255),
+    @mvarIPAddress nvarchar(255), @mvarIsDeleted bit, @mvarCreateDate datetime, @mvarUserID uniqueidentifier, @mvarAutoID int,
+    @mvarMELREMEX_DBName nvarchar(255), @mvarMELREMEX_IPAddress nvarchar(255), @mvarNgayBatDau datetime, @mvarNgayKetThuc datetime AS
+BEGIN
+    INSERT INTO [dbo].[DATA_KhachSan] (GUID, Parent, ParentGUID, Sequency, Ma, HotelName, GhiChu, DBName, IPAddress, IsDeleted, CreateDate,
+        UserID, AutoID, MELREMEX_DBName, MELREMEX_IPAddress, NgayBatDau, NgayKetThuc)
+    VALUES (@mvarGUID, @mvarParent, @mvarParentGUID, @mvarSequency, @mvarMa, @mvarHotelName, @mvarGhiChu, @mvarDBName, @mvarIPAddress,
+        @mvarIsDeleted, @mvarCreateDate, @mvarUserID, @mvarAutoID, @mvarMELREMEX_DBName, @mvarMELREMEX_IPAddress, @mvarNgayBatDau, @mvarNgayKetThuc)
+    SET @mvarID = SCOPE_IDENTITY()
+END
+GO
+CREATE PROCEDURE [dbo].[DATA_KhachSan_Update] @mvarID int, @mvarGUID uniqueidentifier, @mvarParent int, @mvarParentGUID uniqueidentifier,
+    @mvarSequency int, @mvarMa nvarchar(50), @mvarHotelName nvarchar(255), @mvarGhiChu nvarchar(255), @mvarDBName nvarchar(255),
+    @mvarIPAddress nvarchar(255), @mvarIsDeleted bit, @mvarCreateDate datetime, @mvarUserID uniqueidentifier, @mvarAutoID int,
+    @mvarMELREMEX_DBName nvarchar(255), @mvarMELREMEX_IPAddress nvarchar(255), @mvarNgayBatDau datetime, @mvarNgayKetThuc datetime AS
+    UPDATE [dbo].[DATA_KhachSan] SET GUID = @mvarGUID, Parent = @mvarParent, ParentGUID = @mvarParentGUID, Sequency = @mvarSequency, Ma = @mvarMa,
+        HotelName = @mvarHotelName, GhiChu = @mvarGhiChu, DBName = @mvarDBName, IPAddress = @mvarIPAddress, IsDeleted = @mvarIsDeleted,
+        CreateDate = @mvarCreateDate, UserID = @mvarUserID, AutoID = @mvarAutoID, MELREMEX_DBName = @mvarMELREMEX_DBName,
+        MELREMEX_IPAddress = @mvarMELREMEX_IPAddress, NgayBatDau = @mvarNgayBatDau, NgayKetThuc = @mvarNgayKetThuc WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_KhachSan_Delete] @mvarID int AS
+    DELETE FROM [dbo].[DATA_KhachSan] WHERE ID = @mvarID
+GO
+-- J022.15 Flight information of a stay (BFOFlyInformation, 7 columns).
+CREATE TABLE [dbo].[DATA_FOFlyInformation] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [Parent] int NOT NULL DEFAULT 0, [FlyArrival] nvarchar(50) NOT NULL DEFAULT N'', [Arrival] datetime NOT NULL DEFAULT '1900-01-01',
+    [FlyDeparture] nvarchar(50) NOT NULL DEFAULT N'', [Departure] datetime NOT NULL DEFAULT '1900-01-01', [Remark] nvarchar(255) NOT NULL DEFAULT N''
+)
+GO
+CREATE PROCEDURE [dbo].[DATA_FOFlyInformation_Load] @mvarID int AS
+    SELECT ID, Parent, FlyArrival, Arrival, FlyDeparture, Departure, Remark FROM [dbo].[DATA_FOFlyInformation] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOFlyInformation_Insert] @mvarID int OUTPUT, @mvarParent int, @mvarFlyArrival nvarchar(50), @mvarArrival datetime,
+    @mvarFlyDeparture nvarchar(50), @mvarDeparture datetime, @mvarRemark nvarchar(255) AS
+BEGIN
+    INSERT INTO [dbo].[DATA_FOFlyInformation] (Parent, FlyArrival, Arrival, FlyDeparture, Departure, Remark)
+    VALUES (@mvarParent, @mvarFlyArrival, @mvarArrival, @mvarFlyDeparture, @mvarDeparture, @mvarRemark)
+    SET @mvarID = SCOPE_IDENTITY()
+END
+GO
+CREATE PROCEDURE [dbo].[DATA_FOFlyInformation_Update] @mvarID int, @mvarParent int, @mvarFlyArrival nvarchar(50), @mvarArrival datetime,
+    @mvarFlyDeparture nvarchar(50), @mvarDeparture datetime, @mvarRemark nvarchar(255) AS
+    UPDATE [dbo].[DATA_FOFlyInformation] SET Parent = @mvarParent, FlyArrival = @mvarFlyArrival, Arrival = @mvarArrival,
+        FlyDeparture = @mvarFlyDeparture, Departure = @mvarDeparture, Remark = @mvarRemark WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOFlyInformation_Delete] @mvarID int AS
+    DELETE FROM [dbo].[DATA_FOFlyInformation] WHERE ID = @mvarID
+GO
+-- J022.11 One-call booking engine (BookingEngine.CreateNewBooking_Advanced): the header, its guests (TVP_Guests), one stay line a
+-- guest (TVP_Rooms, linked to its guest by GuestGUID; extra guests share the stay of the room's first guest) and fixed charges
+-- (TVP_Booking_FixCharges, on the stay line of TargetTSRoomGUID), in one call; the new reservation ID comes back in @ReservationID.
+CREATE TYPE [dbo].[TVP_Guests] AS TABLE (
+    [Parent] int,
+    [GuestName] nvarchar(1000),
+    [FistName] nvarchar(1000),
+    [Titles] int,
+    [Adress] nvarchar(1000),
+    [Zip] nvarchar(1000),
+    [City] nvarchar(1000),
+    [Profession] nvarchar(1000),
+    [NoOfGuest] int,
+    [Phone] nvarchar(1000),
+    [Languages] int,
+    [Country] int,
+    [Nationality] nvarchar(1000),
+    [Agent] int,
+    [Company] int,
+    [Source] int,
+    [GroupsGuest] int,
+    [PrefLast] nvarchar(1000),
+    [Comments] nvarchar(1000),
+    [Passport] nvarchar(1000),
+    [VisaNumber] nvarchar(1000),
+    [VisaExpDate] datetime,
+    [EntryPort] nvarchar(1000),
+    [EntryDate] datetime,
+    [ADNumber] nvarchar(1000),
+    [CCNo] nvarchar(1000),
+    [CCExpDate] datetime,
+    [CCMadeBy] int,
+    [Deposit] float,
+    [TaxCode] nvarchar(1000),
+    [FlagType] int,
+    [NguoiDung] int,
+    [CapDo] int,
+    [TGTN] datetime,
+    [GuestType] int,
+    [BirthDay] datetime,
+    [Balance] float,
+    [IDFix] int,
+    [GUID] uniqueidentifier,
+    [ParentGUID] uniqueidentifier,
+    [AccountCode] nvarchar(1000),
+    [PassportDate] datetime,
+    [KhachNN] nvarchar(1000),
+    [GioiTinh] nvarchar(1000),
+    [LoaiGiayTo] nvarchar(1000),
+    [NgheNghiep] nvarchar(1000),
+    [DanToc] nvarchar(1000),
+    [TonGiao] nvarchar(1000),
+    [MucDichLuuTru] nvarchar(1000),
+    [QuocGia_New] nvarchar(1000),
+    [Tinh] nvarchar(1000),
+    [Huyen] nvarchar(1000),
+    [Xa] nvarchar(1000),
+    [SoNhaDuong] nvarchar(1000),
+    [HanTamTru] datetime,
+    [GhiChu] nvarchar(1000),
+    [VietKieu] nvarchar(1000),
+    [LoaiThiThuc] nvarchar(1000),
+    [NoiCapThiThiThuc] nvarchar(1000),
+    [LyDoHetHanTamTru] nvarchar(1000),
+    [NoiDungLyDoHetHan] nvarchar(1000),
+    [VisaDate] datetime,
+    [HotelGUID] uniqueidentifier
+)
+GO
+CREATE TYPE [dbo].[TVP_Rooms] AS TABLE (
+    [Parent] int,
+    [Room] int,
+    [Guest] int,
+    [ArrivalDate] datetime,
+    [DepartureDate] datetime,
+    [Nights] int,
+    [Audults] int,
+    [Childs] int,
+    [Rate] float,
+    [RateCode] int,
+    [CurrencyUnit] int,
+    [RoomType] int,
+    [FixedRate] bit,
+    [Discount] float,
+    [Amount] float,
+    [Deposit] float,
+    [Comments] nvarchar(1000),
+    [FlightNo] nvarchar(1000),
+    [PrintRate] bit,
+    [HouseUse] bit,
+    [NoPost] bit,
+    [Comp] bit,
+    [Status] int,
+    [FlagType] int,
+    [NguoiDung] int,
+    [CapDo] int,
+    [TGTN] datetime,
+    [GroupMaster] int,
+    [Balance] float,
+    [RoomTypeUgr] int,
+    [ParentMe] int,
+    [StatusAssign] int,
+    [LIN] bit,
+    [RoomRevenue] float,
+    [FBRevenue] float,
+    [OtherRevenue] float,
+    [PaymentMethod] int,
+    [Specials] nvarchar(1000),
+    [NguoiDung2] int,
+    [TGTN2] datetime,
+    [IsBLock] int,
+    [CutOfDate] datetime,
+    [Package] int,
+    [ArrivalPickUp] bit,
+    [DeparturePickUp] bit,
+    [Confirmed] bit,
+    [ResType] int,
+    [ResSource] int,
+    [ResMarket] int,
+    [ResSpecial] int,
+    [PackageCodes] nvarchar(1000),
+    [SpecialsCodes] nvarchar(1000),
+    [IsNet] bit,
+    [Origin] int,
+    [GUID] uniqueidentifier,
+    [ParentGUID] uniqueidentifier,
+    [RateRef] float,
+    [ExchangeRateRef] float,
+    [ResBookBy] nvarchar(1000),
+    [ResBookTel] nvarchar(1000),
+    [ResBookEmail] nvarchar(1000),
+    [HotelID] int,
+    [HotelGUID] uniqueidentifier,
+    [CurrRef] int,
+    [DockGuid] uniqueidentifier,
+    [IsNoBKF] bit,
+    [DoNotMove] bit,
+    [SeriCall] uniqueidentifier,
+    [Arrival] datetime,
+    [Departure] datetime,
+    [ParentMeGuid] uniqueidentifier,
+    [ResChanel] int,
+    [FolioNum] bigint,
+    [CarPickUp] uniqueidentifier,
+    [CarPickUpTime] datetime,
+    [CompanyAgent] int,
+    [CompanyAgentGUID] uniqueidentifier,
+    [OriginParent] int,
+    [IsOTA] bit,
+    [OTARoomTypeID] nvarchar(1000),
+    [AllotmentId] int,
+    [AllotmentGuid] uniqueidentifier,
+    [OTA_Id] nvarchar(1000),
+    [ExtBookingRef] nvarchar(1000),
+    [SalesAgent] int,
+    [SalesAgentGUID] uniqueidentifier,
+    [RoomTypeGUID] uniqueidentifier,
+    [GuestGUID] uniqueidentifier
+)
+GO
+CREATE TYPE [dbo].[TVP_Booking_FixCharges] AS TABLE (
+    [TargetTSRoomGUID] uniqueidentifier, [MaTK] nvarchar(50), [TenTK] nvarchar(255), [UseDate] datetime, [Quantity] float,
+    [Price] float, [GhiChu] nvarchar(255), [AutoPost] bit
+)
+GO
+CREATE PROCEDURE [dbo].[SP_Booking_Insert_Full_v4] @mvarParent int, @mvarReservationDate datetime, @mvarGroupsMaster int, @mvarReservCode nvarchar(50), @mvarGuest int, @mvarArrivalDate datetime, @mvarDepartureDate datetime, @mvarNighs int, @mvarAudults int, @mvarChilds int, @mvarMarket int, @mvarReservationType int, @mvarResevationSource int, @mvarBookedBy nvarchar(255), @mvarDiscounts float, @mvarDiscountReason int, @mvarDiscountAuthorrity int, @mvarApproximateCode nvarchar(50), @mvarAmounts float, @mvarPaymentMethod int, @mvarCCNo nvarchar(50), @mvarCCExpDate datetime, @mvarCCMadeBy int, @mvarPackages int, @mvarSpecial int, @mvarConf nvarchar(50), @mvarComments nvarchar(1000), @mvarStatus int, @mvarFlagType int, @mvarNguoiDung int, @mvarCapDo int, @mvarTGTN datetime, @mvarConfirmed bit, @mvarFlight int, @mvarArrivalTime datetime, @mvarDepartureTime datetime, @mvarStatusRecord int, @mvarBookByPhone nvarchar(100), @mvarBookByFax nvarchar(100), @mvarBookByEmail nvarchar(255), @mvarGUID uniqueidentifier, @mvarHotelID int, @mvarHotelGUID uniqueidentifier, @mvarConfirmNum nvarchar(50), @mvarGroupName nvarchar(255),
+    @Guests [dbo].[TVP_Guests] READONLY, @Rooms [dbo].[TVP_Rooms] READONLY, @FixCharges [dbo].[TVP_Booking_FixCharges] READONLY,
+    @ReservationID int OUTPUT AS
+BEGIN
+    INSERT INTO [dbo].[DATA_FOReservation] ([Parent], [ReservationDate], [GroupsMaster], [ReservCode], [Guest], [ArrivalDate], [DepartureDate], [Nighs], [Audults], [Childs], [Market], [ReservationType], [ResevationSource], [BookedBy], [Discounts], [DiscountReason], [DiscountAuthorrity], [ApproximateCode], [Amounts], [PaymentMethod], [CCNo], [CCExpDate], [CCMadeBy], [Packages], [Special], [Conf], [Comments], [Status], [FlagType], [NguoiDung], [CapDo], [TGTN], [Confirmed], [Flight], [ArrivalTime], [DepartureTime], [StatusRecord], [BookByPhone], [BookByFax], [BookByEmail], [GUID], [HotelID], [HotelGUID], [ConfirmNum], [GroupName]) VALUES (ISNULL(@mvarParent, 0), ISNULL(@mvarReservationDate, '1900-01-01'), ISNULL(@mvarGroupsMaster, 0), ISNULL(@mvarReservCode, N''), ISNULL(@mvarGuest, 0), ISNULL(@mvarArrivalDate, '1900-01-01'), ISNULL(@mvarDepartureDate, '1900-01-01'), ISNULL(@mvarNighs, 0), ISNULL(@mvarAudults, 0), ISNULL(@mvarChilds, 0), ISNULL(@mvarMarket, 0), ISNULL(@mvarReservationType, 0), ISNULL(@mvarResevationSource, 0), ISNULL(@mvarBookedBy, N''), ISNULL(@mvarDiscounts, 0), ISNULL(@mvarDiscountReason, 0), ISNULL(@mvarDiscountAuthorrity, 0), ISNULL(@mvarApproximateCode, N''), ISNULL(@mvarAmounts, 0), ISNULL(@mvarPaymentMethod, 0), ISNULL(@mvarCCNo, N''), ISNULL(@mvarCCExpDate, '1900-01-01'), ISNULL(@mvarCCMadeBy, 0), ISNULL(@mvarPackages, 0), ISNULL(@mvarSpecial, 0), ISNULL(@mvarConf, N''), ISNULL(@mvarComments, N''), ISNULL(@mvarStatus, 0), ISNULL(@mvarFlagType, 0), ISNULL(@mvarNguoiDung, 0), ISNULL(@mvarCapDo, 0), ISNULL(@mvarTGTN, '1900-01-01'), ISNULL(@mvarConfirmed, 0), ISNULL(@mvarFlight, 0), ISNULL(@mvarArrivalTime, '1900-01-01'), ISNULL(@mvarDepartureTime, '1900-01-01'), ISNULL(@mvarStatusRecord, 0), ISNULL(@mvarBookByPhone, N''), ISNULL(@mvarBookByFax, N''), ISNULL(@mvarBookByEmail, N''), ISNULL(@mvarGUID, '00000000-0000-0000-0000-000000000000'), ISNULL(@mvarHotelID, 0), ISNULL(@mvarHotelGUID, '00000000-0000-0000-0000-000000000000'), ISNULL(@mvarConfirmNum, N''), ISNULL(@mvarGroupName, N''))
+    SET @ReservationID = SCOPE_IDENTITY()
+    INSERT INTO [dbo].[DATA_FOGuest] ([Parent], [GUID], [ParentGUID], [GuestName], [FistName], [Titles], [GuestType], [Country], [City], [Agent], [Company], [Passport], [CCNo], [CCExpDate], [CCMadeBy], [Deposit], [IDFix], [TGTN], [BirthDay], [PassportDate])
+        SELECT @ReservationID, ISNULL(G.[GUID], '00000000-0000-0000-0000-000000000000'), ISNULL(G.[ParentGUID], '00000000-0000-0000-0000-000000000000'), ISNULL(G.[GuestName], N''), ISNULL(G.[FistName], N''), ISNULL(G.[Titles], 0), ISNULL(G.[GuestType], 0), ISNULL(G.[Country], 0), ISNULL(G.[City], N''), ISNULL(G.[Agent], 0), ISNULL(G.[Company], 0), ISNULL(G.[Passport], N''), ISNULL(G.[CCNo], N''), ISNULL(G.[CCExpDate], '1900-01-01'), ISNULL(G.[CCMadeBy], 0), ISNULL(G.[Deposit], 0), ISNULL(G.[IDFix], 0), ISNULL(G.[TGTN], '1900-01-01'), ISNULL(G.[BirthDay], '1900-01-01'), ISNULL(G.[PassportDate], '1900-01-01') FROM @Guests AS G
+    UPDATE [dbo].[DATA_FOGuest] SET IDFix = ID WHERE Parent = @ReservationID AND ParentGUID = @mvarGUID AND IDFix = 0
+    INSERT INTO [dbo].[DATA_FOTransactRooms] ([Parent], [Room], [Guest], [ArrivalDate], [DepartureDate], [Nights], [Audults], [Childs], [Rate], [RateCode], [CurrencyUnit], [RoomType], [FixedRate], [Discount], [Amount], [Deposit], [Comments], [FlightNo], [PrintRate], [HouseUse], [NoPost], [Comp], [Status], [FlagType], [NguoiDung], [CapDo], [TGTN], [GroupMaster], [Balance], [RoomTypeUgr], [ParentMe], [StatusAssign], [LIN], [RoomRevenue], [FBRevenue], [OtherRevenue], [PaymentMethod], [Specials], [NguoiDung2], [TGTN2], [IsBLock], [CutOfDate], [Package], [ArrivalPickUp], [DeparturePickUp], [Confirmed], [ResType], [ResSource], [ResMarket], [ResSpecial], [PackageCodes], [SpecialsCodes], [IsNet], [Origin], [GUID], [ParentGUID], [RateRef], [ExchangeRateRef], [ResBookBy], [ResBookTel], [ResBookEmail], [HotelID], [HotelGUID], [CurrRef], [DockGuid], [IsNoBKF], [DoNotMove], [SeriCall], [Arrival], [Departure], [ParentMeGuid], [ResChanel], [FolioNum], [CarPickUp], [CarPickUpTime], [CompanyAgent], [CompanyAgentGUID], [OriginParent], [IsOTA], [OTARoomTypeID], [AllotmentId], [AllotmentGuid], [OTA_Id], [ExtBookingRef], [SalesAgent], [SalesAgentGUID], [RoomTypeGUID], [GuestGUID])
+        SELECT @ReservationID, ISNULL(R.[Room], 0), ISNULL(X.ID, 0), ISNULL(R.[ArrivalDate], '1900-01-01'), ISNULL(R.[DepartureDate], '1900-01-01'), ISNULL(R.[Nights], 0), ISNULL(R.[Audults], 0), ISNULL(R.[Childs], 0), ISNULL(R.[Rate], 0), ISNULL(R.[RateCode], 0), ISNULL(R.[CurrencyUnit], 0), ISNULL(R.[RoomType], 0), ISNULL(R.[FixedRate], 0), ISNULL(R.[Discount], 0), ISNULL(R.[Amount], 0), ISNULL(R.[Deposit], 0), ISNULL(R.[Comments], N''), ISNULL(R.[FlightNo], N''), ISNULL(R.[PrintRate], 0), ISNULL(R.[HouseUse], 0), ISNULL(R.[NoPost], 0), ISNULL(R.[Comp], 0), ISNULL(R.[Status], 0), ISNULL(R.[FlagType], 0), ISNULL(R.[NguoiDung], 0), ISNULL(R.[CapDo], 0), ISNULL(R.[TGTN], '1900-01-01'), ISNULL(R.[GroupMaster], 0), ISNULL(R.[Balance], 0), ISNULL(R.[RoomTypeUgr], 0), ISNULL(R.[ParentMe], 0), ISNULL(R.[StatusAssign], 0), ISNULL(R.[LIN], 0), ISNULL(R.[RoomRevenue], 0), ISNULL(R.[FBRevenue], 0), ISNULL(R.[OtherRevenue], 0), ISNULL(R.[PaymentMethod], 0), ISNULL(R.[Specials], N''), ISNULL(R.[NguoiDung2], 0), ISNULL(R.[TGTN2], '1900-01-01'), ISNULL(R.[IsBLock], 0), ISNULL(R.[CutOfDate], '1900-01-01'), ISNULL(R.[Package], 0), ISNULL(R.[ArrivalPickUp], 0), ISNULL(R.[DeparturePickUp], 0), ISNULL(R.[Confirmed], 0), ISNULL(R.[ResType], 0), ISNULL(R.[ResSource], 0), ISNULL(R.[ResMarket], 0), ISNULL(R.[ResSpecial], 0), ISNULL(R.[PackageCodes], N''), ISNULL(R.[SpecialsCodes], N''), ISNULL(R.[IsNet], 0), ISNULL(R.[Origin], 0), ISNULL(R.[GUID], '00000000-0000-0000-0000-000000000000'), ISNULL(R.[ParentGUID], '00000000-0000-0000-0000-000000000000'), ISNULL(R.[RateRef], 0), ISNULL(R.[ExchangeRateRef], 0), ISNULL(R.[ResBookBy], N''), ISNULL(R.[ResBookTel], N''), ISNULL(R.[ResBookEmail], N''), ISNULL(R.[HotelID], 0), ISNULL(R.[HotelGUID], '00000000-0000-0000-0000-000000000000'), ISNULL(R.[CurrRef], 0), ISNULL(R.[DockGuid], '00000000-0000-0000-0000-000000000000'), ISNULL(R.[IsNoBKF], 0), ISNULL(R.[DoNotMove], 0), ISNULL(R.[SeriCall], '00000000-0000-0000-0000-000000000000'), ISNULL(R.[Arrival], '1900-01-01'), ISNULL(R.[Departure], '1900-01-01'), ISNULL(R.[ParentMeGuid], '00000000-0000-0000-0000-000000000000'), ISNULL(R.[ResChanel], 0), ISNULL(R.[FolioNum], 0), ISNULL(R.[CarPickUp], '00000000-0000-0000-0000-000000000000'), ISNULL(R.[CarPickUpTime], '1900-01-01'), ISNULL(R.[CompanyAgent], 0), ISNULL(R.[CompanyAgentGUID], '00000000-0000-0000-0000-000000000000'), ISNULL(R.[OriginParent], 0), ISNULL(R.[IsOTA], 0), ISNULL(R.[OTARoomTypeID], N''), ISNULL(R.[AllotmentId], 0), ISNULL(R.[AllotmentGuid], '00000000-0000-0000-0000-000000000000'), ISNULL(R.[OTA_Id], N''), ISNULL(R.[ExtBookingRef], N''), ISNULL(R.[SalesAgent], 0), ISNULL(R.[SalesAgentGUID], '00000000-0000-0000-0000-000000000000'), ISNULL(R.[RoomTypeGUID], '00000000-0000-0000-0000-000000000000'), ISNULL(R.[GuestGUID], '00000000-0000-0000-0000-000000000000') FROM @Rooms AS R LEFT JOIN [dbo].[DATA_FOGuest] AS X ON X.GUID = R.GuestGUID
+    UPDATE T SET ParentMe = M.ID
+        FROM [dbo].[DATA_FOTransactRooms] AS T INNER JOIN [dbo].[DATA_FOTransactRooms] AS M ON M.Parent = @ReservationID AND M.GuestGUID = T.ParentMeGUID
+        WHERE T.Parent = @ReservationID
+    INSERT INTO [dbo].[DATA_FOExtraCharge] (Parent, InHouse, MaTK, TenTK, SoLuong, DonGia, ThanhTien, NgayThang, TuNgay, DenNgay, GhiChu, AutoPost, NguoiDung, TGTN)
+        SELECT @ReservationID, TS.ID, ISNULL(F.MaTK, N''), ISNULL(F.TenTK, N''), ISNULL(F.Quantity, 0), ISNULL(F.Price, 0), ISNULL(F.Quantity, 0) * ISNULL(F.Price, 0),
+            ISNULL(F.UseDate, '1900-01-01'), ISNULL(F.UseDate, '1900-01-01'), ISNULL(F.UseDate, '1900-01-01'), ISNULL(F.GhiChu, N''), ISNULL(F.AutoPost, 0), @mvarNguoiDung, @mvarTGTN
+        FROM @FixCharges AS F INNER JOIN [dbo].[DATA_FOTransactRooms] AS TS ON TS.GUID = F.TargetTSRoomGUID AND TS.Parent = @ReservationID
+END
+GO
+-- J022.17 Occupancy statistics rows: room-type count and rate of a transaction room on a day (DATA_FOOccupied_Cls, 16 columns).
+CREATE TABLE [dbo].[DATA_FOOccupied] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [GUID] uniqueidentifier NOT NULL DEFAULT NEWID(), [HotelId] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000',
+    [TSRoomID] int NOT NULL DEFAULT 0, [TSRoomGuid] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000',
+    [NgayThang] datetime NOT NULL DEFAULT '1900-01-01', [RoomTypeID] int NOT NULL DEFAULT 0, [RoomTypeCode] nvarchar(50) NOT NULL DEFAULT N'',
+    [RoomTypeName] nvarchar(255) NOT NULL DEFAULT N'', [SoLuong] int NOT NULL DEFAULT 0, [RoomRate] float NOT NULL DEFAULT 0,
+    [TGTN] datetime NOT NULL DEFAULT GETDATE(), [Status] int NOT NULL DEFAULT 0, [FlagType] int NOT NULL DEFAULT 0,
+    [ParentMe] int NOT NULL DEFAULT 0, [ParentMeGuid] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000'
+)
+GO
+CREATE PROCEDURE [dbo].[DATA_FOOccupied_Load] @mvarID int AS
+    SELECT ID, GUID, HotelId, TSRoomID, TSRoomGuid, NgayThang, RoomTypeID, RoomTypeCode, RoomTypeName, SoLuong, RoomRate, TGTN, Status,
+        FlagType, ParentMe, ParentMeGuid FROM [dbo].[DATA_FOOccupied] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOOccupied_Insert] @mvarID int OUTPUT, @mvarGUID uniqueidentifier, @mvarHotelId uniqueidentifier, @mvarTSRoomID int,
+    @mvarTSRoomGuid uniqueidentifier, @mvarNgayThang datetime, @mvarRoomTypeID int, @mvarRoomTypeCode nvarchar(50), @mvarRoomTypeName nvarchar(255),
+    @mvarSoLuong int, @mvarRoomRate float, @mvarStatus int, @mvarFlagType int, @mvarParentMe int, @mvarParentMeGuid uniqueidentifier AS
+BEGIN
+    INSERT INTO [dbo].[DATA_FOOccupied] (GUID, HotelId, TSRoomID, TSRoomGuid, NgayThang, RoomTypeID, RoomTypeCode, RoomTypeName, SoLuong, RoomRate,
+        Status, FlagType, ParentMe, ParentMeGuid)
+    VALUES (@mvarGUID, @mvarHotelId, @mvarTSRoomID, @mvarTSRoomGuid, @mvarNgayThang, @mvarRoomTypeID, @mvarRoomTypeCode, @mvarRoomTypeName,
+        @mvarSoLuong, @mvarRoomRate, @mvarStatus, @mvarFlagType, @mvarParentMe, @mvarParentMeGuid)
+    SET @mvarID = SCOPE_IDENTITY()
+END
+GO
+CREATE PROCEDURE [dbo].[DATA_FOOccupied_Update] @mvarID int, @mvarGUID uniqueidentifier, @mvarHotelId uniqueidentifier, @mvarTSRoomID int,
+    @mvarTSRoomGuid uniqueidentifier, @mvarNgayThang datetime, @mvarRoomTypeID int, @mvarRoomTypeCode nvarchar(50), @mvarRoomTypeName nvarchar(255),
+    @mvarSoLuong int, @mvarRoomRate float, @mvarStatus int, @mvarFlagType int, @mvarParentMe int, @mvarParentMeGuid uniqueidentifier AS
+    UPDATE [dbo].[DATA_FOOccupied] SET GUID = @mvarGUID, HotelId = @mvarHotelId, TSRoomID = @mvarTSRoomID, TSRoomGuid = @mvarTSRoomGuid,
+        NgayThang = @mvarNgayThang, RoomTypeID = @mvarRoomTypeID, RoomTypeCode = @mvarRoomTypeCode, RoomTypeName = @mvarRoomTypeName,
+        SoLuong = @mvarSoLuong, RoomRate = @mvarRoomRate, Status = @mvarStatus, FlagType = @mvarFlagType, ParentMe = @mvarParentMe,
+        ParentMeGuid = @mvarParentMeGuid WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOOccupied_Delete] @mvarID int AS
+    DELETE FROM [dbo].[DATA_FOOccupied] WHERE ID = @mvarID
+GO
+-- J022.14 Deposits of a banquet event (DATA_FOEventDeposite_Cls/_Coll, 16 columns).
+CREATE TABLE [dbo].[DATA_FOEventDeposite] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [Parent] int NOT NULL DEFAULT 0, [GUID] uniqueidentifier NOT NULL DEFAULT NEWID(),
+    [ParentGUID] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000', [NgayThang] datetime NOT NULL DEFAULT '1900-01-01',
+    [NguoiDat] nvarchar(255) NOT NULL DEFAULT N'', [CMT] nvarchar(50) NOT NULL DEFAULT N'', [SoTien] float NOT NULL DEFAULT 0,
+    [PaymentBy] nvarchar(50) NOT NULL DEFAULT N'', [GhiChu] nvarchar(255) NOT NULL DEFAULT N'', [GhiChu2] nvarchar(255) NOT NULL DEFAULT N'',
+    [FlagType] int NOT NULL DEFAULT 0, [NguoiDung] int NOT NULL DEFAULT 0, [TGTN] datetime NOT NULL DEFAULT '1900-01-01',
+    [NguoiDung2] int NOT NULL DEFAULT 0, [TGTN2] datetime NOT NULL DEFAULT '1900-01-01'
+)
+GO
+CREATE PROCEDURE [dbo].[DATA_FOEventDeposite_Load] @mvarID int AS
+    SELECT ID, Parent, GUID, ParentGUID, NgayThang, NguoiDat, CMT, SoTien, PaymentBy, GhiChu, GhiChu2, FlagType, NguoiDung, TGTN, NguoiDung2, TGTN2
+    FROM [dbo].[DATA_FOEventDeposite] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOEventDeposite_Load_ByParent] @mvarParent int AS
+    SELECT ID, Parent, GUID, ParentGUID, NgayThang, NguoiDat, CMT, SoTien, PaymentBy, GhiChu, GhiChu2, FlagType, NguoiDung, TGTN, NguoiDung2, TGTN2
+    FROM [dbo].[DATA_FOEventDeposite] WHERE Parent = @mvarParent ORDER BY NgayThang, ID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOEventDeposite_Insert] @mvarID int OUTPUT, @mvarParent int, @mvarGUID uniqueidentifier, @mvarParentGUID uniqueidentifier,
+    @mvarNgayThang datetime, @mvarNguoiDat nvarchar(255), @mvarCMT nvarchar(50), @mvarSoTien float, @mvarPaymentBy nvarchar(50),
+    @mvarGhiChu nvarchar(255), @mvarGhiChu2 nvarchar(255), @mvarFlagType int, @mvarNguoiDung int, @mvarTGTN datetime,
+    @mvarNguoiDung2 int, @mvarTGTN2 datetime AS
+BEGIN
+    INSERT INTO [dbo].[DATA_FOEventDeposite] (Parent, GUID, ParentGUID, NgayThang, NguoiDat, CMT, SoTien, PaymentBy, GhiChu, GhiChu2, FlagType,
+        NguoiDung, TGTN, NguoiDung2, TGTN2)
+    VALUES (@mvarParent, @mvarGUID, @mvarParentGUID, @mvarNgayThang, @mvarNguoiDat, @mvarCMT, @mvarSoTien, @mvarPaymentBy, @mvarGhiChu,
+        @mvarGhiChu2, @mvarFlagType, @mvarNguoiDung, @mvarTGTN, @mvarNguoiDung2, @mvarTGTN2)
+    SET @mvarID = SCOPE_IDENTITY()
+END
+GO
+CREATE PROCEDURE [dbo].[DATA_FOEventDeposite_Update] @mvarID int, @mvarParent int, @mvarGUID uniqueidentifier, @mvarParentGUID uniqueidentifier,
+    @mvarNgayThang datetime, @mvarNguoiDat nvarchar(255), @mvarCMT nvarchar(50), @mvarSoTien float, @mvarPaymentBy nvarchar(50),
+    @mvarGhiChu nvarchar(255), @mvarGhiChu2 nvarchar(255), @mvarFlagType int, @mvarNguoiDung int, @mvarTGTN datetime,
+    @mvarNguoiDung2 int, @mvarTGTN2 datetime AS
+    UPDATE [dbo].[DATA_FOEventDeposite] SET Parent = @mvarParent, GUID = @mvarGUID, ParentGUID = @mvarParentGUID, NgayThang = @mvarNgayThang,
+        NguoiDat = @mvarNguoiDat, CMT = @mvarCMT, SoTien = @mvarSoTien, PaymentBy = @mvarPaymentBy, GhiChu = @mvarGhiChu, GhiChu2 = @mvarGhiChu2,
+        FlagType = @mvarFlagType, NguoiDung = @mvarNguoiDung, TGTN = @mvarTGTN, NguoiDung2 = @mvarNguoiDung2, TGTN2 = @mvarTGTN2 WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOEventDeposite_Delete] @mvarID int AS
+    DELETE FROM [dbo].[DATA_FOEventDeposite] WHERE ID = @mvarID
+GO

@@ -1,0 +1,115 @@
+Partial Public Module Jobs
+
+    <Job("J022.16", "Extra charges: J022.16 <stay ID> <account code> <quantity> <price> <date yyyy/MM/dd>: save an extra charge of the stay, load it back, count the extra beds of that day, delete it")> _
+    Public Sub J022_16(ByVal args() As String)
+        Dim charge As New BFOInHouseRoom05.DATA_FOExtraCharge_Cls
+        charge.DBWork = DBWork
+        charge.NguoiDung = UserLogin
+        charge.NguoiDung2 = UserLogin
+        charge.InHouse = CInt(args(0))
+        charge.MaTK = args(1)
+        charge.SoLuong = CInt(args(2))
+        charge.DonGia = CDbl(args(3))
+        charge.ThanhTien = charge.SoLuong * charge.DonGia
+        charge.NgayThang = CDate(args(4))
+        Console.WriteLine("Saved: {0} (ID {1})", charge.Save(), charge.ID)
+        Dim back As New BFOInHouseRoom05.DATA_FOExtraCharge_Cls
+        back.DBWork = DBWork
+        back.ID = charge.ID
+        back.Load()
+        Console.WriteLine("Loaded: stay {0}, {1} x {2} = {3}, {4:yyyy/MM/dd}", back.InHouse, back.SoLuong, back.DonGia, back.ThanhTien, back.NgayThang)
+        Console.WriteLine("Extra beds: {0}", BFOInHouseRoom05.DATA_FOExtraCharge_Cls.CountExtraBed(DBWork, back.NgayThang, back.NgayThang))
+        Console.WriteLine("Deleted: {0}", back.Delete())
+    End Sub
+
+    <Job("J022.18", "Room queue: J022.18 <guest full name> <room no> <arrival yyyy/MM/dd HH:mm> <priority>: queue a room for assignment, load it back, delete it")> _
+    Public Sub J022_18(ByVal args() As String)
+        Dim q As New BFOInHouseRoom05.DATA_FOQueueRooms_Cls
+        q.DBWork = DBWork
+        q.NguoiDung = UserLogin
+        q.GuestsFullName = args(0)
+        q.RoomNo = args(1)
+        q.NgayGioDen = CDate(args(2))
+        q.SegPriority = CInt(args(3))
+        Console.WriteLine("Saved: {0} (ID {1})", q.Save(), q.ID)
+        Dim back As New BFOInHouseRoom05.DATA_FOQueueRooms_Cls
+        back.DBWork = DBWork
+        back.ID = q.ID
+        back.Load()
+        Console.WriteLine("Loaded: {0}, room {1}, {2:yyyy/MM/dd HH:mm}, priority {3}", back.GuestsFullName, back.RoomNo, back.NgayGioDen, back.SegPriority)
+        back.NguoiDung = UserLogin
+        Console.WriteLine("Deleted: {0}", back.Delete())
+    End Sub
+
+    <Job("J022.21", "Licensee hotels: J022.21: add hotels through the hotel dialog (ZENNOLIX_DATA_KhachSan), list what was added")> _
+    Public Sub J022_21(ByVal args() As String)
+        Dim col As New BFOInHouseRoom05.ZENNOLIX_DATA_KhachSan_Coll
+        col.DBWork = DBWork
+        BFOInHouseRoom05.ZENNOLIX_DATA_KhachSan_Ctrl.InputData(DBWork, col)
+        For Each h As BFOInHouseRoom05.ZENNOLIX_DATA_KhachSan_Cls In col
+            Console.WriteLine("{0}: {1} {2}, from {3:yyyy/MM/dd}", h.ID, h.Ma, h.HotelName, h.NgayBatDau)
+        Next
+    End Sub
+
+    <Job("J022.15", "Flight information: J022.15 <stay ID> <arrival flight> <arrival yyyy/MM/dd HH:mm> <departure flight> <departure yyyy/MM/dd HH:mm>: save the flights of a stay, load them back, delete them")> _
+    Public Sub J022_15(ByVal args() As String)
+        Dim fly As New BFOInHouseRoom05.BFOFlyInformation
+        fly.DBWork = DBWork
+        fly.Parent = CInt(args(0))
+        fly.FlyArrival = args(1)
+        fly.Arrival = CDate(args(2))
+        fly.FlyDeparture = args(3)
+        fly.Departure = CDate(args(4))
+        Console.WriteLine("Saved: {0} (ID {1})", fly.Save(), fly.ID)
+        Dim back As New BFOInHouseRoom05.BFOFlyInformation
+        back.DBWork = DBWork
+        back.ID = fly.ID
+        back.Load()
+        Console.WriteLine("Loaded: stay {0}, {1} {2:yyyy/MM/dd HH:mm}, {3} {4:yyyy/MM/dd HH:mm}", back.Parent, back.FlyArrival, back.Arrival, back.FlyDeparture, back.Departure)
+        Console.WriteLine("Deleted: {0}", back.Delete())
+    End Sub
+
+    <Job("J022.17", "Occupancy statistics: J022.17 <stay ID> <room type code> <rooms> <rate> <date yyyy/MM/dd>: save an occupancy row of the stay, load it back, purge the stay's rows")> _
+    Public Sub J022_17(ByVal args() As String)
+        Dim occ As New BFOInHouseRoom05.DATA_FOOccupied_Cls
+        occ.DBWork = DBWork
+        occ.TSRoomID = CInt(args(0))
+        occ.RoomTypeCode = args(1)
+        occ.SoLuong = CInt(args(2))
+        occ.RoomRate = CDbl(args(3))
+        occ.NgayThang = CDate(args(4))
+        Console.WriteLine("Saved: {0} (ID {1})", occ.Save(), occ.ID)
+        Dim back As New BFOInHouseRoom05.DATA_FOOccupied_Cls
+        back.DBWork = DBWork
+        back.ID = occ.ID
+        back.Load()
+        Console.WriteLine("Loaded: stay {0}, {1} x {2} at {3}, {4:yyyy/MM/dd}", back.TSRoomID, back.SoLuong, back.RoomTypeCode, back.RoomRate, back.NgayThang)
+        Console.WriteLine("Purged: {0}", BFOInHouseRoom05.DATA_FOOccupied_Cls.DeleteByTSRoomId(DBWork, back.TSRoomID))
+    End Sub
+
+    <Job("J022.22", "Goods tree: J022.22: open the goods-group tree (frmTreeList) with every group and goods item; picking a group lists its goods")> _
+    Public Sub J022_22(ByVal args() As String)
+        Dim f As New BFOInHouseRoom05.frmTreeList
+        f.DBW = DBWork
+        f.mObjUserLogIn = UserLogin
+        f.mColAllNhom.DBWork = DBWork
+        f.mColAllNhom.LoadAll()
+        f.mColHangBan = New BLKVatTu60.BLColVatTu1
+        f.mColHangBan.DBWork = DBWork
+        f.mColHangBan.LoadAll()
+        f.mColAllNhom.ShowFirstObjectToTreeview(CType(f.Controls.Find("tvTree", True)(0), TreeView))
+        f.ShowDialog()
+        f.Dispose()
+    End Sub
+
+    <Job("J022.14", "Banquet event deposits: J022.14: take deposits in the deposit dialog (DATA_FOEventDeposite), list what was taken")> _
+    Public Sub J022_14(ByVal args() As String)
+        Dim col As New BFOInHouseRoom05.DATA_FOEventDeposite_Coll
+        col.DBWork = DBWork
+        BFOInHouseRoom05.DATA_FOEventDeposite_Ctrl.InputData(DBWork, col, UserLogin)
+        For Each d As BFOInHouseRoom05.DATA_FOEventDeposite_Cls In col
+            Console.WriteLine("{0}: {1:yyyy/MM/dd} {2} {3} by {4}", d.ID, d.NgayThang, d.NguoiDat, d.SoTien, d.PaymentBy)
+        Next
+    End Sub
+
+End Module

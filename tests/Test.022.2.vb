@@ -1,0 +1,90 @@
+''' <summary>
+''' 022_BFOInHouseRoom05, second part: group summary cache and the house-status facade, run through
+''' their Start commands against the stand-in.
+''' </summary>
+<TestFixture()> _
+Public Class Test_022_2
+
+    Private mLoi As New List(Of String)
+    Private mCanh As Timer
+    Private cn As SqlConnection
+
+    <SetUp()> _
+    Public Sub MoKetNoi()
+        cn = StandIn.Open()
+        Start.Program.DBWork = cn
+        Start.Program.ConnectionString = StandIn.ConnectionString
+        Start.Program.UserLogin = StandIn.User(cn)
+        mLoi.Clear()
+        ' A message box would wait for a user: it is noted and closed, and fails the test.
+        mCanh = Test_024.Khi("MessageBoxForm", Sub(f)
+                                                    mLoi.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                                    f.Close()
+                                                End Sub, True)
+    End Sub
+
+    <TearDown()> _
+    Public Sub DongKetNoi()
+        mCanh.Dispose()
+        cn.Close()
+        Assert.IsEmpty(mLoi)
+    End Sub
+
+    Private Function Run(ByVal job As Action(Of String()), ByVal ParamArray args() As String) As String
+        Dim sw As New IO.StringWriter, old As IO.TextWriter = Console.Out
+        Console.SetOut(sw)
+        Try
+            job(args)
+        Finally
+            Console.SetOut(old)
+        End Try
+        Return sw.ToString()
+    End Function
+
+    Private Function Scalar(ByVal sql As String) As Object
+        Return New SqlCommand(sql, cn).ExecuteScalar()
+    End Function
+
+    <Test()> _
+    Public Sub J022_9_ReservationSavedWithItsStayLoadedBackAndDeleted()
+        Dim out As String = Run(AddressOf Start.Jobs.J022_9, "GRP709", "2026/07/09", "2026/07/11", "90")
+        StringAssert.Contains("Saved: True", out)
+        StringAssert.Contains("Code in use: 1", out)
+        Dim nRes As Integer = Scalar("SELECT MAX(Parent) FROM DATA_FOTransactRooms WHERE Rate = 90 AND ArrivalDate = '2026-07-09'")
+        StringAssert.Contains("Code of " & nRes & ": GRP709", out)
+        StringAssert.Contains("Deleted: True", out)
+        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOReservation WHERE ReservCode = N'GRP709'"))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_10_GroupSummaryCountsMainStaysGuestsRevenueAndMaster()
+        Dim nRoom As Integer = Scalar("INSERT INTO DMUC_FOPhong (So, Floor) VALUES (N'G710', N'7'); SELECT SCOPE_IDENTITY()")
+        Scalar("INSERT INTO DATA_FOTransactRooms (Parent, Audults, Childs, Rate, Nights, Deposit) VALUES (9710, 2, 1, 100, 2, 50)")
+        Dim nMaster As Integer = Scalar("INSERT INTO DATA_FOTransactRooms (Parent, Room, Audults, Rate, Nights, GroupMaster, StatusAssign) VALUES (9710, " & nRoom & ", 1, 80, 2, 1, 1); SELECT SCOPE_IDENTITY()")
+        Scalar("INSERT INTO DATA_FOTransactRooms (Parent, ParentMe, Audults, Rate, Nights) VALUES (9710, " & nMaster & ", 1, 30, 2)")
+        Scalar("INSERT INTO DATA_FOExtraCharge (InHouse, ThanhTien) VALUES (" & nMaster & ", 25)")
+        Dim out As String = Run(AddressOf Start.Jobs.J022_10, "9710")
+        StringAssert.Contains("Rooms 2, guests 5, room revenue 360, fixed charges 25, total 385, master " & nMaster & " (room G710, status 1), deposit 50", out)
+    End Sub
+
+    <Test()> _
+    Public Sub J022_11_OneCallBookingWritesHeaderGuestsStayLinesAndCharges()
+        Dim out As String = Run(AddressOf Start.Jobs.J022_11, "BE711", "2026/07/11", "2026/07/13", "100", "2", "7")
+        StringAssert.Contains("Booked: True", out)
+        StringAssert.Contains("Rooms 1, guests 2, room revenue 200, fixed charges 14, total 214", out)
+        Assert.AreEqual(2, Scalar("SELECT COUNT(*) FROM DATA_FOGuest WHERE GuestName LIKE N'BE711 %'"))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_12_LastNightAuditAndRoomCleanDirtyState()
+        Scalar("INSERT INTO DATA_FONightAuditor (NgayThang, Status) VALUES ('2031-03-10', 0)")
+        Scalar("INSERT INTO DATA_FONightAuditor (NgayThang, Status) VALUES ('2031-03-12', 1)")
+        Scalar("INSERT INTO DMUC_FOPhong (So, Floor) VALUES (N'H712', N'7')")
+        Dim out As String = Run(AddressOf Start.Jobs.J022_12, "H712", "1")
+        StringAssert.Contains("Init: True", out)
+        StringAssert.Contains("Last night audit: 2031/03/10", out)
+        StringAssert.Contains("Room H712: " & BLFOPhong05.BFOPhongMini.TypePhongSachBan.Dirty.ToString, out)
+        StringAssert.Contains("Room H712: " & BLFOPhong05.BFOPhongMini.TypePhongSachBan.Sach.ToString, Run(AddressOf Start.Jobs.J022_12, "H712", "0"))
+    End Sub
+
+End Class

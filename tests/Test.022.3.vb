@@ -1,0 +1,120 @@
+''' <summary>
+''' 022_BFOInHouseRoom05, second set of stay commands of Start: what they print and the rows they leave.
+''' </summary>
+<TestFixture()> _
+Public Class Test_022_3
+
+    Private mLoi As New List(Of String)
+    Private mCanh As Timer
+    Private cn As SqlConnection
+
+    <SetUp()> _
+    Public Sub MoKetNoi()
+        cn = StandIn.Open()
+        Start.Program.DBWork = cn
+        Start.Program.UserLogin = StandIn.User(cn)
+        mLoi.Clear()
+        ' A message box would wait for a user: it is noted and closed, and fails the test.
+        mCanh = Test_024.Khi("MessageBoxForm", Sub(f)
+                                                    mLoi.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                                    f.Close()
+                                                End Sub, True)
+    End Sub
+
+    <TearDown()> _
+    Public Sub DongKetNoi()
+        mCanh.Dispose()
+        cn.Close()
+        Assert.IsEmpty(mLoi)
+    End Sub
+
+    ''' <summary>Runs a job and returns what it printed.</summary>
+    Private Function Run(ByVal job As Action(Of String()), ByVal ParamArray args() As String) As String
+        Dim sw As New IO.StringWriter, old As IO.TextWriter = Console.Out
+        Console.SetOut(sw)
+        Try
+            job(args)
+        Finally
+            Console.SetOut(old)
+        End Try
+        Return sw.ToString()
+    End Function
+
+    Private Function Scalar(ByVal sql As String) As Object
+        Return New SqlCommand(sql, cn).ExecuteScalar()
+    End Function
+
+    <Test()> _
+    Public Sub J022_16_ExtraChargeSavedLoadedCountedAsExtraBedAndDeleted()
+        Scalar("UPDATE DMUC_CHHotelOptions SET GiaTri = N'EB16' WHERE Ten = N'ExtraBed'")
+        Try
+            Dim out As String = Run(AddressOf Start.Jobs.J022_16, "77", "EB16", "2", "15", "2026/07/04")
+            StringAssert.Contains("Loaded: stay 77, 2 x 15 = 30, 2026/07/04", out)
+            StringAssert.Contains("Extra beds: 2", out)
+            StringAssert.Contains("Deleted: True", out)
+            Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOExtraCharge WHERE InHouse = 77"))
+        Finally
+            Scalar("UPDATE DMUC_CHHotelOptions SET GiaTri = N'0' WHERE Ten = N'ExtraBed'")
+        End Try
+    End Sub
+
+    <Test()> _
+    Public Sub J022_18_QueuedRoomSavedWithAuditLoadedBackAndDeleted()
+        Dim nAudit As Integer = Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE TableID = 131")
+        Dim out As String = Run(AddressOf Start.Jobs.J022_18, "Le Hoa", "305", "2026/08/01 14:30", "2")
+        StringAssert.Contains("Loaded: Le Hoa, room 305, 2026/08/01 14:30, priority 2", out)
+        StringAssert.Contains("Deleted: True", out)
+        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOQueueRooms WHERE GuestsFullName = N'Le Hoa'"))
+        Assert.Less(nAudit, Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE TableID = 131"))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_21_HotelTypedInTheDialogIsSavedAndListed()
+        Test_024.Khi("ZENNOLIX_DATA_KhachSan_Frm", Sub(f) Test_024.Go(f, "txtMa", "HN01", "txtHotelName", "Hanoi Lake", "txtNgayBatDau", "2026/01/15", "cmdOk", "cmdNone"))
+        Dim out As String = Run(AddressOf Start.Jobs.J022_21)
+        StringAssert.Contains(" HN01 Hanoi Lake, from 2026/01/15", out)
+        Assert.AreEqual("Hanoi Lake", Scalar("SELECT HotelName FROM DATA_KhachSan WHERE Ma = N'HN01'"))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_15_FlightsOfAStaySavedLoadedBackAndDeleted()
+        Dim out As String = Run(AddressOf Start.Jobs.J022_15, "88", "VN123", "2026/09/01 07:45", "VN456", "2026/09/05 21:10")
+        StringAssert.Contains("Loaded: stay 88, VN123 2026/09/01 07:45, VN456 2026/09/05 21:10", out)
+        StringAssert.Contains("Deleted: True", out)
+        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOFlyInformation WHERE Parent = 88"))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_17_OccupancyRowSavedLoadedBackAndPurgedByStay()
+        Dim out As String = Run(AddressOf Start.Jobs.J022_17, "99", "DLX", "3", "95.5", "2026/10/02")
+        StringAssert.Contains("Loaded: stay 99, 3 x DLX at 95.5, 2026/10/02", out)
+        StringAssert.Contains("Purged: True", out)
+        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOOccupied WHERE TSRoomID = 99"))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_22_PickingAGroupInTheTreeListsItsGoods()
+        Dim nNhom As Integer = Scalar("INSERT INTO DMUC_CHNhomHang (Ma, Ten) VALUES (N'BQ22', N'Banquet drinks'); SELECT SCOPE_IDENTITY()")
+        Scalar("INSERT INTO DMUC_CHVatTu (Ma, Ten, NhomHang) VALUES (N'JU22', N'Orange juice', " & nNhom & ")")
+        Dim aThay As New List(Of String)
+        Test_024.Khi("frmTreeList", Sub(f)
+                                        Dim tv As TreeView = Test_024.O(f, "tvTree")
+                                        tv.SelectedNode = tv.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Banquet drinks")
+                                        For Each itm As ListViewItem In CType(Test_024.O(f, "lvListview"), ListView).Items
+                                            aThay.Add(itm.Text & " " & itm.SubItems(1).Text)
+                                        Next
+                                        Test_024.Go(f, "cmdClose")
+                                    End Sub)
+        Start.Jobs.J022_22(New String() {})
+        CollectionAssert.Contains(aThay, "JU22 Orange juice")
+    End Sub
+
+    <Test()> _
+    Public Sub J022_14_DepositTypedInTheDialogIsSavedAndListed()
+        Test_024.Khi("DATA_FOEventDeposite_frm", Sub(f) Test_024.Go(f, "txtNgayThang", "2026/11/20", "txtNguoiDat", "Pham Minh", "txtSoTien", "500", "txtPaymentBy", "CASH", "cmdOk", "cmdNone"))
+        Dim out As String = Run(AddressOf Start.Jobs.J022_14)
+        StringAssert.Contains(": 2026/11/20 Pham Minh 500 by CASH", out)
+        Assert.AreEqual(500, Scalar("SELECT SoTien FROM DATA_FOEventDeposite WHERE NguoiDat = N'Pham Minh'"))
+    End Sub
+
+End Class
