@@ -4,46 +4,7 @@
 ''' </summary>
 <TestFixture()> _
 Public Class Test_022_2
-
-    Private mLoi As New List(Of String)
-    Private mCanh As Timer
-    Private cn As SqlConnection
-
-    <SetUp()> _
-    Public Sub MoKetNoi()
-        cn = StandIn.Open()
-        Start.Program.DBWork = cn
-        Start.Program.ConnectionString = StandIn.ConnectionString
-        Start.Program.UserLogin = StandIn.User(cn)
-        mLoi.Clear()
-        ' A message box would wait for a user: it is noted and closed, and fails the test.
-        mCanh = Test_024.Khi("MessageBoxForm", Sub(f)
-                                                    mLoi.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                                                    f.Close()
-                                                End Sub, True)
-    End Sub
-
-    <TearDown()> _
-    Public Sub DongKetNoi()
-        mCanh.Dispose()
-        cn.Close()
-        Assert.IsEmpty(mLoi)
-    End Sub
-
-    Private Function Run(ByVal job As Action(Of String()), ByVal ParamArray args() As String) As String
-        Dim sw As New IO.StringWriter, old As IO.TextWriter = Console.Out
-        Console.SetOut(sw)
-        Try
-            job(args)
-        Finally
-            Console.SetOut(old)
-        End Try
-        Return sw.ToString()
-    End Function
-
-    Private Function Scalar(ByVal sql As String) As Object
-        Return New SqlCommand(sql, cn).ExecuteScalar()
-    End Function
+    Inherits Test_022_Stand
 
     <Test()> _
     Public Sub J022_9_ReservationSavedWithItsStayLoadedBackAndDeleted()

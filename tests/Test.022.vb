@@ -2,17 +2,21 @@
 ''' 022_BFOInHouseRoom05: the stay commands of Start run against the stand-in; what they print and
 ''' the rows they leave are read back.
 ''' </summary>
-<TestFixture()> _
-Public Class Test_022
+''' <summary>
+''' What the 022 fixtures share: a connection handed to Start as its DBWork with the seeded user, and a
+''' message box (which would wait for a user) noted, closed and failing the test.
+''' </summary>
+Public MustInherit Class Test_022_Stand
 
     Private mLoi As New List(Of String)
     Private mCanh As Timer
-    Private cn As SqlConnection
+    Protected cn As SqlConnection
 
     <SetUp()> _
     Public Sub MoKetNoi()
         cn = StandIn.Open()
         Start.Program.DBWork = cn
+        Start.Program.ConnectionString = StandIn.ConnectionString
         Start.Program.UserLogin = StandIn.User(cn)
         mLoi.Clear()
         ' A message box would wait for a user: it is noted and closed, and fails the test.
@@ -30,7 +34,7 @@ Public Class Test_022
     End Sub
 
     ''' <summary>Runs a job and returns what it printed.</summary>
-    Private Function Run(ByVal job As Action(Of String()), ByVal ParamArray args() As String) As String
+    Protected Function Run(ByVal job As Action(Of String()), ByVal ParamArray args() As String) As String
         Dim sw As New IO.StringWriter, old As IO.TextWriter = Console.Out
         Console.SetOut(sw)
         Try
@@ -41,9 +45,15 @@ Public Class Test_022
         Return sw.ToString()
     End Function
 
-    Private Function Scalar(ByVal sql As String) As Object
+    Protected Function Scalar(ByVal sql As String) As Object
         Return New SqlCommand(sql, cn).ExecuteScalar()
     End Function
+
+End Class
+
+<TestFixture()> _
+Public Class Test_022
+    Inherits Test_022_Stand
 
     ''' <summary>A stay saved through the stay's own Save, in a new room So when one is given.</summary>
     Private Function NewStay(ByVal sGuest As String, ByVal dArr As Date, ByVal dDep As Date, ByVal nStatus As BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom, Optional ByVal So As String = "") As BFOInHouseRoom05.BFOInHouseRoom
