@@ -37,7 +37,7 @@ CREATE PROCEDURE [dbo].[DATA_FOTracerMessage_Load_ByParent] @mvarParent int AS
 GO
 CREATE PROCEDURE [dbo].[DATA_FOTracerMessage_Load_ByNgayThang] @mvarNgayDau datetime, @mvarNgayCuoi datetime AS
     SELECT ID, Parent, ParentMe, NgayThang, IDFrom, IDTo, InHouse, Guest, Reservation, MessageSubject, Message, Comment, Status, FlagType, DateFrom, DateTo, Department, NguoiGui, NgayNhan, NguoiNhan, GuestName, FistName, RoomNo
-    FROM [dbo].[DATA_FOTracerMessage] WHERE NgayThang >= @mvarNgayDau AND NgayThang <= @mvarNgayCuoi ORDER BY NgayThang, ID
+    FROM [dbo].[DATA_FOTracerMessage] WHERE NgayThang >= @mvarNgayDau AND NgayThang < DATEADD(day, 1, @mvarNgayCuoi) ORDER BY NgayThang, ID
 GO
 -- The traces of one status dated on the day of @mvarNgayThang.
 CREATE PROCEDURE [dbo].[DATA_FOTracerMessage_Load_ByStatusNgayThanng] @mvarStatus int, @mvarNgayThang datetime AS

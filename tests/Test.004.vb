@@ -26,6 +26,15 @@ Public Class Test_004
             Assert.IsTrue(mCol.LoadByNgayThangStatus(New Date(2026, 3, 5), NHFOMessage.BFOMessage.TypeStatusMessage.Moi))
             Assert.AreEqual(New String() {"Wake-up 6:00"}, mCol.Cast(Of NHFOMessage.BFOTracerMessage)().Select(Function(x) x.MessageSubject).ToArray())
             Assert.AreEqual(Date.MinValue, mCol(0).DateFrom)
+            ' A range ending on 6 March takes that whole day; the combo shows each trace's subject.
+            sw = New IO.StringWriter
+            Console.SetOut(sw)
+            Try
+                Start.Jobs.J004_1(New String() {"combo", "ngay", "2026-03-05", "2026-03-06"})
+            Finally
+                Console.SetOut(old)
+            End Try
+            Assert.AreEqual("Wake-up 6:00|Done already|Next day", sw.ToString().Trim().Replace(Environment.NewLine, "|"))
         End Using
     End Sub
 

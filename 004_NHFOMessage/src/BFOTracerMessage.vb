@@ -296,6 +296,12 @@ Public Class BFOTracerMessage
         End Try
     End Function
     ''' <summary>
+    ''' The subject, as ShowToComboBox lists the trace.
+    ''' </summary>
+    Public Overrides Function ToString() As String
+        Return mvarMessageSubject
+    End Function
+    ''' <summary>
     ''' Appends a row: date, room, guest, subject, message, department, status, one text a column,
     ''' as many as the list has columns. The row's Tag is this object.
     ''' </summary>

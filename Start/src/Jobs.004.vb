@@ -3,8 +3,10 @@
 ''' </summary>
 Partial Public Module Jobs
 
-    <Job("J004.1", "Tracer messages: J004.1 <all | parent <ID> | ngay <from> <to> | ngaystatus <date> <status> | inhouse|guest|reservation|status <n> | flag <type> [<stay>]> lists them (BFOColTracerMessage)")> _
+    <Job("J004.1", "Tracer messages: J004.1 [combo] <all | parent <ID> | ngay <from> <to> | ngaystatus <date> <status> | inhouse|guest|reservation|status <n> | flag <type> [<stay>]> lists them (BFOColTracerMessage); with combo, as ShowToComboBox shows them")> _
     Public Sub J004_1(ByVal args() As String)
+        Dim bCombo As Boolean = args(0).ToLower() = "combo"
+        If bCombo Then args = args.Skip(1).ToArray()
         Dim mCol As New NHFOMessage.BFOColTracerMessage
         mCol.DBWork = DBWork
         Dim n As Integer = If(args.Length > 1 AndAlso IsNumeric(args(1)), CInt(args(1)), 0)
@@ -20,7 +22,15 @@ Partial Public Module Jobs
             Case "flag"
                 If args.Length > 2 Then mCol.LoadByFlagType(CType(n, NHFOMessage.BFOTracerMessage.TypeTracer), CInt(args(2))) Else mCol.LoadByFlagType(n)
         End Select
-        J004_In(mCol)
+        If bCombo Then
+            Dim cb As New ComboBox
+            mCol.ShowToComboBox(cb)
+            For Each o As Object In cb.Items
+                Console.WriteLine(cb.GetItemText(o))
+            Next
+        Else
+            J004_In(mCol)
+        End If
     End Sub
 
     <Job("J004.2", "Messages of a stay: J004.2 <stay ID> lists the stay's messages (BFOColTracerMessage.LoadByFlagType)")> _
