@@ -33,19 +33,29 @@ Public Class Test_003
     End Sub
 
     <Test()> _
-    Public Sub J003_2_DialogSavesTheEnteredRow()
+    Public Sub J003_2_RowsEnteredInTheDialogAreSavedUnderTheUser()
         Using cn As SqlConnection = StandIn.Open()
-            Dim mCol As New BSHotelSercurity.BSColTheoDoiHanhDong With {.DBWork = cn}
+            Start.Program.DBWork = cn
+            Start.Program.UserLogin = StandIn.User(cn)
             UI.WhenShown(Of Form)(Sub(f)
-                                      f.Controls("txtTableID").Text = "7"
-                                      f.Controls("txtActionID").Text = "8"
-                                      f.Controls("txtObjectID").Text = "903"
-                                      CType(f.Controls("cmdOk"), Button).PerformClick()
+                                      ' The second row is the one the dialog itself starts after the first OK.
+                                      For i As Integer = 1 To 2
+                                          f.Controls("txtTableID").Text = "7"
+                                          f.Controls("txtActionID").Text = "8"
+                                          f.Controls("txtObjectID").Text = "903"
+                                          CType(f.Controls("cmdOk"), Button).PerformClick()
+                                      Next
                                       CType(f.Controls("cmdNone"), Button).PerformClick()
                                   End Sub)
-            Assert.IsTrue(mCol.InputData())
-            Assert.AreEqual(1, mCol.Count)
-            Assert.AreEqual(1, Scalar(cn, "SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE ObjectID = @ID AND TableID = 7 AND ActionID = 8", 903))
+            Dim sw As New IO.StringWriter, old As IO.TextWriter = Console.Out
+            Console.SetOut(sw)
+            Try
+                Start.Jobs.J003_2(New String() {})
+            Finally
+                Console.SetOut(old)
+            End Try
+            StringAssert.Contains("OK: True, rows entered: 2", sw.ToString())
+            Assert.AreEqual(2, Scalar(cn, "SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE ObjectID = @ID AND TableID = 7 AND ActionID = 8 AND NguoiDung = 1", 903))
         End Using
     End Sub
 

@@ -2,12 +2,24 @@ Option Strict Off
 Option Explicit On
 ''' <summary>
 ''' The activity-log rows entered in one frmTheoDoiHoatDong session. The dialog copies DBWork,
-''' DataIOMethod, TableName, Title and ReportFileName from here onto each new row.
+''' DataIOMethod, TableName, Title and ReportFileName from here onto each new row; each row it binds
+''' takes NguoiDung as its user (Parent).
 ''' </summary>
 Public Class BSColTheoDoiHanhDong
     Inherits BLData60.BNHBaseDataClass
     Private mCol As New SortedList
     Private mintCount As Integer
+
+    Private mvarNguoiDung As BNH_SECURYTY05.BSNguoiDung
+    ''' <summary>The user the rows entered through this collection are written under.</summary>
+    Public Property NguoiDung() As BNH_SECURYTY05.BSNguoiDung
+        Get
+            NguoiDung = mvarNguoiDung
+        End Get
+        Set(ByVal Value As BNH_SECURYTY05.BSNguoiDung)
+            mvarNguoiDung = Value
+        End Set
+    End Property
 
     Private mvarReportFileName As String
     Public Property ReportFileName() As String

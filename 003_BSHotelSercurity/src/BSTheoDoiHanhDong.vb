@@ -105,10 +105,12 @@ Public Class BSTheoDoiHanhDong
 
 #Region " Methods "
     ''' <summary>
-    ''' Binds the dialog's boxes and buttons to this object, so its handlers follow the form.
+    ''' Binds the dialog's boxes and buttons to this object, so its handlers follow the form, and
+    ''' writes the row under the user of the dialog's collection.
     ''' </summary>
     Friend Function SetControlToObject(ByRef mForm As Object) As Boolean
         Try
+            mvarParent = mForm.Col.NguoiDung
             txtTableID = mForm.txtTableID
             txtActionID = mForm.txtActionID
             txtObjectID = mForm.txtObjectID

@@ -34,6 +34,7 @@ Partial Public Module Jobs
         End If
         Dim mCol As New BSHotelSercurity.BSColTheoDoiHanhDong
         mCol.DBWork = DBWork
+        mCol.NguoiDung = UserLogin
         mCol.Title = "Theo dõi hoạt động"
         Console.WriteLine("OK: " & mCol.InputData() & ", rows entered: " & mCol.Count)
     End Sub
