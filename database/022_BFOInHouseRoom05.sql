@@ -447,6 +447,11 @@ GO
 CREATE PROCEDURE [dbo].[DATA_FOTransactionMini_LoadMainBySoPhongStatus] @mvarSo nvarchar(50), @mvarStatus int AS
     SELECT * FROM [dbo].[FOTransactionMini]() WHERE Room = @mvarSo AND Status = @mvarStatus AND ParentMe = 0 ORDER BY ID
 GO
+-- The main stay of a room with the room assigned (StatusAssign 1) and its arrival on the given day (BFOInHouseMini.LoadByRoomAssigned).
+CREATE PROCEDURE [dbo].[DATA_FOTransactionMini_LoadMainBySoPhongStatus_Assigned] @mvarSo nvarchar(50), @mvarNgayThang datetime, @mvarStatus int AS
+    SELECT * FROM [dbo].[FOTransactionMini]() WHERE Room = @mvarSo AND Status = @mvarStatus AND ParentMe = 0 AND StatusAssign = 1
+        AND ArrivalDate >= @mvarNgayThang AND ArrivalDate < DATEADD(day, 1, @mvarNgayThang) ORDER BY ID
+GO
 CREATE PROCEDURE [dbo].[DATA_FOTransactionMini_LoadBySoPhongStatus] @mvarSo nvarchar(50), @mvarStatus int, @mvarCom int = 0, @mvarAgent int = 0,
     @mvarArrFrom datetime = NULL, @mvarArrTo datetime = NULL, @mvarDepFrom datetime = NULL, @mvarDepTo datetime = NULL AS
     SELECT * FROM [dbo].[FOTransactionMini]() WHERE Room = @mvarSo AND Status = @mvarStatus
@@ -457,6 +462,10 @@ CREATE PROCEDURE [dbo].[DATA_FOTransactionMini_LoadBySoPhongStatus] @mvarSo nvar
 GO
 CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_Load_SoPhong_InHouse] @mvarID int AS
     SELECT P.So FROM [dbo].[DATA_FOTransactRooms] AS TS INNER JOIN [dbo].[DMUC_FOPhong] AS P ON TS.Room = P.ID WHERE TS.ID = @mvarID
+GO
+-- The special requests of a stay (BFOInHouseRoom.GetSpecials).
+CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_LoadSpecials] @mvarID int AS
+    SELECT Specials FROM [dbo].[DATA_FOTransactRooms] WHERE ID = @mvarID
 GO
 CREATE PROCEDURE [dbo].[DATA_FOTransactionMini_LoadByGroupCodeStatus] @mvarGroupCode nvarchar(50), @mvarStatus int AS
     SELECT * FROM [dbo].[FOTransactionMini]() WHERE GroupCode = @mvarGroupCode AND Status = @mvarStatus ORDER BY ID

@@ -99,19 +99,23 @@ Public Class Test_023
     <Test()> _
     Public Sub J023_6_RoomStatusSheetComputedAndSaved()
         Khach("R236")
+        Den("R236A")
         Test_024.Khi("frmHSKColRoomStatus", Sub(f) Test_024.Go(f, "txtFloor", "23", "cmdShow", "txtSections", "Hoa", "cmdSave", "cmdOk"))
         Start.Jobs.J023_6(New String() {})
         Assert.AreEqual(True, Test_024.Chay("SELECT OCC FROM DATA_HSKRoomStatus WHERE RoomNo = N'R236' AND Supervisor = N'Hoa'"))
+        Assert.AreEqual(1, Test_024.Chay("SELECT COUNT(*) FROM DATA_HSKRoomStatus WHERE RoomNo = N'R236A' AND Supervisor = N'Hoa' AND EA = 1 AND VC = 0"))
         Assert.AreEqual(1, Test_024.Chay("SELECT TrangThai FROM DMUC_FOPhong WHERE So = N'R236'"))
     End Sub
 
     <Test()> _
     Public Sub J023_7_SupervisorCheckListSavedWithItsRooms()
         Khach("R237")
+        Den("R237A")
         Test_024.Khi("frmSupervisorCheckList", Sub(f) Test_024.Go(f, "txtNgayThang", "2031-05-07", "txtFloor", "23", "cmdShow", "txtAMSupervisor", "Lan", "cmdOk", "cmdNone"))
         Start.Jobs.J023_7(New String() {})
         Dim nID As Integer = Test_024.Chay("SELECT ID FROM DATA_HSKSupervisorCheckList WHERE AMSupervisor = N'Lan' AND Floor = 23")
         Assert.AreEqual("OCC", Test_024.Chay("SELECT D.AMStatus + D.PMStatus FROM DATA_HSKDetailSupuvisorCheckList D INNER JOIN DMUC_FOPhong P ON D.Room = P.ID WHERE P.So = N'R237' AND D.Parent = " & nID))
+        Assert.AreEqual("EA", Test_024.Chay("SELECT D.AMStatus + D.PMStatus FROM DATA_HSKDetailSupuvisorCheckList D INNER JOIN DMUC_FOPhong P ON D.Room = P.ID WHERE P.So = N'R237A' AND D.Parent = " & nID))
         Test_024.Chay("INSERT INTO FO_NightAuditor (NgayThang, NgayCharge) VALUES ('2031-05-08', '2031-05-08')")
         StringAssert.Contains("Night audit 2031-05-08 | Night charge 2031-05-08", Xuat(Sub() Start.Jobs.J023_7(New String() {"dem"})))
     End Sub
@@ -149,6 +153,13 @@ Public Class Test_023
         Test_024.Chay("INSERT INTO DMUC_FOPhong (So, Floor) VALUES (N'" & sPhong & "', N'23')")
         Test_024.Chay("INSERT INTO DATA_FOGuest (GuestName, FistName) VALUES (N'Tran', N'" & sPhong & "')")
         Return Test_024.Chay("INSERT INTO DATA_FOTransactRooms (Room, Guest, Status) SELECT MAX(P.ID), MAX(G.ID), 1 FROM DMUC_FOPhong P, DATA_FOGuest G WHERE P.So = N'" & sPhong & "' AND G.FistName = N'" & sPhong & "'; SELECT SCOPE_IDENTITY()")
+    End Function
+
+    ''' <summary>A vacant clean room whose assigned stay arrives today: an expected arrival (EA).</summary>
+    Private Function Den(ByVal sPhong As String) As Integer
+        Dim nID As Integer = Khach(sPhong)
+        Test_024.Chay("UPDATE DATA_FOTransactRooms SET Status = 0, StatusAssign = 1, ArrivalDate = GETDATE() WHERE ID = " & nID)
+        Return nID
     End Function
 
     Private Function Xuat(ByVal lenh As Action) As String
