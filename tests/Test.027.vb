@@ -90,6 +90,14 @@ Public Class Test_027
             Assert.AreEqual(2, Acc("SELECT COUNT(*) FROM ph1501 WHERE RecID = " & r & " AND tk_no = '6211' AND ma_kho = 'K1'"))
             Assert.AreEqual(0, Sql(cn, "SELECT COUNT(*) FROM DATA_FOChiTietDinhMucNhaHang WHERE DaDinhLuong = 0 AND Parent = " & nBill))
             Assert.IsTrue(CInt(Sql(cn, "SELECT COUNT(*) FROM DATA_FOLogNight WHERE Ten LIKE '%Outlet NH02%'")) >= 2)
+            ' A bill's voucher numbered "PXK" in between: the next day's voucher follows the highest number.
+            Bill(cn, "B021", "NH02", "MON1")
+            Start.Jobs.J027_2(New String() {"NH02", "2026-01-05", "2026-01-05", "bill"})
+            Dim nBill2 As Integer = Bill(cn, "B022", "NH02", "MON1")
+            Start.Jobs.J027_2(New String() {"NH02", "2026-01-05", "2026-01-05"})
+            Dim r2 As String = CDbl(Sql(cn, "SELECT RecID_PH15 FROM DATA_FOGiaoDichNhaHang WHERE ID = " & nBill2)).ToString(Globalization.CultureInfo.InvariantCulture)
+            Assert.AreEqual((CInt(Acc("SELECT so_ct FROM ph1500 WHERE RecID = " & r)) + 1).ToString("0000"), Acc("SELECT so_ct FROM ph1500 WHERE RecID = " & r2))
+            Assert.AreEqual("Unknown outlet account code: NH99", Output(Sub() Start.Jobs.J027_2(New String() {"NH99", "2026-01-05", "2026-01-05"})).Trim)
         End Using
     End Sub
 

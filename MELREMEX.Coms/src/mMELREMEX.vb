@@ -65,20 +65,21 @@ Public Module mMELREMEX
     End Function
 
     ''' <summary>
-    ''' Next voucher number of sTable: the number at the end of so_ct of the last voucher (rows where
-    ''' sField is set, filtered by sWhere and ordered by sOrderBy) plus nStep, written in sFormat after
-    ''' sPrefix; with no voucher yet it starts at nStep. bShowError: a failure is shown, and "" is
-    ''' returned either way.
+    ''' Next voucher number of sTable: the highest so_ct that is sPrefix and digits only (rows where
+    ''' sField is set, filtered by sWhere; other numbers, such as a literal "PXK", are skipped) plus
+    ''' nStep, written in sFormat after sPrefix; with no such voucher yet it starts at nStep.
+    ''' bShowError: a failure is shown, and "" is returned either way.
     ''' </summary>
     Public Function AutoGenVoucherID(ByVal sTable As String, ByVal sField As String, ByVal sWhere As String, ByVal sFormat As String, ByVal sOrderBy As String, ByVal nStep As Integer, ByVal bShowError As Boolean, ByVal sPrefix As String) As String
         Try
-            Dim cmd As New SqlCommand("SELECT TOP 1 so_ct FROM " & sTable & " WHERE " & sField & " IS NOT NULL " & sWhere & " " & sOrderBy, mvarSQLOpen)
-            Dim oLast As Object = cmd.ExecuteScalar
+            Dim cmd As New SqlCommand("SELECT so_ct FROM " & sTable & " WHERE " & sField & " IS NOT NULL " & sWhere & " " & sOrderBy, mvarSQLOpen)
             Dim nLast As Long = 0
-            If oLast IsNot Nothing AndAlso Not IsDBNull(oLast) Then
-                Dim m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(CStr(oLast), "\d+$")
-                If m.Success Then nLast = CLng(m.Value)
-            End If
+            Using rs As SqlDataReader = cmd.ExecuteReader
+                While rs.Read
+                    Dim m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(If(rs.IsDBNull(0), "", CStr(rs(0))), "^" & Text.RegularExpressions.Regex.Escape(sPrefix) & "(\d+)$")
+                    If m.Success Then nLast = Math.Max(nLast, CLng(m.Groups(1).Value))
+                End While
+            End Using
             Return sPrefix & (nLast + nStep).ToString(sFormat)
         Catch ex As Exception
             If bShowError Then MessageBox.Show(ex.Message, "MELREMEX", MessageBoxButtons.OK, MessageBoxIcon.Error)

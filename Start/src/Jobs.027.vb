@@ -16,11 +16,14 @@ Partial Public Module Jobs
         Return t
     End Function
 
+    ''' <summary>The outlet's statistic account of code sMa; Nothing, with a line saying so, when no account has that code.</summary>
     Private Function OutletAccount(ByVal sMa As String, Optional ByRef mColAll As NHTransferAccount.BFOColTaiKhoanThongKe = Nothing) As NHTransferAccount.BFOTaiKhoanThongKe
         mColAll = New NHTransferAccount.BFOColTaiKhoanThongKe
         mColAll.DBWork = DBWork
         mColAll.LoadAll(Nothing)
-        Return mColAll.FilterByMa(sMa)
+        Dim tk As NHTransferAccount.BFOTaiKhoanThongKe = mColAll.FilterByMa(sMa)
+        If tk Is Nothing Then Console.WriteLine("Unknown outlet account code: " & sMa)
+        Return tk
     End Function
 
     ''' <summary>Prints the stock vouchers (ph1500) and their lines (ph1501) of the accounting database.</summary>
@@ -44,6 +47,7 @@ Partial Public Module Jobs
     Public Sub J027_2(ByVal args() As String)
         Dim mColAll As NHTransferAccount.BFOColTaiKhoanThongKe = Nothing
         Dim tk As NHTransferAccount.BFOTaiKhoanThongKe = OutletAccount(args(0), mColAll)
+        If tk Is Nothing Then Return
         Dim dDau As Date = Date.Parse(args(1), Globalization.CultureInfo.InvariantCulture)
         Dim dCuoi As Date = Date.Parse(args(2), Globalization.CultureInfo.InvariantCulture).AddDays(1).AddSeconds(-1)
         Dim sKieu As String = If(args.Length > 3, args(3).ToLower, "day")
@@ -62,6 +66,7 @@ Partial Public Module Jobs
     <Job("J027.3", "One restaurant bill: J027.3 <outlet account code> <bill ID> <bill number> <amount collected>: its stock-issue voucher (ph1500) and its receipt voucher (ph1100)")> _
     Public Sub J027_3(ByVal args() As String)
         Dim tk As NHTransferAccount.BFOTaiKhoanThongKe = OutletAccount(args(0))
+        If tk Is Nothing Then Return
         Dim bill As New GiaoDichNhaHang.BFOGiaoDichNhaHang
         bill.DBWork = DBWork
         bill.ID = CInt(args(1))
