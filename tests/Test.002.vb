@@ -2,7 +2,7 @@
 Public Class Test_002
 
     ''' <summary>Runs a job and returns what it printed.</summary>
-    Private Function Run(ByVal job As Action(Of String()), ByVal ParamArray args() As String) As String
+    Friend Shared Function Run(ByVal job As Action(Of String()), ByVal ParamArray args() As String) As String
         Dim sw As New IO.StringWriter, old As IO.TextWriter = Console.Out
         Console.SetOut(sw)
         Try

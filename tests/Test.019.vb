@@ -51,16 +51,14 @@ Public Class Test_019
     End Sub
 
     <Test()> _
-    Public Sub J019_2_TaiKhoanKhongMaVanLuuVaHienTrongCay()
+    Public Sub J019_2_TaiKhoanKhongMaVanLuuVaTaiKhoanConChonTrongCay()
         Dim sGoc As String = Nothing
         Khi("frmHeThongTaiKhoan", Sub(f) Go(f, "txtTen", "Tiền mặt", "cmdOK", "cmdNone"))
         Khi("frmTreeList", Sub(f)
-                               Dim tv As TreeView = O(f, "tvTree")
-                               sGoc = tv.Nodes(0).Text
-                               tv.SelectedNode = tv.Nodes(0)
-                               Menu(tv, "Bỏ qua")
+                               sGoc = CType(O(f, "tvTree"), TreeView).Nodes(0).Text
+                               ChonConMoi(f, "frmHeThongTaiKhoan", "1111", "Tiền Việt Nam")
                            End Sub)
-        Start.Jobs.J019_2(New String() {"them"})
+        StringAssert.Contains(vbTab & "1111" & vbTab & "Tiền Việt Nam", Test_002.Run(AddressOf Start.Jobs.J019_2, "them"))
         Assert.AreEqual("Tiền mặt", sGoc)
         Assert.AreEqual("", Doc("SELECT Ma FROM DMUC_CHHeThongTaiKhoan WHERE Ten = @p", "Tiền mặt"))
     End Sub
@@ -69,6 +67,8 @@ Public Class Test_019
     Public Sub J019_3_PhanLoaiNhapRoiSua()
         Khi("frmPhanLoaiSanPham", Sub(f) Go(f, "txtMa", "L1", "txtTen", "Loại một", "cmdOK", "cmdNone"))
         Start.Jobs.J019_3(New String() {"them"})
+        Khi("frmTreeList", Sub(f) ChonConMoi(f, "frmPhanLoaiSanPham", "L1.1", "Loại một A"))
+        StringAssert.Contains(vbTab & "L1.1" & vbTab, Test_002.Run(AddressOf Start.Jobs.J019_3, "cay"))
         Khi("frmListview", Sub(f) Chon(f, "L1"))
         Khi("frmPhanLoaiSanPham", Sub(f) Go(f, "txtTen", "Loại 1", "cmdOK"))
         Start.Jobs.J019_3(New String() {"sua"})
@@ -80,6 +80,8 @@ Public Class Test_019
         Khi("frmThoiGianDuTruVatTu", Sub(f) Go(f, "txtMa", "T30", "txtTen", "30 ngày", "cmdOK", "cmdNone"))
         Start.Jobs.J019_4(New String() {"them"})
         Assert.AreEqual("30 ngày", Doc("SELECT Ten FROM DMUC_CHThoiGianDuTru WHERE Ma = @p", "T30"))
+        Khi("frmTreeList", Sub(f) ChonConMoi(f, "frmThoiGianDuTruVatTu", "T30.1", "30 ngày A"))
+        StringAssert.Contains(vbTab & "T30.1" & vbTab, Test_002.Run(AddressOf Start.Jobs.J019_4, "cay"))
         Khi("frmListview", Sub(f) Chon(f, "T30"))
         Start.Jobs.J019_4(New String() {"xoa"})
         Assert.IsNull(Doc("SELECT Ten FROM DMUC_CHThoiGianDuTru WHERE Ma = @p", "T30"))
@@ -173,6 +175,21 @@ Public Class Test_019
             End If
             i += 1
         Loop
+    End Sub
+
+    ''' <summary>
+    ''' Works the tree dialog f: selects its root, adds a child there through the entry dialog
+    ''' sForm, then picks only that new row and presses OK.
+    ''' </summary>
+    Private Shared Sub ChonConMoi(ByVal f As Form, ByVal sForm As String, ByVal sMa As String, ByVal sTen As String)
+        Dim tv As TreeView = O(f, "tvTree"), lv As ListView = O(f, "lvListview")
+        tv.SelectedNode = tv.Nodes(0)
+        lv.Items(0).Selected = True
+        Khi(sForm, Sub(g) Go(g, "txtMa", sMa, "txtTen", sTen, "cmdOK", "cmdNone"))
+        CObj(f).mnuAddObject.PerformClick()
+        lv.SelectedItems.Clear()
+        lv.Items(lv.Items.Count - 1).Selected = True
+        Menu(tv, "Đồng ý")
     End Sub
 
     Private Shared Sub Menu(ByVal c As Control, ByVal sMuc As String)

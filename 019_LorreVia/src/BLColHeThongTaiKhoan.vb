@@ -559,6 +559,7 @@ Public Class BLColHeThongTaiKhoan
                 .PrepareControls(True)
                 .ShowDialog()
                 If .DialogResult = DialogResult.OK Then
+                    Return .ColSelected
                 End If
             End With
         Catch ex As Exception

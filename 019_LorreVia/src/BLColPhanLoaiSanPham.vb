@@ -680,7 +680,7 @@ lbShowAllChildrentOfNode:
                 .PrepareControls(True)
                 .ShowDialog()
                 If .DialogResult = DialogResult.OK Then
-
+                    Return .ColSelected
                 End If
             End With
         Catch ex As Exception

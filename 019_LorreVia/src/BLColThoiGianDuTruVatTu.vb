@@ -680,7 +680,7 @@ Public Class BLColThoiGianDuTruVatTu
                 .PrepareControls(True)
                 .ShowDialog()
                 If .DialogResult = Windows.Forms.DialogResult.OK Then
-
+                    Return .ColSelected
                 End If
             End With
         Catch ex As System.Exception

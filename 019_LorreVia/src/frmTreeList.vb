@@ -28,7 +28,7 @@ Partial Friend Class frmTreeList
         End Set
     End Property
 
-    Public ReadOnly Property ColSelected() As BLColNhomHang
+    Public ReadOnly Property ColSelected() As Object
         Get
             Return (mvarColSelected)
         End Get

@@ -16,12 +16,12 @@ Partial Public Module Jobs
         J019_Cay(New LorreVia.BLColHeThongTaiKhoan, args)
     End Sub
 
-    <Job("J019.3", "Product quality classes: J019.3 [them|sua|xoa], pick list (frmPhanLoaiSanPham)")> _
+    <Job("J019.3", "Product quality classes: J019.3 [them|sua|xoa], pick list (frmPhanLoaiSanPham); J019.3 cay [them], tree dialog as J019.1")> _
     Public Sub J019_3(ByVal args() As String)
         J019_DanhMuc(New LorreVia.BLColPhanLoaiSanPham, args)
     End Sub
 
-    <Job("J019.4", "Material reserve times: J019.4 [them|sua|xoa], pick list (frmThoiGianDuTruVatTu)")> _
+    <Job("J019.4", "Material reserve times: J019.4 [them|sua|xoa], pick list (frmThoiGianDuTruVatTu); J019.4 cay [them], tree dialog as J019.1")> _
     Public Sub J019_4(ByVal args() As String)
         J019_DanhMuc(New LorreVia.BLColThoiGianDuTruVatTu, args)
     End Sub
@@ -82,10 +82,15 @@ Partial Public Module Jobs
 
     ''' <summary>
     ''' A listed catalogue: "them" enters rows and prints the list; otherwise the pick list opens and
-    ''' the row picked is printed, then edited ("sua") or deleted ("xoa").
+    ''' the row picked is printed, then edited ("sua") or deleted ("xoa"). "cay" opens the tree
+    ''' dialog of a tree catalogue instead (J019_Cay).
     ''' </summary>
     Private Sub J019_DanhMuc(ByVal col As Object, ByVal args() As String)
         Dim sLenh As String = If(args.Length > 0, args(0).ToLower(), "")
+        If sLenh = "cay" Then
+            J019_Cay(col, args.Skip(1).ToArray())
+            Return
+        End If
         col.DBWork = DBWork
         col.LoadAll()
         If sLenh = "them" Then
