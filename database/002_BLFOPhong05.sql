@@ -153,3 +153,6 @@ CREATE PROCEDURE [dbo].[DMUC_FOPhong2_Update] @mvarID int, @mvarConnectRType nva
     UPDATE [dbo].[DMUC_FOPhong2] SET ConnectRType = @mvarConnectRType, ConnectRTypeName = @mvarConnectRTypeName, ConnectRoomNo = @mvarConnectRoomNo, RT1 = @mvarRT1, RN1 = @mvarRN1, RT2 = @mvarRT2, RN2 = @mvarRN2, RT3 = @mvarRT3, RN3 = @mvarRN3, RT4 = @mvarRT4, RN4 = @mvarRN4, RT5 = @mvarRT5, RN5 = @mvarRN5, RT6 = @mvarRT6, RN6 = @mvarRN6
     WHERE ID = @mvarID
 GO
+CREATE PROCEDURE [dbo].[DMUC_FOPhong2_Load_All] AS
+    SELECT ID, ConnectRType, ConnectRTypeName, ConnectRoomNo, RT1, RN1, RT2, RN2, RT3, RN3, RT4, RN4, RT5, RN5, RT6, RN6 FROM [dbo].[DMUC_FOPhong2] ORDER BY ID
+GO

@@ -54,10 +54,12 @@ Public Class Test_002
     End Sub
 
     <Test()> _
-    Public Sub J002_3_ConnectingRoomEnteredInTheDialogIsStored()
+    Public Sub J002_3_ConnectingRoomEnteredInTheDialogIsListedAndEdited()
         Using cn As SqlConnection = StandIn.Open()
             Start.Program.DBWork = cn
+            Dim aChong As New List(Of String), sRN1 As String = Nothing
             UI.WhenShown(Of Form)(Sub(f)
+                                      aChong.AddRange(UI.Overlapping(f))
                                       f.Controls("txtConnectRType").Text = "CNR"
                                       f.Controls("txtConnectRoomNo").Text = "301-302"
                                       f.Controls("txtRT1").Text = "STD"
@@ -65,12 +67,21 @@ Public Class Test_002
                                       CType(f.Controls("cmdOk"), Button).PerformClick()
                                       CType(f.Controls("cmdNone"), Button).PerformClick()
                                   End Sub)
-            StringAssert.Contains("OK: True", Run(AddressOf Start.Jobs.J002_3))
-            Dim cmd As New SqlCommand("SELECT ConnectRType, RT1, RN1, RN2 FROM DMUC_FOPhong2 WHERE ConnectRoomNo = N'301-302'", cn)
-            Using r As SqlDataReader = cmd.ExecuteReader()
-                Assert.IsTrue(r.Read())
-                Assert.AreEqual(New Object() {"CNR", "STD", "301", ""}, New Object() {r(0), r(1), r(2), r(3)})
-            End Using
+            Dim s As String = Run(AddressOf Start.Jobs.J002_3)
+            StringAssert.Contains("OK: True", s)
+            Dim sID As String = s.Split(CChar(vbLf)).First(Function(l) l.Contains("| 301-302 |")).Split("|"c)(0).Trim()
+            UI.WhenShown(Of Form)(Sub(f)
+                                      aChong.AddRange(UI.Overlapping(f))
+                                      sRN1 = f.Controls("txtRN1").Text
+                                      f.Controls("txtRT2").Text = "STD"
+                                      f.Controls("txtRN2").Text = "302"
+                                      CType(f.Controls("cmdOk"), Button).PerformClick()
+                                  End Sub)
+            s = Run(AddressOf Start.Jobs.J002_3, sID)
+            StringAssert.Contains("Saved: True", s)
+            StringAssert.Contains(sID & " | CNR |  | 301-302 | STD | 301 | STD | 302 |  |", s)
+            Assert.AreEqual("301", sRN1)
+            Assert.IsEmpty(aChong)
         End Using
     End Sub
 

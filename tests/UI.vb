@@ -19,4 +19,13 @@ Public Module UI
         t.Start()
     End Sub
 
+    ''' <summary>
+    ''' The visible controls of f that stick out of its client area or overlap another one (by
+    ''' name), so a test can see that every field of a dialog can be seen and typed in.
+    ''' </summary>
+    Public Function Overlapping(ByVal f As Form) As List(Of String)
+        Dim c As List(Of Control) = f.Controls.Cast(Of Control)().Where(Function(x) x.Visible).ToList()
+        Return c.Where(Function(a) Not f.ClientRectangle.Contains(a.Bounds) OrElse c.Any(Function(b) b IsNot a AndAlso a.Bounds.IntersectsWith(b.Bounds))).Select(Function(a) a.Name).ToList()
+    End Function
+
 End Module

@@ -169,6 +169,28 @@ Public Class DMUC_FOPhong2_Cls
             mvarRN6 = Value
         End Set
     End Property
+    ''' <summary>
+    ''' Reads one row (0 ID, 1 ConnectRType, 2 ConnectRTypeName, 3 ConnectRoomNo, then RT1, RN1 to
+    ''' RT6, RN6) into this object; the collection uses it for every row it loads.
+    ''' </summary>
+    Friend Sub GetObject(ByVal mRow As IDataRecord)
+        mvarID = CInt(mRow(0))
+        mvarConnectRType = CStr(mRow(1))
+        mvarConnectRTypeName = CStr(mRow(2))
+        mvarConnectRoomNo = CStr(mRow(3))
+        mvarRT1 = CStr(mRow(4))
+        mvarRN1 = CStr(mRow(5))
+        mvarRT2 = CStr(mRow(6))
+        mvarRN2 = CStr(mRow(7))
+        mvarRT3 = CStr(mRow(8))
+        mvarRN3 = CStr(mRow(9))
+        mvarRT4 = CStr(mRow(10))
+        mvarRN4 = CStr(mRow(11))
+        mvarRT5 = CStr(mRow(12))
+        mvarRN5 = CStr(mRow(13))
+        mvarRT6 = CStr(mRow(14))
+        mvarRN6 = CStr(mRow(15))
+    End Sub
     Public Overrides Function Save() As Boolean
         Try
             Dim cmd As New SqlCommand(TableName & IIf(mvarID = 0, "_Insert", "_Update"), DBWork)

@@ -21,6 +21,7 @@ Partial Class DMUC_FOPhong2_frm
         Me.cmdOk = New System.Windows.Forms.Button
         Me.cmdNone = New System.Windows.Forms.Button
         Me.cmdPrint = New System.Windows.Forms.Button
+        Me.cmdHelp = New System.Windows.Forms.Button
         Me.lblID = New System.Windows.Forms.Label
         Me.txtID = New System.Windows.Forms.TextBox
         Me.lblHotelId = New System.Windows.Forms.Label
@@ -62,7 +63,7 @@ Partial Class DMUC_FOPhong2_frm
         'cmdCancel
         '
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.cmdCancel.Location = New System.Drawing.Point(452, 147)
+        Me.cmdCancel.Location = New System.Drawing.Point(375, 524)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(80, 25)
         Me.cmdCancel.TabIndex = 5
@@ -70,7 +71,7 @@ Partial Class DMUC_FOPhong2_frm
         '
         'cmdOk
         '
-        Me.cmdOk.Location = New System.Drawing.Point(373, 147)
+        Me.cmdOk.Location = New System.Drawing.Point(290, 524)
         Me.cmdOk.Name = "cmdOk"
         Me.cmdOk.Size = New System.Drawing.Size(80, 25)
         Me.cmdOk.TabIndex = 4
@@ -79,7 +80,7 @@ Partial Class DMUC_FOPhong2_frm
         'cmdNone
         '
         Me.cmdNone.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdNone.Location = New System.Drawing.Point(510, 147)
+        Me.cmdNone.Location = New System.Drawing.Point(460, 524)
         Me.cmdNone.Name = "cmdNone"
         Me.cmdNone.Size = New System.Drawing.Size(80, 25)
         Me.cmdNone.Text = "&Done"
@@ -87,30 +88,30 @@ Partial Class DMUC_FOPhong2_frm
         'cmdPrint
         '
         Me.cmdPrint.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdPrint.Location = New System.Drawing.Point(100, 147)
+        Me.cmdPrint.Location = New System.Drawing.Point(100, 524)
         Me.cmdPrint.Name = "cmdPrint"
         Me.cmdPrint.Size = New System.Drawing.Size(80, 25)
         Me.cmdPrint.Text = "&Print"
         '
         'cmdHelp
         '
-        Me.cmdPrint.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdPrint.Location = New System.Drawing.Point(200, 147)
-        Me.cmdPrint.Name = "cmdHelp"
-        Me.cmdPrint.Size = New System.Drawing.Size(80, 25)
-        Me.cmdPrint.Text = "&Help"
+        Me.cmdHelp.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.cmdHelp.Location = New System.Drawing.Point(200, 524)
+        Me.cmdHelp.Name = "cmdHelp"
+        Me.cmdHelp.Size = New System.Drawing.Size(80, 25)
+        Me.cmdHelp.Text = "&Help"
         '
         'lblID
         '
         Me.lblID.AutoSize = True
-        Me.lblID.Location = New System.Drawing.Point(37, 42)
+        Me.lblID.Location = New System.Drawing.Point(12, 14)
         Me.lblID.Name = "lblID"
         Me.lblID.Size = New System.Drawing.Size(87, 19)
         Me.lblID.Text = "ID"
         '
         'txtID
         '
-        Me.txtID.Location = New System.Drawing.Point(147, 40)
+        Me.txtID.Location = New System.Drawing.Point(147, 12)
         Me.txtID.MaxLength = 30
         Me.txtID.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtID.Name = "txtID"
@@ -121,7 +122,7 @@ Partial Class DMUC_FOPhong2_frm
         'lblHotelId
         '
         Me.lblHotelId.AutoSize = True
-        Me.lblHotelId.Location = New System.Drawing.Point(37, 42)
+        Me.lblHotelId.Location = New System.Drawing.Point(12, 42)
         Me.lblHotelId.Name = "lblHotelId"
         Me.lblHotelId.Size = New System.Drawing.Size(87, 19)
         Me.lblHotelId.Text = "HotelId"
@@ -137,14 +138,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblGUID
         '
         Me.lblGUID.AutoSize = True
-        Me.lblGUID.Location = New System.Drawing.Point(37, 42)
+        Me.lblGUID.Location = New System.Drawing.Point(12, 70)
         Me.lblGUID.Name = "lblGUID"
         Me.lblGUID.Size = New System.Drawing.Size(87, 19)
         Me.lblGUID.Text = "GUID"
         '
         'txtGUID
         '
-        Me.txtGUID.Location = New System.Drawing.Point(147, 40)
+        Me.txtGUID.Location = New System.Drawing.Point(147, 68)
         Me.txtGUID.Name = "txtGUID"
         Me.txtGUID.Size = New System.Drawing.Size(116, 23)
         Me.txtGUID.TabIndex = 2
@@ -153,14 +154,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblConnectRType
         '
         Me.lblConnectRType.AutoSize = True
-        Me.lblConnectRType.Location = New System.Drawing.Point(37, 42)
+        Me.lblConnectRType.Location = New System.Drawing.Point(12, 98)
         Me.lblConnectRType.Name = "lblConnectRType"
         Me.lblConnectRType.Size = New System.Drawing.Size(87, 19)
         Me.lblConnectRType.Text = "ConnectRType"
         '
         'txtConnectRType
         '
-        Me.txtConnectRType.Location = New System.Drawing.Point(147, 40)
+        Me.txtConnectRType.Location = New System.Drawing.Point(147, 96)
         Me.txtConnectRType.MaxLength = 20
         Me.txtConnectRType.Name = "txtConnectRType"
         Me.txtConnectRType.Size = New System.Drawing.Size(116, 23)
@@ -170,14 +171,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblConnectRTypeName
         '
         Me.lblConnectRTypeName.AutoSize = True
-        Me.lblConnectRTypeName.Location = New System.Drawing.Point(37, 42)
+        Me.lblConnectRTypeName.Location = New System.Drawing.Point(12, 126)
         Me.lblConnectRTypeName.Name = "lblConnectRTypeName"
         Me.lblConnectRTypeName.Size = New System.Drawing.Size(87, 19)
         Me.lblConnectRTypeName.Text = "ConnectRTypeName"
         '
         'txtConnectRTypeName
         '
-        Me.txtConnectRTypeName.Location = New System.Drawing.Point(147, 40)
+        Me.txtConnectRTypeName.Location = New System.Drawing.Point(147, 124)
         Me.txtConnectRTypeName.MaxLength = 50
         Me.txtConnectRTypeName.Name = "txtConnectRTypeName"
         Me.txtConnectRTypeName.Size = New System.Drawing.Size(116, 23)
@@ -187,14 +188,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblConnectRoomNo
         '
         Me.lblConnectRoomNo.AutoSize = True
-        Me.lblConnectRoomNo.Location = New System.Drawing.Point(37, 42)
+        Me.lblConnectRoomNo.Location = New System.Drawing.Point(12, 154)
         Me.lblConnectRoomNo.Name = "lblConnectRoomNo"
         Me.lblConnectRoomNo.Size = New System.Drawing.Size(87, 19)
         Me.lblConnectRoomNo.Text = "ConnectRoomNo"
         '
         'txtConnectRoomNo
         '
-        Me.txtConnectRoomNo.Location = New System.Drawing.Point(147, 40)
+        Me.txtConnectRoomNo.Location = New System.Drawing.Point(147, 152)
         Me.txtConnectRoomNo.MaxLength = 50
         Me.txtConnectRoomNo.Name = "txtConnectRoomNo"
         Me.txtConnectRoomNo.Size = New System.Drawing.Size(116, 23)
@@ -204,14 +205,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblRT1
         '
         Me.lblRT1.AutoSize = True
-        Me.lblRT1.Location = New System.Drawing.Point(37, 42)
+        Me.lblRT1.Location = New System.Drawing.Point(12, 182)
         Me.lblRT1.Name = "lblRT1"
         Me.lblRT1.Size = New System.Drawing.Size(87, 19)
         Me.lblRT1.Text = "RT1"
         '
         'txtRT1
         '
-        Me.txtRT1.Location = New System.Drawing.Point(147, 40)
+        Me.txtRT1.Location = New System.Drawing.Point(147, 180)
         Me.txtRT1.MaxLength = 20
         Me.txtRT1.Name = "txtRT1"
         Me.txtRT1.Size = New System.Drawing.Size(116, 23)
@@ -221,14 +222,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblRN1
         '
         Me.lblRN1.AutoSize = True
-        Me.lblRN1.Location = New System.Drawing.Point(37, 42)
+        Me.lblRN1.Location = New System.Drawing.Point(12, 210)
         Me.lblRN1.Name = "lblRN1"
         Me.lblRN1.Size = New System.Drawing.Size(87, 19)
         Me.lblRN1.Text = "RN1"
         '
         'txtRN1
         '
-        Me.txtRN1.Location = New System.Drawing.Point(147, 40)
+        Me.txtRN1.Location = New System.Drawing.Point(147, 208)
         Me.txtRN1.MaxLength = 20
         Me.txtRN1.Name = "txtRN1"
         Me.txtRN1.Size = New System.Drawing.Size(116, 23)
@@ -238,14 +239,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblRT2
         '
         Me.lblRT2.AutoSize = True
-        Me.lblRT2.Location = New System.Drawing.Point(37, 42)
+        Me.lblRT2.Location = New System.Drawing.Point(12, 238)
         Me.lblRT2.Name = "lblRT2"
         Me.lblRT2.Size = New System.Drawing.Size(87, 19)
         Me.lblRT2.Text = "RT2"
         '
         'txtRT2
         '
-        Me.txtRT2.Location = New System.Drawing.Point(147, 40)
+        Me.txtRT2.Location = New System.Drawing.Point(147, 236)
         Me.txtRT2.MaxLength = 20
         Me.txtRT2.Name = "txtRT2"
         Me.txtRT2.Size = New System.Drawing.Size(116, 23)
@@ -255,14 +256,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblRN2
         '
         Me.lblRN2.AutoSize = True
-        Me.lblRN2.Location = New System.Drawing.Point(37, 42)
+        Me.lblRN2.Location = New System.Drawing.Point(12, 266)
         Me.lblRN2.Name = "lblRN2"
         Me.lblRN2.Size = New System.Drawing.Size(87, 19)
         Me.lblRN2.Text = "RN2"
         '
         'txtRN2
         '
-        Me.txtRN2.Location = New System.Drawing.Point(147, 40)
+        Me.txtRN2.Location = New System.Drawing.Point(147, 264)
         Me.txtRN2.MaxLength = 20
         Me.txtRN2.Name = "txtRN2"
         Me.txtRN2.Size = New System.Drawing.Size(116, 23)
@@ -272,14 +273,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblRT3
         '
         Me.lblRT3.AutoSize = True
-        Me.lblRT3.Location = New System.Drawing.Point(37, 42)
+        Me.lblRT3.Location = New System.Drawing.Point(12, 294)
         Me.lblRT3.Name = "lblRT3"
         Me.lblRT3.Size = New System.Drawing.Size(87, 19)
         Me.lblRT3.Text = "RT3"
         '
         'txtRT3
         '
-        Me.txtRT3.Location = New System.Drawing.Point(147, 40)
+        Me.txtRT3.Location = New System.Drawing.Point(147, 292)
         Me.txtRT3.MaxLength = 20
         Me.txtRT3.Name = "txtRT3"
         Me.txtRT3.Size = New System.Drawing.Size(116, 23)
@@ -289,14 +290,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblRN3
         '
         Me.lblRN3.AutoSize = True
-        Me.lblRN3.Location = New System.Drawing.Point(37, 42)
+        Me.lblRN3.Location = New System.Drawing.Point(12, 322)
         Me.lblRN3.Name = "lblRN3"
         Me.lblRN3.Size = New System.Drawing.Size(87, 19)
         Me.lblRN3.Text = "RN3"
         '
         'txtRN3
         '
-        Me.txtRN3.Location = New System.Drawing.Point(147, 40)
+        Me.txtRN3.Location = New System.Drawing.Point(147, 320)
         Me.txtRN3.MaxLength = 20
         Me.txtRN3.Name = "txtRN3"
         Me.txtRN3.Size = New System.Drawing.Size(116, 23)
@@ -306,14 +307,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblRT4
         '
         Me.lblRT4.AutoSize = True
-        Me.lblRT4.Location = New System.Drawing.Point(37, 42)
+        Me.lblRT4.Location = New System.Drawing.Point(12, 350)
         Me.lblRT4.Name = "lblRT4"
         Me.lblRT4.Size = New System.Drawing.Size(87, 19)
         Me.lblRT4.Text = "RT4"
         '
         'txtRT4
         '
-        Me.txtRT4.Location = New System.Drawing.Point(147, 40)
+        Me.txtRT4.Location = New System.Drawing.Point(147, 348)
         Me.txtRT4.MaxLength = 20
         Me.txtRT4.Name = "txtRT4"
         Me.txtRT4.Size = New System.Drawing.Size(116, 23)
@@ -323,14 +324,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblRN4
         '
         Me.lblRN4.AutoSize = True
-        Me.lblRN4.Location = New System.Drawing.Point(37, 42)
+        Me.lblRN4.Location = New System.Drawing.Point(12, 378)
         Me.lblRN4.Name = "lblRN4"
         Me.lblRN4.Size = New System.Drawing.Size(87, 19)
         Me.lblRN4.Text = "RN4"
         '
         'txtRN4
         '
-        Me.txtRN4.Location = New System.Drawing.Point(147, 40)
+        Me.txtRN4.Location = New System.Drawing.Point(147, 376)
         Me.txtRN4.MaxLength = 20
         Me.txtRN4.Name = "txtRN4"
         Me.txtRN4.Size = New System.Drawing.Size(116, 23)
@@ -340,14 +341,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblRT5
         '
         Me.lblRT5.AutoSize = True
-        Me.lblRT5.Location = New System.Drawing.Point(37, 42)
+        Me.lblRT5.Location = New System.Drawing.Point(12, 406)
         Me.lblRT5.Name = "lblRT5"
         Me.lblRT5.Size = New System.Drawing.Size(87, 19)
         Me.lblRT5.Text = "RT5"
         '
         'txtRT5
         '
-        Me.txtRT5.Location = New System.Drawing.Point(147, 40)
+        Me.txtRT5.Location = New System.Drawing.Point(147, 404)
         Me.txtRT5.MaxLength = 20
         Me.txtRT5.Name = "txtRT5"
         Me.txtRT5.Size = New System.Drawing.Size(116, 23)
@@ -357,14 +358,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblRN5
         '
         Me.lblRN5.AutoSize = True
-        Me.lblRN5.Location = New System.Drawing.Point(37, 42)
+        Me.lblRN5.Location = New System.Drawing.Point(12, 434)
         Me.lblRN5.Name = "lblRN5"
         Me.lblRN5.Size = New System.Drawing.Size(87, 19)
         Me.lblRN5.Text = "RN5"
         '
         'txtRN5
         '
-        Me.txtRN5.Location = New System.Drawing.Point(147, 40)
+        Me.txtRN5.Location = New System.Drawing.Point(147, 432)
         Me.txtRN5.MaxLength = 20
         Me.txtRN5.Name = "txtRN5"
         Me.txtRN5.Size = New System.Drawing.Size(116, 23)
@@ -374,14 +375,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblRT6
         '
         Me.lblRT6.AutoSize = True
-        Me.lblRT6.Location = New System.Drawing.Point(37, 42)
+        Me.lblRT6.Location = New System.Drawing.Point(12, 462)
         Me.lblRT6.Name = "lblRT6"
         Me.lblRT6.Size = New System.Drawing.Size(87, 19)
         Me.lblRT6.Text = "RT6"
         '
         'txtRT6
         '
-        Me.txtRT6.Location = New System.Drawing.Point(147, 40)
+        Me.txtRT6.Location = New System.Drawing.Point(147, 460)
         Me.txtRT6.MaxLength = 20
         Me.txtRT6.Name = "txtRT6"
         Me.txtRT6.Size = New System.Drawing.Size(116, 23)
@@ -391,14 +392,14 @@ Partial Class DMUC_FOPhong2_frm
         'lblRN6
         '
         Me.lblRN6.AutoSize = True
-        Me.lblRN6.Location = New System.Drawing.Point(37, 42)
+        Me.lblRN6.Location = New System.Drawing.Point(12, 490)
         Me.lblRN6.Name = "lblRN6"
         Me.lblRN6.Size = New System.Drawing.Size(87, 19)
         Me.lblRN6.Text = "RN6"
         '
         'txtRN6
         '
-        Me.txtRN6.Location = New System.Drawing.Point(147, 40)
+        Me.txtRN6.Location = New System.Drawing.Point(147, 488)
         Me.txtRN6.MaxLength = 20
         Me.txtRN6.Name = "txtRN6"
         Me.txtRN6.Size = New System.Drawing.Size(116, 23)
@@ -410,7 +411,7 @@ Partial Class DMUC_FOPhong2_frm
         Me.AutoScaleBaseSize = New System.Drawing.Size(6, 16)
         Me.CancelButton = Me.cmdCancel
         Me.AcceptButton = Me.cmdOk
-        Me.ClientSize = New System.Drawing.Size(557, 194)
+        Me.ClientSize = New System.Drawing.Size(557, 561)
         Me.Controls.Add(Me.txtID)
         Me.Controls.Add(Me.lblID)
         Me.Controls.Add(Me.txtHotelId)
@@ -451,6 +452,7 @@ Partial Class DMUC_FOPhong2_frm
         Me.Controls.Add(Me.cmdOk)
         Me.Controls.Add(Me.cmdNone)
         Me.Controls.Add(Me.cmdPrint)
+        Me.Controls.Add(Me.cmdHelp)
         Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
@@ -465,6 +467,7 @@ Partial Class DMUC_FOPhong2_frm
     Public WithEvents cmdOk As System.Windows.Forms.Button
     Public WithEvents cmdNone As System.Windows.Forms.Button
     Public WithEvents cmdPrint As System.Windows.Forms.Button
+    Public WithEvents cmdHelp As System.Windows.Forms.Button
     Friend WithEvents lblID As System.Windows.Forms.Label
     Public WithEvents txtID As System.Windows.Forms.TextBox
     Friend WithEvents lblHotelId As System.Windows.Forms.Label

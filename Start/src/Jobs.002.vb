@@ -38,12 +38,29 @@ Partial Public Module Jobs
         Next
     End Sub
 
-    <Job("J002.3", "Connecting rooms: J002.3 enters connecting-room records one after another in DMUC_FOPhong2_frm (input mode, each saved on OK; Done closes)")> _
+    <Job("J002.3", "Connecting rooms: J002.3 [<ID>] enters connecting-room records one after another in DMUC_FOPhong2_frm (input mode, each saved on OK; Done closes); with the ID of a saved record edits that one in the same dialog and saves it; then lists the saved records")> _
     Public Sub J002_3(ByVal args() As String)
         Dim mCol As New BLFOPhong05.DMUC_FOPhong2_Coll
         mCol.DBWork = DBWork
         mCol.Title = "Connecting Rooms"
-        Console.WriteLine("OK: " & mCol.InputData(mCol.Title, True))
+        If args.Length = 0 Then
+            Console.WriteLine("OK: " & mCol.InputData(mCol.Title, True))
+        Else
+            mCol.LoadAll()
+            Dim mObj As BLFOPhong05.DMUC_FOPhong2_Cls = mCol.Cast(Of BLFOPhong05.DMUC_FOPhong2_Cls)().FirstOrDefault(Function(x) x.ID.ToString() = args(0))
+            If mObj Is Nothing Then
+                Console.WriteLine("No connecting-room record " & args(0))
+                Return
+            End If
+            If mCol.Show(mObj, mCol.Title) Then Console.WriteLine("Saved: " & mObj.Save())
+        End If
+        mCol = New BLFOPhong05.DMUC_FOPhong2_Coll
+        mCol.DBWork = DBWork
+        mCol.LoadAll()
+        For Each mObj As BLFOPhong05.DMUC_FOPhong2_Cls In mCol
+            Console.WriteLine(String.Join(" | ", New String() {mObj.ID.ToString(), mObj.ConnectRType, mObj.ConnectRTypeName, mObj.ConnectRoomNo,
+                mObj.RT1, mObj.RN1, mObj.RT2, mObj.RN2, mObj.RT3, mObj.RN3, mObj.RT4, mObj.RN4, mObj.RT5, mObj.RN5, mObj.RT6, mObj.RN6}))
+        Next
     End Sub
 
     <Job("J002.4", "Rooms: J002.4 [<room number> <trangthai|sachban|tinhtrang> <value>] sets the room's guest state (1 has a guest), clean/dirty (1 dirty) or condition (3 out of order), then lists the real rooms (BFOPhong, BFOColPhongMini)")> _
