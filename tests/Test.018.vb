@@ -16,13 +16,26 @@ Public Class Test_018
     End Sub
 
     <Test()> _
-    Public Sub J018_2_SuaDongGiuNgayTao()
+    Public Sub J018_2_SuaDongGiuNgayTaoBoQuaInDongDaLuu()
         Chay("INSERT INTO DMUC_CHHangHoaDichVu (Ma, Ten) VALUES (@p0, @p1)", "M19", "Bún chả")
         Chay("INSERT INTO DMUC_CHHangHoaDichVu (Ma, Ten) VALUES (@p0, @p1)", "L19", "Bún")
         Chay("INSERT INTO DMUC_CHDinhMucSanPham (Parent, HangHoa, SoLuong, NguoiDung2, TGTN2) SELECT m.ID, l.ID, 1, 1, @p2 FROM DMUC_CHHangHoaDichVu m, DMUC_CHHangHoaDichVu l WHERE m.Ma = @p0 AND l.Ma = @p1", "M19", "L19", New Date(2020, 1, 2))
-        Khi("frmDinhMucSanPham", Sub(f) Go(f, "txtSoLuong", "3", "cmdOk"))
+        Chay("INSERT INTO DMUC_CHHangHoaDichVu (Ma, Ten) VALUES (@p0, @p1)", "L20", "Chả")
+        Dim aChong As New List(Of String)
+        Khi("frmDinhMucSanPham", Sub(f)
+                                     aChong.AddRange(UI.Overlapping(f))
+                                     Go(f, "txtSoLuong", "3", "cmdOk")
+                                 End Sub)
         StringAssert.Contains("L19" & vbTab & "Bún" & vbTab & "3", Ra(Sub() Start.Jobs.J018_2(New String() {"M19"})))
         Assert.AreEqual(New Date(2020, 1, 2), Chay("SELECT d.TGTN2 FROM DMUC_CHDinhMucSanPham d JOIN DMUC_CHHangHoaDichVu m ON m.ID = d.Parent WHERE m.Ma = @p0", "M19"))
+        ' Another ingredient picked, then Cancel: the stored line is printed.
+        Khi("frmDinhMucSanPham", Sub(f)
+                                     Dim cb As ComboBox = O(f, "cboHangHoa")
+                                     cb.SelectedItem = cb.Items.Cast(Of Object)().First(Function(x) x.Ma = "L20")
+                                     Go(f, "cmdCancel")
+                                 End Sub)
+        StringAssert.Contains("L19" & vbTab & "Bún" & vbTab & "3", Ra(Sub() Start.Jobs.J018_2(New String() {"M19"})))
+        Assert.IsEmpty(aChong)
     End Sub
 
 End Class

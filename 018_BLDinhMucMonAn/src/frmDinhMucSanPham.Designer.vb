@@ -83,7 +83,7 @@ Partial Class frmDinhMucSanPham
         'cmdCancel
         '
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.cmdCancel.Location = New System.Drawing.Point(452, 147)
+        Me.cmdCancel.Location = New System.Drawing.Point(375, 356)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(80, 25)
         Me.cmdCancel.TabIndex = 5
@@ -91,7 +91,7 @@ Partial Class frmDinhMucSanPham
         '
         'cmdOk
         '
-        Me.cmdOk.Location = New System.Drawing.Point(373, 147)
+        Me.cmdOk.Location = New System.Drawing.Point(290, 356)
         Me.cmdOk.Name = "cmdOk"
         Me.cmdOk.Size = New System.Drawing.Size(80, 25)
         Me.cmdOk.TabIndex = 4
@@ -99,7 +99,7 @@ Partial Class frmDinhMucSanPham
         '
         'cmdNone
         '
-        Me.cmdNone.Location = New System.Drawing.Point(510, 147)
+        Me.cmdNone.Location = New System.Drawing.Point(460, 356)
         Me.cmdNone.Name = "cmdNone"
         Me.cmdNone.Size = New System.Drawing.Size(80, 25)
         Me.cmdNone.TabIndex = 15
@@ -107,7 +107,7 @@ Partial Class frmDinhMucSanPham
         '
         'cmdPrint
         '
-        Me.cmdPrint.Location = New System.Drawing.Point(100, 147)
+        Me.cmdPrint.Location = New System.Drawing.Point(100, 356)
         Me.cmdPrint.Name = "cmdPrint"
         Me.cmdPrint.Size = New System.Drawing.Size(80, 25)
         Me.cmdPrint.TabIndex = 16
@@ -116,7 +116,7 @@ Partial Class frmDinhMucSanPham
         'lblHangHoa
         '
         Me.lblHangHoa.AutoSize = True
-        Me.lblHangHoa.Location = New System.Drawing.Point(37, 42)
+        Me.lblHangHoa.Location = New System.Drawing.Point(37, 14)
         Me.lblHangHoa.Name = "lblHangHoa"
         Me.lblHangHoa.Size = New System.Drawing.Size(42, 19)
         Me.lblHangHoa.TabIndex = 3
@@ -125,7 +125,7 @@ Partial Class frmDinhMucSanPham
         'cboHangHoa
         '
         Me.cboHangHoa.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboHangHoa.Location = New System.Drawing.Point(147, 40)
+        Me.cboHangHoa.Location = New System.Drawing.Point(147, 12)
         Me.cboHangHoa.Name = "cboHangHoa"
         Me.cboHangHoa.Size = New System.Drawing.Size(116, 24)
         Me.cboHangHoa.TabIndex = 2
@@ -152,7 +152,7 @@ Partial Class frmDinhMucSanPham
         'lblDonGia
         '
         Me.lblDonGia.AutoSize = True
-        Me.lblDonGia.Location = New System.Drawing.Point(37, 42)
+        Me.lblDonGia.Location = New System.Drawing.Point(37, 70)
         Me.lblDonGia.Name = "lblDonGia"
         Me.lblDonGia.Size = New System.Drawing.Size(52, 19)
         Me.lblDonGia.TabIndex = 5
@@ -160,7 +160,7 @@ Partial Class frmDinhMucSanPham
         '
         'txtDonGia
         '
-        Me.txtDonGia.Location = New System.Drawing.Point(147, 40)
+        Me.txtDonGia.Location = New System.Drawing.Point(147, 68)
         Me.txtDonGia.MaxLength = 30
         Me.txtDonGia.Name = "txtDonGia"
         Me.txtDonGia.Size = New System.Drawing.Size(116, 23)
@@ -171,7 +171,7 @@ Partial Class frmDinhMucSanPham
         'lblThanhTien
         '
         Me.lblThanhTien.AutoSize = True
-        Me.lblThanhTien.Location = New System.Drawing.Point(37, 42)
+        Me.lblThanhTien.Location = New System.Drawing.Point(37, 98)
         Me.lblThanhTien.Name = "lblThanhTien"
         Me.lblThanhTien.Size = New System.Drawing.Size(71, 19)
         Me.lblThanhTien.TabIndex = 6
@@ -179,7 +179,7 @@ Partial Class frmDinhMucSanPham
         '
         'txtThanhTien
         '
-        Me.txtThanhTien.Location = New System.Drawing.Point(147, 40)
+        Me.txtThanhTien.Location = New System.Drawing.Point(147, 96)
         Me.txtThanhTien.MaxLength = 30
         Me.txtThanhTien.Name = "txtThanhTien"
         Me.txtThanhTien.Size = New System.Drawing.Size(116, 23)
@@ -190,7 +190,7 @@ Partial Class frmDinhMucSanPham
         'lblStatus
         '
         Me.lblStatus.AutoSize = True
-        Me.lblStatus.Location = New System.Drawing.Point(37, 42)
+        Me.lblStatus.Location = New System.Drawing.Point(37, 126)
         Me.lblStatus.Name = "lblStatus"
         Me.lblStatus.Size = New System.Drawing.Size(44, 19)
         Me.lblStatus.TabIndex = 7
@@ -198,7 +198,7 @@ Partial Class frmDinhMucSanPham
         '
         'txtStatus
         '
-        Me.txtStatus.Location = New System.Drawing.Point(147, 40)
+        Me.txtStatus.Location = New System.Drawing.Point(147, 124)
         Me.txtStatus.MaxLength = 30
         Me.txtStatus.Name = "txtStatus"
         Me.txtStatus.Size = New System.Drawing.Size(116, 23)
@@ -209,7 +209,7 @@ Partial Class frmDinhMucSanPham
         'lblFlagType
         '
         Me.lblFlagType.AutoSize = True
-        Me.lblFlagType.Location = New System.Drawing.Point(37, 42)
+        Me.lblFlagType.Location = New System.Drawing.Point(37, 154)
         Me.lblFlagType.Name = "lblFlagType"
         Me.lblFlagType.Size = New System.Drawing.Size(62, 19)
         Me.lblFlagType.TabIndex = 8
@@ -217,7 +217,7 @@ Partial Class frmDinhMucSanPham
         '
         'txtFlagType
         '
-        Me.txtFlagType.Location = New System.Drawing.Point(147, 40)
+        Me.txtFlagType.Location = New System.Drawing.Point(147, 152)
         Me.txtFlagType.MaxLength = 30
         Me.txtFlagType.Name = "txtFlagType"
         Me.txtFlagType.Size = New System.Drawing.Size(116, 23)
@@ -228,7 +228,7 @@ Partial Class frmDinhMucSanPham
         'lblNguoiDung
         '
         Me.lblNguoiDung.AutoSize = True
-        Me.lblNguoiDung.Location = New System.Drawing.Point(37, 42)
+        Me.lblNguoiDung.Location = New System.Drawing.Point(37, 182)
         Me.lblNguoiDung.Name = "lblNguoiDung"
         Me.lblNguoiDung.Size = New System.Drawing.Size(74, 19)
         Me.lblNguoiDung.TabIndex = 9
@@ -237,7 +237,7 @@ Partial Class frmDinhMucSanPham
         'cboNguoiDung
         '
         Me.cboNguoiDung.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboNguoiDung.Location = New System.Drawing.Point(147, 40)
+        Me.cboNguoiDung.Location = New System.Drawing.Point(147, 180)
         Me.cboNguoiDung.Name = "cboNguoiDung"
         Me.cboNguoiDung.Size = New System.Drawing.Size(116, 24)
         Me.cboNguoiDung.TabIndex = 8
@@ -245,7 +245,7 @@ Partial Class frmDinhMucSanPham
         'lblTGTN
         '
         Me.lblTGTN.AutoSize = True
-        Me.lblTGTN.Location = New System.Drawing.Point(37, 42)
+        Me.lblTGTN.Location = New System.Drawing.Point(37, 210)
         Me.lblTGTN.Name = "lblTGTN"
         Me.lblTGTN.Size = New System.Drawing.Size(42, 19)
         Me.lblTGTN.TabIndex = 10
@@ -253,7 +253,7 @@ Partial Class frmDinhMucSanPham
         '
         'txtTGTN
         '
-        Me.txtTGTN.Location = New System.Drawing.Point(147, 40)
+        Me.txtTGTN.Location = New System.Drawing.Point(147, 208)
         Me.txtTGTN.MaxLength = 15
         Me.txtTGTN.Name = "txtTGTN"
         Me.txtTGTN.Size = New System.Drawing.Size(116, 23)
@@ -263,7 +263,7 @@ Partial Class frmDinhMucSanPham
         'lblNguoiDung2
         '
         Me.lblNguoiDung2.AutoSize = True
-        Me.lblNguoiDung2.Location = New System.Drawing.Point(37, 42)
+        Me.lblNguoiDung2.Location = New System.Drawing.Point(37, 238)
         Me.lblNguoiDung2.Name = "lblNguoiDung2"
         Me.lblNguoiDung2.Size = New System.Drawing.Size(81, 19)
         Me.lblNguoiDung2.TabIndex = 11
@@ -272,7 +272,7 @@ Partial Class frmDinhMucSanPham
         'cboNguoiDung2
         '
         Me.cboNguoiDung2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboNguoiDung2.Location = New System.Drawing.Point(147, 40)
+        Me.cboNguoiDung2.Location = New System.Drawing.Point(147, 236)
         Me.cboNguoiDung2.Name = "cboNguoiDung2"
         Me.cboNguoiDung2.Size = New System.Drawing.Size(116, 24)
         Me.cboNguoiDung2.TabIndex = 10
@@ -280,7 +280,7 @@ Partial Class frmDinhMucSanPham
         'lblTGTN2
         '
         Me.lblTGTN2.AutoSize = True
-        Me.lblTGTN2.Location = New System.Drawing.Point(37, 42)
+        Me.lblTGTN2.Location = New System.Drawing.Point(37, 266)
         Me.lblTGTN2.Name = "lblTGTN2"
         Me.lblTGTN2.Size = New System.Drawing.Size(50, 19)
         Me.lblTGTN2.TabIndex = 12
@@ -288,7 +288,7 @@ Partial Class frmDinhMucSanPham
         '
         'txtTGTN2
         '
-        Me.txtTGTN2.Location = New System.Drawing.Point(147, 40)
+        Me.txtTGTN2.Location = New System.Drawing.Point(147, 264)
         Me.txtTGTN2.MaxLength = 15
         Me.txtTGTN2.Name = "txtTGTN2"
         Me.txtTGTN2.Size = New System.Drawing.Size(116, 23)
@@ -298,7 +298,7 @@ Partial Class frmDinhMucSanPham
         'lblCapDo
         '
         Me.lblCapDo.AutoSize = True
-        Me.lblCapDo.Location = New System.Drawing.Point(37, 42)
+        Me.lblCapDo.Location = New System.Drawing.Point(37, 294)
         Me.lblCapDo.Name = "lblCapDo"
         Me.lblCapDo.Size = New System.Drawing.Size(48, 19)
         Me.lblCapDo.TabIndex = 13
@@ -306,7 +306,7 @@ Partial Class frmDinhMucSanPham
         '
         'txtCapDo
         '
-        Me.txtCapDo.Location = New System.Drawing.Point(147, 40)
+        Me.txtCapDo.Location = New System.Drawing.Point(147, 292)
         Me.txtCapDo.MaxLength = 30
         Me.txtCapDo.Name = "txtCapDo"
         Me.txtCapDo.Size = New System.Drawing.Size(116, 23)
@@ -317,7 +317,7 @@ Partial Class frmDinhMucSanPham
         'lblGhiChu
         '
         Me.lblGhiChu.AutoSize = True
-        Me.lblGhiChu.Location = New System.Drawing.Point(37, 42)
+        Me.lblGhiChu.Location = New System.Drawing.Point(37, 322)
         Me.lblGhiChu.Name = "lblGhiChu"
         Me.lblGhiChu.Size = New System.Drawing.Size(52, 19)
         Me.lblGhiChu.TabIndex = 14
@@ -325,7 +325,7 @@ Partial Class frmDinhMucSanPham
         '
         'txtGhiChu
         '
-        Me.txtGhiChu.Location = New System.Drawing.Point(147, 40)
+        Me.txtGhiChu.Location = New System.Drawing.Point(147, 320)
         Me.txtGhiChu.MaxLength = 50
         Me.txtGhiChu.Multiline = True
         Me.txtGhiChu.Name = "txtGhiChu"
@@ -338,7 +338,7 @@ Partial Class frmDinhMucSanPham
         Me.AcceptButton = Me.cmdOk
         Me.AutoScaleBaseSize = New System.Drawing.Size(6, 16)
         Me.CancelButton = Me.cmdCancel
-        Me.ClientSize = New System.Drawing.Size(557, 194)
+        Me.ClientSize = New System.Drawing.Size(557, 393)
         Me.Controls.Add(Me.cboHangHoa)
         Me.Controls.Add(Me.lblHangHoa)
         Me.Controls.Add(Me.txtSoLuong)

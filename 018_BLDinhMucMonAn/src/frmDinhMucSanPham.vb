@@ -227,7 +227,7 @@ RaiseError:
             cmdNone.Enabled = False
             cmdNone.Visible = False
             ' With cmdNone hidden, the buttons shift right into the freed slot. OK moves from x
-            ' 373 to 452 and Cancel from 452 to 510.
+            ' 290 to 375 and Cancel from 375 to 460.
             cmdOk.Location = cmdCancel.Location
             cmdCancel.Location = cmdNone.Location
         End If

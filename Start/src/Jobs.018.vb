@@ -13,9 +13,7 @@ Partial Public Module Jobs
         colNhom.DBWork = DBWork
         colNhom.LoadAll()
         col.InputData(monAn, colHangHoa, UserLogin, colNhom, col.Title & ": " & monAn.Ten)
-        col.RemoveAll()
-        col.LoadByParent(monAn.ID)
-        J018_In(col)
+        J018_In(col, monAn)
     End Sub
 
     <Job("J018.2", "Recipe line edit: J018.2 <dish code> [ingredient code], edit form frmDinhMucSanPham on the dish's (first) line; prints the dish's lines")> _
@@ -42,7 +40,8 @@ Partial Public Module Jobs
         colHangHoa.ShowToComboBox(frm.cboHangHoa)
         dong.ShowObject(frm)
         If frm.ShowDialog() = DialogResult.OK Then Console.WriteLine("Saved: " & dong.Save())
-        J018_In(col)
+        frm.Dispose()
+        J018_In(col, monAn)
     End Sub
 
     ''' <summary>
@@ -60,7 +59,12 @@ Partial Public Module Jobs
         If J018_MonAn Is Nothing Then Console.WriteLine("J018.x <dish code>: no such dish in " & BLDinhMucMonAn.BLDinhMucSanPham.TABLE_HANGHOA)
     End Function
 
-    Private Sub J018_In(ByVal col As BLDinhMucMonAn.BLColDinhMucSanPham)
+    ''' <summary>
+    ''' Prints the dish's lines as stored: col is emptied and loaded again first.
+    ''' </summary>
+    Private Sub J018_In(ByVal col As BLDinhMucMonAn.BLColDinhMucSanPham, ByVal monAn As BLKVatTu60.BLVatTu1)
+        col.RemoveAll()
+        col.LoadByParent(monAn.ID)
         For Each o As BLDinhMucMonAn.BLDinhMucSanPham In col
             Console.WriteLine("{0}" & vbTab & "{1}" & vbTab & "{2}" & vbTab & "{3}" & vbTab & "{4}" & vbTab & "{5}", o.HangHoa.Ma, o.HangHoa.Ten, o.SoLuong, o.DonGia, o.ThanhTien, o.GhiChu)
         Next
