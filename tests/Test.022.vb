@@ -106,14 +106,25 @@ Public Class Test_022
     End Sub
 
     <Test()> _
-    Public Sub J022_2_AdultSharerSavedUnderTheStayWithItsOwnGuest()
+    Public Sub J022_2_SharersCopyMoveAndCombineSavedFromTheStay()
         Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Bui", #11/1/2026#, #11/3/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn)
         Dim out As String = Run(AddressOf Start.Jobs.J022_2, s.ID.ToString)
         Dim nSharer As Integer = Scalar("SELECT MAX(ID) FROM DATA_FOTransactRooms WHERE ParentMe = " & s.ID)
+        ' The adult sharer reports the guest it stored, a new one, and the stay keeps its own.
+        Dim nGuest As Integer = Scalar("SELECT Guest FROM DATA_FOTransactRooms WHERE ID = " & nSharer)
+        StringAssert.Contains("Saved: ID " & nSharer & ", guest ID " & nGuest & ", room , rate 0, sharer of " & s.ID, out)
         StringAssert.Contains(nSharer & ": adults 1, rate 0, 2026/11/01 - 2026/11/03", out)
+        Assert.AreNotEqual(s.Guest.ID, nGuest)
         Assert.AreEqual(s.GUID, Scalar("SELECT ParentMeGUID FROM DATA_FOTransactRooms WHERE ID = " & nSharer))
-        Assert.AreNotEqual(s.Guest.ID, Scalar("SELECT Guest FROM DATA_FOTransactRooms WHERE ID = " & nSharer))
-        Assert.AreEqual(s.Guest.ID, Scalar("SELECT Guest FROM DATA_FOTransactRooms WHERE ID = " & s.ID))
+        StringAssert.IsMatch("Saved: ID \d+, guest ID \d+, room , rate 0, sharer of " & s.ID, Run(AddressOf Start.Jobs.J022_2, s.ID.ToString, "shared"))
+        StringAssert.IsMatch("Saved: ID \d+, guest ID " & s.Guest.ID & ", room , rate 80, sharer of 0", Run(AddressOf Start.Jobs.J022_2, s.ID.ToString, "copy"))
+        Dim nRoom As Integer = Scalar("INSERT INTO DMUC_FOPhong (So, Floor) VALUES (N'M202', N'2'); SELECT SCOPE_IDENTITY()")
+        StringAssert.IsMatch("Saved: ID \d+, guest ID \d+, room M202, rate 80, sharer of 0", Run(AddressOf Start.Jobs.J022_2, s.ID.ToString, "move", nRoom.ToString))
+        Dim o As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Cao", #11/2/2026#, #11/3/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn)
+        StringAssert.Contains(o.ID & ": adults 0, rate 0, 2026/11/02 - 2026/11/03", Run(AddressOf Start.Jobs.J022_2, s.ID.ToString, "combine", o.ID.ToString))
+        ' A stay that does not exist gets no sharer.
+        StringAssert.Contains("No stay 987654", Run(AddressOf Start.Jobs.J022_2, "987654"))
+        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOTransactRooms WHERE ParentMe = 987654"))
     End Sub
 
     <Test()> _

@@ -440,9 +440,10 @@ Partial Public Class BFOInHouseRoom
             objNewDeposit.ParentMeGUID = sParentGUID
             objNewDeposit.HotelID = mvarHotelID
             objNewDeposit.HotelGUID = mvarHotelGUID
-            ' mvarGuest.ID is put back only when Save returns True.
+            ' The copy keeps the guest object it saved; this stay takes its own guest back only when Save returns True.
             If objNewDeposit.Save Then
-                mvarGuest.ID = mshiddGuestID
+                mvarGuest = New BFOGuest With {.DBWork = DBWork, .ID = mshiddGuestID}
+                mvarGuest.Load()
                 Return objNewDeposit
             End If
         Catch ex As Exception

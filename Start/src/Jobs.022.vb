@@ -22,22 +22,48 @@ Partial Public Module Jobs
         Console.WriteLine("Deleted: {0}", back.Delete())
     End Sub
 
-    <Job("J022.2", "Stay sharers: J022.2 <stay ID>: add an adult sharer to the stay, list the stay's sharers")> _
+    <Job("J022.2", "Stay copies, moves, sharers: J022.2 <stay ID> [copy | shared | move <room ID> | combine <stay ID to join>]: add an adult sharer (no word), copy the stay, add a sharer of its data, move it to a room, or make another stay a sharer of its room; print what was saved and the stay's sharers")> _
     Public Sub J022_2(ByVal args() As String)
-        Dim stay As New BFOInHouseRoom05.BFOInHouseRoom
-        stay.DBWork = DBWork
-        stay.ID = CInt(args(0))
-        stay.Load()
-        stay.NguoiDung = UserLogin
-        Dim sharer As BFOInHouseRoom05.BFOInHouseRoom = stay.CloneSharedAdult(stay.ID, stay.GUID)
-        Console.WriteLine("Sharer: ID {0}, guest ID {1}", sharer.ID, sharer.Guest.ID)
+        Dim stay As BFOInHouseRoom05.BFOInHouseRoom = J022_Stay(CInt(args(0)))
+        If stay Is Nothing Then Return
+        Dim saved As BFOInHouseRoom05.BFOInHouseRoom
+        Select Case If(args.Length > 1, args(1).ToLower(), "")
+            Case "copy" : saved = stay.Copy(False, True)
+            Case "shared" : saved = stay.CloneShared(stay.ID)
+            Case "move"
+                Dim room As New BLFOPhong05.BFOPhong
+                room.DBWork = DBWork
+                room.ID = CInt(args(2))
+                room.Load()
+                saved = stay.CloneMove(room.Loai, room, UserLogin, stay.CompanyAgentObj)
+                saved.Save()
+            Case "combine"
+                saved = J022_Stay(CInt(args(2)))
+                If saved Is Nothing Then Return
+                stay.Combine(saved)
+                saved.Save()
+            Case Else : saved = stay.CloneSharedAdult(stay.ID, stay.GUID)
+        End Select
+        Console.WriteLine("Saved: ID {0}, guest ID {1}, room {2}, rate {3}, sharer of {4}", saved.ID, saved.Guest.ID, saved.Room.So, saved.Rate, saved.ParentMe)
         Dim col As New BFOInHouseRoom05.BFOColInHouseRooms
         col.DBWork = DBWork
-        col.LoadByParentMe(stay.ID)
+        col.LoadByParentMe(CInt(args(0)))
         For Each s As BFOInHouseRoom05.BFOInHouseRoom In col
             Console.WriteLine("{0}: adults {1}, rate {2}, {3:yyyy/MM/dd} - {4:yyyy/MM/dd}", s.ID, s.Audults, s.Rate, s.ArrivalDate, s.DepartureDate)
         Next
     End Sub
+
+    ''' <summary>The stay of nID with the user of the run, or Nothing (and says so) when no stay has that ID.</summary>
+    Private Function J022_Stay(ByVal nID As Integer) As BFOInHouseRoom05.BFOInHouseRoom
+        Dim stay As New BFOInHouseRoom05.BFOInHouseRoom
+        stay.DBWork = DBWork
+        stay.ID = nID
+        stay.Load()
+        stay.NguoiDung = UserLogin
+        If stay.GUID <> Guid.Empty Then Return stay
+        Console.WriteLine("No stay {0}", nID)
+        Return Nothing
+    End Function
 
     <Job("J022.3", "Nightly rate lines: J022.3 <arrival yyyy/MM/dd> <departure yyyy/MM/dd> <rate>: a new stay gets one line a night, synced on save, read back")> _
     Public Sub J022_3(ByVal args() As String)
