@@ -966,7 +966,11 @@ CREATE PROCEDURE [dbo].[DATA_FOReservation_Update] @mvarID int, @mvarParent int,
     UPDATE [dbo].[DATA_FOReservation] SET [Parent] = @mvarParent, [ReservationDate] = @mvarReservationDate, [GroupsMaster] = @mvarGroupsMaster, [ReservCode] = @mvarReservCode, [Guest] = @mvarGuest, [ArrivalDate] = @mvarArrivalDate, [DepartureDate] = @mvarDepartureDate, [Nighs] = @mvarNighs, [Audults] = @mvarAudults, [Childs] = @mvarChilds, [Market] = @mvarMarket, [ReservationType] = @mvarReservationType, [ResevationSource] = @mvarResevationSource, [BookedBy] = @mvarBookedBy, [Discounts] = @mvarDiscounts, [DiscountReason] = @mvarDiscountReason, [DiscountAuthorrity] = @mvarDiscountAuthorrity, [ApproximateCode] = @mvarApproximateCode, [Amounts] = @mvarAmounts, [PaymentMethod] = @mvarPaymentMethod, [CCNo] = @mvarCCNo, [CCExpDate] = @mvarCCExpDate, [CCMadeBy] = @mvarCCMadeBy, [Packages] = @mvarPackages, [Special] = @mvarSpecial, [Conf] = @mvarConf, [Comments] = @mvarComments, [Status] = @mvarStatus, [FlagType] = @mvarFlagType, [NguoiDung] = @mvarNguoiDung, [CapDo] = @mvarCapDo, [TGTN] = @mvarTGTN, [Confirmed] = @mvarConfirmed, [Flight] = @mvarFlight, [ArrivalTime] = CASE WHEN @mvarArrivalTime = N'' THEN CAST('1900-01-01' AS datetime) ELSE CAST(@mvarArrivalTime AS datetime) END, [DepartureTime] = CASE WHEN @mvarDepartureTime = N'' THEN CAST('1900-01-01' AS datetime) ELSE CAST(@mvarDepartureTime AS datetime) END, [StatusRecord] = @mvarStatusRecord, [BookByPhone] = @mvarBookByPhone, [BookByFax] = @mvarBookByFax, [BookByEmail] = @mvarBookByEmail, [GUID] = @mvarGUID, [HotelID] = @mvarHotelID, [HotelGUID] = @mvarHotelGUID, [ConfirmNum] = @mvarConfirmNum, [GroupName] = @mvarGroupName WHERE ID = @mvarID
 GO
 CREATE PROCEDURE [dbo].[DATA_FOReservation_Delete] @mvarID int AS
+BEGIN
+    DELETE FROM [dbo].[DATA_FOTransactRoomsRateDetails] WHERE Parent IN (SELECT ID FROM [dbo].[DATA_FOTransactRooms] WHERE Parent = @mvarID)
+    DELETE FROM [dbo].[DATA_FOTransactRooms] WHERE Parent = @mvarID
     DELETE FROM [dbo].[DATA_FOReservation] WHERE ID = @mvarID
+END
 GO
 CREATE PROCEDURE [dbo].[DATA_FOReservation_Delete_ByParent] @mvarParent int AS
     DELETE FROM [dbo].[DATA_FOReservation] WHERE Parent = @mvarParent

@@ -7,14 +7,18 @@ Public Class Test_022_2
     Inherits Test_022_Stand
 
     <Test()> _
-    Public Sub J022_9_ReservationSavedWithItsStayLoadedBackAndDeleted()
+    Public Sub J022_9_ReservationSavedWithItsStayAndRatesThenDeletedWithThem()
         Dim out As String = Run(AddressOf Start.Jobs.J022_9, "GRP709", "2026/07/09", "2026/07/11", "90")
         StringAssert.Contains("Saved: True", out)
+        Dim nRes As Integer = CInt(Text.RegularExpressions.Regex.Match(out, "\(ID (\d+)\)").Groups(1).Value)
+        Dim nStay As Integer = CInt(Text.RegularExpressions.Regex.Match(out, "Rate lines of stay (\d+): 2").Groups(1).Value)
+        StringAssert.Contains("Rooms 1, guests 0, room revenue 180, fixed charges 0, total 180, master " & nStay, out)
         StringAssert.Contains("Code in use: 1", out)
-        Dim nRes As Integer = Scalar("SELECT MAX(Parent) FROM DATA_FOTransactRooms WHERE Rate = 90 AND ArrivalDate = '2026-07-09'")
         StringAssert.Contains("Code of " & nRes & ": GRP709", out)
         StringAssert.Contains("Deleted: True", out)
         Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOReservation WHERE ReservCode = N'GRP709'"))
+        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOTransactRooms WHERE Parent = " & nRes))
+        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOTransactRoomsRateDetails WHERE Parent = " & nStay))
     End Sub
 
     <Test()> _
@@ -34,6 +38,9 @@ Public Class Test_022_2
         StringAssert.Contains("Booked: True", out)
         StringAssert.Contains("Rooms 1, guests 2, room revenue 200, fixed charges 14, total 214", out)
         Assert.AreEqual(2, Scalar("SELECT COUNT(*) FROM DATA_FOGuest WHERE GuestName LIKE N'BE711 %'"))
+        ' A room without guests is refused with the engine's message, and nothing is booked.
+        StringAssert.StartsWith("Not booked: Lỗi khi thực thi CreateNewBooking_Advanced", Run(AddressOf Start.Jobs.J022_11, "BE712", "2026/07/11", "2026/07/13", "100", "0", "7"))
+        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOReservation WHERE ReservCode = N'BE712'"))
     End Sub
 
     <Test()> _

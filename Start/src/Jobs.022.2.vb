@@ -1,6 +1,6 @@
 Partial Public Module Jobs
 
-    <Job("J022.9", "Reservation: J022.9 <group code> <arrival yyyy/MM/dd> <departure yyyy/MM/dd> <rate>: save a group reservation with one stay, read its code back by ID, delete it")> _
+    <Job("J022.9", "Reservation: J022.9 <group code> <arrival yyyy/MM/dd> <departure yyyy/MM/dd> <rate>: save a group reservation with one stay and its nightly rates, print its rate lines and group summary, read its code back by ID, delete it with its stays")> _
     Public Sub J022_9(ByVal args() As String)
         Dim res As New BFOInHouseRoom05.BFOReservation
         res.DBWork = DBWork
@@ -12,12 +12,21 @@ Partial Public Module Jobs
         stay.ArrivalDate = res.ArrivalDate
         stay.DepartureDate = res.DepartureDate
         stay.Rate = CDbl(args(3))
+        stay.Nights = (stay.DepartureDate - stay.ArrivalDate).Days
+        stay.GenerateRateDetailsPreview()
+        res.ConnectStringPRIRELORServer = ConnectionString
         res.ListInHouseRooms.Add(stay)
-        ' Under Mono the reservation's scope and the stay's nested scope only agree inside an outer one.
+        ' Under Mono a completed TransactionScope(TransactionScopeAsyncFlowOption.Enabled), as the reservation's
+        ' Save opens, throws "Commit has already been called" on Dispose; inside this plain scope it only joins.
         Using scope As New Transactions.TransactionScope()
             Console.WriteLine("Saved: {0} (ID {1})", res.Save(), res.ID)
             scope.Complete()
         End Using
+        Dim lines As New BFOInHouseRoom05.DATA_FOTransactRoomsRateDetails_Col
+        lines.DBWork = DBWork
+        lines.LoadByParent(stay.ID)
+        Console.WriteLine("Rate lines of stay {0}: {1}", stay.ID, lines.Count)
+        J022_10(New String() {res.ID.ToString})
         Console.WriteLine("Code in use: {0}", BFOInHouseRoom05.BFOReservation.CheckExistGroupCode(DBWork, args(0)))
         Console.WriteLine("Code of {0}: {1}", res.ID, BFOInHouseRoom05.BFOReservation.GetGroupCodeByID(DBWork, res.ID))
         Console.WriteLine("Deleted: {0}", res.Delete())
@@ -46,7 +55,13 @@ Partial Public Module Jobs
         Loop
         grp.FixCharges.Add(fix)
         Dim nID As Integer = 0
-        Console.WriteLine("Booked: {0}", BFOInHouseRoom05.BookingEngine.CreateNewBooking_Advanced(ConnectionString, Guid.NewGuid, 1, UserLogin.ID, nID, dArr, dDep, New List(Of BFOInHouseRoom05.BookingRoomGroup) From {grp}, reservationCode:=args(0)))
+        Try
+            Console.WriteLine("Booked: {0}", BFOInHouseRoom05.BookingEngine.CreateNewBooking_Advanced(ConnectionString, Guid.NewGuid, 1, UserLogin.ID, nID, dArr, dDep, New List(Of BFOInHouseRoom05.BookingRoomGroup) From {grp}, reservationCode:=args(0)))
+        Catch ex As ApplicationException
+            ' The engine reports every failure, with its own message, as an ApplicationException.
+            Console.WriteLine("Not booked: {0}", ex.Message)
+            Return
+        End Try
         J022_10(New String() {nID.ToString})
     End Sub
 
