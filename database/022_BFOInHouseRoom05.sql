@@ -1323,6 +1323,108 @@ GO
 CREATE PROCEDURE [dbo].[DATA_FOOccupied_Delete] @mvarID int AS
     DELETE FROM [dbo].[DATA_FOOccupied] WHERE ID = @mvarID
 GO
+-- J022.14 Banquet events (BFOEvents/BFOColEvents, 48 columns in the order the readers read them): the event is saved
+-- through _Insert/_Update and listed by its day; the day's range runs from @mvarNgayDau to the end of @mvarNgayCuoi.
+CREATE TABLE [dbo].[DATA_FOEvents] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [Parent] int NOT NULL DEFAULT 0, [NgayThang] datetime NOT NULL DEFAULT '1900-01-01', [DonVi] nvarchar(255) NOT NULL DEFAULT N'',
+    [NumberRef] nvarchar(255) NOT NULL DEFAULT N'', [Title] nvarchar(255) NOT NULL DEFAULT N'',
+    [Summaze] nvarchar(255) NOT NULL DEFAULT N'', [DiaDiem] nvarchar(255) NOT NULL DEFAULT N'', [Revenue] float NOT NULL DEFAULT 0,
+    [Price] float NOT NULL DEFAULT 0, [Content] nvarchar(4000) NOT NULL DEFAULT N'', [FrontOffice] nvarchar(255) NOT NULL DEFAULT N'',
+    [Receptions] nvarchar(255) NOT NULL DEFAULT N'', [BellDoor] nvarchar(255) NOT NULL DEFAULT N'',
+    [Securitie] nvarchar(255) NOT NULL DEFAULT N'', [Restaurant] nvarchar(255) NOT NULL DEFAULT N'',
+    [HSKP] nvarchar(255) NOT NULL DEFAULT N'', [Administration] nvarchar(255) NOT NULL DEFAULT N'',
+    [IT] nvarchar(255) NOT NULL DEFAULT N'', [Enginering] nvarchar(255) NOT NULL DEFAULT N'', [Kitchen] nvarchar(255) NOT NULL DEFAULT N'',
+    [Store] nvarchar(255) NOT NULL DEFAULT N'', [GhiChu] nvarchar(255) NOT NULL DEFAULT N'', [NguoiDung] int NOT NULL DEFAULT 0,
+    [CapDo] int NOT NULL DEFAULT 0, [TGTN] datetime NOT NULL DEFAULT '1900-01-01', [NguoiDung2] int NOT NULL DEFAULT 0,
+    [TGTN2] datetime NOT NULL DEFAULT '1900-01-01', [Account] nvarchar(255) NOT NULL DEFAULT N'',
+    [Person] nvarchar(255) NOT NULL DEFAULT N'', [ContactPerson] nvarchar(255) NOT NULL DEFAULT N'',
+    [ContactTel] nvarchar(255) NOT NULL DEFAULT N'', [ContactMobile] nvarchar(255) NOT NULL DEFAULT N'',
+    [ContactFax] nvarchar(255) NOT NULL DEFAULT N'', [TinhChat] nvarchar(255) NOT NULL DEFAULT N'', [InHouse] int NOT NULL DEFAULT 0,
+    [Status] int NOT NULL DEFAULT 0, [FlagType] int NOT NULL DEFAULT 0, [RoomNo] nvarchar(255) NOT NULL DEFAULT N'',
+    [Pax] int NOT NULL DEFAULT 0, [Deposit] float NOT NULL DEFAULT 0, [BookingCode] nvarchar(255) NOT NULL DEFAULT N'',
+    [FOC] int NOT NULL DEFAULT 0, [GUID] uniqueidentifier NULL, [DiaDiemMa] nvarchar(255) NOT NULL DEFAULT N'',
+    [Source] int NOT NULL DEFAULT 0, [EventType] int NOT NULL DEFAULT 0, [EventMarket] int NOT NULL DEFAULT 0
+)
+GO
+CREATE PROCEDURE [dbo].[DATA_FOEvents_Load_ByNgayThang] @mvarNgayDau datetime, @mvarNgayCuoi datetime AS
+    SELECT ID, Parent, NgayThang, DonVi, NumberRef, Title, Summaze, DiaDiem, Revenue, Price, Content, FrontOffice, Receptions, BellDoor,
+        Securitie, Restaurant, HSKP, Administration, IT, Enginering, Kitchen, Store, GhiChu, NguoiDung, CapDo, TGTN, NguoiDung2, TGTN2, Account,
+        Person, ContactPerson, ContactTel, ContactMobile, ContactFax, TinhChat, InHouse, Status, FlagType, RoomNo, Pax, Deposit, BookingCode, FOC,
+        GUID, DiaDiemMa, Source, EventType, EventMarket
+    FROM [dbo].[DATA_FOEvents] WHERE NgayThang >= @mvarNgayDau AND NgayThang < DATEADD(day, 1, @mvarNgayCuoi) ORDER BY NgayThang, ID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOEvents_Insert] @mvarID int OUTPUT,
+    @mvarParent int, @mvarNgayThang datetime, @mvarDonVi nvarchar(255), @mvarNumberRef nvarchar(255), @mvarTitle nvarchar(255),
+    @mvarSummaze nvarchar(255), @mvarDiaDiem nvarchar(255), @mvarRevenue float, @mvarPrice float, @mvarContent nvarchar(4000),
+    @mvarFrontOffice nvarchar(255), @mvarReceptions nvarchar(255), @mvarBellDoor nvarchar(255), @mvarSecuritie nvarchar(255),
+    @mvarRestaurant nvarchar(255), @mvarHSKP nvarchar(255), @mvarAdministration nvarchar(255), @mvarIT nvarchar(255),
+    @mvarEnginering nvarchar(255), @mvarKitchen nvarchar(255), @mvarStore nvarchar(255), @mvarGhiChu nvarchar(255), @mvarNguoiDung int,
+    @mvarCapDo int, @mvarTGTN datetime, @mvarNguoiDung2 int, @mvarTGTN2 datetime, @mvarAccount nvarchar(255), @mvarPerson nvarchar(255),
+    @mvarContactPerson nvarchar(255), @mvarContactTel nvarchar(255), @mvarContactMobile nvarchar(255), @mvarContactFax nvarchar(255),
+    @mvarTinhChat nvarchar(255), @mvarInHouse int, @mvarStatus int, @mvarFlagType int, @mvarRoomNo nvarchar(255), @mvarPax int,
+    @mvarDeposit float, @mvarBookingCode nvarchar(255), @mvarFOC int, @mvarGUID uniqueidentifier, @mvarDiaDiemMa nvarchar(255),
+    @mvarSource int, @mvarEventType int, @mvarEventMarket int AS
+BEGIN
+    INSERT INTO [dbo].[DATA_FOEvents] (Parent, NgayThang, DonVi, NumberRef, Title, Summaze, DiaDiem, Revenue, Price, Content, FrontOffice, Receptions, BellDoor,
+        Securitie, Restaurant, HSKP, Administration, IT, Enginering, Kitchen, Store, GhiChu, NguoiDung, CapDo, TGTN, NguoiDung2, TGTN2,
+        Account, Person, ContactPerson, ContactTel, ContactMobile, ContactFax, TinhChat, InHouse, Status, FlagType, RoomNo, Pax, Deposit,
+        BookingCode, FOC, GUID, DiaDiemMa, Source, EventType, EventMarket)
+    VALUES (@mvarParent, @mvarNgayThang, @mvarDonVi, @mvarNumberRef, @mvarTitle, @mvarSummaze, @mvarDiaDiem, @mvarRevenue, @mvarPrice,
+        @mvarContent, @mvarFrontOffice, @mvarReceptions, @mvarBellDoor, @mvarSecuritie, @mvarRestaurant, @mvarHSKP, @mvarAdministration,
+        @mvarIT, @mvarEnginering, @mvarKitchen, @mvarStore, @mvarGhiChu, @mvarNguoiDung, @mvarCapDo, @mvarTGTN, @mvarNguoiDung2,
+        @mvarTGTN2, @mvarAccount, @mvarPerson, @mvarContactPerson, @mvarContactTel, @mvarContactMobile, @mvarContactFax, @mvarTinhChat,
+        @mvarInHouse, @mvarStatus, @mvarFlagType, @mvarRoomNo, @mvarPax, @mvarDeposit, @mvarBookingCode, @mvarFOC, @mvarGUID,
+        @mvarDiaDiemMa, @mvarSource, @mvarEventType, @mvarEventMarket)
+    SET @mvarID = SCOPE_IDENTITY()
+END
+GO
+CREATE PROCEDURE [dbo].[DATA_FOEvents_Update] @mvarID int,
+    @mvarParent int, @mvarNgayThang datetime, @mvarDonVi nvarchar(255), @mvarNumberRef nvarchar(255), @mvarTitle nvarchar(255),
+    @mvarSummaze nvarchar(255), @mvarDiaDiem nvarchar(255), @mvarRevenue float, @mvarPrice float, @mvarContent nvarchar(4000),
+    @mvarFrontOffice nvarchar(255), @mvarReceptions nvarchar(255), @mvarBellDoor nvarchar(255), @mvarSecuritie nvarchar(255),
+    @mvarRestaurant nvarchar(255), @mvarHSKP nvarchar(255), @mvarAdministration nvarchar(255), @mvarIT nvarchar(255),
+    @mvarEnginering nvarchar(255), @mvarKitchen nvarchar(255), @mvarStore nvarchar(255), @mvarGhiChu nvarchar(255), @mvarNguoiDung int,
+    @mvarCapDo int, @mvarTGTN datetime, @mvarNguoiDung2 int, @mvarTGTN2 datetime, @mvarAccount nvarchar(255), @mvarPerson nvarchar(255),
+    @mvarContactPerson nvarchar(255), @mvarContactTel nvarchar(255), @mvarContactMobile nvarchar(255), @mvarContactFax nvarchar(255),
+    @mvarTinhChat nvarchar(255), @mvarInHouse int, @mvarStatus int, @mvarFlagType int, @mvarRoomNo nvarchar(255), @mvarPax int,
+    @mvarDeposit float, @mvarBookingCode nvarchar(255), @mvarFOC int, @mvarGUID uniqueidentifier, @mvarDiaDiemMa nvarchar(255),
+    @mvarSource int, @mvarEventType int, @mvarEventMarket int AS
+    UPDATE [dbo].[DATA_FOEvents] SET Parent = @mvarParent, NgayThang = @mvarNgayThang, DonVi = @mvarDonVi, NumberRef = @mvarNumberRef, Title = @mvarTitle,
+        Summaze = @mvarSummaze, DiaDiem = @mvarDiaDiem, Revenue = @mvarRevenue, Price = @mvarPrice, Content = @mvarContent,
+        FrontOffice = @mvarFrontOffice, Receptions = @mvarReceptions, BellDoor = @mvarBellDoor, Securitie = @mvarSecuritie,
+        Restaurant = @mvarRestaurant, HSKP = @mvarHSKP, Administration = @mvarAdministration, IT = @mvarIT, Enginering = @mvarEnginering,
+        Kitchen = @mvarKitchen, Store = @mvarStore, GhiChu = @mvarGhiChu, NguoiDung = @mvarNguoiDung, CapDo = @mvarCapDo, TGTN = @mvarTGTN,
+        NguoiDung2 = @mvarNguoiDung2, TGTN2 = @mvarTGTN2, Account = @mvarAccount, Person = @mvarPerson, ContactPerson = @mvarContactPerson,
+        ContactTel = @mvarContactTel, ContactMobile = @mvarContactMobile, ContactFax = @mvarContactFax, TinhChat = @mvarTinhChat,
+        InHouse = @mvarInHouse, Status = @mvarStatus, FlagType = @mvarFlagType, RoomNo = @mvarRoomNo, Pax = @mvarPax,
+        Deposit = @mvarDeposit, BookingCode = @mvarBookingCode, FOC = @mvarFOC, GUID = @mvarGUID, DiaDiemMa = @mvarDiaDiemMa,
+        Source = @mvarSource, EventType = @mvarEventType, EventMarket = @mvarEventMarket
+    WHERE ID = @mvarID
+GO
+-- The event's SET goods item is found again by the event's GUID (frmFOEvents).
+CREATE PROCEDURE [dbo].[DMUC_CHHangHoaDichVu_Update_GUID] @mvarID int, @mvarEventGUID uniqueidentifier AS
+    UPDATE [dbo].[DMUC_CHHangHoaDichVu] SET EventGUID = @mvarEventGUID WHERE ID = @mvarID
+GO
+-- J022.14 Set menu of a banquet event: the goods (IDChild) under the event's SET item (Parent) (DATA_FOSetMenu_Cls/_Coll, 5 columns).
+CREATE TABLE [dbo].[DATA_FOSetMenu] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [Parent] int NOT NULL DEFAULT 0, [ParentGUID] uniqueidentifier NULL, [IDChild] int NOT NULL DEFAULT 0, [GUIDChild] uniqueidentifier NULL
+)
+GO
+CREATE PROCEDURE [dbo].[DATA_FOSetMenu_Load_ByParent] @mvarParent int AS
+    SELECT ID, Parent, ParentGUID, IDChild, GUIDChild FROM [dbo].[DATA_FOSetMenu] WHERE Parent = @mvarParent ORDER BY ID
+GO
+CREATE PROCEDURE [dbo].[DATA_FOSetMenu_Insert] @mvarID int OUTPUT, @mvarParent int, @mvarParentGUID uniqueidentifier, @mvarIDChild int,
+    @mvarGUIDChild uniqueidentifier AS
+BEGIN
+    INSERT INTO [dbo].[DATA_FOSetMenu] (Parent, ParentGUID, IDChild, GUIDChild) VALUES (@mvarParent, @mvarParentGUID, @mvarIDChild, @mvarGUIDChild)
+    SET @mvarID = SCOPE_IDENTITY()
+END
+GO
+CREATE PROCEDURE [dbo].[DATA_FOSetMenu_Delete] @mvarID int AS
+    DELETE FROM [dbo].[DATA_FOSetMenu] WHERE ID = @mvarID
+GO
 -- J022.14 Deposits of a banquet event (DATA_FOEventDeposite_Cls/_Coll, 16 columns).
 CREATE TABLE [dbo].[DATA_FOEventDeposite] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,

@@ -71,11 +71,31 @@ Public Class Test_022_3
     End Sub
 
     <Test()> _
-    Public Sub J022_14_DepositTypedInTheDialogIsSavedAndListed()
-        Test_024.Khi("DATA_FOEventDeposite_frm", Sub(f) Test_024.Go(f, "txtNgayThang", "2026/11/20", "txtNguoiDat", "Pham Minh", "txtSoTien", "500", "txtPaymentBy", "CASH", "cmdOk", "cmdNone"))
-        Dim out As String = Run(AddressOf Start.Jobs.J022_14)
-        StringAssert.Contains(": 2026/11/20 Pham Minh 500 by CASH", out)
-        Assert.AreEqual(500, Scalar("SELECT SoTien FROM DATA_FOEventDeposite WHERE NguoiDat = N'Pham Minh'"))
+    Public Sub J022_14_EventBookedWithDepositAndSetMenuInTheDialog()
+        Dim nNhaHang As Integer = Scalar("INSERT INTO DMUC_NHNhaHang (Ten) VALUES (N'Lotus'); SELECT SCOPE_IDENTITY()")
+        Scalar("INSERT INTO DMUC_FOEventLocation (Parent, Ma, Ten) VALUES (" & nNhaHang & ", N'HALL14', N'Grand Hall')")
+        Scalar("INSERT INTO DMUC_FOEventType (Ma, Ten) VALUES (N'WED', N'Wedding')")
+        Scalar("INSERT INTO DMUC_FOReservationSource (Ma, Ten) VALUES (N'DIR', N'Direct')")
+        Scalar("INSERT INTO DMUC_CHVatTu (Ma, Ten, DonGia) VALUES (N'SP14', N'Lotus soup', 45)")
+        Test_024.Khi("frmFOEvents", Sub(f)
+                                        Test_024.Go(f, "cboLocation", "Grand Hall", "cboType", "Wedding", "cboResSource", "Direct", "txtTitle", "Lan & Minh",
+                                                    "txtNumberRef", "HD14", "txtPax", "50", "txtPrice", "300", "txtContactPerson", "Pham Minh", "cmdOk")
+                                        CType(Test_024.O(f, "TabControl1"), TabControl).SelectedIndex = 1
+                                        Test_024.Khi("DATA_FOEventDeposite_frm", Sub(g) Test_024.Go(g, "txtNgayThang", "2026/11/20", "txtNguoiDat", "Pham Minh", "txtSoTien", "500", "txtPaymentBy", "CASH", "cmdOk", "cmdNone"))
+                                        Test_024.KichDup(Test_024.O(f, "lvDeposite"), 0)
+                                        Test_024.Go(f, "cmdOk")
+                                        CType(Test_024.O(f, "chkShowAllMenu"), CheckBox).Checked = True
+                                        Dim lv As ListView = Test_024.O(f, "lvMenuAll")
+                                        lv.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "SP14").Selected = True
+                                        Test_024.Go(f, "cmdSetMenuAdd", "cmdCancel")
+                                    End Sub)
+        Dim out As String = Run(AddressOf Start.Jobs.J022_14, "2026/11/28", "HALL14", "25000")
+        StringAssert.IsMatch("Event \d+: 2026/11/28 Lan & Minh at Grand Hall, Wedding, 50 pax x 300 = 15000, deposit 500", out)
+        StringAssert.IsMatch("  deposit \d+: 2026/11/20 Pham Minh 500 by CASH", out)
+        StringAssert.IsMatch("Set menu \d+: SP14 Lotus soup 45", out)
+        ' The deposits are the restaurant bill of the event, at its location's outlet, and its SET item holds the menu.
+        Assert.AreEqual(500, Scalar("SELECT TongSoThucThu_VND FROM DATA_FOGiaoDichNhaHang WHERE NhaHang = " & nNhaHang))
+        Assert.AreEqual("Lotus soup", Scalar("SELECT V.Ten FROM DATA_FOSetMenu M INNER JOIN DMUC_CHVatTu V ON V.ID = M.IDChild INNER JOIN DMUC_CHHangHoaDichVu S ON S.ID = M.Parent WHERE S.Ten = N'Lan & Minh'"))
     End Sub
 
 End Class

@@ -40,7 +40,7 @@ Public Class DATA_FOEventDeposite_Cls
             mvarParentGUID = value
         End Set
     End Property
-    Private mvarNgayThang As Date
+    Private mvarNgayThang As Date = #1/1/1900#
     Public Property NgayThang() As Date
         Get
             Return mvarNgayThang
@@ -121,7 +121,7 @@ Public Class DATA_FOEventDeposite_Cls
             mvarNguoiDung = value
         End Set
     End Property
-    Private mvarTGTN As Date
+    Private mvarTGTN As Date = #1/1/1900#
     Public Property TGTN() As Date
         Get
             Return mvarTGTN
@@ -139,7 +139,7 @@ Public Class DATA_FOEventDeposite_Cls
             mvarNguoiDung2 = value
         End Set
     End Property
-    Private mvarTGTN2 As Date
+    Private mvarTGTN2 As Date = #1/1/1900#
     Public Property TGTN2() As Date
         Get
             Return mvarTGTN2

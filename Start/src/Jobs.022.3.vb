@@ -102,14 +102,46 @@ Partial Public Module Jobs
         f.Dispose()
     End Sub
 
-    <Job("J022.14", "Banquet event deposits: J022.14: take deposits in the deposit dialog (DATA_FOEventDeposite), list what was taken")> _
+    <Job("J022.14", "Banquet events: J022.14 <event date yyyy/MM/dd> <location code> <exchange rate> [<goods group code>] (dialog): book an event at the location in frmFOEvents (OK saves it with its restaurant bill and SET item), take its deposits (Add New... row), choose its set menu (show all, add), print; then list the day's events with their deposits, and the set menu chosen")> _
     Public Sub J022_14(ByVal args() As String)
-        Dim col As New BFOInHouseRoom05.DATA_FOEventDeposite_Coll
-        col.DBWork = DBWork
-        BFOInHouseRoom05.DATA_FOEventDeposite_Ctrl.InputData(DBWork, col, UserLogin)
-        For Each d As BFOInHouseRoom05.DATA_FOEventDeposite_Cls In col
-            Console.WriteLine("{0}: {1:yyyy/MM/dd} {2} {3} by {4}", d.ID, d.NgayThang, d.NguoiDat, d.SoTien, d.PaymentBy)
+        Dim dNgay As Date = CDate(args(0))
+        Dim locations As BLData60.BLColMaTenParent = J022_DanhMuc("DMUC_FOEventLocation")
+        Dim loc As BLData60.BLMaTenParent = locations.Cast(Of BLData60.BLMaTenParent)().FirstOrDefault(Function(l) l.Ma = args(1))
+        If loc Is Nothing Then
+            Console.WriteLine("No location {0}", args(1))
+            Return
+        End If
+        Dim accounts As New NHTransferAccount.BFOColTaiKhoanThongKe With {.DBWork = DBWork}
+        accounts.LoadAll()
+        Dim options As New SyviVex.BLColHotelOptions With {.DBWork = DBWork}
+        options.LoadAll()
+        Dim nhom As New BLKVatTu60.DMUC_CHNhomHang_Cls With {.DBWork = DBWork, .Ma = If(args.Length > 3, args(3), "")}
+        nhom.LoadByMa()
+        Dim menu As New BLKVatTu60.BLColVatTu1 With {.DBWork = DBWork}
+        menu.LoadAll()
+        ' The event's restaurant bill and SET item go to the outlet of its location (the location's Parent).
+        Dim ev As New BFOInHouseRoom05.BFOEvents With {.DBWork = DBWork, .mObjectTag = loc}
+        BFOInHouseRoom05.BFOEvents_Control.Show(accounts, CDbl(args(2)), options, locations, nhom, menu, ev, J022_DanhMuc("DMUC_FOEventType"),
+                                                J022_DanhMuc("DMUC_FOReservationSource"), J022_DanhMuc("DMUC_FOEventMarket"), "Banquet event", UserLogin, dNgay, loc)
+        Dim col As New BFOInHouseRoom05.BFOColEvents With {.DBWork = DBWork}
+        col.LoadByNgayThang(dNgay, dNgay)
+        For Each e As BFOInHouseRoom05.BFOEvents In col
+            Console.WriteLine("Event {0}: {1:yyyy/MM/dd} {2} at {3}, {4}, {5} pax x {6} = {7}, deposit {8}", e.ID, e.NgayThang, e.Title, e.DiaDiem, e.EventType.Ten, e.Pax, e.Price, e.Revenue, e.Deposit)
+            e.LoadCollectionDeposite()
+            For Each d As BFOInHouseRoom05.DATA_FOEventDeposite_Cls In e.DepositeCol
+                Console.WriteLine("  deposit {0}: {1:yyyy/MM/dd} {2} {3} by {4}", d.ID, d.NgayThang, d.NguoiDat, d.SoTien, d.PaymentBy)
+            Next
+        Next
+        For Each m As BFOInHouseRoom05.DATA_FOSetMenu_Cls In ev.SetMenuCol
+            Console.WriteLine("Set menu {0}: {1} {2} {3}", m.ID, m.mvarObejctSetmenuChils.Ma, m.mvarObejctSetmenuChils.Ten, m.mvarObejctSetmenuChils.DonGia)
         Next
     End Sub
+
+    ''' <summary>The rows of a code/name/parent catalogue table.</summary>
+    Private Function J022_DanhMuc(ByVal sTable As String) As BLData60.BLColMaTenParent
+        Dim col As New BLData60.BLColMaTenParent(sTable) With {.DBWork = DBWork}
+        col.LoadAll()
+        Return col
+    End Function
 
 End Module
