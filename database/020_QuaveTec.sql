@@ -219,13 +219,15 @@ GO
 CREATE PROCEDURE [dbo].[DATA_FOFolio_Delete_ByParent] @mvarParent int AS
     DELETE FROM [dbo].[DATA_FOFolio] WHERE Parent = @mvarParent
 GO
--- Re-links a line to a bill; NguoiDung2 keeps the user who changed the line, TGTN the time.
-CREATE PROCEDURE [dbo].[DATA_FOFolio_UpdateParent] @mvarID int, @mvarParent int, @mvarNguoiDung int AS
-    UPDATE [dbo].[DATA_FOFolio] SET Parent = @mvarParent, NguoiDung2 = @mvarNguoiDung, TGTN = GETDATE() WHERE ID = @mvarID
+-- Re-links a line to a bill with the stay, kind and user BFOFolio.UpdateParent gives it; NguoiDung2 keeps
+-- the user who changed the line, TGTN the time.
+CREATE PROCEDURE [dbo].[DATA_FOFolio_UpdateParent] @mvarID int, @mvarParent int, @mvarInHouse int, @mvarFlagParent int, @mvarNguoiDung int, @mvarNguoiDung2 int AS
+    UPDATE [dbo].[DATA_FOFolio] SET Parent = @mvarParent, InHouse = @mvarInHouse, FlagParent = @mvarFlagParent, NguoiDung = @mvarNguoiDung, NguoiDung2 = @mvarNguoiDung2, TGTN = GETDATE() WHERE ID = @mvarID
 GO
 -- The line a module posted for its record (ParentRoot = the payment, voucher ... ID; FlagParent = the module).
+-- A payment's credit (ThanhTien1) is also its line's amount (BFOFolio.Save).
 CREATE PROCEDURE [dbo].[DATA_FOFolio_UpdateMaThanhTien1DienGiai_ByParentRootAndFlagParentAndLocation] @mvarMa nvarchar(50), @mvarThanhTien1 float, @mvarDienGiai nvarchar(255), @mvarParentRoot int, @mvarFlagParent int, @mvarLocation int, @mvarNguoiDung int AS
-    UPDATE [dbo].[DATA_FOFolio] SET Ma = @mvarMa, ThanhTien1 = @mvarThanhTien1, DienGiai = @mvarDienGiai, NguoiDung2 = @mvarNguoiDung, TGTN = GETDATE()
+    UPDATE [dbo].[DATA_FOFolio] SET Ma = @mvarMa, ThanhTien1 = @mvarThanhTien1, ThanhTien = @mvarThanhTien1, DienGiai = @mvarDienGiai, NguoiDung2 = @mvarNguoiDung, TGTN = GETDATE()
     WHERE ParentRoot = @mvarParentRoot AND FlagParent = @mvarFlagParent AND Location = @mvarLocation
 GO
 CREATE PROCEDURE [dbo].[DATA_FOFolio_UpdateMaThanhTienDienGiai_ByParentRootAndFlagParentAndLocation] @mvarMa nvarchar(50), @mvarThanhTien float, @mvarDienGiai nvarchar(255), @mvarParentRoot int, @mvarFlagParent int, @mvarLocation int, @mvarNguoiDung int AS

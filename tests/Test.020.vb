@@ -34,7 +34,7 @@ Public Class Test_020
         Dim nBill As Integer = TaoBill(9201)
         Dim g As Guid = Guid.NewGuid()
         For Each l As Object() In New Object()() {New Object() {1, 1, 0, 100.0}, New Object() {1, 2, 0, 10.0}, New Object() {1, 3, 0, 11.0},
-                                                  New Object() {2, 4, 0, 50.0}, New Object() {9, 6, 0, 80.0}, New Object() {7, 0, 1, 5.0}}
+                                                  New Object() {2, 4, 0, 50.0}, New Object() {7, 0, 1, 5.0}}
             Dim f As New QuaveTec.BFOFolio
             f.DBWork = cn
             f.Parent = nBill
@@ -47,6 +47,17 @@ Public Class Test_020
             f.ParentGUID = g
             Assert.IsTrue(f.Save())
         Next
+        ' A payment of 80 posted as the program posts it: saved, cast to its credit line, taken over by the bill.
+        Dim p As New QuaveTec.BFOPayment
+        p.DBWork = cn
+        p.Parent = nBill
+        p.PaymentBy.ID = 1
+        p.SoTien = 80
+        p.Save()
+        Dim line As QuaveTec.BFOFolio = Nothing
+        p.UpadateFolioFB(line, 0)
+        line.Parent = nBill
+        line.UpdateParent(1)
         Dim s As String = Chay(Sub() Start.Jobs.J020_1(New String() {"bill", nBill}))
         StringAssert.Contains("Charges 176 | Balance 256 | Paid 80 | Unpaid 86", s)
         StringAssert.Contains("SC 10 | VAT 11 | Room 100 x1 | MiniBar 50 x1 | Laundry 0 x0", s)
@@ -61,7 +72,7 @@ Public Class Test_020
         ' Receipt and minibar lines count as revenue, the payment (FlagParent 9) and the rebate do not.
         Assert.AreEqual(171.0, QuaveTec.BFOGroupFolio.GetTotalRevenueGroupFolio(cn, nBill))
         Chay(Sub() Start.Jobs.J020_1(New String() {"ma", "F020", "xoa"}))
-        Assert.AreEqual(0, Doc("SELECT COUNT(*) FROM DATA_FOFolio WHERE Parent = " & nBill))
+        Assert.AreEqual(0, Doc("SELECT COUNT(*) FROM DATA_FOFolio WHERE Ma = N'F020' AND Parent = " & nBill))
     End Sub
 
     <Test()> _
@@ -69,8 +80,15 @@ Public Class Test_020
         Dim nBill As Integer = TaoBill(9202)
         Khi("frmFolio", Sub(f) Go(f, "txtThanhTien", "120", "cmdOk", "txtThanhTien", "30", "cmdOk", "cmdNone"))
         Chay(Sub() Start.Jobs.J020_2(New String() {nBill}))
-        Assert.AreEqual(150.0, Doc("SELECT SUM(ThanhTien) FROM DATA_FOFolio WHERE Parent = " & nBill))
+        Assert.AreEqual(150.0, Doc("SELECT SUM(ThanhTien) FROM DATA_FOFolio WHERE Parent = " & nBill & " AND NguoiDung = 1"))
         Dim nLine As Integer = Doc("SELECT MIN(ID) FROM DATA_FOFolio WHERE Parent = " & nBill)
+        ' Both lines are listed under the bill's stay and under today, the server's date, and counted.
+        StringAssert.Contains("Charges 150 | Balance 150 | Paid 0 | Unpaid 150", Chay(Sub() Start.Jobs.J020_1(New String() {"stay", "9202"})))
+        Dim sHomNay As String = Date.Today.ToString("yyyy-MM-dd")
+        Dim sNgay As String = Chay(Sub() Start.Jobs.J020_1(New String() {"ngay", sHomNay, sHomNay}))
+        For Each n As Integer In {nLine, nLine + 1}
+            StringAssert.IsMatch("(?m)^" & n & " \| ", sNgay)
+        Next
         ' A correction: the description is changed and the confirmation answered.
         Khi("frmFolio", Sub(f)
                             Khi("MessageBoxForm", Sub(m) CType(m, Form).Controls.OfType(Of Button)().First(Function(b) b.Text.Contains("OK")).PerformClick())
@@ -106,8 +124,14 @@ Public Class Test_020
     End Sub
 
     <Test()> _
-    Public Sub J020_4_CashPaymentPostedAsCreditLineThenEditedAndDeletedByKey()
+    Public Sub J020_4_CashPaymentCountsAsPaidThenEditedAndDeletedByKey()
         Dim nBill As Integer = TaoBill(9204)
+        Dim c As New QuaveTec.BFOFolio
+        c.DBWork = cn
+        c.Parent = nBill
+        c.FlagParent = IxdaLio.BHMDefineTypeObject.TypeFlagParent.eReceipt
+        c.ThanhTien = 600000
+        c.Save()
         Khi("frmPayment", Sub(f)
                               CType(O(f, "cboPaymentBy"), ComboBox).SelectedIndex = 0
                               Go(f, "txtSoTien", "500000", "txtExchangeRate", "23.5", "cmdOk")
@@ -118,10 +142,13 @@ Public Class Test_020
         Assert.AreEqual(23.5, Doc("SELECT ExchangeRate FROM DATA_FOGroupFolioPayment WHERE ID = " & nPay))
         Dim sDong As String = "FROM DATA_FOFolio WHERE Parent = " & nBill & " AND ParentRoot = " & nPay & " AND FlagParent = 9 AND FlagType = 1 AND MaTK = N'90001' AND DienGiai = N'Cash - VND'"
         Assert.AreEqual(500000.0, Doc("SELECT ThanhTien1 " & sDong))
-        ' Editing the payment rewrites the same credit line.
+        ' The bill's totals count it as paid (Balance sums every line's amount).
+        StringAssert.Contains("Charges 600000 | Balance 1100000 | Paid 500000 | Unpaid 100000", Chay(Sub() Start.Jobs.J020_1(New String() {"bill", nBill})))
+        ' Editing the payment rewrites the same credit line, and what the bill counts.
         Khi("frmPayment", Sub(f) Go(f, "txtSoTien", "450000", "cmdOk"))
         Chay(Sub() Start.Jobs.J020_4(New String() {nBill, nPay}))
         Assert.AreEqual(450000.0, Doc("SELECT ThanhTien1 " & sDong))
+        StringAssert.Contains("Paid 450000 | Unpaid 150000", Chay(Sub() Start.Jobs.J020_1(New String() {"bill", nBill})))
         ' Deleted by its key (ParentRoot 0, location 0), as a payment entered for a bill carries it.
         Chay(Sub() Start.Jobs.J020_4(New String() {"xoavitri", "0", "0"}))
         Assert.AreEqual(0, Doc("SELECT COUNT(*) FROM DATA_FOGroupFolioPayment WHERE ID = " & nPay))

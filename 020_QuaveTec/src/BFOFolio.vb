@@ -635,7 +635,9 @@ Public Class BFOFolio
 
     ''' <summary>
     ''' ID 0 inserts (the new ID comes back in @mvarID), any other ID updates. TGTN takes the server
-    ''' time and a line without GUID gets one.
+    ''' time, and so do a date and a creation date still at 1900/01/01 (no date, as frmFolio shows
+    ''' it); a line without GUID gets one. A payment's line (FlagParent Payment) carries its credit
+    ''' (ThanhTien1, BFOPayment.Cast) also as its amount, which is what the folio's totals read.
     ''' </summary>
     Public Overrides Function Save() As Boolean
         Dim CMD As New SqlCommand
@@ -650,6 +652,9 @@ Public Class BFOFolio
         CMD.Connection = Me.DBWork
         CMD.CommandType = CommandType.StoredProcedure
         GetServeDate(mvarTGTN, Me.DBWork)
+        If mvarNgayThang = #1/1/1900# Then mvarNgayThang = mvarTGTN
+        If mvarDateCreate = #1/1/1900# Then mvarDateCreate = mvarTGTN
+        If mvarFlagParent = TypeFlagParent.Payment AndAlso mvarThanhTien1 <> 0 Then mvarThanhTien = mvarThanhTien1
         If mvarGUID = System.Guid.Empty Then mvarGUID = System.Guid.NewGuid()
         CMD.Parameters.AddWithValue("@mvarParent", mvarParent)
         CMD.Parameters.AddWithValue("@mvarNgayThang", mvarNgayThang)
@@ -813,10 +818,18 @@ Public Class BFOFolio
     End Function
 
     ''' <summary>
-    ''' Moves the saved line to the bill in Parent; the user who moved it is kept in NguoiDung2.
+    ''' Moves the saved line to the bill in Parent; the user who moved it is kept in NguoiDung2. The
+    ''' line belongs to its bill's stay (BFOGroupFolio.GetInHouseID, when the bill has one); a line
+    ''' entered without a user or a kind (frmFolio hands on only the amounts) takes this user and
+    ''' eDraft, the charge kind no posting module writes.
     ''' </summary>
     Public Function UpdateParent(ByVal NguoiDungID As Integer) As Boolean
-        Return Execute(False, Me.TableName & "_UpdateParent", "@mvarID", mvarID, "@mvarParent", mvarParent, "@mvarNguoiDung", NguoiDungID)
+        Dim nInHouse As Integer = BFOGroupFolio.GetInHouseID(Me.DBWork, mvarParent)
+        If nInHouse <> 0 Then mvarInHouse = nInHouse
+        If mvarNguoiDung.ID = 0 Then mvarNguoiDung.ID = NguoiDungID
+        If mvarFlagParent = 0 Then mvarFlagParent = TypeFlagParent.eDraft
+        Return Execute(False, Me.TableName & "_UpdateParent", "@mvarID", mvarID, "@mvarParent", mvarParent, "@mvarInHouse", mvarInHouse, _
+            "@mvarFlagParent", mvarFlagParent, "@mvarNguoiDung", mvarNguoiDung.ID, "@mvarNguoiDung2", NguoiDungID)
     End Function
 
     ''' <summary>
