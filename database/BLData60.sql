@@ -630,6 +630,15 @@ INSERT INTO [dbo].[DMUC_CHDonViTienTe] (Ten) VALUES (N'USD')
 INSERT INTO [dbo].[DMUC_CHPaymentMethod] (Ten) VALUES (N'Cash')
 INSERT INTO [dbo].[DMUC_CHPaymentMethod] (Ten) VALUES (N'Credit Card')
 INSERT INTO [dbo].[DMUC_CHPaymentMethod] (Ten) VALUES (N'Bank Transfer')
+-- card makers: the IDs BFOPayment.GhiMaTK turns into the card accounts 90003-90007 and 90012
+SET IDENTITY_INSERT [dbo].[DMUC_CHCreditCardMadeBy] ON
+INSERT INTO [dbo].[DMUC_CHCreditCardMadeBy] (ID, Ten) VALUES (1, N'Visa')
+INSERT INTO [dbo].[DMUC_CHCreditCardMadeBy] (ID, Ten) VALUES (2, N'MasterCard')
+INSERT INTO [dbo].[DMUC_CHCreditCardMadeBy] (ID, Ten) VALUES (3, N'American Express')
+INSERT INTO [dbo].[DMUC_CHCreditCardMadeBy] (ID, Ten) VALUES (4, N'JCB')
+INSERT INTO [dbo].[DMUC_CHCreditCardMadeBy] (ID, Ten) VALUES (5, N'Diners Club')
+INSERT INTO [dbo].[DMUC_CHCreditCardMadeBy] (ID, Ten) VALUES (9, N'UnionPay')
+SET IDENTITY_INSERT [dbo].[DMUC_CHCreditCardMadeBy] OFF
 INSERT INTO [dbo].[DMUC_CHTinhTrang] (Ten) VALUES (N'OK')
 INSERT INTO [dbo].[DMUC_CHTinhTrang] (Ten) VALUES (N'House Use')
 INSERT INTO [dbo].[DMUC_CHTinhTrang] (Ten) VALUES (N'OOO')

@@ -155,6 +155,20 @@ Public Class Test_020
     End Sub
 
     <Test()> _
+    Public Sub J020_4_CreditCardPaymentPostsToItsCardMakersAccount()
+        Dim nBill As Integer = TaoBill(9205)
+        Khi("frmPayment", Sub(f)
+                              CType(O(f, "cboPaymentBy"), ComboBox).SelectedIndex = 1
+                              Dim cbo As ComboBox = O(f, "cboCCMadeBy")
+                              cbo.SelectedIndex = cbo.FindStringExact("JCB")
+                              Go(f, "txtSoTien", "200", "txtCCNumber", "4111111111111111", "cmdOk")
+                          End Sub)
+        Chay(Sub() Start.Jobs.J020_4(New String() {nBill}))
+        Assert.AreEqual(4, Doc("SELECT CCMadeBy FROM DATA_FOGroupFolioPayment WHERE Parent = " & nBill))
+        Assert.AreEqual("90006", Doc("SELECT MaTK FROM DATA_FOFolio WHERE FlagParent = 9 AND Parent = " & nBill))
+    End Sub
+
+    <Test()> _
     Public Sub J020_5_InvoicesEnteredOneAfterTheOther()
         Khi("frmInvoiceVAT", Sub(f) Go(f, "txtSo", "HD020", "txtSoTien", "1100000", "txtGuestName", "Nguyen Van A", "txtVATCode", "0101", "cmdOk",
                                       "txtSo", "HD021", "txtSoTien", "220000", "cmdOk", "cmdNone"))
