@@ -160,10 +160,12 @@ BEGIN
     WHERE AccountName = @mvarAccountName AND NgayThang >= @mvarNgayDau AND NgayThang < DATEADD(day, 1, @mvarNgayCuoi) ORDER BY NgayThang, ID
 END
 GO
+-- Each line goes once, to its company's first account: the one whose status CheckStatus reads.
 CREATE PROCEDURE [dbo].[AR_Details_ImportFromFO] @mvarNgayDau datetime = '1900-01-01', @mvarNgayCuoi datetime = '1900-01-01' AS
 BEGIN
     SELECT a.AccountName, a.AccountNumber, f.Guest, f.ID, f.InHouse, f.Debitor, f.NgayThang, f.ThanhTien, f.Ma, a.ID
-    FROM [dbo].[DATA_FOFolio] f INNER JOIN [dbo].[DATA_ARAcountName] a ON a.ParentMe = f.Debitor
+    FROM [dbo].[DATA_FOFolio] f INNER JOIN [dbo].[DATA_ARAcountName] a
+        ON a.ID = (SELECT MIN(b.ID) FROM [dbo].[DATA_ARAcountName] b WHERE b.ParentMe = f.Debitor)
     WHERE f.TransferToAR = 1 AND f.NgayThang >= @mvarNgayDau AND f.NgayThang < DATEADD(day, 1, @mvarNgayCuoi)
       AND NOT EXISTS (SELECT 1 FROM [dbo].[DATA_ARDetails] d WHERE d.FolioID = f.ID)
     ORDER BY f.NgayThang, f.ID

@@ -43,6 +43,8 @@ Public Class Test_011
     Public Sub J011_3_ImportedLinesSumToTheFrontOfficeCharges()
         Using cn As SqlConnection = StandIn.Open()
             Dim id As Integer = SaveAccount(cn, "Import Co", 9103, 0)
+            ' A second account of the same company takes nothing: each line goes once, to the first.
+            Dim id2 As Integer = SaveAccount(cn, "Import Co Branch", 9103, 0)
             Dim ins As New SqlCommand("INSERT INTO DATA_FOFolio (NgayThang, Ma, ThanhTien, Guest, TransferToAR, Debitor) VALUES (@d, @ma, @tt, N'Guest A', @ar, 9103)", cn)
             For Each row As Object() In {New Object() {#3/1/2026#, "F1", 100.126, 1}, New Object() {#3/2/2026#, "F2", 50.0, 1}, New Object() {#3/2/2026#, "F3", 70.0, 0}, New Object() {#4/9/2026#, "F4", 30.0, 1}}
                 ins.Parameters.Clear()
@@ -58,6 +60,7 @@ Public Class Test_011
             ledger.LoadByAccountName(id)
             Assert.AreEqual(2, ledger.Count)
             Assert.AreEqual(150.13, ledger.TotalAmount, 0.0001)
+            Assert.AreEqual(0, New SqlCommand("SELECT COUNT(*) FROM DATA_ARDetails WHERE AccountName = " & id2, cn).ExecuteScalar())
             ' A second import of the same days brings nothing twice.
             Start.Jobs.J011_3(New String() {"2026-03-01", "2026-03-31"})
             ledger.RemoveAll()
