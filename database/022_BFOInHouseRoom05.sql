@@ -944,7 +944,10 @@ CREATE PROCEDURE [dbo].[DATA_FOExtraCharge_Update] @mvarID int, @mvarParent int,
         DenNgay = DATEADD(day, @mvarDenNgay, '1900-01-01'), AutoPost = @mvarAutoPost WHERE ID = @mvarID
 GO
 CREATE PROCEDURE [dbo].[DATA_FOExtraCharge_Delete] @mvarID int AS
+BEGIN
+    DELETE FROM [dbo].[DATA_FOExtraCharge_Details] WHERE Parent = @mvarID
     DELETE FROM [dbo].[DATA_FOExtraCharge] WHERE ID = @mvarID
+END
 GO
 CREATE PROCEDURE [dbo].[DATA_FOExtraCharge_Delete_ByParent] @mvarParent int AS
     DELETE FROM [dbo].[DATA_FOExtraCharge] WHERE Parent = @mvarParent
@@ -953,6 +956,50 @@ CREATE PROCEDURE [dbo].[ExtraBed_Count_InDay] @mvarNgayDau datetime, @mvarNgayCu
     SELECT ISNULL(SUM(SoLuong), 0) FROM [dbo].[DATA_FOExtraCharge]
     WHERE NgayThang >= @mvarNgayDau AND NgayThang <= @mvarNgayCuoi
         AND MaTK = (SELECT TOP 1 GiaTri FROM [dbo].[DMUC_CHHotelOptions] WHERE Ten = N'ExtraBed')
+GO
+-- The per-night schedule of an extra charge (DATA_FOExtraCharge_Details_Coll, 22 columns), written by its sync from the TVP.
+CREATE TABLE [dbo].[DATA_FOExtraCharge_Details] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [Guid] uniqueidentifier NOT NULL DEFAULT NEWID(), [Parent] int NOT NULL DEFAULT 0,
+    [ParentGUID] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000', [InHouse] int NOT NULL DEFAULT 0,
+    [InHouseGUID] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000', [NgayThang] datetime NOT NULL DEFAULT '1900-01-01',
+    [MaTK] nvarchar(50) NOT NULL DEFAULT N'', [TenTK] nvarchar(255) NOT NULL DEFAULT N'', [SoLuong] float NOT NULL DEFAULT 0,
+    [DonGia] float NOT NULL DEFAULT 0, [ThanhTien] float NOT NULL DEFAULT 0, [Status] int NOT NULL DEFAULT 0,
+    [NguoiDung] int NOT NULL DEFAULT 0, [TGTN] datetime NOT NULL DEFAULT '1900-01-01', [NguoiDung2] int NOT NULL DEFAULT 0,
+    [TGTN2] datetime NOT NULL DEFAULT '1900-01-01', [GhiChu] nvarchar(255) NOT NULL DEFAULT N'', [NgayThu] int NOT NULL DEFAULT 0,
+    [AutoPost] bit NOT NULL DEFAULT 0, [TuNgay] int NOT NULL DEFAULT 0, [DenNgay] int NOT NULL DEFAULT 0
+)
+GO
+CREATE PROCEDURE [dbo].[DATA_FOExtraCharge_Details_Load_ByParent] @mvarParent int AS
+    SELECT ID, Guid, Parent, ParentGUID, InHouse, InHouseGUID, NgayThang, MaTK, TenTK, SoLuong, DonGia, ThanhTien, Status, NguoiDung, TGTN,
+        NguoiDung2, TGTN2, GhiChu, NgayThu, AutoPost, TuNgay, DenNgay FROM [dbo].[DATA_FOExtraCharge_Details] WHERE Parent = @mvarParent ORDER BY NgayThang
+GO
+CREATE TYPE [dbo].[TVP_ExtraCharge_Details] AS TABLE (
+    [NgayThang] datetime, [SoLuong] float, [DonGia] float, [ThanhTien] float, [AutoPost] bit, [GhiChu] nvarchar(255)
+)
+GO
+-- The given nights replace the charge's schedule, under the charge's account; with none given the stored ones stay.
+-- The day type and the hand-picked days are already in each night's AutoPost.
+CREATE PROCEDURE [dbo].[SP_ExtraCharge_SyncDetails_v3] @ExtraID int, @ExtraGUID uniqueidentifier, @TSRoomID int, @TSRoomGUID uniqueidentifier,
+    @KieuNgay int, @ManualPostDays nvarchar(4000), @UserID int, @IsForceReset bit, @Details [dbo].[TVP_ExtraCharge_Details] READONLY AS
+BEGIN
+    IF EXISTS (SELECT NgayThang FROM @Details)
+    BEGIN
+        DELETE FROM [dbo].[DATA_FOExtraCharge_Details] WHERE Parent = @ExtraID
+        INSERT INTO [dbo].[DATA_FOExtraCharge_Details] (Parent, ParentGUID, InHouse, InHouseGUID, NgayThang, MaTK, TenTK, SoLuong, DonGia, ThanhTien,
+            NguoiDung, TGTN, NguoiDung2, TGTN2, GhiChu, AutoPost)
+        SELECT @ExtraID, ISNULL(@ExtraGUID, '00000000-0000-0000-0000-000000000000'), @TSRoomID, ISNULL(@TSRoomGUID, '00000000-0000-0000-0000-000000000000'),
+            D.NgayThang, E.MaTK, E.TenTK, D.SoLuong, D.DonGia, D.ThanhTien, @UserID, GETDATE(), @UserID, GETDATE(), ISNULL(D.GhiChu, N''), D.AutoPost
+        FROM @Details AS D JOIN [dbo].[DATA_FOExtraCharge] AS E ON E.ID = @ExtraID
+    END
+END
+GO
+-- The night of the period with the most extra beds posted (schedule nights of the ExtraBed account), the earliest of equals.
+CREATE PROCEDURE [dbo].[ExtraBed_Count_MaxIn_D1D2] @mvarNgayDau datetime, @mvarNgayCuoi datetime AS
+    SELECT TOP 1 SUM(SoLuong) AS MaxUsage, NgayThang AS PeakDate FROM [dbo].[DATA_FOExtraCharge_Details]
+    WHERE NgayThang >= @mvarNgayDau AND NgayThang <= @mvarNgayCuoi AND AutoPost = 1
+        AND MaTK = (SELECT TOP 1 GiaTri FROM [dbo].[DMUC_CHHotelOptions] WHERE Ten = N'ExtraBed')
+    GROUP BY NgayThang ORDER BY SUM(SoLuong) DESC, NgayThang
 GO
 -- J022.9 Reservation header and group booking (BFOReservation): load, insert, update, delete, status and code look-ups.
 CREATE PROCEDURE [dbo].[DATA_FOReservation_Load] @mvarID int AS

@@ -6,14 +6,48 @@ Public Class Test_022_3
     Inherits Test_022_Stand
 
     <Test()> _
-    Public Sub J022_16_ExtraChargeSavedLoadedCountedAsExtraBedAndDeleted()
+    Public Sub J022_16_ExtraChargeSavedWithItsNightsCountedAsExtraBedsAndDeleted()
         Scalar("UPDATE DMUC_CHHotelOptions SET GiaTri = N'EB16' WHERE Ten = N'ExtraBed'")
         Try
-            Dim out As String = Run(AddressOf Start.Jobs.J022_16, "77", "EB16", "2", "15", "2026/07/04")
+            Dim out As String = Run(AddressOf Start.Jobs.J022_16, "77", "EB16", "2", "15", "2026/07/04", "2026/07/07")
             StringAssert.Contains("Loaded: stay 77, 2 x 15 = 30, 2026/07/04", out)
-            StringAssert.Contains("Extra beds: 2", out)
+            StringAssert.Contains("2026/07/04: EB16 2 x 15 = 30, posted True" & vbLf & "2026/07/05: EB16 2 x 15 = 30, posted True" & vbLf & "2026/07/06: EB16 2 x 15 = 30, posted True" & vbLf & "Extra beds: 2", out)
+            StringAssert.Contains("Peak: 2 on 2026/07/04", out)
             StringAssert.Contains("Deleted: True", out)
             Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOExtraCharge WHERE InHouse = 77"))
+            Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOExtraCharge_Details WHERE InHouse = 77"))
+        Finally
+            Scalar("UPDATE DMUC_CHHotelOptions SET GiaTri = N'0' WHERE Ten = N'ExtraBed'")
+        End Try
+    End Sub
+
+    ''' <summary>An extra bed charge of a stay saved with its per-night schedule built for the stay's dates.</summary>
+    Private Function NewExtraBed(ByVal nStay As Integer, ByVal nBeds As Integer, ByVal nKieu As BFOInHouseRoom05.DATA_FOExtraCharge_Cls.TypeKieuNgay, ByVal dArr As Date, ByVal dDep As Date) As BFOInHouseRoom05.DATA_FOExtraCharge_Cls
+        Dim c As New BFOInHouseRoom05.DATA_FOExtraCharge_Cls
+        c.DBWork = cn
+        c.ConnectStringPRIRELORServer = StandIn.ConnectionString
+        c.NguoiDung = Start.Program.UserLogin
+        c.InHouse = nStay
+        c.MaTK = "EB17"
+        c.SoLuong = nBeds
+        c.KieuNgay = nKieu
+        c.GenerateDetailsPreview(dArr, dDep)
+        Assert.IsTrue(c.Save())
+        Return c
+    End Function
+
+    <Test()> _
+    Public Sub ExtraBedPeakAddsUpThePostedNightsOfEveryStay()
+        Scalar("UPDATE DMUC_CHHotelOptions SET GiaTri = N'EB17' WHERE Ten = N'ExtraBed'")
+        Try
+            NewExtraBed(171, 2, BFOInHouseRoom05.DATA_FOExtraCharge_Cls.TypeKieuNgay.AllNights, #8/4/2026#, #8/7/2026#)
+            ' Of this charge's three nights only the last (the 6th) posts, and that night is the peak.
+            Dim c As BFOInHouseRoom05.DATA_FOExtraCharge_Cls = NewExtraBed(172, 3, BFOInHouseRoom05.DATA_FOExtraCharge_Cls.TypeKieuNgay.LastNight, #8/4/2026#, #8/7/2026#)
+            Assert.AreEqual(3, Scalar("SELECT COUNT(*) FROM DATA_FOExtraCharge_Details WHERE Parent = " & c.ID))
+            Dim peak As BFOInHouseRoom05.DATA_FOExtraCharge_Cls.ExtraBedUsageInfo = BFOInHouseRoom05.DATA_FOExtraCharge_Cls.GetExtraBedMaxUsage(StandIn.ConnectionString, #8/1/2026#, #8/31/2026#)
+            Assert.AreEqual(5.0, peak.MaxUsage)
+            Assert.AreEqual(#8/6/2026#, peak.PeakDate)
+            Assert.IsFalse(BFOInHouseRoom05.DATA_FOExtraCharge_Cls.GetExtraBedMaxUsage(StandIn.ConnectionString, #9/1/2026#, #9/30/2026#).HasUsage)
         Finally
             Scalar("UPDATE DMUC_CHHotelOptions SET GiaTri = N'0' WHERE Ten = N'ExtraBed'")
         End Try

@@ -1,9 +1,11 @@
 Partial Public Module Jobs
 
-    <Job("J022.16", "Extra charges: J022.16 <stay ID> <account code> <quantity> <price> <date yyyy/MM/dd>: save an extra charge of the stay, load it back, count the extra beds of that day, delete it")> _
+    <Job("J022.16", "Extra charges: J022.16 <stay ID> <account code> <quantity> <price> <arrival yyyy/MM/dd> <departure yyyy/MM/dd>: save an extra charge of the stay with its per-night schedule, read the schedule back, count the extra beds of the arrival day, find the stay's peak extra-bed night, delete the charge")> _
     Public Sub J022_16(ByVal args() As String)
+        Dim dArr As Date = CDate(args(4)), dDep As Date = CDate(args(5))
         Dim charge As New BFOInHouseRoom05.DATA_FOExtraCharge_Cls
         charge.DBWork = DBWork
+        charge.ConnectStringPRIRELORServer = ConnectionString
         charge.NguoiDung = UserLogin
         charge.NguoiDung2 = UserLogin
         charge.InHouse = CInt(args(0))
@@ -11,14 +13,22 @@ Partial Public Module Jobs
         charge.SoLuong = CInt(args(2))
         charge.DonGia = CDbl(args(3))
         charge.ThanhTien = charge.SoLuong * charge.DonGia
-        charge.NgayThang = CDate(args(4))
+        charge.NgayThang = dArr
+        charge.GenerateDetailsPreview(dArr, dDep)
         Console.WriteLine("Saved: {0} (ID {1})", charge.Save(), charge.ID)
         Dim back As New BFOInHouseRoom05.DATA_FOExtraCharge_Cls
         back.DBWork = DBWork
         back.ID = charge.ID
         back.Load()
         Console.WriteLine("Loaded: stay {0}, {1} x {2} = {3}, {4:yyyy/MM/dd}", back.InHouse, back.SoLuong, back.DonGia, back.ThanhTien, back.NgayThang)
-        Console.WriteLine("Extra beds: {0}", BFOInHouseRoom05.DATA_FOExtraCharge_Cls.CountExtraBed(DBWork, back.NgayThang, back.NgayThang))
+        back.ColDetails.DBWork = DBWork
+        back.ColDetails.LoadByParent(back.ID)
+        For Each l As BFOInHouseRoom05.DATA_FOExtraCharge_Details_Cls In back.ColDetails
+            Console.WriteLine("{0:yyyy/MM/dd}: {1} {2} x {3} = {4}, posted {5}", l.NgayThang, l.MaTK, l.SoLuong, l.DonGia, l.ThanhTien, l.AutoPost)
+        Next
+        Console.WriteLine("Extra beds: {0}", BFOInHouseRoom05.DATA_FOExtraCharge_Cls.CountExtraBed(DBWork, dArr, dArr))
+        Dim peak As BFOInHouseRoom05.DATA_FOExtraCharge_Cls.ExtraBedUsageInfo = BFOInHouseRoom05.DATA_FOExtraCharge_Cls.GetExtraBedMaxUsage(ConnectionString, dArr, dDep)
+        Console.WriteLine("Peak: {0} on {1:yyyy/MM/dd}", peak.MaxUsage, peak.PeakDate)
         Console.WriteLine("Deleted: {0}", back.Delete())
     End Sub
 
