@@ -811,6 +811,9 @@ GO
 CREATE PROCEDURE [dbo].[DMUC_CHCarPickup_Load] @mvarID int AS
     SELECT ID, Parent, Ma, BienSo, LaiXe, LaiXeTen, DienThoai, DienThoai2, ChuSoHuu, ChuSoHuuTen, GhiChu, GhiChu2, GUID, IsDeleted, NguoiDung, TGTN, NguoiDung2, TGTN2, Status FROM [dbo].[DMUC_CHCarPickup] WHERE ID = @mvarID
 GO
+CREATE PROCEDURE [dbo].[DMUC_CHCarPickup_Load_All] AS
+    SELECT ID, Parent, Ma, BienSo, LaiXe, LaiXeTen, DienThoai, DienThoai2, ChuSoHuu, ChuSoHuuTen, GhiChu, GhiChu2, GUID, IsDeleted, NguoiDung, TGTN, NguoiDung2, TGTN2, Status FROM [dbo].[DMUC_CHCarPickup] WHERE IsDeleted = 0 ORDER BY Ma
+GO
 CREATE PROCEDURE [dbo].[DMUC_CHCarPickup_Load_ByMa] @mvarMa nvarchar(50) AS
     SELECT ID, Parent, Ma, BienSo, LaiXe, LaiXeTen, DienThoai, DienThoai2, ChuSoHuu, ChuSoHuuTen, GhiChu, GhiChu2, GUID, IsDeleted, NguoiDung, TGTN, NguoiDung2, TGTN2, Status FROM [dbo].[DMUC_CHCarPickup] WHERE Ma = @mvarMa
 GO

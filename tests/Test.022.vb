@@ -196,7 +196,7 @@ Public Class Test_022
     End Sub
 
     <Test()> _
-    Public Sub J022_19_PickupWithANewVehicleEnteredInTheDialogs()
+    Public Sub J022_19_PickupWithANewVehicleThenOneFromTheCatalogue()
         Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Trinh", #12/1/2026#, #12/2/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation)
         Test_024.Khi("DMUC_CHCarPickup_Frm", Sub(f)
                                                  f.Controls.Find("txtMa", True)(0).Text = "C19"
@@ -214,6 +214,10 @@ Public Class Test_022
         Dim out As String = Run(AddressOf Start.Jobs.J022_19, s.ID.ToString)
         StringAssert.Contains("Saved: True", out)
         StringAssert.Contains("NBA Airport, phone 0901, vehicle 29A-19019 (Hung)", out)
+        ' A later pickup picks the vehicle from the catalogue loaded from the database.
+        Test_024.Khi("DATA_FOTransactRooms_Pickup_Frm", Sub(f) Test_024.Go(f, "cboPickupVehicles", "29A-19019", "txtMaDiemDon", "HOT", "txtTenDiemDon", "Hotel", "cmdOk"))
+        StringAssert.Contains("HOT Hotel, phone , vehicle 29A-19019 (Hung)", Run(AddressOf Start.Jobs.J022_19, s.ID.ToString))
+        Assert.AreEqual(1, Scalar("SELECT COUNT(*) FROM DMUC_CHCarPickup WHERE BienSo = N'29A-19019'"))
     End Sub
 
     <Test()> _

@@ -35,6 +35,32 @@ Public Class DMUC_CHCarPickup_Coll
         TableName = "DMUC_CHCarPickup"
     End Sub
     ''' <summary>
+    ''' Loads the vehicle catalogue: TableName_Load_All gives the IDs (column 0), each vehicle is then
+    ''' loaded by its own Load.
+    ''' </summary>
+    Public Function LoadAll() As Boolean
+        Dim cmd As New SqlClient.SqlCommand(TableName & "_Load_All", DBWork)
+        Dim mArr As New ArrayList
+        Try
+            cmd.CommandType = CommandType.StoredProcedure
+            Using dr As SqlClient.SqlDataReader = cmd.ExecuteReader
+                Do While dr.Read
+                    mArr.Add(dr.GetValue(0))
+                Loop
+            End Using
+            For Each nID As Object In mArr
+                Dim mObj As New DMUC_CHCarPickup_Cls(TableName)
+                mObj.DBWork = DBWork
+                mObj.Title = Title
+                mObj.ID = nID
+                If mObj.Load() Then Add(mObj)
+            Next
+            Return True
+        Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Function
+    ''' <summary>
     ''' The items are the vehicles themselves (the pickup dialog casts SelectedItem back), shown by
     ''' their ToString, the licence plate.
     ''' </summary>

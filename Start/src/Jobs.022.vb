@@ -127,10 +127,11 @@ Partial Public Module Jobs
         Next
     End Sub
 
-    <Job("J022.19", "Stay pickup: J022.19 <stay ID> (dialog): enter the stay's pickup, with a new vehicle, in the pickup dialog; list the stay's pickups")> _
+    <Job("J022.19", "Stay pickup: J022.19 <stay ID> (dialog): enter the stay's pickup in the pickup dialog, choosing a vehicle of the catalogue or entering a new one; list the stay's pickups")> _
     Public Sub J022_19(ByVal args() As String)
         Dim cars As New BFOInHouseRoom05.DMUC_CHCarPickup_Coll
         cars.DBWork = DBWork
+        cars.LoadAll()
         Dim pick As New BFOInHouseRoom05.DATA_FOTransactRooms_Pickup_Cls
         pick.DBWork = DBWork
         pick.Parent = CInt(args(0))
