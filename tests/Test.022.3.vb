@@ -72,10 +72,14 @@ Public Class Test_022_3
     End Sub
 
     <Test()> _
-    Public Sub J022_15_FlightsOfAStaySavedLoadedBackAndDeleted()
-        Dim out As String = Run(AddressOf Start.Jobs.J022_15, "88", "VN123", "2026/09/01 07:45", "VN456", "2026/09/05 21:10")
+    Public Sub J022_15_FlightsSavedLoadedBackAndDeletedAllotmentLinesShownByRoomType()
+        Scalar("INSERT INTO DMUC_FOLoaiPhong (Ma, Ten) VALUES (N'DX15', N'Deluxe 15')")
+        Scalar("INSERT INTO DMUC_FOLoaiPhong (Ma, Ten) VALUES (N'ST15', N'Suite 15')")
+        Dim out As String = Run(AddressOf Start.Jobs.J022_15, "88", "VN123", "2026/09/01 07:45", "VN456", "2026/09/05 21:10", "DX15", "3", "95", "ST15", "1", "200")
         StringAssert.Contains("Loaded: stay 88, VN123 2026/09/01 07:45, VN456 2026/09/05 21:10", out)
         StringAssert.Contains("Deleted: True", out)
+        ' The combo box shows each allotment line by its room type's name.
+        StringAssert.Contains("Allotment: Deluxe 15, 3 rooms at 95" & vbLf & "Allotment: Suite 15, 1 rooms at 200", out)
         Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOFlyInformation WHERE Parent = 88"))
     End Sub
 

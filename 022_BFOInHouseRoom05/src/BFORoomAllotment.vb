@@ -51,7 +51,7 @@ Public Class BFORoomAllotment
         ' RoomType is never Nothing after construction unless it is set to Nothing later.
         mvarRoomType = New BFORoomType(TABLE_LoaiPhong)
     End Sub
-    Public Function ToString() As String
+    Public Overrides Function ToString() As String
         ' Fails if RoomType has been set to Nothing.
         Return mvarRoomType.Ten
     End Function

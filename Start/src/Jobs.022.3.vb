@@ -61,7 +61,7 @@ Partial Public Module Jobs
         Next
     End Sub
 
-    <Job("J022.15", "Flight information: J022.15 <stay ID> <arrival flight> <arrival yyyy/MM/dd HH:mm> <departure flight> <departure yyyy/MM/dd HH:mm>: save the flights of a stay, load them back, delete them")> _
+    <Job("J022.15", "Flight information and room allotment: J022.15 <stay ID> <arrival flight> <arrival yyyy/MM/dd HH:mm> <departure flight> <departure yyyy/MM/dd HH:mm> [<room type code> <rooms> <rate>]...: save the flights of a stay, load them back, delete them; fill an allotment line for each room type given and list the lines as the allotment combo box shows them")> _
     Public Sub J022_15(ByVal args() As String)
         Dim fly As New BFOInHouseRoom05.BFOFlyInformation
         fly.DBWork = DBWork
@@ -77,6 +77,22 @@ Partial Public Module Jobs
         back.Load()
         Console.WriteLine("Loaded: stay {0}, {1} {2:yyyy/MM/dd HH:mm}, {3} {4:yyyy/MM/dd HH:mm}", back.Parent, back.FlyArrival, back.Arrival, back.FlyDeparture, back.Departure)
         Console.WriteLine("Deleted: {0}", back.Delete())
+        Dim types As New BLFOPhong05.BFOColRoomType
+        types.DBWork = DBWork
+        types.LoadAll()
+        Dim lines As New BFOInHouseRoom05.BFOColRoomAllotment
+        For i As Integer = 5 To args.Length - 3 Step 3
+            Dim a As New BFOInHouseRoom05.BFORoomAllotment
+            a.RoomType = types.Cast(Of BLFOPhong05.BFORoomType)().First(Function(t) t.Ma = args(i))
+            a.Quantity = CInt(args(i + 1))
+            a.Rate = CDbl(args(i + 2))
+            lines.Add(a)
+        Next
+        Dim cbo As New ComboBox
+        lines.ShowToComboBox(cbo)
+        For Each a As BFOInHouseRoom05.BFORoomAllotment In cbo.Items
+            Console.WriteLine("Allotment: {0}, {1} rooms at {2}", cbo.GetItemText(a), a.Quantity, a.Rate)
+        Next
     End Sub
 
     <Job("J022.17", "Occupancy statistics: J022.17 <stay ID> <room type code> <rooms> <rate> <date yyyy/MM/dd>: save an occupancy row of the stay, load it back, purge the stay's rows")> _
