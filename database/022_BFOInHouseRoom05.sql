@@ -610,6 +610,78 @@ GO
 CREATE PROCEDURE [dbo].[DMUC_FOReservationType_Delete] @mvarID int AS
     DELETE FROM [dbo].[DMUC_FOReservationType] WHERE ID = @mvarID
 GO
+-- Package composition lines (DMUC_FOPackagesDetails_Cls): 0 ID, 1 Guid, 2 Parent, 3 ParentGuid, 4 PackageCode, 5 NgayThang,
+-- 6 MaTK (the statistic account's code), 7 DonGia, 8 SoLuong, 9 ThanhTien, 10 GhiChu. _Delete_ByParent takes the parent line's Guid.
+CREATE TABLE [dbo].[DMUC_FOPackagesDetails] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [Guid] uniqueidentifier NOT NULL DEFAULT NEWID(), [Parent] int NOT NULL DEFAULT 0,
+    [ParentGuid] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000', [PackageCode] nvarchar(50) NOT NULL DEFAULT N'',
+    [NgayThang] nvarchar(50) NOT NULL DEFAULT N'', [MaTK] nvarchar(255) NOT NULL DEFAULT N'', [DonGia] float NOT NULL DEFAULT 0,
+    [SoLuong] float NOT NULL DEFAULT 0, [ThanhTien] float NOT NULL DEFAULT 0, [GhiChu] nvarchar(255) NOT NULL DEFAULT N''
+)
+GO
+CREATE PROCEDURE [dbo].[DMUC_FOPackagesDetails_Load] @mvarID int AS
+    SELECT ID, Guid, Parent, ParentGuid, PackageCode, NgayThang, MaTK, DonGia, SoLuong, ThanhTien, GhiChu FROM [dbo].[DMUC_FOPackagesDetails] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DMUC_FOPackagesDetails_Insert] @mvarID int OUTPUT, @mvarGuid uniqueidentifier, @mvarParent int, @mvarParentGuid uniqueidentifier,
+    @mvarPackageCode nvarchar(50), @mvarNgayThang nvarchar(50), @mvarMaTK nvarchar(255), @mvarDonGia float, @mvarSoLuong float, @mvarThanhTien float, @mvarGhiChu nvarchar(255) AS
+BEGIN
+    INSERT INTO [dbo].[DMUC_FOPackagesDetails] (Guid, Parent, ParentGuid, PackageCode, NgayThang, MaTK, DonGia, SoLuong, ThanhTien, GhiChu)
+    VALUES (@mvarGuid, @mvarParent, @mvarParentGuid, @mvarPackageCode, @mvarNgayThang, @mvarMaTK, @mvarDonGia, @mvarSoLuong, @mvarThanhTien, @mvarGhiChu)
+    SET @mvarID = SCOPE_IDENTITY()
+END
+GO
+CREATE PROCEDURE [dbo].[DMUC_FOPackagesDetails_Update] @mvarID int, @mvarGuid uniqueidentifier, @mvarParent int, @mvarParentGuid uniqueidentifier,
+    @mvarPackageCode nvarchar(50), @mvarNgayThang nvarchar(50), @mvarMaTK nvarchar(255), @mvarDonGia float, @mvarSoLuong float, @mvarThanhTien float, @mvarGhiChu nvarchar(255) AS
+    UPDATE [dbo].[DMUC_FOPackagesDetails] SET Guid = @mvarGuid, Parent = @mvarParent, ParentGuid = @mvarParentGuid, PackageCode = @mvarPackageCode, NgayThang = @mvarNgayThang,
+        MaTK = @mvarMaTK, DonGia = @mvarDonGia, SoLuong = @mvarSoLuong, ThanhTien = @mvarThanhTien, GhiChu = @mvarGhiChu WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DMUC_FOPackagesDetails_Delete] @mvarID int AS
+    DELETE FROM [dbo].[DMUC_FOPackagesDetails] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DMUC_FOPackagesDetails_Delete_ByParent] @mvarGuid uniqueidentifier AS
+    DELETE FROM [dbo].[DMUC_FOPackagesDetails] WHERE ParentGuid = @mvarGuid
+GO
+-- Package lines (DMUC_FOPackageDetails_Cls): 0 ID, 1 Guid, 2 Parent, 3 ParentGuid, 4 MaTK, 5 SoLuong, 6 DonGia, 7 ThanhTien,
+-- 8 TypeCharge (1 one time, 2 every day), 9 GhiChu, 10 NguoiDung, 11 TGTN, 12 NguoiDung2, 13 TGTN2, 14 FlagType, 15 Status, 16 Active.
+CREATE TABLE [dbo].[DMUC_FOPackageDetails] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [Guid] uniqueidentifier NOT NULL DEFAULT NEWID(), [Parent] int NOT NULL DEFAULT 0,
+    [ParentGuid] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000', [MaTK] nvarchar(255) NOT NULL DEFAULT N'',
+    [SoLuong] float NOT NULL DEFAULT 0, [DonGia] float NOT NULL DEFAULT 0, [ThanhTien] float NOT NULL DEFAULT 0, [TypeCharge] int NOT NULL DEFAULT 0,
+    [GhiChu] nvarchar(255) NOT NULL DEFAULT N'', [NguoiDung] int NOT NULL DEFAULT 0, [TGTN] datetime NOT NULL DEFAULT '1900-01-01',
+    [NguoiDung2] int NOT NULL DEFAULT 0, [TGTN2] datetime NOT NULL DEFAULT '1900-01-01', [FlagType] int NOT NULL DEFAULT 0,
+    [Status] int NOT NULL DEFAULT 0, [Active] bit NOT NULL DEFAULT 0
+)
+GO
+CREATE PROCEDURE [dbo].[DMUC_FOPackageDetails_Load] @mvarID int AS
+    SELECT ID, Guid, Parent, ParentGuid, MaTK, SoLuong, DonGia, ThanhTien, TypeCharge, GhiChu, NguoiDung, TGTN, NguoiDung2, TGTN2, FlagType, Status, Active
+    FROM [dbo].[DMUC_FOPackageDetails] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DMUC_FOPackageDetails_Insert] @mvarID int OUTPUT, @mvarGuid uniqueidentifier, @mvarParent int, @mvarParentGuid uniqueidentifier,
+    @mvarMaTK nvarchar(255), @mvarSoLuong float, @mvarDonGia float, @mvarThanhTien float, @mvarTypeCharge int, @mvarGhiChu nvarchar(255), @mvarNguoiDung int,
+    @mvarTGTN datetime, @mvarNguoiDung2 int, @mvarTGTN2 datetime, @mvarFlagType int, @mvarStatus int, @mvarActive bit AS
+BEGIN
+    INSERT INTO [dbo].[DMUC_FOPackageDetails] (Guid, Parent, ParentGuid, MaTK, SoLuong, DonGia, ThanhTien, TypeCharge, GhiChu, NguoiDung, TGTN, NguoiDung2, TGTN2, FlagType, Status, Active)
+    VALUES (@mvarGuid, @mvarParent, ISNULL(@mvarParentGuid, '00000000-0000-0000-0000-000000000000'), @mvarMaTK, @mvarSoLuong, @mvarDonGia, @mvarThanhTien, @mvarTypeCharge,
+        @mvarGhiChu, @mvarNguoiDung, @mvarTGTN, @mvarNguoiDung2, @mvarTGTN2, @mvarFlagType, @mvarStatus, @mvarActive)
+    SET @mvarID = SCOPE_IDENTITY()
+END
+GO
+CREATE PROCEDURE [dbo].[DMUC_FOPackageDetails_Update] @mvarID int, @mvarGuid uniqueidentifier, @mvarParent int, @mvarParentGuid uniqueidentifier,
+    @mvarMaTK nvarchar(255), @mvarSoLuong float, @mvarDonGia float, @mvarThanhTien float, @mvarTypeCharge int, @mvarGhiChu nvarchar(255), @mvarNguoiDung int,
+    @mvarTGTN datetime, @mvarNguoiDung2 int, @mvarTGTN2 datetime, @mvarFlagType int, @mvarStatus int, @mvarActive bit AS
+    UPDATE [dbo].[DMUC_FOPackageDetails] SET Guid = @mvarGuid, Parent = @mvarParent, ParentGuid = ISNULL(@mvarParentGuid, '00000000-0000-0000-0000-000000000000'),
+        MaTK = @mvarMaTK, SoLuong = @mvarSoLuong, DonGia = @mvarDonGia, ThanhTien = @mvarThanhTien, TypeCharge = @mvarTypeCharge, GhiChu = @mvarGhiChu,
+        NguoiDung = @mvarNguoiDung, TGTN = @mvarTGTN, NguoiDung2 = @mvarNguoiDung2, TGTN2 = @mvarTGTN2, FlagType = @mvarFlagType, Status = @mvarStatus, Active = @mvarActive
+    WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DMUC_FOPackageDetails_Delete] @mvarID int AS
+    DELETE FROM [dbo].[DMUC_FOPackageDetails] WHERE ID = @mvarID
+GO
+CREATE PROCEDURE [dbo].[DMUC_FOPackageDetails_Delete_ByParent] @mvarGuid uniqueidentifier AS
+    DELETE FROM [dbo].[DMUC_FOPackageDetails] WHERE ParentGuid = @mvarGuid
+GO
 -- Extra charges of a stay (DATA_FOExtraCharge_Cls/_Coll, 20 columns).
 CREATE TABLE [dbo].[DATA_FOExtraCharge] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,

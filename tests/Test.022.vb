@@ -221,7 +221,9 @@ Public Class Test_022
     End Sub
 
     <Test()> _
-    Public Sub J022_20_ReservationTypeEnteredInTheDialogIsFoundByCode()
+    Public Sub J022_20_ReservationTypeFoundByCodeAndPackageLinesSavedUnderThePackage()
+        Scalar("INSERT INTO DMUC_CHTaiKhoanThongKe (Ma, Ten) VALUES (N'BKF20', N'Breakfast 20')")
+        Scalar("INSERT INTO DMUC_CHTaiKhoanThongKe (Ma, Ten) VALUES (N'DIN20', N'Dinner 20')")
         Test_024.Khi("DMUC_FOReservationType_Frm", Sub(f)
                                                        f.Controls.Find("txtMa", True)(0).Text = "GAR"
                                                        f.Controls.Find("txtTen", True)(0).Text = "Guaranteed"
@@ -229,8 +231,16 @@ Public Class Test_022
                                                        CType(f.Controls.Find("cmdOk", True)(0), Button).PerformClick()
                                                        CType(f.Controls.Find("cmdNone", True)(0), Button).PerformClick()
                                                    End Sub)
-        Dim out As String = Run(AddressOf Start.Jobs.J022_20)
+        Test_024.Khi("DMUC_FOPackagesDetails_Frm", Sub(f) Test_024.Go(f, "cboMaTK", "Breakfast 20", "txtDonGia", "12", "cmdOk", "cboMaTK", "Dinner 20", "txtDonGia", "30", "cmdOk", "cmdNone"))
+        Dim out As String = Run(AddressOf Start.Jobs.J022_20, "HB20", "Half board")
         StringAssert.IsMatch("GAR Guaranteed: ID [1-9][0-9]*, confirmed True", out)
+        StringAssert.IsMatch("Package HB20 Half board \(ID [1-9][0-9]*\), lines entered: True", out)
+        StringAssert.Contains("HB20: BKF20 Breakfast 20, 1 x 12 = 12" & vbLf & "HB20: DIN20 Dinner 20, 1 x 30 = 30", out)
+        ' A second run adds to the package of that code.
+        Test_024.Khi("DMUC_FOReservationType_Frm", Sub(f) Test_024.Go(f, "cmdNone"))
+        Test_024.Khi("DMUC_FOPackagesDetails_Frm", Sub(f) Test_024.Go(f, "cmdNone"))
+        Run(AddressOf Start.Jobs.J022_20, "HB20", "Half board")
+        Assert.AreEqual(1, Scalar("SELECT COUNT(*) FROM DMUC_FOPackages WHERE Ma = N'HB20'"))
     End Sub
 
     <Test()> _

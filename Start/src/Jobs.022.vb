@@ -147,7 +147,7 @@ Partial Public Module Jobs
         Next
     End Sub
 
-    <Job("J022.20", "Reservation types: J022.20 (dialog): enter reservation types in their dialog, then look each up by code")> _
+    <Job("J022.20", "Reservation types and packages: J022.20 <package code> <package name> (dialogs): enter reservation types in their dialog, then look each up by code; enter the package's lines (account, price) in the package-details dialog, then list them as saved")> _
     Public Sub J022_20(ByVal args() As String)
         Dim col As New BFOInHouseRoom05.DMUC_FOReservationType_Coll
         col.DBWork = DBWork
@@ -159,6 +159,32 @@ Partial Public Module Jobs
             byMa.Ma = t.Ma
             byMa.LoadByMa()
             Console.WriteLine("{0} {1}: ID {2}, confirmed {3}", byMa.Ma, byMa.Ten, byMa.ID, byMa.IsConfirm)
+        Next
+        ' The package of that code, or a new one.
+        Dim packages As New BLData60.BLColMaTenParent("DMUC_FOPackages")
+        packages.DBWork = DBWork
+        packages.LoadAll()
+        Dim pkg As BLData60.BLMaTenParent = packages.Cast(Of BLData60.BLMaTenParent)().FirstOrDefault(Function(p) p.Ma = args(0))
+        If pkg Is Nothing Then
+            pkg = New BLData60.BLMaTenParent("DMUC_FOPackages")
+            pkg.DBWork = DBWork
+            pkg.Ma = args(0)
+            pkg.Ten = args(1)
+            pkg.Save()
+        End If
+        Dim accounts As New NHTransferAccount.DMUC_CHTaiKhoanThongKe_COLL
+        accounts.DBWork = DBWork
+        accounts.LoadAll()
+        Dim lines As New BFOInHouseRoom05.DMUC_FOPackagesDetails_Coll
+        lines.DBWork = DBWork
+        lines.Title = "Package"
+        Console.WriteLine("Package {0} {1} (ID {2}), lines entered: {3}", pkg.Ma, pkg.Ten, pkg.ID, BFOInHouseRoom05.DMUC_FOPackagesDetails_Ctrl.InputData(DBWork, pkg, lines, accounts, UserLogin, "Package details", True))
+        For Each l As BFOInHouseRoom05.DMUC_FOPackagesDetails_Cls In lines
+            Dim back As New BFOInHouseRoom05.DMUC_FOPackagesDetails_Cls
+            back.DBWork = DBWork
+            back.ID = l.ID
+            back.Load()
+            Console.WriteLine("{0}: {1} {2}, {3} x {4} = {5}", back.PackageCode, back.MaTK.Ma, back.MaTK.Ten, back.SoLuong, back.DonGia, back.ThanhTien)
         Next
     End Sub
 
