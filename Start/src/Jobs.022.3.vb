@@ -1,9 +1,11 @@
 Partial Public Module Jobs
 
-    <Job("J022.16", "Extra charges: J022.16 <stay ID> <account code> <quantity> <price> <date yyyy/MM/dd>: save an extra charge of the stay, load it back, count the extra beds of that day, delete it")> _
+    <Job("J022.16", "Extra charges: J022.16 <stay ID> <account code> <quantity> <price> <arrival yyyy/MM/dd> <departure yyyy/MM/dd>: save an extra charge of the stay with its per-night schedule, read the schedule back, count the extra beds of the arrival day, find the stay's peak extra-bed night, delete the charge")> _
     Public Sub J022_16(ByVal args() As String)
+        Dim dArr As Date = CDate(args(4)), dDep As Date = CDate(args(5))
         Dim charge As New BFOInHouseRoom05.DATA_FOExtraCharge_Cls
         charge.DBWork = DBWork
+        charge.ConnectStringPRIRELORServer = ConnectionString
         charge.NguoiDung = UserLogin
         charge.NguoiDung2 = UserLogin
         charge.InHouse = CInt(args(0))
@@ -11,14 +13,22 @@ Partial Public Module Jobs
         charge.SoLuong = CInt(args(2))
         charge.DonGia = CDbl(args(3))
         charge.ThanhTien = charge.SoLuong * charge.DonGia
-        charge.NgayThang = CDate(args(4))
+        charge.NgayThang = dArr
+        charge.GenerateDetailsPreview(dArr, dDep)
         Console.WriteLine("Saved: {0} (ID {1})", charge.Save(), charge.ID)
         Dim back As New BFOInHouseRoom05.DATA_FOExtraCharge_Cls
         back.DBWork = DBWork
         back.ID = charge.ID
         back.Load()
         Console.WriteLine("Loaded: stay {0}, {1} x {2} = {3}, {4:yyyy/MM/dd}", back.InHouse, back.SoLuong, back.DonGia, back.ThanhTien, back.NgayThang)
-        Console.WriteLine("Extra beds: {0}", BFOInHouseRoom05.DATA_FOExtraCharge_Cls.CountExtraBed(DBWork, back.NgayThang, back.NgayThang))
+        back.ColDetails.DBWork = DBWork
+        back.ColDetails.LoadByParent(back.ID)
+        For Each l As BFOInHouseRoom05.DATA_FOExtraCharge_Details_Cls In back.ColDetails
+            Console.WriteLine("{0:yyyy/MM/dd}: {1} {2} x {3} = {4}, posted {5}", l.NgayThang, l.MaTK, l.SoLuong, l.DonGia, l.ThanhTien, l.AutoPost)
+        Next
+        Console.WriteLine("Extra beds: {0}", BFOInHouseRoom05.DATA_FOExtraCharge_Cls.CountExtraBed(DBWork, dArr, dArr))
+        Dim peak As BFOInHouseRoom05.DATA_FOExtraCharge_Cls.ExtraBedUsageInfo = BFOInHouseRoom05.DATA_FOExtraCharge_Cls.GetExtraBedMaxUsage(ConnectionString, dArr, dDep)
+        Console.WriteLine("Peak: {0} on {1:yyyy/MM/dd}", peak.MaxUsage, peak.PeakDate)
         Console.WriteLine("Deleted: {0}", back.Delete())
     End Sub
 
@@ -51,7 +61,7 @@ Partial Public Module Jobs
         Next
     End Sub
 
-    <Job("J022.15", "Flight information: J022.15 <stay ID> <arrival flight> <arrival yyyy/MM/dd HH:mm> <departure flight> <departure yyyy/MM/dd HH:mm>: save the flights of a stay, load them back, delete them")> _
+    <Job("J022.15", "Flight information and room allotment: J022.15 <stay ID> <arrival flight> <arrival yyyy/MM/dd HH:mm> <departure flight> <departure yyyy/MM/dd HH:mm> [<room type code> <rooms> <rate>]...: save the flights of a stay, load them back, delete them; fill an allotment line for each room type given and list the lines as the allotment combo box shows them")> _
     Public Sub J022_15(ByVal args() As String)
         Dim fly As New BFOInHouseRoom05.BFOFlyInformation
         fly.DBWork = DBWork
@@ -67,6 +77,22 @@ Partial Public Module Jobs
         back.Load()
         Console.WriteLine("Loaded: stay {0}, {1} {2:yyyy/MM/dd HH:mm}, {3} {4:yyyy/MM/dd HH:mm}", back.Parent, back.FlyArrival, back.Arrival, back.FlyDeparture, back.Departure)
         Console.WriteLine("Deleted: {0}", back.Delete())
+        Dim types As New BLFOPhong05.BFOColRoomType
+        types.DBWork = DBWork
+        types.LoadAll()
+        Dim lines As New BFOInHouseRoom05.BFOColRoomAllotment
+        For i As Integer = 5 To args.Length - 3 Step 3
+            Dim a As New BFOInHouseRoom05.BFORoomAllotment
+            a.RoomType = types.Cast(Of BLFOPhong05.BFORoomType)().First(Function(t) t.Ma = args(i))
+            a.Quantity = CInt(args(i + 1))
+            a.Rate = CDbl(args(i + 2))
+            lines.Add(a)
+        Next
+        Dim cbo As New ComboBox
+        lines.ShowToComboBox(cbo)
+        For Each a As BFOInHouseRoom05.BFORoomAllotment In cbo.Items
+            Console.WriteLine("Allotment: {0}, {1} rooms at {2}", cbo.GetItemText(a), a.Quantity, a.Rate)
+        Next
     End Sub
 
     <Job("J022.17", "Occupancy statistics: J022.17 <stay ID> <room type code> <rooms> <rate> <date yyyy/MM/dd>: save an occupancy row of the stay, load it back, purge the stay's rows")> _
