@@ -1319,6 +1319,12 @@ GO
 CREATE PROCEDURE [dbo].[DATA_FOOccupied_Delete] @mvarID int AS
     DELETE FROM [dbo].[DATA_FOOccupied] WHERE ID = @mvarID
 GO
+-- J022.14 Report templates of the event prints, looked up by their encrypted Title (frmFOEvents.GetFileNameReports).
+CREATE TABLE [dbo].[DATA_FOFile] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [Title] nvarchar(255) NOT NULL DEFAULT N'', [Image] varbinary(max) NULL
+)
+GO
 -- J022.14 Deposits of a banquet event (DATA_FOEventDeposite_Cls/_Coll, 16 columns).
 CREATE TABLE [dbo].[DATA_FOEventDeposite] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,

@@ -53,6 +53,30 @@ Public Class Test_022_3
         Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOOccupied WHERE TSRoomID = 99"))
     End Sub
 
+    ''' <summary>
+    ''' The event's contract print as frmFOEvents.cmdPrint runs it: the template is looked up under its
+    ''' encrypted title (none stored: the one shipped in reports\), loaded, and the preview shows the event.
+    ''' </summary>
+    <Test()> _
+    Public Sub J022_14_ContractPrintFindsTheShippedTemplateAndPreviewsTheEvent()
+        Dim f As Object = Activator.CreateInstance(GetType(BFOInHouseRoom05.BFOEvents).Assembly.GetType("BFOInHouseRoom05.frmFOEvents"))
+        f.DBW = cn
+        Dim sTen As String = "FOEventContract"
+        f.Encrypting(sTen)
+        Dim rpt As New CrystalDecisions.CrystalReports.Engine.ReportDocument
+        rpt.Load(f.GetFileNameReports(sTen))
+        f.Dispose()
+        Dim p As New BFOInHouseRoom05.clsPrintEvents With {.AdoOpen = cn, .ReportObject = rpt, .PrintWhat = BFOInHouseRoom05.clsPrintEvents.TypePrint.PrintContract}
+        p.ObjectEvent = New BFOInHouseRoom05.BFOEvents With {.NumberRef = "HD14", .DiaDiem = "Sảnh A"}
+        Dim r As DataRow = Nothing
+        UI.WhenShown(Of PRINT_Reports.frmPreview)(Sub(v)
+                                                      r = CType(v.Controls.OfType(Of DataGridView)().First().DataSource, DataTable).Rows(0)
+                                                      v.Close()
+                                                  End Sub)
+        p.PrintReport()
+        Assert.AreEqual("HD14 | Sảnh A", r("SoHD") & " | " & r("DaiDienA"))
+    End Sub
+
     <Test()> _
     Public Sub J022_22_PickingAGroupInTheTreeListsItsGoods()
         Dim nNhom As Integer = Scalar("INSERT INTO DMUC_CHNhomHang (Ma, Ten) VALUES (N'BQ22', N'Banquet drinks'); SELECT SCOPE_IDENTITY()")

@@ -66,7 +66,6 @@ Public Class Test_023
         Dim nStay As Integer = Khach("R234")
         Dim nID As Integer = Test_024.Chay("INSERT INTO DATA_GiaoDichQuanAoGiatLa (Parent, So, ThanhTien, TongSoTien) VALUES (" & nStay & ", N'P234', 4, 4); SELECT SCOPE_IDENTITY()")
         Test_024.Chay("INSERT INTO DATA_FOChiTietGiaoDichLaundry (Parent, HangHoa, SoLuong, DonGia, ThanhTien, FlagType) VALUES (" & nID & ", " & nHang & ", 2, 2, 4, 0)")
-        Dim rpt As String = IO.Path.GetTempFileName()
         Dim r As DataRow = Nothing
         Test_024.Khi("frmPreview", Sub(p)
                                        r = CType(p.Controls.OfType(Of DataGridView)().First().DataSource, DataTable).Rows(0)
@@ -74,7 +73,7 @@ Public Class Test_023
                                        Test_024.Khi("frmGiaoDichQAGL", Sub(f) Test_024.Go(f, "cmdCancel"))
                                    End Sub)
         Test_024.Khi("frmGiaoDichQAGL", Sub(f) Test_024.Go(f, "cmdPrint"))
-        Start.Jobs.J023_4(New String() {nID, rpt})
+        Start.Jobs.J023_4(New String() {nID})
         Assert.AreEqual(2, r("2A"))
         Assert.AreEqual("P234", r("So"))
         Assert.AreEqual("R234", r("RoomNo"))

@@ -78,14 +78,13 @@ Public Class Test_025
         Dim nID As Integer = GiaoDichMoi("GD253")
         Test_024.Chay("INSERT INTO DATA_FOGiaoDichNhaHang (Parent, DonGia, TongSoTien) VALUES (" & nID & ", 100000, 100000)")
         Test_024.Chay("INSERT INTO DATA_FOGiaoDichNhaHang (Parent, DonGia, TongSoTien) VALUES (" & nID & ", 50000, 50000)")
-        Dim sMau As String = IO.Path.GetTempFileName()
         Dim ds As DataSet = Nothing
         UI.WhenShown(Of PRINT_Reports.frmPreview)(Sub(f)
                                                       Dim tbl As DataTable = f.Controls.OfType(Of DataGridView)().First().DataSource
                                                       If tbl IsNot Nothing Then ds = tbl.DataSet
                                                       f.Close()
                                                   End Sub)
-        Start.Jobs.J025_3(New String() {nID.ToString(), sMau})
+        Start.Jobs.J025_3(New String() {nID.ToString()})
         Assert.IsNotNull(ds)
         Assert.AreEqual(2, ds.Tables(0).Rows.Count)
         Dim r As DataRow = ds.Tables(1).Rows(0)

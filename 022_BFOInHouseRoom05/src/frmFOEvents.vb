@@ -967,10 +967,10 @@ NotValid:
     End Function
 
     ''' <summary>
-    ''' Pulls a report template blob from DATA_FOFile by title, trims it and writes what is left to
-    ''' a random file in the user's temp folder, then returns that path. Returns "" when no row
-    ''' matches or the blob is empty, and Nothing after an error. Callers test with = "", which in
-    ''' VB is also true for Nothing.
+    ''' Pulls a report template blob from DATA_FOFile by title (else from the file of that title in
+    ''' reports\ beside the program), trims it and writes what is left to a random file in the user's
+    ''' temp folder, then returns that path. Returns "" when neither is found or the blob is empty, and
+    ''' Nothing after an error. Callers test with = "", which in VB is also true for Nothing.
     ''' </summary>
     Public Function GetFileNameReports(ByRef sReportTitle As String) As String
         Try
@@ -991,6 +991,9 @@ NotValid:
             ' The reader is closed before any other command runs, because by default a
             ' SqlConnection allows only one open reader at a time.
             rd.Close()
+            ' No stored template: the placeholder shipped under the same title in reports\ beside the program.
+            Dim sShipped As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(GetType(frmFOEvents).Assembly.Location), "reports", sReportTitle)
+            If ImageBytes Is Nothing AndAlso System.IO.File.Exists(sShipped) Then ImageBytes = System.IO.File.ReadAllBytes(sShipped)
             If ImageBytes Is Nothing OrElse ImageBytes.Length < 1 Then Return ""
             Dim sImageDirectory As String = System.IO.Path.GetTempPath()
             Dim sFileName As String = ""

@@ -70,7 +70,7 @@ Partial Public Module Jobs
         End If
     End Sub
 
-    <Job("J023.4", "Laundry voucher print: J023.4 <voucher ID> <report.rpt> opens the voucher in frmGiaoDichQAGL, whose Print button previews it")> _
+    <Job("J023.4", "Laundry voucher print: J023.4 <voucher ID> [report.rpt] opens the voucher in frmGiaoDichQAGL, whose Print button previews it")> _
     Public Sub J023_4(ByVal args() As String)
         Dim col As New LaundryDry.BFOColGiaoDichQAGL
         col.DBWork = DBWork
@@ -81,7 +81,7 @@ Partial Public Module Jobs
             stay.DBWork = DBWork
             stay.ID = v.Parent
             stay.Load()
-            v.ReportFileName = args(1)
+            v.ReportFileName = If(args.Length > 1, args(1), ShippedReport("GiaoDichQuanAoGiatLa.rpt"))
             v.Show(J023_HangHoa(), stay, "Laundry")
         Next
     End Sub

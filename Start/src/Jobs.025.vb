@@ -69,13 +69,13 @@ Partial Public Module Jobs
         InGiaoDichKhach(mCol)
     End Sub
 
-    <Job("J025.3", "Guest invoice: J025.3 <transaction ID> <report layout file> shows the invoice of the transaction in the print preview")> _
+    <Job("J025.3", "Guest invoice: J025.3 <transaction ID> [report layout file] shows the invoice of the transaction in the print preview")> _
     Public Sub J025_3(ByVal args() As String)
         Dim mObj As New BLFOGiaoDichKhach.BFOGiaoDichKhach
         mObj.DBWork = DBWork
         mObj.ID = CInt(args(0))
         mObj.Load()
-        mObj.ReportFileName = args(1)
+        mObj.ReportFileName = If(args.Length > 1, args(1), ShippedReport("GiaoDichKhach.rpt"))
         mObj.Print()
     End Sub
 

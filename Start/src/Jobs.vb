@@ -12,4 +12,11 @@ Partial Public Module Jobs
         u.Load()
         Return u
     End Function
+
+    ''' <summary>
+    ''' A report layout the program ships in reports\ beside it, for a print given no layout of the user's.
+    ''' </summary>
+    Public Function ShippedReport(ByVal sName As String) As String
+        Return IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Jobs).Assembly.Location), "reports", sName)
+    End Function
 End Module
