@@ -1,21 +1,19 @@
 ''' <summary>
-''' Runs the real updater program on an application folder (its working directory) with a dummy main
-''' program (a script that leaves a mark when started) and archives made here. The updater runs from a
-''' folder of its own: under Mono a restore that rewrote the running updater's own files would crash it.
+''' Runs the real updater program laid out as the README shows, inside the application folder (its
+''' working directory), with a dummy main program (a script that leaves a mark when started) and
+''' archives made here.
 ''' </summary>
 <TestFixture()> _
 Public Class Test_012
 
     Private mApp As String
-    Private mUpdater As String
 
     <SetUp()> _
     Public Sub MakeAppFolder()
-        mUpdater = Path.Combine(Path.GetTempPath(), "upd-" & Guid.NewGuid().ToString("N"))
-        mApp = Path.Combine(mUpdater, "app")
+        mApp = Path.Combine(Path.GetTempPath(), "upd-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Path.Combine(mApp, "sub"))
-        For Each f As String In {"MELREMEXLiveUpdateUpdater.exe", "ICSharpCode.SharpZipLib.dll"}
-            File.Copy(Path.Combine(StandIn.Root, "bin", f), Path.Combine(mUpdater, f))
+        For Each f As String In {"MELREMEXLiveUpdateUpdater.exe", "MELREMEXLiveUpdateUpdater.exe.config", "ICSharpCode.SharpZipLib.dll"}
+            File.Copy(Path.Combine(StandIn.Root, "bin", f), Path.Combine(mApp, f))
         Next
         File.WriteAllText(Path.Combine(mApp, "Main.txt"), "old")
         File.WriteAllText(Path.Combine(mApp, "sub", "x.txt"), "oldx")
@@ -24,7 +22,7 @@ Public Class Test_012
     End Sub
 
     Private Function RunUpdater(ByVal waitFor As Func(Of Boolean), ByVal ParamArray args() As String) As Boolean
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(mUpdater, "MELREMEXLiveUpdateUpdater.exe") & """ """ & String.Join(""" """, args) & """")
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(mApp, "MELREMEXLiveUpdateUpdater.exe") & """ """ & String.Join(""" """, args) & """")
         psi.WorkingDirectory = mApp
         psi.UseShellExecute = False
         Dim p As Process = Process.Start(psi)
@@ -53,11 +51,14 @@ Public Class Test_012
         Assert.AreEqual("new sub/x.txt", File.ReadAllText(Path.Combine(mApp, "sub", "x.txt")))
         Assert.AreEqual("new newdir/y.txt", File.ReadAllText(Path.Combine(mApp, "newdir", "y.txt")))
 
-        Dim backup As String = Path.Combine(mUpdater, "Bakup", "1.0.0.asmbak")
-        Assert.IsTrue(File.Exists(backup))
+        ' The backup holds the updater's own files, which the restore can't overwrite while it runs.
+        Dim backup As String = Path.Combine(mApp, "Bakup", "1.0.0.asmbak")
         Dim x As String = Path.Combine(mApp, "sub", "x.txt")
         Assert.IsTrue(RunUpdater(Function() File.ReadAllText(x) = "oldx", backup, Path.Combine(mApp, "main.sh")))
         Assert.AreEqual("old", File.ReadAllText(Path.Combine(mApp, "Main.txt")))
+        ' The updater starts again afterwards.
+        File.WriteAllText(x, "changed")
+        Assert.IsTrue(RunUpdater(Function() File.ReadAllText(x) = "oldx", backup, Path.Combine(mApp, "main.sh")), "updater does not start again")
     End Sub
 
     ''' <summary>A write-only stream that can't seek, as a download or pipe is.</summary>

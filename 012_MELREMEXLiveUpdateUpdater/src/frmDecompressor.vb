@@ -209,6 +209,9 @@ Public Class frmDecompressor
                             Else
                                 ' File.Create truncates an existing file. A file still locked by a
                                 ' running copy fails here and is logged.
+                                ' So does a file this updater has loaded (its exe, its assemblies): Windows
+                                ' locks them, Mono does not and would crash once they were rewritten.
+                                If Array.Exists(AppDomain.CurrentDomain.GetAssemblies(), Function(a) Not a.IsDynamic AndAlso String.Equals(a.Location, targetPath, StringComparison.OrdinalIgnoreCase)) Then Throw New IOException(targetPath)
                                 Directory.CreateDirectory(Path.GetDirectoryName(targetPath))
                                 Using unzippedFileStream As FileStream = File.Create(targetPath, 16384)
 
