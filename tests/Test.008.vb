@@ -1,7 +1,7 @@
 ''' <summary>
 ''' 008_LibWFXDemoVB: the passport-scan screen worked as a user works it: the in-house guests listed
-''' and searched, a guest picked in the grid, the stand-in scanner started; the guest and the stored
-''' image are then read back from the stand-in.
+''' and searched, the first guest found taken with no row clicked, the stand-in scanner started; the
+''' guest and the stored image are then read back from the stand-in.
 ''' </summary>
 <TestFixture()> _
 Public Class Test_008
@@ -35,7 +35,7 @@ Public Class Test_008
     End Sub
 
     <Test()> _
-    Public Sub J008_1_ScanUpdatesThePickedGuestAndStoresTheImage()
+    Public Sub J008_1_ScanUpdatesTheFirstGuestFoundAndStoresTheImage()
         Dim nQG As Integer = Doc("INSERT INTO DMUC_CHQuocGia (Ma, Ten) VALUES (N'UTO', N'Utopia'); SELECT SCOPE_IDENTITY()")
         Dim a() As Integer = NhanPhong("801", "G801")
         Dim sAnh As String = Path.Combine(Path.GetTempPath(), "passport008.jpg"), sChu As String = Path.Combine(Path.GetTempPath(), "passport008.txt")
@@ -46,8 +46,7 @@ Public Class Test_008
                                 """PersonalNo"":""012345678"",""Sex"":""M"",""Dateofexpiry"":""290101"",""IssueState"":""UTO"",""NativeName"":""An""}")
         Dim sLog As String = ""
         UI.WhenShown(Of LibWFXDemo_VB.FormDemo)(Sub(f)
-                                                    Nhan(f, "cmdAll")
-                                                    ChonDong(f, "801")
+                                                    O(f, "txtRoomNo").Text = "801" : Nhan(f, "Search_RoomNo")
                                                     Nhan(f, "BTN_SET")
                                                     sLog = O(f, "TEXT_LOG").Text
                                                     Nhan(f, "cmdEND")
@@ -108,13 +107,6 @@ Public Class Test_008
     Private Shared Function Phong(ByVal g As Xceed.Grid.GridControl) As String
         Return String.Join(" ", g.DataRows.Select(Function(r) CStr(r.Cells("MG_RM").Value)))
     End Function
-
-    ''' <summary>Clicks the grid row of room sPhong, as a user picks the guest.</summary>
-    Private Shared Sub ChonDong(ByVal f As Form, ByVal sPhong As String)
-        Dim g As Xceed.Grid.GridControl = O(f, "Grid")
-        Dim i As Integer = g.DataRows.ToList().FindIndex(Function(r) CStr(r.Cells("MG_RM").Value) = sPhong)
-        g.View.CurrentCell = g.View.Rows(i).Cells(1)
-    End Sub
 
     Private Function Doc(ByVal sSQL As String, ByVal ParamArray a() As Object) As Object
         Dim cmd As New SqlCommand(sSQL, cn)

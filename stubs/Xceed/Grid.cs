@@ -112,7 +112,8 @@ namespace Xceed.Grid
         public CellRow() { Cells = new CellList(this); }
         public CellList Cells { get; private set; }
         public void BeginEdit() { }
-        public void EndEdit() { if (ParentGrid != null) ParentGrid.RefreshView(); }
+        /// <summary>The row joins the grid: shown, and its grid's current row taken from the view (the first row after a fill).</summary>
+        public void EndEdit() { if (ParentGrid != null) { ParentGrid.RefreshView(); ParentGrid.View_CurrentCellChanged(null, EventArgs.Empty); } }
     }
 
     public class DataRow : CellRow
@@ -291,7 +292,7 @@ namespace Xceed.Grid
             DataRows[e.RowIndex].OnClick();
         }
 
-        void View_CurrentCellChanged(object sender, EventArgs e)
+        internal void View_CurrentCellChanged(object sender, EventArgs e)
         {
             // A cell being left gives no current cell for a moment: the grid keeps its current row.
             if (mFilling || mView.CurrentCell == null) return;
