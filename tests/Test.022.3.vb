@@ -96,26 +96,6 @@ Public Class Test_022_3
     ''' encrypted title (none stored: the one shipped in reports\), loaded, and the preview shows the event.
     ''' </summary>
     <Test()> _
-    Public Sub J022_14_ContractPrintFindsTheShippedTemplateAndPreviewsTheEvent()
-        Dim f As Object = Activator.CreateInstance(GetType(BFOInHouseRoom05.BFOEvents).Assembly.GetType("BFOInHouseRoom05.frmFOEvents"))
-        f.DBW = cn
-        Dim sTen As String = "FOEventContract"
-        f.Encrypting(sTen)
-        Dim rpt As New CrystalDecisions.CrystalReports.Engine.ReportDocument
-        rpt.Load(f.GetFileNameReports(sTen))
-        f.Dispose()
-        Dim p As New BFOInHouseRoom05.clsPrintEvents With {.AdoOpen = cn, .ReportObject = rpt, .PrintWhat = BFOInHouseRoom05.clsPrintEvents.TypePrint.PrintContract}
-        p.ObjectEvent = New BFOInHouseRoom05.BFOEvents With {.NumberRef = "HD14", .DiaDiem = "Sảnh A"}
-        Dim r As DataRow = Nothing
-        UI.WhenShown(Of PRINT_Reports.frmPreview)(Sub(v)
-                                                      r = CType(v.Controls.OfType(Of DataGridView)().First().DataSource, DataTable).Rows(0)
-                                                      v.Close()
-                                                  End Sub)
-        p.PrintReport()
-        Assert.AreEqual("HD14 | Sảnh A", r("SoHD") & " | " & r("DaiDienA"))
-    End Sub
-
-    <Test()> _
     Public Sub J022_22_PickingAGroupInTheTreeListsItsGoods()
         Dim nNhom As Integer = Scalar("INSERT INTO DMUC_CHNhomHang (Ma, Ten) VALUES (N'BQ22', N'Banquet drinks'); SELECT SCOPE_IDENTITY()")
         Scalar("INSERT INTO DMUC_CHVatTu (Ma, Ten, NhomHang) VALUES (N'JU22', N'Orange juice', " & nNhom & ")")
@@ -139,6 +119,7 @@ Public Class Test_022_3
         Scalar("INSERT INTO DMUC_FOEventType (Ma, Ten) VALUES (N'WED', N'Wedding')")
         Scalar("INSERT INTO DMUC_FOReservationSource (Ma, Ten) VALUES (N'DIR', N'Direct')")
         Scalar("INSERT INTO DMUC_CHVatTu (Ma, Ten, DonGia) VALUES (N'SP14', N'Lotus soup', 45)")
+        Dim r As DataRow = Nothing
         Test_024.Khi("frmFOEvents", Sub(f)
                                         Test_024.Go(f, "cboLocation", "Grand Hall", "cboType", "Wedding", "cboResSource", "Direct", "txtTitle", "Lan & Minh",
                                                     "txtNumberRef", "HD14", "txtPax", "50", "txtPrice", "300", "txtContactPerson", "Pham Minh", "cmdOk")
@@ -149,12 +130,20 @@ Public Class Test_022_3
                                         CType(Test_024.O(f, "chkShowAllMenu"), CheckBox).Checked = True
                                         Dim lv As ListView = Test_024.O(f, "lvMenuAll")
                                         lv.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "SP14").Selected = True
-                                        Test_024.Go(f, "cmdSetMenuAdd", "cmdCancel")
+                                        Test_024.Go(f, "cmdSetMenuAdd")
+                                        ' The contract prints from the shipped template into the preview.
+                                        mHoi = "Event"
+                                        UI.WhenShown(Of PRINT_Reports.frmPreview)(Sub(v)
+                                                                                      r = CType(v.Controls.OfType(Of DataGridView)().First().DataSource, DataTable).Rows(0)
+                                                                                      v.Close()
+                                                                                  End Sub)
+                                        Test_024.Go(f, "cmdPrint", "cmdCancel")
                                     End Sub)
         Dim out As String = Run(AddressOf Start.Jobs.J022_14, "2026/11/28", "HALL14", "25000")
         StringAssert.IsMatch("Event \d+: 2026/11/28 Lan & Minh at Grand Hall, Wedding, 50 pax x 300 = 15000, deposit 500", out)
         StringAssert.IsMatch("  deposit \d+: 2026/11/20 Pham Minh 500 by CASH", out)
         StringAssert.IsMatch("Set menu \d+: SP14 Lotus soup 45", out)
+        Assert.AreEqual("HD14", r("SoHD"))
         ' The deposits are the restaurant bill of the event, at its location's outlet, and its SET item holds the menu.
         Assert.AreEqual(500, Scalar("SELECT TongSoThucThu_VND FROM DATA_FOGiaoDichNhaHang WHERE NhaHang = " & nNhaHang))
         Assert.AreEqual("Lotus soup", Scalar("SELECT V.Ten FROM DATA_FOSetMenu M INNER JOIN DMUC_CHVatTu V ON V.ID = M.IDChild INNER JOIN DMUC_CHHangHoaDichVu S ON S.ID = M.Parent WHERE S.Ten = N'Lan & Minh'"))

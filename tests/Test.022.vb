@@ -11,6 +11,7 @@ Public MustInherit Class Test_022_Stand
     Private mLoi As New List(Of String)
     Private mCanh As Timer
     Protected cn As SqlConnection
+    Protected mHoi As String
 
     <SetUp()> _
     Public Sub MoKetNoi()
@@ -19,8 +20,15 @@ Public MustInherit Class Test_022_Stand
         Start.Program.ConnectionString = StandIn.ConnectionString
         Start.Program.UserLogin = StandIn.User(cn)
         mLoi.Clear()
-        ' A message box would wait for a user: it is noted and closed, and fails the test.
+        mHoi = Nothing
+        ' A message box would wait for a user: it is noted and closed, and fails the test; only the
+        ' question (OK/Cancel) titled mHoi, which the test asks for, is answered OK.
         mCanh = Test_024.Khi("MessageBoxForm", Sub(f)
+                                                    Dim b As List(Of Button) = f.Controls.OfType(Of Button)().ToList()
+                                                    If f.Text = mHoi AndAlso b.Any(Function(x) x.Text.Contains("Cancel")) Then
+                                                        b.First(Function(x) x.Text.Contains("OK")).PerformClick()
+                                                        Return
+                                                    End If
                                                     mLoi.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
                                                     f.Close()
                                                 End Sub, True)
