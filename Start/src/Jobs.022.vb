@@ -187,10 +187,7 @@ Partial Public Module Jobs
             Console.WriteLine("{0} {1}: ID {2}, confirmed {3}", byMa.Ma, byMa.Ten, byMa.ID, byMa.IsConfirm)
         Next
         ' The package of that code, or a new one.
-        Dim packages As New BLData60.BLColMaTenParent("DMUC_FOPackages")
-        packages.DBWork = DBWork
-        packages.LoadAll()
-        Dim pkg As BLData60.BLMaTenParent = packages.Cast(Of BLData60.BLMaTenParent)().FirstOrDefault(Function(p) p.Ma = args(0))
+        Dim pkg As BLData60.BLMaTenParent = J022_DanhMuc("DMUC_FOPackages").Cast(Of BLData60.BLMaTenParent)().FirstOrDefault(Function(p) p.Ma = args(0))
         If pkg Is Nothing Then
             pkg = New BLData60.BLMaTenParent("DMUC_FOPackages")
             pkg.DBWork = DBWork
