@@ -705,7 +705,8 @@ CREATE TABLE [dbo].[DATA_FOExtraCharge] (
 GO
 CREATE PROCEDURE [dbo].[DATA_FOExtraCharge_Load_ByInHouse] @mvarInHouse int AS
     SELECT ID, Parent, InHouse, TaiKhoan, MaTK, TenTK, SoLuong, DonGia, ThanhTien, FlagType, NguoiDung, TGTN, NguoiDung2, TGTN2,
-        GhiChu, NgayThang, KieuNgay, TuNgay, DenNgay, AutoPost FROM [dbo].[DATA_FOExtraCharge] WHERE InHouse = @mvarInHouse ORDER BY ID
+        GhiChu, NgayThang, KieuNgay, DATEDIFF(day, '1900-01-01', TuNgay), DATEDIFF(day, '1900-01-01', DenNgay), AutoPost
+    FROM [dbo].[DATA_FOExtraCharge] WHERE InHouse = @mvarInHouse ORDER BY ID
 GO
 -- Nightly rate lines of a stay (DATA_FOTransactRoomsRateDetails_*, 16 columns) and their sync from the TVP.
 CREATE TABLE [dbo].[DATA_FOTransactRoomsRateDetails] (

@@ -178,12 +178,25 @@ Public Class Test_022
     Public Sub J022_6_And_7_ListsShowTheStaysOfAStatusOnly()
         Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Pham", #7/1/2026#, #7/3/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn, "601")
         Dim r As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Hoang", #7/1/2026#, #7/3/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation)
+        ' An extra charge of the stay keeps its from/to day numbers through the collection's load.
+        Dim c As New BFOInHouseRoom05.DATA_FOExtraCharge_Cls
+        c.DBWork = cn
+        c.InHouse = s.ID
+        c.MaTK = "EC7"
+        c.TuNgay = 46202
+        c.DenNgay = 46204
+        Assert.IsTrue(c.Save())
         Dim sMini As String = Run(AddressOf Start.Jobs.J022_6, "1")
         StringAssert.Contains(s.ID & ": room 601 Lan Pham, 2026/07/01 - 2026/07/03, rate 80", sMini)
         StringAssert.DoesNotContain("Hoang", sMini)
         Dim sFull As String = Run(AddressOf Start.Jobs.J022_7, "1")
         StringAssert.Contains(s.ID & ": Lan Pham, 2026/07/01 - 2026/07/03, rate 80", sFull)
         StringAssert.DoesNotContain("Hoang", sFull)
+        Dim col As New BFOInHouseRoom05.BFOColInHouseRooms
+        col.DBWork = cn
+        col.LoadByStatus(1)
+        Dim e As BFOInHouseRoom05.DATA_FOExtraCharge_Cls = col.Cast(Of BFOInHouseRoom05.BFOInHouseRoom)().First(Function(x) x.ID = s.ID).ColExtraCharge(0)
+        Assert.AreEqual(New Integer() {46202, 46204}, New Integer() {e.TuNgay, e.DenNgay})
     End Sub
 
     <Test()> _
