@@ -213,10 +213,10 @@ namespace LibWFXDemo_VB
                         string sDateOfExpry = null;
                         string sIssueState = null;
                         string sNativeName = null;
-                        GetInformation(Origin, ref PassportNo, ref sFisrtName, ref sLastName, ref sNational, ref sBirthday, ref sIDCard, ref sSex, ref sDateOfExpry, ref sIssueState, ref sNativeName);
+                        bool bParsed = GetInformation(Origin, ref PassportNo, ref sFisrtName, ref sLastName, ref sNational, ref sBirthday, ref sIDCard, ref sSex, ref sDateOfExpry, ref sIssueState, ref sNativeName);
                         DateTime dateBirth = ConvertStringToDate(sBirthday);
                         DateTime date_expry = ConvertStringToDate(sDateOfExpry);
-                        if (mObjCurent != null)
+                        if (bParsed && mObjCurent != null)
                         {
                             int iQuocgia = 0;
                             BLData60.BLMaTenParent mItem = Get_QuocGia(sNational);
@@ -357,9 +357,12 @@ namespace LibWFXDemo_VB
             Convert.ToInt32(nImageSize);
             IntPtr pBuffer = Marshal.AllocHGlobal(Convert.ToInt32(nImageSize));
             FormDemo.CopyMemory(pBuffer, stImgInfo.pRawDate, checked((int)nImageSize));
-            Bitmap bmpImage = checked(new Bitmap((int)ulPixel, (int)ulLine, nStride, format, pBuffer));
+            Bitmap bmpRaw = checked(new Bitmap((int)ulPixel, (int)ulLine, nStride, format, pBuffer));
             if (stImgInfo.enColorMode != DeviceWrapper.ENUM_LIBWFX_COLOR_MODE.LIBWFX_COLOR_MODE_COLOR)
-                bmpImage.Palette = colorPalette;
+                bmpRaw.Palette = colorPalette;
+            Bitmap bmpImage = new Bitmap(bmpRaw);
+            bmpRaw.Dispose();
+            Marshal.FreeHGlobal(pBuffer);
             HandleDrawImage(bmpImage);
         }
 
@@ -476,10 +479,19 @@ namespace LibWFXDemo_VB
             else
             {
                 checked { ++m_nCount; }
+                Image oldImage;
                 if (m_nCount % 2 == 1)
+                {
+                    oldImage = PIC_IMAGE1.Image;
                     PIC_IMAGE1.Image = bmpImage;
+                }
                 else
+                {
+                    oldImage = PIC_IMAGE2.Image;
                     PIC_IMAGE2.Image = bmpImage;
+                }
+                if (oldImage != null)
+                    oldImage.Dispose();
             }
         }
 
