@@ -60,6 +60,27 @@ Public Class Test_008
     End Sub
 
     <Test()> _
+    Public Sub J008_1_ADocumentReadWithoutItsBirthdayLeavesTheGuestAsItWas()
+        Dim a() As Integer = NhanPhong("802", "G802")
+        Dim sAnh As String = Path.Combine(Path.GetTempPath(), "passport008b.jpg"), sChu As String = Path.Combine(Path.GetTempPath(), "passport008b.txt")
+        Using b As New Drawing.Bitmap(40, 30)
+            b.Save(sAnh, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        File.WriteAllText(sChu, "{""DocumentNo"":""C7654321"",""Familyname"":""TRAN"",""Givenname"":""THI BA"",""Nationality"":""UTO""," &
+                                """PersonalNo"":""087654321"",""Sex"":""F"",""Dateofexpiry"":""300101"",""IssueState"":""UTO"",""NativeName"":""Ba""}")
+        UI.WhenShown(Of LibWFXDemo_VB.FormDemo)(Sub(f)
+                                                    O(f, "txtRoomNo").Text = "802" : Nhan(f, "Search_RoomNo")
+                                                    Nhan(f, "BTN_SET")
+                                                    Nhan(f, "cmdEND")
+                                                End Sub)
+        Start.Jobs.J008_1(New String() {sAnh, sChu})
+        ' The birthday that was not read is reported in a box by the date conversion.
+        mLoi.Clear()
+        Assert.AreEqual(New Object() {"OLD", "NAME", "X0"}, Dong("SELECT FistName, GuestName, Passport FROM DATA_FOGuest WHERE ID = " & a(1)))
+        Assert.AreEqual(0, Doc("SELECT COUNT(*) FROM DATA_FOGuestPassport WHERE Parent = " & a(0)))
+    End Sub
+
+    <Test()> _
     Public Sub J008_2_SearchesFillTheGridAndColumnWidthsAreRemembered()
         Dim a() As Integer = NhanPhong("811", "G811"), b() As Integer = NhanPhong("812", "G812")
         Dim kq As New List(Of String), nRong As Integer = 0, nMoi As Integer = 60 + New Random().Next(200)
