@@ -1,1204 +1,1605 @@
-using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
-using Newtonsoft.Json;
-using System;
-using System.Collections;
-using System.Collections.Generic;
-using System.Drawing;
-using System.Drawing.Imaging;
-using System.Runtime.CompilerServices;
-using System.Runtime.InteropServices;
-using System.Windows.Forms;
-using Xceed.Grid;
-using Xceed.Grid.Collections;
-
 namespace LibWFXDemo_VB
 {
-    public partial class FormDemo : Form
+    using Microsoft.VisualBasic;
+    using Microsoft.VisualBasic.CompilerServices;
+    using System;
+    using System.ComponentModel;
+    using System.Drawing;
+    using System.Runtime.CompilerServices;
+    using System.Runtime.InteropServices;
+    using System.Windows.Forms;
+    using Xceed.Grid;
+    using Xceed.Grid.Collections;
+
+    [DesignerGenerated()]
+    public partial class FormDemo : System.Windows.Forms.Form
     {
-        private FormWarmup m_warmupForm;
-        private int m_nWarmupTotalTime;
-        private int m_nCount;
-        private DeviceWrapper.LIBWFXEVENTCB m_CBEvent;
-        private DeviceWrapper.LIBWFXCB m_CBNotify;
-        private string sPathImage;
-        [AccessedThroughProperty("CurrCell")]
-        private Cell _CurrCell;
-        [AccessedThroughProperty("CurrRow")]
-        private DataRow _CurrRow;
-        private Row RowEdit;
-        [AccessedThroughProperty("CurrCol")]
-        private Column _CurrCol;
-        private BFOInHouseRoom05.BFOInHouseMini mObjCurent;
-        public bool Is_PreparingGrid;
-        private const string MG_RM = "MG_RM";
-        private const string MG_FIRSTNAME = "MG_FIRSTNAME";
-        private const string MG_LASTNAME = "MG_LASTNAME";
-        private const string MG_PASSPORT = "MG_PASSPORT";
-        private const string MG_DATE_EXPRY = "MG_DATE_EXPRY";
-        private const string MG_BIRTHDAY = "MG_BIRTHDAY";
-        private const string MG_NATIONAL = "MG_NATIONAL";
-        private const string MG_SEX = "MG_SEX";
-        private const string MG_GROUPCODE = "MG_GROUPCODE";
-        private const string MG_COMPANY = "MG_COMPANY";
-        public const string FORMAT_DATE_TIME = "ddMMMyyyy";
-        public const string APP_ROOT_NAME = "FOManagement";
-        public const string APP_ASSEMBLY_NAME = "TelviBexScanPassport";
-
-        [DllImport("kernel32", EntryPoint = "RtlMoveMemory", SetLastError = true, ExactSpelling = true, CharSet = System.Runtime.InteropServices.CharSet.Ansi)]
-        public static extern void CopyMemory(IntPtr Destination, IntPtr Source, int Length);
-
-        private Cell CurrCell
+        //Form overrides dispose to clean up the component list.
+        [System.Diagnostics.DebuggerNonUserCode()]
+        protected override void Dispose(bool disposing)
         {
-            get
-            {
-                return this._CurrCell;
-            }
-            [MethodImpl(MethodImplOptions.Synchronized)]
-            set
-            {
-                EventHandler eventHandler = new EventHandler(this.CurrCell_Click);
-                VisualGridElement visualGridElement = (VisualGridElement)this._CurrCell;
-                if (visualGridElement != null)
-                    visualGridElement.Click -= (EventHandler)eventHandler;
-                this._CurrCell = value;
-                visualGridElement = (VisualGridElement)this._CurrCell;
-                if (visualGridElement == null)
-                    return;
-                visualGridElement.Click += (EventHandler)eventHandler;
-            }
-        }
-
-        private DataRow CurrRow
-        {
-            get
-            {
-                return this._CurrRow;
-            }
-            [MethodImpl(MethodImplOptions.Synchronized)]
-            set
-            {
-                EventHandler eventHandler = new EventHandler(this.CurrRow_Click);
-                VisualGridElement visualGridElement = (VisualGridElement)this._CurrRow;
-                if (visualGridElement != null)
-                    visualGridElement.Click -= (EventHandler)eventHandler;
-                this._CurrRow = value;
-                visualGridElement = (VisualGridElement)this._CurrRow;
-                if (visualGridElement == null)
-                    return;
-                visualGridElement.Click += (EventHandler)eventHandler;
-            }
-        }
-
-        private Column CurrCol
-        {
-            get
-            {
-                return this._CurrCol;
-            }
-            [MethodImpl(MethodImplOptions.Synchronized)]
-            set
-            {
-                this._CurrCol = value;
-            }
-        }
-
-        public void LibWFXCallBack_Event(DeviceWrapper.ENUM_LIBWFX_EVENT_CODE enEventCode, int nParam, IntPtr pUserDef)
-        {
-            FormDemo formDemo = (FormDemo)Control.FromHandle(pUserDef);
-            DeviceWrapper.ENUM_LIBWFX_EVENT_CODE enumLibwfxEventCode = enEventCode;
-            switch (enumLibwfxEventCode)
-            {
-                case DeviceWrapper.ENUM_LIBWFX_EVENT_CODE.LIBWFX_EVENT_PAPER_DETECTED:
-                    if (nParam == 0)
-                    {
-                        formDemo.WriteLog("LIBWFX_EVENT_PAPER_DETECTED");
-                        break;
-                    }
-                    if (nParam == 1)
-                    {
-                        formDemo.WriteLog("LIBWFX_EVENT_PASSPORT_DETECTED");
-                        break;
-                    }
-                    if (nParam != 2)
-                        break;
-                    formDemo.WriteLog("LIBWFX_EVENT_CARD_DETECTED");
-                    break;
-                case DeviceWrapper.ENUM_LIBWFX_EVENT_CODE.LIBWFX_EVENT_NO_PAPER:
-                    formDemo.WriteLog("LIBWFX_EVENT_NO_PAPER");
-                    break;
-                case DeviceWrapper.ENUM_LIBWFX_EVENT_CODE.LIBWFX_EVENT_PAPER_JAM:
-                    formDemo.WriteLog("LIBWFX_EVENT_PAPER_JAM");
-                    break;
-                case DeviceWrapper.ENUM_LIBWFX_EVENT_CODE.LIBWFX_EVENT_MULTIFEED:
-                    formDemo.WriteLog("LIBWFX_EVENT_MULTIFEED");
-                    break;
-                case DeviceWrapper.ENUM_LIBWFX_EVENT_CODE.LIBWFX_EVENT_NO_CALIBRATION_DATA:
-                    formDemo.WriteLog("LIBWFX_EVENT_NO_CALIBRATION_DATA");
-                    break;
-                case DeviceWrapper.ENUM_LIBWFX_EVENT_CODE.LIBWFX_EVENT_WARMUP_COUNTDOWN:
-                    formDemo.HandleWarmupProgress(nParam);
-                    break;
-                case DeviceWrapper.ENUM_LIBWFX_EVENT_CODE.LIBWFX_EVENT_SCAN_PROGRESS:
-                    formDemo.HandleScanProgress(nParam);
-                    break;
-                case DeviceWrapper.ENUM_LIBWFX_EVENT_CODE.LIBWFX_EVENT_BUTTON_DETECTED:
-                    formDemo.HandleStartScan();
-                    break;
-                case DeviceWrapper.ENUM_LIBWFX_EVENT_CODE.LIBWFX_EVENT_PAPER_FEEDING_ERROR:
-                    formDemo.WriteLog("LIBWFX_EVENT_PAPER_FEEDING_ERROR");
-                    break;
-                case DeviceWrapper.ENUM_LIBWFX_EVENT_CODE.LIBWFX_EVENT_UVSECURITY_DETECTED:
-                    if (nParam == 0)
-                    {
-                        formDemo.WriteLog("LIBWFX_EVENT_UVSECURITY_DETECTED[0]");
-                        break;
-                    }
-                    formDemo.WriteLog("LIBWFX_EVENT_UVSECURITY_DETECTED[1]");
-                    break;
-            }
-        }
-
-        public void LibWFXCallBack_Notify(DeviceWrapper.ENUM_LIBWFX_NOTIFY_CODE enNotifyCode, IntPtr pUserDef, IntPtr pParam1, IntPtr pParam2)
-        {
-            FormDemo formDemo = (FormDemo)Control.FromHandle(pUserDef);
-            if (enNotifyCode == DeviceWrapper.ENUM_LIBWFX_NOTIFY_CODE.LIBWFX_NOTIFY_IMG_INFO)
-            {
-                Bitmap bitmap = null;
-                if (pParam1 != IntPtr.Zero)
-                {
-                    if (TEXTBOX_COMMAND.Text.IndexOf("\"rawdata\":true") == -1)
-                    {
-                        string str = Marshal.PtrToStringUni(pParam1);
-                        sPathImage = str;
-                        formDemo.WriteLog(str);
-                        if (!str.Contains(".pdf") & !str.Contains(".tif"))
-                        {
-                            checked { ++formDemo.m_nCount; }
-                            if (formDemo.m_nCount % 2 == 1)
-                                formDemo.PIC_IMAGE1.Load(str);
-                            else
-                                formDemo.PIC_IMAGE2.Load(str);
-                            bitmap = new Bitmap(str);
-                        }
-                    }
-                    else
-                    {
-                        object rawInfo = Marshal.PtrToStructure(pParam1, typeof(DeviceWrapper.ST_IMAGE_INFO));
-                        DeviceWrapper.ST_IMAGE_INFO stImgInfo;
-                        if (rawInfo == null)
-                        {
-                            DeviceWrapper.ST_IMAGE_INFO emptyInfo = new DeviceWrapper.ST_IMAGE_INFO();
-                            stImgInfo = emptyInfo;
-                        }
-                        else
-                            stImgInfo = (DeviceWrapper.ST_IMAGE_INFO)rawInfo;
-                        DeviceWrapper.ST_IMAGE_INFO imageInfo = stImgInfo;
-                        DrawImage(imageInfo);
-                    }
-                }
-                if (pParam2 != IntPtr.Zero)
-                {
-                    string str = Marshal.PtrToStringUni(pParam2);
-                    string Origin = str;
-                    if (Operators.CompareString(Origin, "", false) != 0)
-                    {
-                        string PassportNo = null;
-                        string sFisrtName = null;
-                        string sLastName = null;
-                        string sNational = null;
-                        string sBirthday = null;
-                        string sIDCard = null;
-                        string sSex = null;
-                        string sDateOfExpry = null;
-                        string sIssueState = null;
-                        string sNativeName = null;
-                        bool bParsed = GetInformation(Origin, ref PassportNo, ref sFisrtName, ref sLastName, ref sNational, ref sBirthday, ref sIDCard, ref sSex, ref sDateOfExpry, ref sIssueState, ref sNativeName);
-                        DateTime dateBirth = ConvertStringToDate(sBirthday);
-                        DateTime date_expry = ConvertStringToDate(sDateOfExpry);
-                        if (bParsed && mObjCurent != null)
-                        {
-                            int iQuocgia = 0;
-                            BLData60.BLMaTenParent mItem = Get_QuocGia(sNational);
-                            if (mItem != null)
-                                iQuocgia = mItem.ID;
-
-                            BFOGuest05.BFOGuest.ScanPassport_Save(ref mMain.SQLOpen, mObjCurent.GuestID, ref sFisrtName, ref sLastName, ref dateBirth, ref iQuocgia, ref PassportNo, ref date_expry, ref sIDCard);
-
-                            BFOInHouseRoom05.BFOInHouseRoom mTracing = new BFOInHouseRoom05.BFOInHouseRoom();
-                            mTracing.DBWork = mMain.SQLOpen;
-                            mTracing.ID = mObjCurent.ID;
-                            mTracing.NguoiDung = mMain.mObjUserLogin;
-                            string sOld = "OLD: Guest First Name: " + mObjCurent.GuestFirstName + " - Last Name: " + mObjCurent.GuestLastName + " - Birthday: " + Conversions.ToString(mObjCurent.Birthday) + " - Passport No: " + mObjCurent.Passport;
-                            string sNew = "NEW: Guest First Name: " + sFisrtName + " - Last Name: " + sLastName + " - Birthday: " + Conversions.ToString(dateBirth) + " - Passport No: " + PassportNo;
-                            BFOInHouseRoom05.BFOInHouseRoom bfoInHouseRoom = mTracing;
-                            BSHotelSercurity.BSTraceInHouse.TypeActionCode enumAction = BSHotelSercurity.BSTraceInHouse.TypeActionCode.UPDATE_INHOUSE_GUEST;
-                            string ttOld = sOld;
-                            string ttNew = sNew;
-                            DateTime tDate1 = new DateTime(599266080000000000L);
-                            DateTime tDate2 = new DateTime(599266080000000000L);
-                            double num1 = 0.0;
-                            double num2 = 0.0;
-                            int i = 0;
-                            int j = 0;
-                            bfoInHouseRoom.WriteValueChange(ref enumAction, ttOld, ttNew, ref tDate1, ref tDate2, ref num1, ref num2, ref i, ref j);
-                            BFOInHouseRoom05.BFOInHouseMini obj = mObjCurent;
-                            DataRow row = CurrRow;
-                            ShowToXceedGrid(ref obj, ref row);
-                            CurrRow = row;
-                            mObjCurent = obj;
-
-                            BFOGuest05.DATA_FOGuestPassport mScanPicture = new BFOGuest05.DATA_FOGuestPassport();
-                            mScanPicture.DBWork = mMain.SQLOpen;
-                            mScanPicture.NguoiDung = mMain.mObjUserLogin;
-                            mScanPicture.NguoiDung2 = mMain.mObjUserLogin;
-                            mScanPicture.PathOfImage = sPathImage;
-                            mScanPicture.PassImage = bitmap;
-                            mScanPicture.Parent = mObjCurent.ID;
-                            mScanPicture.ParentGuest = mObjCurent.GuestID;
-                            mScanPicture.ParentGUID = mObjCurent.GUID;
-                            mScanPicture.Save();
-                        }
-
-                    }
-                    formDemo.WriteLog(str);
-                }
-            }
-            else if (enNotifyCode == DeviceWrapper.ENUM_LIBWFX_NOTIFY_CODE.LIBWFX_NOTIFY_EXCEPTION)
-            {
-                DeviceWrapper.ENUM_LIBWFX_EXCEPTION_CODE enumLibwfxExceptionCode = (DeviceWrapper.ENUM_LIBWFX_EXCEPTION_CODE)pParam1.ToInt32();
-                string str;
-                if (enumLibwfxExceptionCode == DeviceWrapper.ENUM_LIBWFX_EXCEPTION_CODE.LIBWFX_EXC_PDF_SAVE_FINSIHED | enumLibwfxExceptionCode == DeviceWrapper.ENUM_LIBWFX_EXCEPTION_CODE.LIBWFX_EXC_TIFF_SAVE_FINSIHED)
-                {
-                    IntPtr Destination = pParam2;
-                    string Origin = Marshal.PtrToStringUni(Destination);
-                    str = Origin + "[SAVE_FINISHED]";
-                }
-                else
-                {
-                    IntPtr Destination = pParam2;
-                    string Origin = Marshal.PtrToStringUni(Destination);
-                    str = Origin;
-                }
-                formDemo.WriteLog(str);
-            }
-        }
-
-        private BLData60.BLMaTenParent Get_QuocGia(string sMa)
-        {
-            BLData60.BLMaTenParent mItem = null;
-            IEnumerator enumerator = null;
             try
             {
-                enumerator = mMain.mColAllQuocGia.GetEnumerator();
-                while (enumerator.MoveNext())
+                if (disposing && components != null)
                 {
-                    BLData60.BLMaTenParent mItem2 = (BLData60.BLMaTenParent)enumerator.Current;
-                    if (Operators.CompareString(mItem2.Ma.Trim().ToUpper(), sMa.Trim().ToUpper(), false) == 0)
-                    {
-                        mItem = mItem2;
-                        break;
-                    }
+                    components.Dispose();
                 }
             }
             finally
             {
-                if (enumerator is IDisposable)
-                    (enumerator as IDisposable).Dispose();
-            }
-
-            return mItem;
-        }
-
-        private object GetColorPalette(uint nColors)
-        {
-            PixelFormat format = PixelFormat.Format1bppIndexed;
-            if ((long)(unchecked((ulong)nColors)) > 2L)
-                format = PixelFormat.Format4bppIndexed;
-            if ((long)(unchecked((ulong)nColors)) > 16L)
-                format = PixelFormat.Format8bppIndexed;
-            Bitmap bitmap = new Bitmap(1, 1, format);
-            ColorPalette colorPalette = bitmap.Palette;
-            bitmap.Dispose();
-            return colorPalette;
-        }
-
-        private void DrawImage(DeviceWrapper.ST_IMAGE_INFO stImgInfo)
-        {
-            uint ulPixel = stImgInfo.ulPixel;
-            uint ulLine = stImgInfo.ulLine;
-            uint nImageSize = checked(stImgInfo.ulPerLawByte * stImgInfo.ulLine);
-            int nStride = checked((int)stImgInfo.ulPerLawByte);
-            ColorPalette colorPalette = null;
-            PixelFormat format = PixelFormat.Format24bppRgb;
-            switch (stImgInfo.enColorMode)
-            {
-                case DeviceWrapper.ENUM_LIBWFX_COLOR_MODE.LIBWFX_COLOR_MODE_BW:
-                    format = PixelFormat.Format1bppIndexed;
-                    colorPalette = (ColorPalette)GetColorPalette(2U);
-                    colorPalette.Entries[0] = Color.FromArgb(byte.MaxValue, 0, 0, 0);
-                    colorPalette.Entries[1] = Color.FromArgb(byte.MaxValue, byte.MaxValue, byte.MaxValue, byte.MaxValue);
-                    break;
-                case DeviceWrapper.ENUM_LIBWFX_COLOR_MODE.LIBWFX_COLOR_MODE_GRAY:
-                    format = PixelFormat.Format8bppIndexed;
-                    colorPalette = (ColorPalette)GetColorPalette(256U);
-                    int index = 0;
-                    do
-                    {
-                        colorPalette.Entries[index] = Color.FromArgb(byte.MaxValue, index, index, index);
-                        checked { ++index; }
-                    }
-                    while (index <= (int)byte.MaxValue);
-                    break;
-                case DeviceWrapper.ENUM_LIBWFX_COLOR_MODE.LIBWFX_COLOR_MODE_COLOR:
-                    format = PixelFormat.Format24bppRgb;
-                    break;
-            }
-            Convert.ToInt32(nImageSize);
-            IntPtr pBuffer = Marshal.AllocHGlobal(Convert.ToInt32(nImageSize));
-            FormDemo.CopyMemory(pBuffer, stImgInfo.pRawDate, checked((int)nImageSize));
-            Bitmap bmpRaw = checked(new Bitmap((int)ulPixel, (int)ulLine, nStride, format, pBuffer));
-            if (stImgInfo.enColorMode != DeviceWrapper.ENUM_LIBWFX_COLOR_MODE.LIBWFX_COLOR_MODE_COLOR)
-                bmpRaw.Palette = colorPalette;
-            Bitmap bmpImage = new Bitmap(bmpRaw);
-            bmpRaw.Dispose();
-            Marshal.FreeHGlobal(pBuffer);
-            HandleDrawImage(bmpImage);
-        }
-
-        private void MainForm_Load(object sender, EventArgs e)
-        {
-            if (mMain.SQLOpen != null && mMain.SQLOpen.State == System.Data.ConnectionState.Open)
-                lblDBConect.Text = "Connected";
-            else
-                lblDBConect.Text = "Not Connected";
-
-            txtDatabase.Text = mMain.mObjINIApp.DatabaseName;
-            txtServer.Text = mMain.mObjINIApp.ServerName;
-
-            m_CBEvent = new DeviceWrapper.LIBWFXEVENTCB(LibWFXCallBack_Event);
-            m_CBNotify = new DeviceWrapper.LIBWFXCB(LibWFXCallBack_Notify);
-            DeviceWrapper.ENUM_LIBWFX_ERRCODE enumLibwfxErrcode = DeviceWrapper.LibWFX_Init();
-            if (enumLibwfxErrcode == DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_OK)
-            {
-                BTN_REFRESH_Click(null, null);
-                WriteLog("Status:[LibWFX_Init() Success]");
-            }
-            else if (enumLibwfxErrcode == DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_NO_OCR)
-            {
-                BTN_REFRESH_Click(null, null);
-                WriteLog("No Recognize Tool");
-            }
-            else if (enumLibwfxErrcode == DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_NO_AVI_OCR)
-            {
-                BTN_REFRESH_Click(null, null);
-                WriteLog("No AVI Recognize Tool");
-            }
-            else if (enumLibwfxErrcode == DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_NO_DOC_OCR)
-            {
-                BTN_REFRESH_Click(null, null);
-                WriteLog("No DOC Recognize Tool");
-            }
-            else
-                WriteLog("Status:[LibWFX_Init() Fail]");
-            BTN_REFRESH_Click(null, null);
-            PrepareGrid();
-            PrepareData();
-        }
-
-        private bool PrepareData()
-        {
-            bool functionReturnValue = false;
-            try
-            {
-                //Tim tat ca quoc gia
-                mMain.mColAllQuocGia = new BLData60.BLColMaTenParent("DMUC_CHQuocGia");
-                mMain.mColAllQuocGia.DBWork = mMain.SQLOpen;
-                mMain.mColAllQuocGia.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.METHOD_BOTH;
-                mMain.mColAllQuocGia.LoadAll();
-            }
-            catch (Exception ex)
-            {
-                ProjectData.SetProjectError(ex);
-                Exception exception1 = ex;
-                this.Cursor = Cursors.Default;
-                MessageBox.Show(exception1.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
-                ProjectData.ClearProjectError();
-            }
-
-            return functionReturnValue;
-        }
-
-        private void MainForm_FormClosed(object sender, FormClosedEventArgs e)
-        {
-            DeviceWrapper.LibWFX_CloseDevice();
-            DeviceWrapper.LibWFX_DeInit();
-        }
-
-        private void BTN_REFRESH_Click(object sender, EventArgs e)
-        {
-            IntPtr pDeviceList = IntPtr.Zero;
-            DeviceWrapper.ENUM_LIBWFX_ERRCODE enumLibwfxErrcode = DeviceWrapper.LibWFX_GetDeviesList(ref pDeviceList);
-            List<string> col = new List<string>();
-            if (enumLibwfxErrcode == DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_OK)
-            {
-                col = JsonConvert.DeserializeObject<List<string>>(Marshal.PtrToStringUni(pDeviceList));
-                CMB_DEVICE_LIST.Items.Clear();
-                CMB_DEVICE_LIST.Items.AddRange(col.ToArray());
-                CMB_DEVICE_LIST.SelectedIndex = 0;
-            }
-            else if (enumLibwfxErrcode == DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_NO_DEVICES)
-                WriteLog("No Device.");
-            else
-                WriteLog("Status:[LibWFX_GetDeviesList() Fail]");
-        }
-
-        private void WriteLog(string szMsg)
-        {
-            if (TEXT_LOG.InvokeRequired)
-            {
-                WriteLogCB writeLogCb = new WriteLogCB(WriteLog);
-                this.BeginInvoke(writeLogCb, new object[1] { szMsg });
-            }
-            else
-            {
-                TEXT_LOG.Text = TEXT_LOG.Text + szMsg;
-                TEXT_LOG.Text = TEXT_LOG.Text + Environment.NewLine;
-                TEXT_LOG.SelectionStart = TEXT_LOG.Text.Length;
-                TEXT_LOG.ScrollToCaret();
+                base.Dispose(disposing);
             }
         }
 
-        private void HandleDrawImage(Bitmap bmpImage)
+        //Required by the Windows Form Designer
+        private System.ComponentModel.IContainer components;
+
+        //NOTE: The following procedure is required by the Windows Form Designer
+        //It can be modified using the Windows Form Designer.  
+        //Do not modify it using the code editor.
+        private RichTextBox _TEXT_LOG;
+
+        internal virtual RichTextBox TEXT_LOG
         {
-            if (PIC_IMAGE1.InvokeRequired)
+            get
             {
-                HandleDrawImageCB handleDrawImageCb = new HandleDrawImageCB(HandleDrawImage);
-                this.BeginInvoke(handleDrawImageCb, new object[1] { bmpImage });
+                return _TEXT_LOG;
             }
-            else
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
             {
-                checked { ++m_nCount; }
-                Image oldImage;
-                if (m_nCount % 2 == 1)
+                _TEXT_LOG = value;
+            }
+        }
+
+        private Label _LABEL_DEVICE;
+
+        internal virtual Label LABEL_DEVICE
+        {
+            get
+            {
+                return _LABEL_DEVICE;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _LABEL_DEVICE = value;
+            }
+        }
+
+        private ComboBox _CMB_DEVICE_LIST;
+
+        internal virtual ComboBox CMB_DEVICE_LIST
+        {
+            get
+            {
+                return _CMB_DEVICE_LIST;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = CMB_DEVICE_LIST_SelectedIndexChanged;
+                ComboBox temp = _CMB_DEVICE_LIST;
+                if (temp != null)
                 {
-                    oldImage = PIC_IMAGE1.Image;
-                    PIC_IMAGE1.Image = bmpImage;
+                    temp.SelectedIndexChanged -= handler;
                 }
-                else
+                _CMB_DEVICE_LIST = value;
+                temp = _CMB_DEVICE_LIST;
+                if (temp != null)
                 {
-                    oldImage = PIC_IMAGE2.Image;
-                    PIC_IMAGE2.Image = bmpImage;
-                }
-                if (oldImage != null)
-                    oldImage.Dispose();
-            }
-        }
-
-        private void BTN_SET_Click(object sender, EventArgs e)
-        {
-            DeviceWrapper.ENUM_LIBWFX_ERRCODE enumLibwfxErrcode = DeviceWrapper.LibWFX_SetProperty(TEXTBOX_COMMAND.Text, m_CBEvent, Handle);
-            if (enumLibwfxErrcode != DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_OK)
-                WriteLog("Status:[LibWFX_SetProperty() Fail [" + enumLibwfxErrcode.ToString() + "]]");
-            else
-                WriteLog("Device Ready!");
-            BTN_SCAN_Click(null, null);
-        }
-
-        private void CMB_DEVICE_LIST_SelectedIndexChanged(object sender, EventArgs e)
-        {
-            string szDefJson = "";
-            SetDefaultJsonCommand(CMB_DEVICE_LIST.SelectedItem.ToString(), ref szDefJson);
-            TEXTBOX_COMMAND.Text = szDefJson;
-        }
-
-        private void SetDefaultJsonCommand(string szDevName, ref string szDefJson)
-        {
-            if (Operators.CompareString(szDevName, "A61", false) == 0 | Operators.CompareString(szDevName, "A62", false) == 0 | Operators.CompareString(szDevName, "A63", false) == 0 | Operators.CompareString(szDevName, "A64", false) == 0)
-            {
-                szDefJson = szDefJson + "{\"device-name\":\"";
-                szDefJson += szDevName;
-                szDefJson += "\",\"source\":\"Camera\",\"autoscan\":true,\"recognize-type\":\"passport\"}";
-            }
-            else if (Operators.CompareString(szDevName, "7C1U", false) == 0 | Operators.CompareString(szDevName, "7C8U", false) == 0 | Operators.CompareString(szDevName, "7C9U", false) == 0 | Operators.CompareString(szDevName, "7CAU", false) == 0 | Operators.CompareString(szDevName, "773U", false) == 0)
-            {
-                szDefJson = szDefJson + "{\"device-name\":\"";
-                szDefJson += szDevName;
-                szDefJson += "\",\"source\":\"Sheetfed-Duplex\",\"autoscan\":true,\"recognize-type\":\"passport\"}";
-            }
-            else if (Operators.CompareString(szDevName, "776U", false) == 0)
-            {
-                szDefJson = szDefJson + "{\"device-name\":\"";
-                szDefJson += szDevName;
-                szDefJson += "\",\"source\":\"Sheetfed-Duplex\"}";
-            }
-            else if (Operators.CompareString(szDevName, "74RU", false) == 0 | Operators.CompareString(szDevName, "74BU", false) == 0 | Operators.CompareString(szDevName, "7P1U", false) == 0 | Operators.CompareString(szDevName, "M11U", false) == 0)
-            {
-                szDefJson = szDefJson + "{\"device-name\":\"";
-                szDefJson += szDevName;
-                szDefJson += "\",\"source\":\"Sheetfed-Front\",\"autoscan\":true}";
-            }
-            else if (Operators.CompareString(szDevName, "256U", false) == 0 | Operators.CompareString(szDevName, "271U", false) == 0 | Operators.CompareString(szDevName, "261U", false) == 0 | Operators.CompareString(szDevName, "BAG", false) == 0 | Operators.CompareString(szDevName, "7K1U", false) == 0 | Operators.CompareString(szDevName, "6C6U", false) == 0 | Operators.CompareString(szDevName, "BB1U", false) == 0 | Operators.CompareString(szDevName, "BAGU", false) == 0 | Operators.CompareString(szDevName, "2B2U", false) == 0 | Operators.CompareString(szDevName, "2B3U", false) == 0)
-            {
-                szDefJson = szDefJson + "{\"device-name\":\"";
-                szDefJson += szDevName;
-                szDefJson += "\",\"source\":\"Flatbed\"}";
-            }
-            else
-            {
-                szDefJson = szDefJson + "{\"device-name\":\"";
-                szDefJson += szDevName;
-                szDefJson += "\",\"source\":\"ADF-Duplex\",\"autoscan\":true}";
-            }
-        }
-
-        private void BTN_SCAN_Click(object sender, EventArgs e)
-        {
-            DeviceWrapper.ENUM_LIBWFX_ERRCODE enumLibwfxErrcode = DeviceWrapper.LibWFX_StartScan(m_CBNotify, Handle);
-            if (enumLibwfxErrcode != DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_OK)
-                WriteLog("Status:[LibWFX_StartScan() Fail [" + enumLibwfxErrcode.ToString() + "]]");
-            else
-                WriteLog("Start Scan!");
-        }
-
-        private void BTN_FILELIST_Click(object sender, EventArgs e)
-        {
-            IntPtr pFileList = IntPtr.Zero;
-            DeviceWrapper.LibWFX_GetFileList(ref pFileList);
-            WriteLog(Marshal.PtrToStringUni(pFileList));
-        }
-
-        private void BTN_RMFILE_Click(object sender, EventArgs e)
-        {
-            DeviceWrapper.ENUM_LIBWFX_ERRCODE enumLibwfxErrcode = DeviceWrapper.LibWFX_RemoveFile(TEXT_FILENAME.Text.ToString());
-            if (enumLibwfxErrcode == DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_FILE_NO_EXIST)
-                WriteLog("No Files Exist");
-            else if (enumLibwfxErrcode == DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_FAIL)
-                WriteLog("Remove File Failed");
-            else
-                WriteLog("Remove File OK");
-        }
-
-        private void BTN_ECO_Click(object sender, EventArgs e)
-        {
-            uint nectime = 0;
-            DeviceWrapper.ENUM_LIBWFX_ERRCODE enumLibwfxErrcode = DeviceWrapper.LibWFX_ECOControl(ref nectime, 0);
-            if (enumLibwfxErrcode != DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_OK)
-            {
-                WriteLog("Status:[LibWFX_ECOControl() Fail [" + enumLibwfxErrcode.ToString() + "]]");
-            }
-            else
-            {
-                new FormECO(nectime).ShowDialog(ref nectime);
-                DeviceWrapper.LibWFX_ECOControl(ref nectime, 1);
-            }
-        }
-
-        private void BTN_PAPERREADY_Click(object sender, EventArgs e)
-        {
-            DeviceWrapper.ENUM_LIBWFX_ERRCODE enumLibwfxErrcode = DeviceWrapper.LibWFX_PaperReady();
-            if (enumLibwfxErrcode == DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_OK)
-                WriteLog("Paper is ready!");
-            else if (enumLibwfxErrcode == DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_PAPER_NOT_READY)
-                WriteLog("Paper is NOT ready!");
-            else
-                WriteLog("Status:[LibWFX_PaperReady() Fail [" + enumLibwfxErrcode.ToString() + "]]");
-        }
-
-        private void BTN_CALIBRATE_Click(object sender, EventArgs e)
-        {
-            DeviceWrapper.ENUM_LIBWFX_ERRCODE enumLibwfxErrcode = DeviceWrapper.LibWFX_Calibrate();
-            if (enumLibwfxErrcode != DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_OK)
-                WriteLog("Status:[LibWFX_Calibrate() Fail [" + enumLibwfxErrcode.ToString() + "]]");
-            else
-                WriteLog("Status:[LibWFX_Calibrate() Success");
-        }
-
-        private void HandleWarmupProgress(int nProgress)
-        {
-            if (this.InvokeRequired)
-            {
-                HandleWarmupProgressCB warmupProgressCb = new HandleWarmupProgressCB(HandleWarmupProgress);
-                this.BeginInvoke(warmupProgressCb, new object[1] { nProgress });
-            }
-            else
-            {
-                if (Information.IsNothing(m_warmupForm) & nProgress != 0)
-                {
-                    m_warmupForm = new FormWarmup();
-                    m_warmupForm.Show();
-                    m_nWarmupTotalTime = nProgress;
-                }
-                if (!Information.IsNothing(m_warmupForm))
-                    m_warmupForm.SetWarmupProgressPos(checked((int)Math.Round(100.0 - (nProgress * 100) / (double)m_nWarmupTotalTime)));
-                if (nProgress != 0 || Information.IsNothing(m_warmupForm) || !m_warmupForm.IsHandleCreated)
-                    return;
-                m_warmupForm.Close();
-                m_warmupForm = null;
-            }
-        }
-
-        public FormDemo()
-        {
-            Load += new EventHandler(MainForm_Load);
-            FormClosed += new FormClosedEventHandler(MainForm_FormClosed);
-            FormClosing += frmListviewGrid_FormClosing;
-            m_nWarmupTotalTime = 0;
-            m_nCount = 0;
-            Licenser.LicenseKey = "XXXXX-XXXXX-XXXXX-XXXX";
-
-            InitializeComponent();
-        }
-
-        private void HandleScanProgress(int nProgress)
-        {
-            if (this.InvokeRequired)
-            {
-                HandleScanProgressCB handleScanProgressCb = new HandleScanProgressCB(HandleScanProgress);
-                this.BeginInvoke(handleScanProgressCb, new object[1] { nProgress });
-            }
-            else
-            {
-                LABEL_PROGRESS.Text = nProgress.ToString() + "%";
-                PROGRESS_BAR.Value = nProgress;
-            }
-        }
-
-        private void HandleStartScan()
-        {
-            if (this.InvokeRequired)
-            {
-                HandleStartScanCB handleStartScanCb = new HandleStartScanCB(HandleStartScan);
-                this.BeginInvoke(handleStartScanCb);
-            }
-            else
-                BTN_SCAN_Click(VariantType.Null, EventArgs.Empty);
-        }
-
-        private void BTN_EJECT_PAPER_Click(object sender, EventArgs e)
-        {
-            DeviceWrapper.ENUM_LIBWFX_EJECT_DIRECTION direction;
-            if (CHK_EJECT_DIRECT.Checked)
-                direction = DeviceWrapper.ENUM_LIBWFX_EJECT_DIRECTION.LIBWFX_EJECT_BACKWARDING;
-            else
-                direction = DeviceWrapper.ENUM_LIBWFX_EJECT_DIRECTION.LIBWFX_EJECT_FORWARDING;
-            DeviceWrapper.ENUM_LIBWFX_ERRCODE enumLibwfxErrcode = DeviceWrapper.LibWFX_EjectPaperControl(direction);
-            if (enumLibwfxErrcode != DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_OK)
-                WriteLog("Status:[LibWFX_EjectPaperControl() Fail [" + enumLibwfxErrcode.ToString() + "]]");
-            else
-                WriteLog("Status:[LibWFX_EjectPaperControl() Success");
-        }
-
-        private void BTN_PAPERSTATUS_Click(object sender, EventArgs e)
-        {
-            DeviceWrapper.ENUM_LIBWFX_EVENT_CODE enumLibwfxEventCode = default;
-            DeviceWrapper.ENUM_LIBWFX_ERRCODE enumLibwfxErrcode = DeviceWrapper.LibWFX_GetPaperStatus(ref enumLibwfxEventCode);
-            if (enumLibwfxErrcode != DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_OK)
-                WriteLog("Status:[LibWFX_GetPaperStatus() Fail [" + enumLibwfxErrcode.ToString() + "]]");
-            else
-                WriteLog("Status:[LibWFX_GetPaperStatus() Success [" + enumLibwfxEventCode.ToString() + "]]");
-        }
-
-        private void BTN_CAMERACALIBRATE_Click(object sender, EventArgs e)
-        {
-            DeviceWrapper.ENUM_LIBWFX_ERRCODE enumLibwfxErrcode = DeviceWrapper.LibWFX_CameraCalibrate();
-            if (enumLibwfxErrcode != DeviceWrapper.ENUM_LIBWFX_ERRCODE.LIBWFX_ERRCODE_OK)
-                WriteLog("Status:[LibWFX_CameraCalibrate() Fail [" + enumLibwfxErrcode.ToString() + "]]");
-            else
-                WriteLog("Status:[LibWFX_CameraCalibrate() Success");
-        }
-
-        private bool GetInformation(string sOrigin, ref string sPassportNo, ref string sFisrtName, ref string sLastName, ref string sNational, ref string sBirthday, ref string sIDcard, ref string sSex, ref string sDateOfExpry, ref string sIssueState, ref string sNativeName)
-        {
-            bool mFunction;
-            int startIndex;
-            int commaIndex;
-            try
-            {
-                if (Operators.CompareString(mMain.sLogs.Trim(), "LOG", false) == 0)
-                    IxdaLio.ModLogger.LogInfo("Origin: " + sOrigin);
-                int index = sOrigin.IndexOf("DocumentNo");
-                string str = sOrigin.Substring(index, checked(sOrigin.Length - index));
-                if (Operators.CompareString(mMain.sLogs.Trim(), "LOG", false) == 0)
-                    IxdaLio.ModLogger.LogInfo("Origin Short: " + str);
-                startIndex = str.IndexOf(":");
-                commaIndex = str.IndexOf(",");
-                sPassportNo = str.Substring(checked(startIndex + mMain.nIndex1), checked(commaIndex - checked(startIndex + mMain.nIndex2)));
-                if (Operators.CompareString(mMain.sLogs.Trim(), "LOG", false) == 0)
-                    IxdaLio.ModLogger.LogInfo("PassportNo: " + sPassportNo);
-                index = str.IndexOf("Familyname");
-                startIndex = str.IndexOf(":", index);
-                commaIndex = str.IndexOf(",", index);
-                sFisrtName = str.Substring(checked(startIndex + mMain.nIndex1), checked(commaIndex - checked(startIndex + mMain.nIndex2)));
-                if (Operators.CompareString(mMain.sLogs.Trim(), "LOG", false) == 0)
-                    IxdaLio.ModLogger.LogInfo("FisrtName: " + sFisrtName);
-                index = str.IndexOf("Givenname");
-                startIndex = str.IndexOf(":", index);
-                commaIndex = str.IndexOf(",", index);
-                sLastName = str.Substring(checked(startIndex + mMain.nIndex1), checked(commaIndex - checked(startIndex + mMain.nIndex2)));
-                if (Operators.CompareString(mMain.sLogs.Trim(), "LOG", false) == 0)
-                    IxdaLio.ModLogger.LogInfo("LastName: " + sLastName);
-                index = str.IndexOf("Nationality");
-                startIndex = str.IndexOf(":", index);
-                commaIndex = str.IndexOf(",", index);
-                sNational = str.Substring(checked(startIndex + mMain.nIndex1), checked(commaIndex - checked(startIndex + mMain.nIndex2)));
-                if (Operators.CompareString(mMain.sLogs.Trim(), "LOG", false) == 0)
-                    IxdaLio.ModLogger.LogInfo("sNational: " + sNational);
-                index = str.IndexOf("Birthday");
-                startIndex = str.IndexOf(":", index);
-                commaIndex = str.IndexOf(",", index);
-                sBirthday = str.Substring(checked(startIndex + mMain.nIndex1), checked(commaIndex - checked(startIndex + mMain.nIndex2)));
-                if (Operators.CompareString(mMain.sLogs.Trim(), "LOG", false) == 0)
-                    IxdaLio.ModLogger.LogInfo("Birthday: " + sBirthday);
-                index = str.IndexOf("PersonalNo");
-                startIndex = str.IndexOf(":", index);
-                commaIndex = str.IndexOf(",", index);
-                sIDcard = str.Substring(checked(startIndex + mMain.nIndex1), checked(commaIndex - checked(startIndex + mMain.nIndex2)));
-                if (Operators.CompareString(mMain.sLogs.Trim(), "LOG", false) == 0)
-                    IxdaLio.ModLogger.LogInfo("IDcard: " + sIDcard);
-                index = str.IndexOf("Sex");
-                startIndex = str.IndexOf(":", index);
-                commaIndex = str.IndexOf(",", index);
-                sSex = str.Substring(checked(startIndex + mMain.nIndex1), checked(commaIndex - checked(startIndex + mMain.nIndex2)));
-                if (Operators.CompareString(mMain.sLogs.Trim(), "LOG", false) == 0)
-                    IxdaLio.ModLogger.LogInfo("Sex: " + sSex);
-                index = str.IndexOf("Dateofexpiry");
-                startIndex = str.IndexOf(":", index);
-                commaIndex = str.IndexOf(",", index);
-                sDateOfExpry = str.Substring(checked(startIndex + mMain.nIndex1), checked(commaIndex - checked(startIndex + mMain.nIndex2)));
-                if (Operators.CompareString(mMain.sLogs.Trim(), "LOG", false) == 0)
-                    IxdaLio.ModLogger.LogInfo("DateOfExpry: " + sDateOfExpry);
-                index = str.IndexOf("IssueState");
-                startIndex = str.IndexOf(":", index);
-                commaIndex = str.IndexOf(",", index);
-                if (commaIndex > 0)
-                    sIssueState = str.Substring(checked(startIndex + mMain.nIndex1), checked(commaIndex - checked(startIndex + mMain.nIndex2)));
-                if (Operators.CompareString(mMain.sLogs.Trim(), "LOG", false) == 0)
-                    IxdaLio.ModLogger.LogInfo("IssueState: " + sIssueState);
-                index = str.IndexOf("NativeName");
-                startIndex = str.IndexOf(":", index);
-                commaIndex = str.IndexOf(",", index);
-                if (commaIndex > 0)
-                    sNativeName = str.Substring(checked(startIndex + mMain.nIndex1), checked(commaIndex - checked(startIndex + mMain.nIndex2)));
-                if (Operators.CompareString(mMain.sLogs.Trim(), "LOG", false) == 0)
-                    IxdaLio.ModLogger.LogInfo("NativeName: " + sNativeName);
-                mFunction = true;
-            }
-            catch (Exception ex)
-            {
-                ProjectData.SetProjectError(ex);
-                Exception exception = ex;
-                mFunction = false;
-                ProjectData.ClearProjectError();
-            }
-            return mFunction;
-        }
-        static public string TECS_GET_SETTING(ref string ROOT_NAMESPACE, ref string ASSEMBLY_NAME, ref string CLASS_NAME, ref string mKEY, string mDefValue)
-        {
-            return Interaction.GetSetting(ROOT_NAMESPACE + ASSEMBLY_NAME, CLASS_NAME, mKEY, mDefValue);
-
-        }
-
-        static public void TECS_SAVE_SETTING(ref string ROOT_NAMESPACE, ref string ASSEMBLY_NAME, ref string CLASS_NAME, ref string mKEY, string mDefValue)
-        {
-            Interaction.SaveSetting(ROOT_NAMESPACE + ASSEMBLY_NAME, CLASS_NAME, mKEY, mDefValue);
-        }
-
-        static public void GRID_SET_COLWIDTH(ref string ROOT_NAMESPACE, ref string ASSEMBLY_NAME, ref string CLASS_NAME, ref object grdControl)
-        {
-            Xceed.Grid.Collections.ColumnList grdColumns = (Xceed.Grid.Collections.ColumnList)NewLateBinding.LateGet(grdControl, null, "Columns", new object[0], null, null, null);
-            foreach (Column col in grdColumns)
-            {
-                string argmKEY = col.FieldName;
-                col.Width = Conversions.ToInteger(TECS_GET_SETTING(ref ROOT_NAMESPACE, ref ASSEMBLY_NAME, ref CLASS_NAME, ref argmKEY, "50").Trim());
-            }
-        }
-
-        static public void GRID_SET_COLWIDTH(ref string ROOT_NAMESPACE, ref string ASSEMBLY_NAME, ref string CLASS_NAME, ref object grdControl, Column mCol)
-        {
-            string argmKEY = mCol.FieldName;
-            mCol.Width = Conversions.ToInteger(TECS_GET_SETTING(ref ROOT_NAMESPACE, ref ASSEMBLY_NAME, ref CLASS_NAME, ref argmKEY, "50").Trim());
-        }
-
-        static public void GRID_SAVE_COLWIDTH(ref string ROOT_NAMESPACE, ref string ASSEMBLY_NAME, ref string CLASS_NAME, ref object grdControl)
-        {
-            Xceed.Grid.Collections.ColumnList grdColumns = (Xceed.Grid.Collections.ColumnList)NewLateBinding.LateGet(grdControl, null, "Columns", new object[0], null, null, null);
-            foreach (Column col in grdColumns)
-            {
-                string argmKEY = col.FieldName;
-                TECS_SAVE_SETTING(ref ROOT_NAMESPACE, ref ASSEMBLY_NAME, ref CLASS_NAME, ref argmKEY, col.Width.ToString());
-            }
-        }
-
-        static public void GRID_SAVE_COLWIDTH(ref string ROOT_NAMESPACE, ref string ASSEMBLY_NAME, ref string CLASS_NAME, ref object grdControl, Column mCol)
-        {
-            string argmKEY = mCol.FieldName;
-            TECS_SAVE_SETTING(ref ROOT_NAMESPACE, ref ASSEMBLY_NAME, ref CLASS_NAME, ref argmKEY, mCol.Width.ToString());
-        }
-
-        private void frmListviewGrid_FormClosing(object sender, FormClosingEventArgs e)
-        {
-            string argROOT_NAMESPACE = APP_ROOT_NAME;
-            string argASSEMBLY_NAME = APP_ASSEMBLY_NAME;
-            string argCLASS_NAME = this.Name;
-            object argGrdControl = this.Grid;
-
-            GRID_SAVE_COLWIDTH(ref argROOT_NAMESPACE, ref argASSEMBLY_NAME, ref argCLASS_NAME, ref argGrdControl);
-            this.Grid = (Xceed.Grid.GridControl)argGrdControl;
-            this.Name = argCLASS_NAME;
-        }
-
-        private DateTime ConvertStringToDate(string sValue)
-        {
-            DateTime sTemp;
-            try
-            {
-                string sDay = sValue.Substring(0, 2);
-                string sMonth = sValue.Substring(2, 2);
-                string sYear = sValue.Substring(4, 2);
-                int nTemp = 0;
-                try
-                {
-                    nTemp = int.Parse(sDay);
-                }
-                catch (Exception ex)
-                {
-                    ProjectData.SetProjectError(ex);
-                    Exception exx = ex;
-                    ProjectData.ClearProjectError();
-                }
-
-                if (nTemp < 30)
-                    sDay = "20" + sDay;
-                else
-                    sDay = "19" + sDay;
-                sTemp = new DateTime(Conversions.ToInteger(sDay), Conversions.ToInteger(sMonth), Conversions.ToInteger(sYear));
-                return sTemp;
-            }
-            catch (Exception ex)
-            {
-                ProjectData.SetProjectError(ex);
-                Exception exx = ex;
-                MessageBox.Show(exx.ToString());
-                sTemp = new DateTime(599266080000000000L);
-                ProjectData.ClearProjectError();
-            }
-            return sTemp;
-        }
-
-        public void PrepareGrid()
-        {
-            Is_PreparingGrid = true;
-            AddColumnToGrid();
-            Is_PreparingGrid = false;
-        }
-        private void ExitInterfaceToolStripMenuItem_Click(object sender, EventArgs e)
-        {
-            Button1_Click(null, null);
-        }
-
-        private void Search_GroupCode_Click(object sender, EventArgs e)
-        {
-            BFOInHouseRoom05.BFOColInHouseMini mCol = new BFOInHouseRoom05.BFOColInHouseMini();
-            mCol.DBWork = mMain.SQLOpen;
-            BFOInHouseRoom05.BFOColInHouseMini bfoColInHouseMini = mCol;
-            string strGroupCode = txtGroupCode.Text.Trim();
-            bfoColInHouseMini.LoadByGroupCode(ref strGroupCode, BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom.CHECK_IN);
-            Is_PreparingGrid = true;
-            Grid.DataRows.Clear();
-            Is_PreparingGrid = false;
-            GridControl grid = Grid;
-            ShowToXceedGrid(ref mCol, ref grid);
-            Grid = grid;
-        }
-
-        public bool ShowToXceedGrid(ref BFOInHouseRoom05.BFOInHouseMini mObj, ref GridControl Grid)
-        {
-            bool functionReturnValue = false;
-            DataRow row;
-            string sFirstName = default;
-            string sLastName = default;
-            string sNational = default;
-            string sOther = default;
-            string sPassport = default;
-            string sSex = default;
-            DateTime dBirthday = default;
-            DateTime dExpiry = default;
-            try
-            {
-                row = Grid.DataRows.AddNew();
-                row.Height = 20;
-                row.Tag = mObj;
-                row.BeginEdit();
-                if (mObj.ParentMe != 0)
-                {
-                    row.ForeColor = System.Drawing.Color.Magenta;
-                }
-                else
-                {
-                    row.ForeColor = System.Drawing.Color.Black;
-                }
-                mObj.Get_ScanPassport(mObj.GuestID, ref sFirstName, ref sLastName, ref dBirthday, ref sNational, ref sOther, ref sPassport, ref dExpiry, ref sSex);
-                row.Cells[MG_RM].Value = mObj.Room;
-                row.Cells[MG_FIRSTNAME].Value = mObj.GuestFirstName;
-                row.Cells[MG_LASTNAME].Value = mObj.GuestLastName;
-                row.Cells[MG_PASSPORT].Value = mObj.Passport;
-                row.Cells[MG_DATE_EXPRY].Value = dExpiry;
-                row.Cells[MG_BIRTHDAY].Value = mObj.Birthday;
-                row.Cells[MG_NATIONAL].Value = sNational;
-                row.Cells[MG_SEX].Value = sSex;
-                row.Cells[MG_GROUPCODE].Value = mObj.GroupCode;
-                row.Cells[MG_COMPANY].Value = mObj.ComAgent;
-                row.EndEdit();
-                functionReturnValue = true;
-            }
-            catch (Exception ex)
-            {
-                ProjectData.SetProjectError(ex);
-                Exception exx = ex;
-                MessageBox.Show(exx.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
-                functionReturnValue = false;
-                ProjectData.ClearProjectError();
-            }
-            return functionReturnValue;
-        }
-        public bool ShowToXceedGrid(ref BFOInHouseRoom05.BFOInHouseMini mObj, ref DataRow mRow)
-        {
-            bool functionReturnValue = false;
-            string sFirstName = default;
-            string sLastName = default;
-            string sNational = default;
-            string sOther = default;
-            string sPassport = default;
-            string sSex = default;
-            DateTime dBirthday = default;
-            DateTime dExpiry = default;
-            try
-            {
-                mRow.Tag = mObj;
-                mRow.BeginEdit();
-                if (mObj.ParentMe != 0)
-                {
-                    mRow.ForeColor = System.Drawing.Color.Magenta;
-                }
-                else
-                {
-                    mRow.ForeColor = System.Drawing.Color.Black;
-                }
-                mObj.Get_ScanPassport(mObj.GuestID, ref sFirstName, ref sLastName, ref dBirthday, ref sNational, ref sOther, ref sPassport, ref dExpiry, ref sSex);
-                mRow.Cells[MG_RM].Value = mObj.Room;
-                mRow.Cells[MG_FIRSTNAME].Value = sFirstName;
-                mRow.Cells[MG_LASTNAME].Value = sLastName;
-                mRow.Cells[MG_PASSPORT].Value = sPassport;
-                mRow.Cells[MG_DATE_EXPRY].Value = dExpiry;
-                mRow.Cells[MG_BIRTHDAY].Value = dBirthday;
-                mRow.Cells[MG_NATIONAL].Value = sNational;
-                mRow.Cells[MG_SEX].Value = sSex;
-                mRow.Cells[MG_GROUPCODE].Value = mObj.GroupCode;
-                mRow.Cells[MG_COMPANY].Value = mObj.ComAgent;
-                mRow.EndEdit();
-                functionReturnValue = true;
-            }
-            catch (Exception ex)
-            {
-                ProjectData.SetProjectError(ex);
-                Exception exx = ex;
-                MessageBox.Show(exx.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
-                ProjectData.ClearProjectError();
-            }
-            return functionReturnValue;
-        }
-        public bool ShowToXceedGrid(ref BFOInHouseRoom05.BFOInHouseMini mObj, ref GridControl Grid, ref int nPos)
-        {
-            bool functionReturnValue = false;
-            DataRow row;
-            string sFirstName = default;
-            string sLastName = default;
-            string sNational = default;
-            string sOther = default;
-            string sPassport = default;
-            string sSex = default;
-            DateTime dBirthday = default;
-            DateTime dExpiry = default;
-            try
-            {
-                row = Grid.DataRows[nPos];
-                row.Tag = mObj;
-                row.BeginEdit();
-                if (mObj.ParentMe != 0)
-                {
-                    row.ForeColor = System.Drawing.Color.Magenta;
-                }
-                else
-                {
-                    row.ForeColor = System.Drawing.Color.Black;
-                }
-                mObj.Get_ScanPassport(mObj.GuestID, ref sFirstName, ref sLastName, ref dBirthday, ref sNational, ref sOther, ref sPassport, ref dExpiry, ref sSex);
-                row.Cells[MG_RM].Value = mObj.Room;
-                row.Cells[MG_FIRSTNAME].Value = mObj.GuestFirstName;
-                row.Cells[MG_LASTNAME].Value = mObj.GuestLastName;
-                row.Cells[MG_PASSPORT].Value = mObj.Passport;
-                row.Cells[MG_DATE_EXPRY].Value = dExpiry;
-                row.Cells[MG_BIRTHDAY].Value = mObj.Birthday;
-                row.Cells[MG_NATIONAL].Value = sNational;
-                row.Cells[MG_SEX].Value = sSex;
-                row.Cells[MG_GROUPCODE].Value = mObj.GroupCode;
-                row.Cells[MG_COMPANY].Value = mObj.ComAgent;
-                row.EndEdit();
-                functionReturnValue = true;
-            }
-            catch (Exception ex)
-            {
-                ProjectData.SetProjectError(ex);
-                Exception exx = ex;
-                MessageBox.Show(exx.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
-                ProjectData.ClearProjectError();
-            }
-            return functionReturnValue;
-        }
-        public bool ShowToXceedGrid(ref BFOInHouseRoom05.BFOColInHouseMini mCol, ref GridControl grid)
-        {
-            bool functionReturnValue = false;
-            try
-            {
-                IEnumerator enumerator = null;
-                try
-                {
-                    enumerator = mCol.GetEnumerator();
-                    while (enumerator.MoveNext())
-                    {
-                        BFOInHouseRoom05.BFOInHouseMini mObj = (BFOInHouseRoom05.BFOInHouseMini)enumerator.Current;
-                        if (Operators.CompareString(mObj.RoomType, "PM", false) != 0)
-                            ShowToXceedGrid(ref mObj, ref grid);
-                    }
-                }
-                finally
-                {
-                    if (enumerator is IDisposable)
-                        (enumerator as IDisposable).Dispose();
-                }
-                functionReturnValue = true;
-            }
-            catch (Exception ex)
-            {
-                ProjectData.SetProjectError(ex);
-                Exception exx = ex;
-                MessageBox.Show(exx.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
-                functionReturnValue = false;
-                ProjectData.ClearProjectError();
-            }
-            return functionReturnValue;
-        }
-        private void Button1_Click_1(object sender, EventArgs e)
-        {
-            BFOInHouseRoom05.BFOColInHouseMini mCol = new BFOInHouseRoom05.BFOColInHouseMini();
-            mCol.DBWork = mMain.SQLOpen;
-            BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom enumStatus = BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom.CHECK_IN;
-            ProgressBar argOwnerBar = null;
-            mCol.LoadByStatus(enumStatus, ref argOwnerBar);
-            Is_PreparingGrid = true;
-            Grid.DataRows.Clear();
-            Is_PreparingGrid = false;
-            GridControl grid = Grid;
-            ShowToXceedGrid(ref mCol, ref grid);
-            Grid = grid;
-        }
-        private void Grid_CurrentCellChanged(object sender, EventArgs e)
-        {
-            if (!Is_PreparingGrid)
-                CurrCell = Grid.CurrentCell;
-        }
-        private void Grid_CurrentColumnChanged(object sender, EventArgs e)
-        {
-            if (!Is_PreparingGrid)
-            {
-                if (Grid.DataRows.Count == 1)
-                    Grid_CurrentRowChanged(null, null);
-                CurrCol = Grid.CurrentColumn;
-            }
-        }
-        private void Grid_CurrentRowChanged(object sender, EventArgs e)
-        {
-            if (!Is_PreparingGrid)
-            {
-                try
-                {
-                    if (Grid.CurrentRow is DataRow)
-                    {
-                        CurrRow = (DataRow)Grid.CurrentRow;
-                        mObjCurent = (BFOInHouseRoom05.BFOInHouseMini)CurrRow.Tag;
-                    }
-                }
-                catch (Exception ex)
-                {
-                    ProjectData.SetProjectError(ex);
-                    Exception exx = ex;
-                    MessageBox.Show(exx.Message.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Hand);
-                    ProjectData.ClearProjectError();
+                    temp.SelectedIndexChanged += handler;
                 }
             }
         }
-        private void CurrRow_Click(object sender, EventArgs e)
-        {
-            mObjCurent = (BFOInHouseRoom05.BFOInHouseMini)CurrRow.Tag;
-            lblnPos.Text = Conversions.ToString(mObjCurent.ID);
-        }
-        private void CurrCell_Click(object sender, EventArgs e)
-        {
-            mObjCurent = (BFOInHouseRoom05.BFOInHouseMini)CurrCell.ParentRow.Tag;
-            lblnPos.Text = Conversions.ToString(mObjCurent.ID);
-        }
 
-        private void cmdSearch_ResNo_Click(object sender, EventArgs e)
+        private Label _LABEL_COMMAND;
+
+        internal virtual Label LABEL_COMMAND
         {
-            BFOInHouseRoom05.BFOColInHouseMini mCol = new BFOInHouseRoom05.BFOColInHouseMini();
-            mCol.DBWork = mMain.SQLOpen;
-            int nvalue = 0;
-            int.TryParse(txtResNo.Text.Trim(), out nvalue);
-            if (nvalue <= 0)
+            get
             {
-                MessageBox.Show("Invalid Reservation Number!", mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
-                return;
+                return _LABEL_COMMAND;
             }
-            BFOInHouseRoom05.BFOColInHouseMini bfoColInHouseMini = mCol;
-            int intFolioNo = Conversions.ToInteger(txtResNo.Text.Trim());
-            BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom enumStatus = BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom.CHECK_IN;
-            bfoColInHouseMini.LoadByParent_Sort_BySOPhong_CapDo(ref intFolioNo, enumStatus);
-            Is_PreparingGrid = true;
-            Grid.DataRows.Clear();
-            Is_PreparingGrid = false;
-            GridControl grid = Grid;
-            ShowToXceedGrid(ref mCol, ref grid);
-            Grid = grid;
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _LABEL_COMMAND = value;
+            }
         }
 
-        private void Search_RoomNo_Click(object sender, EventArgs e)
+        private TextBox _TEXTBOX_COMMAND;
+
+        internal virtual TextBox TEXTBOX_COMMAND
         {
-            BFOInHouseRoom05.BFOColInHouseMini mCol = new BFOInHouseRoom05.BFOColInHouseMini();
-            mCol.DBWork = mMain.SQLOpen;
-            BFOInHouseRoom05.BFOColInHouseMini bfoColInHouseMini = mCol;
-            string strRoom = txtRoomNo.Text.Trim();
-            BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom enumStatus = BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom.CHECK_IN;
-            bfoColInHouseMini.LoadByRoom(ref strRoom, enumStatus);
-            Is_PreparingGrid = true;
-            Grid.DataRows.Clear();
-            Is_PreparingGrid = false;
-            GridControl grid = Grid;
-            ShowToXceedGrid(ref mCol, ref grid);
-            Grid = grid;
+            get
+            {
+                return _TEXTBOX_COMMAND;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _TEXTBOX_COMMAND = value;
+            }
         }
 
-        private void cmdWalkIn_Click(object sender, EventArgs e)
+        private Button _BTN_SET;
+
+        internal virtual Button BTN_SET
         {
-            BNH_SECURYTY05.BSNguoiDung argmObj = mMain.mObjUserLogin;
-            int argnRight_Type = 11;
-            argmObj.CheckRight(ref argnRight_Type, true);
+            get
+            {
+                return _BTN_SET;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = BTN_SET_Click;
+                Button temp = _BTN_SET;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _BTN_SET = value;
+                temp = _BTN_SET;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
         }
 
-        private delegate void HandleDrawImageCB(Bitmap bmpImage);
-        private delegate void HandleScanProgressCB(int nProgress);
-        private delegate void HandleStartScanCB();
-        private delegate void HandleWarmupProgressCB(int nProgress);
-        private delegate void WriteLogCB(string szMsg);
+        private Button _BTN_SCAN;
+
+        internal virtual Button BTN_SCAN
+        {
+            get
+            {
+                return _BTN_SCAN;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = BTN_SCAN_Click;
+                Button temp = _BTN_SCAN;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _BTN_SCAN = value;
+                temp = _BTN_SCAN;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private PictureBox _PIC_IMAGE1;
+
+        internal virtual PictureBox PIC_IMAGE1
+        {
+            get
+            {
+                return _PIC_IMAGE1;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _PIC_IMAGE1 = value;
+            }
+        }
+
+        private PictureBox _PIC_IMAGE2;
+
+        internal virtual PictureBox PIC_IMAGE2
+        {
+            get
+            {
+                return _PIC_IMAGE2;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _PIC_IMAGE2 = value;
+            }
+        }
+
+        private Button _BTN_REFRESH;
+
+        internal virtual Button BTN_REFRESH
+        {
+            get
+            {
+                return _BTN_REFRESH;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = BTN_REFRESH_Click;
+                Button temp = _BTN_REFRESH;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _BTN_REFRESH = value;
+                temp = _BTN_REFRESH;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private Button _BTN_FILELIST;
+
+        internal virtual Button BTN_FILELIST
+        {
+            get
+            {
+                return _BTN_FILELIST;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = BTN_FILELIST_Click;
+                Button temp = _BTN_FILELIST;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _BTN_FILELIST = value;
+                temp = _BTN_FILELIST;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private Button _BTN_RMFILE;
+
+        internal virtual Button BTN_RMFILE
+        {
+            get
+            {
+                return _BTN_RMFILE;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = BTN_RMFILE_Click;
+                Button temp = _BTN_RMFILE;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _BTN_RMFILE = value;
+                temp = _BTN_RMFILE;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private TextBox _TEXT_FILENAME;
+
+        internal virtual TextBox TEXT_FILENAME
+        {
+            get
+            {
+                return _TEXT_FILENAME;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _TEXT_FILENAME = value;
+            }
+        }
+
+        private Button _BTN_ECO;
+
+        internal virtual Button BTN_ECO
+        {
+            get
+            {
+                return _BTN_ECO;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = BTN_ECO_Click;
+                Button temp = _BTN_ECO;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _BTN_ECO = value;
+                temp = _BTN_ECO;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private Button _BTN_PAPERREADY;
+
+        internal virtual Button BTN_PAPERREADY
+        {
+            get
+            {
+                return _BTN_PAPERREADY;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = BTN_PAPERREADY_Click;
+                Button temp = _BTN_PAPERREADY;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _BTN_PAPERREADY = value;
+                temp = _BTN_PAPERREADY;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private Button _BTN_CALIBRATE;
+
+        internal virtual Button BTN_CALIBRATE
+        {
+            get
+            {
+                return _BTN_CALIBRATE;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = BTN_CALIBRATE_Click;
+                Button temp = _BTN_CALIBRATE;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _BTN_CALIBRATE = value;
+                temp = _BTN_CALIBRATE;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private ProgressBar _PROGRESS_BAR;
+
+        internal virtual ProgressBar PROGRESS_BAR
+        {
+            get
+            {
+                return _PROGRESS_BAR;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _PROGRESS_BAR = value;
+            }
+        }
+
+        private Label _LABEL_PROGRESS;
+
+        internal virtual Label LABEL_PROGRESS
+        {
+            get
+            {
+                return _LABEL_PROGRESS;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _LABEL_PROGRESS = value;
+            }
+        }
+
+        private Button _BTN_EJECT_PAPER;
+
+        internal virtual Button BTN_EJECT_PAPER
+        {
+            get
+            {
+                return _BTN_EJECT_PAPER;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = BTN_EJECT_PAPER_Click;
+                Button temp = _BTN_EJECT_PAPER;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _BTN_EJECT_PAPER = value;
+                temp = _BTN_EJECT_PAPER;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private CheckBox _CHK_EJECT_DIRECT;
+
+        internal virtual CheckBox CHK_EJECT_DIRECT
+        {
+            get
+            {
+                return _CHK_EJECT_DIRECT;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _CHK_EJECT_DIRECT = value;
+            }
+        }
+
+        private Button _BTN_PAPERSTATUS;
+
+        internal virtual Button BTN_PAPERSTATUS
+        {
+            get
+            {
+                return _BTN_PAPERSTATUS;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = BTN_PAPERSTATUS_Click;
+                Button temp = _BTN_PAPERSTATUS;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _BTN_PAPERSTATUS = value;
+                temp = _BTN_PAPERSTATUS;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private Button _BTN_CAMERACALIBRATE;
+
+        internal virtual Button BTN_CAMERACALIBRATE
+        {
+            get
+            {
+                return _BTN_CAMERACALIBRATE;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = BTN_CAMERACALIBRATE_Click;
+                Button temp = _BTN_CAMERACALIBRATE;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _BTN_CAMERACALIBRATE = value;
+                temp = _BTN_CAMERACALIBRATE;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private Button _cmdEND;
+
+        internal virtual Button cmdEND
+        {
+            get
+            {
+                return _cmdEND;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = Button1_Click;
+                Button temp = _cmdEND;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _cmdEND = value;
+                temp = _cmdEND;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private GroupBox _GroupBox1;
+
+        internal virtual GroupBox GroupBox1
+        {
+            get
+            {
+                return _GroupBox1;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _GroupBox1 = value;
+            }
+        }
+
+        private GroupBox _GroupBox2;
+
+        internal virtual GroupBox GroupBox2
+        {
+            get
+            {
+                return _GroupBox2;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _GroupBox2 = value;
+            }
+        }
+
+        private TextBox _txtDatabase;
+
+        internal virtual TextBox txtDatabase
+        {
+            get
+            {
+                return _txtDatabase;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _txtDatabase = value;
+            }
+        }
+
+        private Label _Label2;
+
+        internal virtual Label Label2
+        {
+            get
+            {
+                return _Label2;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _Label2 = value;
+            }
+        }
+
+        private Label _Label3;
+
+        internal virtual Label Label3
+        {
+            get
+            {
+                return _Label3;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _Label3 = value;
+            }
+        }
+
+        private TextBox _txtServer;
+
+        internal virtual TextBox txtServer
+        {
+            get
+            {
+                return _txtServer;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _txtServer = value;
+            }
+        }
+
+        private GroupBox _GroupBox3;
+
+        internal virtual GroupBox GroupBox3
+        {
+            get
+            {
+                return _GroupBox3;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _GroupBox3 = value;
+            }
+        }
+
+        private ContextMenuStrip _ContextMenuStrip1;
+
+        internal virtual ContextMenuStrip ContextMenuStrip1
+        {
+            get
+            {
+                return _ContextMenuStrip1;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _ContextMenuStrip1 = value;
+            }
+        }
+
+        private ToolStripMenuItem _OpenInterfaceToolStripMenuItem;
+
+        internal virtual ToolStripMenuItem OpenInterfaceToolStripMenuItem
+        {
+            get
+            {
+                return _OpenInterfaceToolStripMenuItem;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _OpenInterfaceToolStripMenuItem = value;
+            }
+        }
+
+        private ToolStripSeparator _ToolStripMenuItem1;
+
+        internal virtual ToolStripSeparator ToolStripMenuItem1
+        {
+            get
+            {
+                return _ToolStripMenuItem1;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _ToolStripMenuItem1 = value;
+            }
+        }
+
+        private ToolStripMenuItem _ExitInterfaceToolStripMenuItem;
+
+        internal virtual ToolStripMenuItem ExitInterfaceToolStripMenuItem
+        {
+            get
+            {
+                return _ExitInterfaceToolStripMenuItem;
+            }
+
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = ExitInterfaceToolStripMenuItem_Click;
+                ToolStripMenuItem temp = _ExitInterfaceToolStripMenuItem;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _ExitInterfaceToolStripMenuItem = value;
+                temp = _ExitInterfaceToolStripMenuItem;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private Button _cmdVisible;
+
+        internal virtual Button cmdVisible
+        {
+            get
+            {
+                return _cmdVisible;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _cmdVisible = value;
+            }
+        }
+
+        private Label _lblDBConect;
+
+        internal virtual Label lblDBConect
+        {
+            get
+            {
+                return _lblDBConect;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _lblDBConect = value;
+            }
+        }
+
+        private TextBox _txtRoomNo;
+
+        internal virtual TextBox txtRoomNo
+        {
+            get
+            {
+                return _txtRoomNo;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _txtRoomNo = value;
+            }
+        }
+
+        private Label _Label1;
+
+        internal virtual Label Label1
+        {
+            get
+            {
+                return _Label1;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _Label1 = value;
+            }
+        }
+
+        private Label _Label4;
+
+        internal virtual Label Label4
+        {
+            get
+            {
+                return _Label4;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _Label4 = value;
+            }
+        }
+
+        private TextBox _txtGroupCode;
+
+        internal virtual TextBox txtGroupCode
+        {
+            get
+            {
+                return _txtGroupCode;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _txtGroupCode = value;
+            }
+        }
+
+        private Label _Label5;
+
+        internal virtual Label Label5
+        {
+            get
+            {
+                return _Label5;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _Label5 = value;
+            }
+        }
+
+        private TextBox _txtResNo;
+
+        internal virtual TextBox txtResNo
+        {
+            get
+            {
+                return _txtResNo;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _txtResNo = value;
+            }
+        }
+
+        private Button _Search_RoomNo;
+
+        internal virtual Button Search_RoomNo
+        {
+            get
+            {
+                return _Search_RoomNo;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = Search_RoomNo_Click;
+                Button temp = _Search_RoomNo;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _Search_RoomNo = value;
+                temp = _Search_RoomNo;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private Button _cmdSearch_ResNo;
+
+        internal virtual Button cmdSearch_ResNo
+        {
+            get
+            {
+                return _cmdSearch_ResNo;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = cmdSearch_ResNo_Click;
+                Button temp = _cmdSearch_ResNo;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _cmdSearch_ResNo = value;
+                temp = _cmdSearch_ResNo;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private Button _Search_GroupCode;
+
+        internal virtual Button Search_GroupCode
+        {
+            get
+            {
+                return _Search_GroupCode;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = Search_GroupCode_Click;
+                Button temp = _Search_GroupCode;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _Search_GroupCode = value;
+                temp = _Search_GroupCode;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private GridControl _Grid;
+
+        internal virtual GridControl Grid
+        {
+            get
+            {
+                return _Grid;
+            }
+
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = Grid_CurrentCellChanged;
+                EventHandler handler1 = Grid_CurrentColumnChanged;
+                EventHandler handler2 = Grid_CurrentRowChanged;
+                GridControl temp = _Grid;
+                if (temp != null)
+                {
+                    temp.CurrentCellChanged -= handler;
+                    temp.CurrentColumnChanged -= handler1;
+                    temp.CurrentRowChanged -= handler2;
+                }
+                _Grid = value;
+                temp = _Grid;
+                if (temp != null)
+                {
+                    temp.CurrentCellChanged += handler;
+                    temp.CurrentColumnChanged += handler1;
+                    temp.CurrentRowChanged += handler2;
+                }
+            }
+        }
+
+        private GroupByRow _GroupByRow3;
+
+        internal virtual GroupByRow GroupByRow3
+        {
+            get
+            {
+                return _GroupByRow3;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _GroupByRow3 = value;
+            }
+        }
+
+        private Button _cmdAll;
+
+        internal virtual Button cmdAll
+        {
+            get
+            {
+                return _cmdAll;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = Button1_Click_1;
+                Button temp = _cmdAll;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _cmdAll = value;
+                temp = _cmdAll;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        private Label _lblnPos;
+
+        internal virtual Label lblnPos
+        {
+            get
+            {
+                return _lblnPos;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                _lblnPos = value;
+            }
+        }
+
+        private Button _cmdWalkIn;
+
+        internal virtual Button cmdWalkIn
+        {
+            get
+            {
+                return _cmdWalkIn;
+            }
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set
+            {
+                EventHandler handler = cmdWalkIn_Click;
+                Button temp = _cmdWalkIn;
+                if (temp != null)
+                {
+                    temp.Click -= handler;
+                }
+                _cmdWalkIn = value;
+                temp = _cmdWalkIn;
+                if (temp != null)
+                {
+                    temp.Click += handler;
+                }
+            }
+        }
+
+        [System.Diagnostics.DebuggerStepThrough()]
+        private void InitializeComponent()
+        {
+            components = new System.ComponentModel.Container();
+            var resources = new System.ComponentModel.ComponentResourceManager(typeof(FormDemo));
+            TEXT_LOG = new System.Windows.Forms.RichTextBox();
+            LABEL_DEVICE = new System.Windows.Forms.Label();
+            CMB_DEVICE_LIST = new System.Windows.Forms.ComboBox();
+            LABEL_COMMAND = new System.Windows.Forms.Label();
+            TEXTBOX_COMMAND = new System.Windows.Forms.TextBox();
+            BTN_SET = new System.Windows.Forms.Button();
+            BTN_SCAN = new System.Windows.Forms.Button();
+            PIC_IMAGE1 = new System.Windows.Forms.PictureBox();
+            PIC_IMAGE2 = new System.Windows.Forms.PictureBox();
+            BTN_REFRESH = new System.Windows.Forms.Button();
+            BTN_FILELIST = new System.Windows.Forms.Button();
+            BTN_RMFILE = new System.Windows.Forms.Button();
+            TEXT_FILENAME = new System.Windows.Forms.TextBox();
+            BTN_ECO = new System.Windows.Forms.Button();
+            BTN_PAPERREADY = new System.Windows.Forms.Button();
+            BTN_CALIBRATE = new System.Windows.Forms.Button();
+            PROGRESS_BAR = new System.Windows.Forms.ProgressBar();
+            LABEL_PROGRESS = new System.Windows.Forms.Label();
+            BTN_EJECT_PAPER = new System.Windows.Forms.Button();
+            CHK_EJECT_DIRECT = new System.Windows.Forms.CheckBox();
+            BTN_PAPERSTATUS = new System.Windows.Forms.Button();
+            BTN_CAMERACALIBRATE = new System.Windows.Forms.Button();
+            cmdEND = new System.Windows.Forms.Button();
+            GroupBox1 = new System.Windows.Forms.GroupBox();
+            GroupBox2 = new System.Windows.Forms.GroupBox();
+            lblDBConect = new System.Windows.Forms.Label();
+            txtDatabase = new System.Windows.Forms.TextBox();
+            Label2 = new System.Windows.Forms.Label();
+            Label3 = new System.Windows.Forms.Label();
+            txtServer = new System.Windows.Forms.TextBox();
+            GroupBox3 = new System.Windows.Forms.GroupBox();
+            Grid = new Xceed.Grid.GridControl();
+            GroupByRow3 = new Xceed.Grid.GroupByRow();
+            ContextMenuStrip1 = new System.Windows.Forms.ContextMenuStrip(this.components);
+            OpenInterfaceToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            ToolStripMenuItem1 = new System.Windows.Forms.ToolStripSeparator();
+            ExitInterfaceToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            cmdVisible = new System.Windows.Forms.Button();
+            txtRoomNo = new System.Windows.Forms.TextBox();
+            Label1 = new System.Windows.Forms.Label();
+            Label4 = new System.Windows.Forms.Label();
+            txtGroupCode = new System.Windows.Forms.TextBox();
+            Label5 = new System.Windows.Forms.Label();
+            txtResNo = new System.Windows.Forms.TextBox();
+            Search_RoomNo = new System.Windows.Forms.Button();
+            cmdSearch_ResNo = new System.Windows.Forms.Button();
+            Search_GroupCode = new System.Windows.Forms.Button();
+            cmdAll = new System.Windows.Forms.Button();
+            lblnPos = new Label();
+            cmdWalkIn = new Button();
+            ((System.ComponentModel.ISupportInitialize)this.PIC_IMAGE1).BeginInit();
+            ((System.ComponentModel.ISupportInitialize)this.PIC_IMAGE2).BeginInit();
+            this.GroupBox1.SuspendLayout();
+            this.GroupBox2.SuspendLayout();
+            this.GroupBox3.SuspendLayout();
+            ((System.ComponentModel.ISupportInitialize)this.Grid).BeginInit();
+            this.ContextMenuStrip1.SuspendLayout();
+            this.SuspendLayout();
+            // 
+            // TEXT_LOG
+            // 
+            TEXT_LOG.BackColor = System.Drawing.Color.FromArgb(((int)(((byte)(224)))), ((int)(((byte)(224)))), ((int)(((byte)(224)))));
+            TEXT_LOG.Font = new System.Drawing.Font("Consolas", 9.75f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
+            TEXT_LOG.Location = new System.Drawing.Point(599, 12);
+            TEXT_LOG.Name = "TEXT_LOG";
+            TEXT_LOG.ReadOnly = true;
+            TEXT_LOG.Size = new System.Drawing.Size(434, 144);
+            TEXT_LOG.TabIndex = 0;
+            TEXT_LOG.Text = "";
+            // 
+            // LABEL_DEVICE
+            // 
+            LABEL_DEVICE.AutoSize = true;
+            LABEL_DEVICE.Font = new System.Drawing.Font("Consolas", 9.75f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
+            LABEL_DEVICE.ForeColor = System.Drawing.SystemColors.ControlText;
+            LABEL_DEVICE.Location = new System.Drawing.Point(8, 45);
+            LABEL_DEVICE.Name = "LABEL_DEVICE";
+            LABEL_DEVICE.Size = new System.Drawing.Size(56, 15);
+            LABEL_DEVICE.TabIndex = 1;
+            LABEL_DEVICE.Text = "Device:";
+            // 
+            // CMB_DEVICE_LIST
+            // 
+            CMB_DEVICE_LIST.FormattingEnabled = true;
+            CMB_DEVICE_LIST.Location = new System.Drawing.Point(70, 39);
+            CMB_DEVICE_LIST.Name = "CMB_DEVICE_LIST";
+            CMB_DEVICE_LIST.Size = new System.Drawing.Size(88, 21);
+            CMB_DEVICE_LIST.TabIndex = 2;
+            // 
+            // LABEL_COMMAND
+            // 
+            LABEL_COMMAND.AutoSize = true;
+            LABEL_COMMAND.Font = new System.Drawing.Font("Consolas", 9.75f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
+            LABEL_COMMAND.ForeColor = System.Drawing.SystemColors.ControlText;
+            LABEL_COMMAND.Location = new System.Drawing.Point(241, 45);
+            LABEL_COMMAND.Name = "LABEL_COMMAND";
+            LABEL_COMMAND.Size = new System.Drawing.Size(63, 15);
+            LABEL_COMMAND.TabIndex = 3;
+            LABEL_COMMAND.Text = "Command:";
+            // 
+            // TEXTBOX_COMMAND
+            // 
+            TEXTBOX_COMMAND.Location = new System.Drawing.Point(310, 43);
+            TEXTBOX_COMMAND.Name = "TEXTBOX_COMMAND";
+            TEXTBOX_COMMAND.Size = new System.Drawing.Size(256, 20);
+            TEXTBOX_COMMAND.TabIndex = 4;
+            // 
+            // BTN_SET
+            // 
+            BTN_SET.BackColor = System.Drawing.Color.PowderBlue;
+            BTN_SET.Font = new System.Drawing.Font("Consolas", 11.25f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
+            BTN_SET.Location = new System.Drawing.Point(740, 178);
+            BTN_SET.Name = "BTN_SET";
+            BTN_SET.Size = new System.Drawing.Size(101, 31);
+            BTN_SET.TabIndex = 5;
+            BTN_SET.Text = "Start";
+            BTN_SET.UseVisualStyleBackColor = false;
+            // 
+            // BTN_SCAN
+            // 
+            BTN_SCAN.BackColor = System.Drawing.Color.PowderBlue;
+            BTN_SCAN.Font = new System.Drawing.Font("Consolas", 11.25f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
+            BTN_SCAN.Location = new System.Drawing.Point(786, 178);
+            BTN_SCAN.Name = "BTN_SCAN";
+            BTN_SCAN.Size = new System.Drawing.Size(83, 31);
+            BTN_SCAN.TabIndex = 6;
+            BTN_SCAN.Text = "Scan";
+            BTN_SCAN.UseVisualStyleBackColor = false;
+            BTN_SCAN.Visible = false;
+            // 
+            // PIC_IMAGE1
+            // 
+            PIC_IMAGE1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle;
+            PIC_IMAGE1.Location = new System.Drawing.Point(733, 215);
+            PIC_IMAGE1.Name = "PIC_IMAGE1";
+            PIC_IMAGE1.Size = new System.Drawing.Size(303, 159);
+            PIC_IMAGE1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom;
+            PIC_IMAGE1.TabIndex = 7;
+            PIC_IMAGE1.TabStop = false;
+            // 
+            // PIC_IMAGE2
+            // 
+            PIC_IMAGE2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle;
+            PIC_IMAGE2.Location = new System.Drawing.Point(733, 380);
+            PIC_IMAGE2.Name = "PIC_IMAGE2";
+            PIC_IMAGE2.Size = new System.Drawing.Size(303, 174);
+            PIC_IMAGE2.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom;
+            PIC_IMAGE2.TabIndex = 8;
+            PIC_IMAGE2.TabStop = false;
+            // 
+            // BTN_REFRESH
+            // 
+            BTN_REFRESH.Font = new System.Drawing.Font("Consolas", 9.75f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
+            BTN_REFRESH.ForeColor = System.Drawing.SystemColors.ControlText;
+            BTN_REFRESH.Location = new System.Drawing.Point(164, 39);
+            BTN_REFRESH.Name = "BTN_REFRESH";
+            BTN_REFRESH.Size = new System.Drawing.Size(71, 25);
+            BTN_REFRESH.TabIndex = 9;
+            BTN_REFRESH.Text = "Refresh";
+            BTN_REFRESH.UseVisualStyleBackColor = true;
+            // 
+            // BTN_FILELIST
+            // 
+            BTN_FILELIST.Location = new System.Drawing.Point(16, 14);
+            BTN_FILELIST.Name = "BTN_FILELIST";
+            BTN_FILELIST.Size = new System.Drawing.Size(75, 25);
+            BTN_FILELIST.TabIndex = 10;
+            BTN_FILELIST.Text = "FileList";
+            BTN_FILELIST.UseVisualStyleBackColor = true;
+            // 
+            // BTN_RMFILE
+            // 
+            BTN_RMFILE.Location = new System.Drawing.Point(108, 14);
+            BTN_RMFILE.Name = "BTN_RMFILE";
+            BTN_RMFILE.Size = new System.Drawing.Size(75, 25);
+            BTN_RMFILE.TabIndex = 11;
+            BTN_RMFILE.Text = "RemoveFile";
+            BTN_RMFILE.UseVisualStyleBackColor = true;
+            // 
+            // TEXT_FILENAME
+            // 
+            TEXT_FILENAME.Font = new System.Drawing.Font("Consolas", 9.75f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
+            TEXT_FILENAME.Location = new System.Drawing.Point(185, 45);
+            TEXT_FILENAME.Name = "TEXT_FILENAME";
+            TEXT_FILENAME.Size = new System.Drawing.Size(168, 23);
+            TEXT_FILENAME.TabIndex = 12;
+            TEXT_FILENAME.Text = "*.jpg";
+            // 
+            // BTN_ECO
+            // 
+            BTN_ECO.Location = new System.Drawing.Point(16, 45);
+            BTN_ECO.Name = "BTN_ECO";
+            BTN_ECO.Size = new System.Drawing.Size(75, 25);
+            BTN_ECO.TabIndex = 13;
+            BTN_ECO.Text = "ECO";
+            BTN_ECO.UseVisualStyleBackColor = true;
+            // 
+            // BTN_PAPERREADY
+            // 
+            BTN_PAPERREADY.Location = new System.Drawing.Point(108, 45);
+            BTN_PAPERREADY.Name = "BTN_PAPERREADY";
+            BTN_PAPERREADY.Size = new System.Drawing.Size(75, 25);
+            BTN_PAPERREADY.TabIndex = 14;
+            BTN_PAPERREADY.Text = "PaperReady";
+            BTN_PAPERREADY.UseVisualStyleBackColor = true;
+            // 
+            // BTN_CALIBRATE
+            // 
+            BTN_CALIBRATE.Location = new System.Drawing.Point(117, 14);
+            BTN_CALIBRATE.Name = "BTN_CALIBRATE";
+            BTN_CALIBRATE.Size = new System.Drawing.Size(75, 25);
+            BTN_CALIBRATE.TabIndex = 15;
+            BTN_CALIBRATE.Text = "Calibrate";
+            BTN_CALIBRATE.UseVisualStyleBackColor = true;
+            // 
+            // PROGRESS_BAR
+            // 
+            PROGRESS_BAR.Location = new System.Drawing.Point(16, 99);
+            PROGRESS_BAR.Name = "PROGRESS_BAR";
+            PROGRESS_BAR.Size = new System.Drawing.Size(312, 11);
+            PROGRESS_BAR.TabIndex = 16;
+            // 
+            // LABEL_PROGRESS
+            // 
+            LABEL_PROGRESS.AutoSize = true;
+            LABEL_PROGRESS.Location = new System.Drawing.Point(334, 99);
+            LABEL_PROGRESS.Name = "LABEL_PROGRESS";
+            LABEL_PROGRESS.Size = new System.Drawing.Size(21, 13);
+            LABEL_PROGRESS.TabIndex = 17;
+            LABEL_PROGRESS.Text = "0%";
+            // 
+            // BTN_EJECT_PAPER
+            // 
+            BTN_EJECT_PAPER.Location = new System.Drawing.Point(185, 74);
+            BTN_EJECT_PAPER.Name = "BTN_EJECT_PAPER";
+            BTN_EJECT_PAPER.Size = new System.Drawing.Size(75, 25);
+            BTN_EJECT_PAPER.TabIndex = 18;
+            BTN_EJECT_PAPER.Text = "EjectPaper";
+            BTN_EJECT_PAPER.UseVisualStyleBackColor = true;
+            // 
+            // CHK_EJECT_DIRECT
+            // 
+            CHK_EJECT_DIRECT.AutoSize = true;
+            CHK_EJECT_DIRECT.Location = new System.Drawing.Point(266, 79);
+            CHK_EJECT_DIRECT.Name = "CHK_EJECT_DIRECT";
+            CHK_EJECT_DIRECT.Size = new System.Drawing.Size(51, 17);
+            CHK_EJECT_DIRECT.TabIndex = 19;
+            CHK_EJECT_DIRECT.Text = "Back";
+            CHK_EJECT_DIRECT.UseVisualStyleBackColor = true;
+            // 
+            // BTN_PAPERSTATUS
+            // 
+            BTN_PAPERSTATUS.Location = new System.Drawing.Point(16, 77);
+            BTN_PAPERSTATUS.Name = "BTN_PAPERSTATUS";
+            BTN_PAPERSTATUS.Size = new System.Drawing.Size(75, 25);
+            BTN_PAPERSTATUS.TabIndex = 14;
+            BTN_PAPERSTATUS.Text = "PaperStatus";
+            BTN_PAPERSTATUS.UseVisualStyleBackColor = true;
+            // 
+            // BTN_CAMERACALIBRATE
+            // 
+            BTN_CAMERACALIBRATE.Location = new System.Drawing.Point(198, 14);
+            BTN_CAMERACALIBRATE.Name = "BTN_CAMERACALIBRATE";
+            BTN_CAMERACALIBRATE.Size = new System.Drawing.Size(98, 25);
+            BTN_CAMERACALIBRATE.TabIndex = 20;
+            BTN_CAMERACALIBRATE.Text = "CameraCalibrate";
+            BTN_CAMERACALIBRATE.UseVisualStyleBackColor = true;
+            // 
+            // cmdEND
+            // 
+            cmdEND.Font = new System.Drawing.Font("Consolas", 11.25f);
+            cmdEND.Location = new System.Drawing.Point(957, 176);
+            cmdEND.Name = "cmdEND";
+            cmdEND.Size = new System.Drawing.Size(74, 29);
+            cmdEND.TabIndex = 21;
+            cmdEND.Text = "END";
+            cmdEND.UseVisualStyleBackColor = true;
+            // 
+            // GroupBox1
+            // 
+            GroupBox1.Controls.Add(BTN_CALIBRATE);
+            GroupBox1.Controls.Add(BTN_CAMERACALIBRATE);
+            GroupBox1.Controls.Add(LABEL_PROGRESS);
+            GroupBox1.Controls.Add(CHK_EJECT_DIRECT);
+            GroupBox1.Controls.Add(PROGRESS_BAR);
+            GroupBox1.Controls.Add(TEXT_FILENAME);
+            GroupBox1.Controls.Add(BTN_PAPERSTATUS);
+            GroupBox1.Controls.Add(BTN_EJECT_PAPER);
+            GroupBox1.Controls.Add(BTN_PAPERREADY);
+            GroupBox1.Controls.Add(BTN_FILELIST);
+            GroupBox1.Controls.Add(BTN_ECO);
+            GroupBox1.Controls.Add(BTN_RMFILE);
+            GroupBox1.Location = new System.Drawing.Point(482, 517);
+            GroupBox1.Name = "GroupBox1";
+            GroupBox1.Size = new System.Drawing.Size(359, 116);
+            GroupBox1.TabIndex = 22;
+            GroupBox1.TabStop = false;
+            GroupBox1.Text = "GroupBox1";
+            GroupBox1.Visible = false;
+            // 
+            // GroupBox2
+            // 
+            GroupBox2.Controls.Add(lblDBConect);
+            GroupBox2.Controls.Add(txtDatabase);
+            GroupBox2.Controls.Add(Label2);
+            GroupBox2.Controls.Add(Label3);
+            GroupBox2.Controls.Add(txtServer);
+            GroupBox2.Controls.Add(LABEL_DEVICE);
+            GroupBox2.Controls.Add(CMB_DEVICE_LIST);
+            GroupBox2.Controls.Add(BTN_REFRESH);
+            GroupBox2.Controls.Add(LABEL_COMMAND);
+            GroupBox2.Controls.Add(TEXTBOX_COMMAND);
+            GroupBox2.ForeColor = System.Drawing.Color.Blue;
+            GroupBox2.Location = new System.Drawing.Point(12, 12);
+            GroupBox2.Name = "GroupBox2";
+            GroupBox2.Size = new System.Drawing.Size(572, 80);
+            GroupBox2.TabIndex = 23;
+            GroupBox2.TabStop = false;
+            GroupBox2.Text = "Server Infomation ";
+            // 
+            // lblDBConect
+            // 
+            lblDBConect.AutoSize = true;
+            lblDBConect.Font = new System.Drawing.Font("Consolas", 9.75f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
+            lblDBConect.ForeColor = System.Drawing.Color.Blue;
+            lblDBConect.Location = new System.Drawing.Point(483, 15);
+            lblDBConect.Name = "lblDBConect";
+            lblDBConect.Size = new System.Drawing.Size(14, 15);
+            lblDBConect.TabIndex = 35;
+            lblDBConect.Text = "#";
+            // 
+            // txtDatabase
+            // 
+            txtDatabase.Location = new System.Drawing.Point(310, 13);
+            txtDatabase.Name = "txtDatabase";
+            txtDatabase.Size = new System.Drawing.Size(167, 20);
+            txtDatabase.TabIndex = 34;
+            // 
+            // Label2
+            // 
+            Label2.AutoSize = true;
+            Label2.ForeColor = System.Drawing.SystemColors.ControlText;
+            Label2.Location = new System.Drawing.Point(241, 16);
+            Label2.Name = "Label2";
+            Label2.Size = new System.Drawing.Size(53, 13);
+            Label2.TabIndex = 33;
+            Label2.Text = "Database";
+            // 
+            // Label3
+            // 
+            Label3.AutoSize = true;
+            Label3.ForeColor = System.Drawing.SystemColors.ControlText;
+            Label3.Location = new System.Drawing.Point(6, 16);
+            Label3.Name = "Label3";
+            Label3.Size = new System.Drawing.Size(69, 13);
+            Label3.TabIndex = 32;
+            Label3.Text = "Server Name";
+            // 
+            // txtServer
+            // 
+            txtServer.Location = new System.Drawing.Point(81, 13);
+            txtServer.Name = "txtServer";
+            txtServer.Size = new System.Drawing.Size(154, 20);
+            txtServer.TabIndex = 31;
+            // 
+            // GroupBox3
+            // 
+            GroupBox3.Controls.Add(Grid);
+            GroupBox3.ForeColor = System.Drawing.Color.Blue;
+            GroupBox3.Location = new System.Drawing.Point(12, 215);
+            GroupBox3.Name = "GroupBox3";
+            GroupBox3.Size = new System.Drawing.Size(712, 339);
+            GroupBox3.TabIndex = 24;
+            GroupBox3.TabStop = false;
+            GroupBox3.Text = "List Of InHouse Guest";
+            // 
+            // Grid
+            // 
+            Grid.Dock = DockStyle.Fill;
+            Grid.FixedHeaderRows.Add(GroupByRow3);
+            Grid.Location = new Point(3, 16);
+            Grid.Name = "Grid";
+            Grid.Size = new Size(706, 320);
+            Grid.TabIndex = 115;
+            Grid.UIStyle = Xceed.UI.UIStyle.System;
+            // 
+            // ContextMenuStrip1
+            // 
+            this.ContextMenuStrip1.ImageScalingSize = new System.Drawing.Size(20, 20);
+            this.ContextMenuStrip1.Items.AddRange(new System.Windows.Forms.ToolStripItem[] {
+            this.OpenInterfaceToolStripMenuItem,
+            this.ToolStripMenuItem1,
+            this.ExitInterfaceToolStripMenuItem});
+            this.ContextMenuStrip1.Name = "ContextMenuStrip1";
+            this.ContextMenuStrip1.Size = new System.Drawing.Size(153, 54);
+            // 
+            // OpenInterfaceToolStripMenuItem
+            // 
+            this.OpenInterfaceToolStripMenuItem.Name = "OpenInterfaceToolStripMenuItem";
+            this.OpenInterfaceToolStripMenuItem.Size = new System.Drawing.Size(152, 22);
+            this.OpenInterfaceToolStripMenuItem.Text = "Open Interface";
+            // 
+            // ToolStripMenuItem1
+            // 
+            this.ToolStripMenuItem1.Name = "ToolStripMenuItem1";
+            this.ToolStripMenuItem1.Size = new System.Drawing.Size(149, 6);
+            // 
+            // ExitInterfaceToolStripMenuItem
+            // 
+            this.ExitInterfaceToolStripMenuItem.Name = "ExitInterfaceToolStripMenuItem";
+            this.ExitInterfaceToolStripMenuItem.Size = new System.Drawing.Size(152, 22);
+            this.ExitInterfaceToolStripMenuItem.Text = "Exit Interface";
+            // 
+            // cmdVisible
+            // 
+            cmdVisible.Font = new System.Drawing.Font("Consolas", 11.25f);
+            cmdVisible.Location = new System.Drawing.Point(876, 177);
+            cmdVisible.Margin = new System.Windows.Forms.Padding(4);
+            cmdVisible.Name = "cmdVisible";
+            cmdVisible.Size = new System.Drawing.Size(74, 29);
+            cmdVisible.TabIndex = 25;
+            cmdVisible.Text = "Visible";
+            cmdVisible.UseVisualStyleBackColor = true;
+            cmdVisible.Visible = false;
+            // 
+            // txtRoomNo
+            // 
+            txtRoomNo.Location = new System.Drawing.Point(88, 101);
+            txtRoomNo.Name = "txtRoomNo";
+            txtRoomNo.Size = new System.Drawing.Size(113, 20);
+            txtRoomNo.TabIndex = 32;
+            // 
+            // Label1
+            // 
+            Label1.AutoSize = true;
+            Label1.Location = new System.Drawing.Point(12, 104);
+            Label1.Name = "Label1";
+            Label1.Size = new System.Drawing.Size(52, 13);
+            Label1.TabIndex = 33;
+            Label1.Text = "Room No";
+            // 
+            // Label4
+            // 
+            Label4.AutoSize = true;
+            Label4.Location = new System.Drawing.Point(18, 160);
+            Label4.Name = "Label4";
+            Label4.Size = new System.Drawing.Size(64, 13);
+            Label4.TabIndex = 35;
+            Label4.Text = "Group Code";
+            // 
+            // txtGroupCode
+            // 
+            txtGroupCode.Location = new System.Drawing.Point(88, 157);
+            txtGroupCode.Name = "txtGroupCode";
+            txtGroupCode.Size = new System.Drawing.Size(234, 20);
+            txtGroupCode.TabIndex = 34;
+            // 
+            // Label5
+            // 
+            Label5.AutoSize = true;
+            Label5.Location = new System.Drawing.Point(12, 134);
+            Label5.Name = "Label5";
+            Label5.Size = new System.Drawing.Size(43, 13);
+            Label5.TabIndex = 37;
+            Label5.Text = "Res No";
+            // 
+            // txtResNo
+            // 
+            txtResNo.Location = new System.Drawing.Point(88, 131);
+            txtResNo.Name = "txtResNo";
+            txtResNo.Size = new System.Drawing.Size(113, 20);
+            txtResNo.TabIndex = 36;
+            // 
+            // Search_RoomNo
+            // 
+            Search_RoomNo.Font = new System.Drawing.Font("Consolas", 9.75f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
+            Search_RoomNo.Location = new System.Drawing.Point(207, 98);
+            Search_RoomNo.Name = "Search_RoomNo";
+            Search_RoomNo.Size = new System.Drawing.Size(71, 25);
+            Search_RoomNo.TabIndex = 38;
+            Search_RoomNo.Text = "Search";
+            Search_RoomNo.UseVisualStyleBackColor = true;
+            // 
+            // cmdSearch_ResNo
+            // 
+            cmdSearch_ResNo.Font = new System.Drawing.Font("Consolas", 9.75f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
+            cmdSearch_ResNo.Location = new System.Drawing.Point(207, 131);
+            cmdSearch_ResNo.Name = "cmdSearch_ResNo";
+            cmdSearch_ResNo.Size = new System.Drawing.Size(75, 25);
+            cmdSearch_ResNo.TabIndex = 39;
+            cmdSearch_ResNo.Text = "Search";
+            cmdSearch_ResNo.UseVisualStyleBackColor = true;
+            // 
+            // Search_GroupCode
+            // 
+            Search_GroupCode.Font = new System.Drawing.Font("Consolas", 9.75f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
+            Search_GroupCode.Location = new System.Drawing.Point(328, 154);
+            Search_GroupCode.Name = "Search_GroupCode";
+            Search_GroupCode.Size = new System.Drawing.Size(96, 25);
+            Search_GroupCode.TabIndex = 40;
+            Search_GroupCode.Text = "Search";
+            Search_GroupCode.UseVisualStyleBackColor = true;
+            // 
+            // cmdAll
+            // 
+            cmdAll.Font = new System.Drawing.Font("Consolas", 9.75f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
+            cmdAll.Location = new System.Drawing.Point(432, 154);
+            cmdAll.Name = "cmdAll";
+            cmdAll.Size = new System.Drawing.Size(152, 25);
+            cmdAll.TabIndex = 41;
+            cmdAll.Text = "Show All InHouse";
+            cmdAll.UseVisualStyleBackColor = true;
+            // 
+            // lblnPos
+            // 
+            lblnPos.AutoSize = true;
+            lblnPos.Font = new Font("Consolas", 9.75f, FontStyle.Regular, GraphicsUnit.Point, 0);
+            lblnPos.ForeColor = Color.Blue;
+            lblnPos.Location = new Point(302, 131);
+            lblnPos.Name = "lblnPos";
+            lblnPos.Size = new Size(14, 15);
+            lblnPos.TabIndex = 42;
+            lblnPos.Text = "#";
+            // 
+            // cmdWalkIn
+            // 
+            cmdWalkIn.Font = new Font("Consolas", 9.75f, FontStyle.Regular, GraphicsUnit.Point, 0);
+            cmdWalkIn.Location = new Point(295, 98);
+            cmdWalkIn.Name = "cmdWalkIn";
+            cmdWalkIn.Size = new Size(71, 25);
+            cmdWalkIn.TabIndex = 43;
+            cmdWalkIn.Text = "Walk-In";
+            cmdWalkIn.UseVisualStyleBackColor = true;
+            // 
+            // FormDemo
+            // 
+            this.AutoScaleDimensions = new System.Drawing.SizeF(6f, 13f);
+            this.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font;
+            this.BackColor = System.Drawing.Color.White;
+            this.ClientSize = new System.Drawing.Size(1051, 563);
+            Controls.Add(cmdWalkIn);
+            Controls.Add(lblnPos);
+            Controls.Add(cmdSearch_ResNo);
+            Controls.Add(Search_RoomNo);
+            Controls.Add(Label5);
+            Controls.Add(txtResNo);
+            Controls.Add(Label4);
+            Controls.Add(txtGroupCode);
+            Controls.Add(Label1);
+            Controls.Add(txtRoomNo);
+            Controls.Add(cmdVisible);
+            Controls.Add(GroupBox3);
+            Controls.Add(GroupBox2);
+            Controls.Add(cmdEND);
+            Controls.Add(PIC_IMAGE2);
+            Controls.Add(PIC_IMAGE1);
+            Controls.Add(BTN_SET);
+            Controls.Add(TEXT_LOG);
+            Controls.Add(GroupBox1);
+            Controls.Add(BTN_SCAN);
+            Controls.Add(cmdAll);
+            Controls.Add(Search_GroupCode);
+            FormBorderStyle = FormBorderStyle.FixedDialog;
+            Icon = (System.Drawing.Icon)resources.GetObject("$this.Icon");
+            MaximizeBox = false;
+            MinimizeBox = false;
+            Name = "FormDemo";
+            StartPosition = FormStartPosition.CenterScreen;
+            Text = "TelviBex - Plustek Scan passport";          
+            ((System.ComponentModel.ISupportInitialize)this.PIC_IMAGE1).EndInit();
+            ((System.ComponentModel.ISupportInitialize)this.PIC_IMAGE2).EndInit();
+            this.GroupBox1.ResumeLayout(false);
+            this.GroupBox1.PerformLayout();
+            this.GroupBox2.ResumeLayout(false);
+            this.GroupBox2.PerformLayout();
+            this.GroupBox3.ResumeLayout(false);
+            ((System.ComponentModel.ISupportInitialize)this.Grid).EndInit();
+            this.ContextMenuStrip1.ResumeLayout(false);
+            this.ResumeLayout(false);
+            this.PerformLayout();
+        }
     }
 }
