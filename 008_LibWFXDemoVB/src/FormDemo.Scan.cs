@@ -419,11 +419,8 @@ namespace LibWFXDemo_VB
             }
             catch (Exception ex)
             {
-                ProjectData.SetProjectError(ex);
-                Exception exception1 = ex;
                 this.Cursor = Cursors.Default;
-                MessageBox.Show(exception1.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
-                ProjectData.ClearProjectError();
+                MessageBox.Show(ex.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
             }
 
             return functionReturnValue;
@@ -784,12 +781,9 @@ namespace LibWFXDemo_VB
                     IxdaLio.ModLogger.LogInfo("NativeName: " + sNativeName);
                 mFunction = true;
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                ProjectData.SetProjectError(ex);
-                Exception exception = ex;
                 mFunction = false;
-                ProjectData.ClearProjectError();
             }
             return mFunction;
         }
@@ -861,11 +855,8 @@ namespace LibWFXDemo_VB
                 {
                     nTemp = int.Parse(sDay);
                 }
-                catch (Exception ex)
+                catch (Exception)
                 {
-                    ProjectData.SetProjectError(ex);
-                    Exception exx = ex;
-                    ProjectData.ClearProjectError();
                 }
 
                 if (nTemp < 30)
@@ -877,11 +868,8 @@ namespace LibWFXDemo_VB
             }
             catch (Exception ex)
             {
-                ProjectData.SetProjectError(ex);
-                Exception exx = ex;
-                MessageBox.Show(exx.ToString());
+                MessageBox.Show(ex.ToString());
                 sTemp = new DateTime(599266080000000000L);
-                ProjectData.ClearProjectError();
             }
             return sTemp;
         }
@@ -954,11 +942,8 @@ namespace LibWFXDemo_VB
             }
             catch (Exception ex)
             {
-                ProjectData.SetProjectError(ex);
-                Exception exx = ex;
-                MessageBox.Show(exx.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
+                MessageBox.Show(ex.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 functionReturnValue = false;
-                ProjectData.ClearProjectError();
             }
             return functionReturnValue;
         }
@@ -1001,10 +986,7 @@ namespace LibWFXDemo_VB
             }
             catch (Exception ex)
             {
-                ProjectData.SetProjectError(ex);
-                Exception exx = ex;
-                MessageBox.Show(exx.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
-                ProjectData.ClearProjectError();
+                MessageBox.Show(ex.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
             }
             return functionReturnValue;
         }
@@ -1049,10 +1031,7 @@ namespace LibWFXDemo_VB
             }
             catch (Exception ex)
             {
-                ProjectData.SetProjectError(ex);
-                Exception exx = ex;
-                MessageBox.Show(exx.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
-                ProjectData.ClearProjectError();
+                MessageBox.Show(ex.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
             }
             return functionReturnValue;
         }
@@ -1081,11 +1060,8 @@ namespace LibWFXDemo_VB
             }
             catch (Exception ex)
             {
-                ProjectData.SetProjectError(ex);
-                Exception exx = ex;
-                MessageBox.Show(exx.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
+                MessageBox.Show(ex.Message.ToString(), mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 functionReturnValue = false;
-                ProjectData.ClearProjectError();
             }
             return functionReturnValue;
         }
@@ -1131,10 +1107,7 @@ namespace LibWFXDemo_VB
                 }
                 catch (Exception ex)
                 {
-                    ProjectData.SetProjectError(ex);
-                    Exception exx = ex;
-                    MessageBox.Show(exx.Message.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Hand);
-                    ProjectData.ClearProjectError();
+                    MessageBox.Show(ex.Message.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 }
             }
         }
