@@ -58,14 +58,14 @@ namespace LibWFXDemo_VB
             set
             {
                 EventHandler eventHandler = new EventHandler(this.CurrCell_Click);
-                VisualGridElement visualGridElement = (VisualGridElement)this._CurrCell;
+                VisualGridElement visualGridElement = this._CurrCell;
                 if (visualGridElement != null)
-                    visualGridElement.Click -= (EventHandler)eventHandler;
+                    visualGridElement.Click -= eventHandler;
                 this._CurrCell = value;
-                visualGridElement = (VisualGridElement)this._CurrCell;
+                visualGridElement = this._CurrCell;
                 if (visualGridElement == null)
                     return;
-                visualGridElement.Click += (EventHandler)eventHandler;
+                visualGridElement.Click += eventHandler;
             }
         }
 
@@ -79,14 +79,14 @@ namespace LibWFXDemo_VB
             set
             {
                 EventHandler eventHandler = new EventHandler(this.CurrRow_Click);
-                VisualGridElement visualGridElement = (VisualGridElement)this._CurrRow;
+                VisualGridElement visualGridElement = this._CurrRow;
                 if (visualGridElement != null)
-                    visualGridElement.Click -= (EventHandler)eventHandler;
+                    visualGridElement.Click -= eventHandler;
                 this._CurrRow = value;
-                visualGridElement = (VisualGridElement)this._CurrRow;
+                visualGridElement = this._CurrRow;
                 if (visualGridElement == null)
                     return;
-                visualGridElement.Click += (EventHandler)eventHandler;
+                visualGridElement.Click += eventHandler;
             }
         }
 
@@ -106,8 +106,7 @@ namespace LibWFXDemo_VB
         public void LibWFXCallBack_Event(DeviceWrapper.ENUM_LIBWFX_EVENT_CODE enEventCode, int nParam, IntPtr pUserDef)
         {
             FormDemo formDemo = (FormDemo)Control.FromHandle(pUserDef);
-            DeviceWrapper.ENUM_LIBWFX_EVENT_CODE enumLibwfxEventCode = enEventCode;
-            switch (enumLibwfxEventCode)
+            switch (enEventCode)
             {
                 case DeviceWrapper.ENUM_LIBWFX_EVENT_CODE.LIBWFX_EVENT_PAPER_DETECTED:
                     if (nParam == 0)
@@ -187,14 +186,10 @@ namespace LibWFXDemo_VB
                         object rawInfo = Marshal.PtrToStructure(pParam1, typeof(DeviceWrapper.ST_IMAGE_INFO));
                         DeviceWrapper.ST_IMAGE_INFO stImgInfo;
                         if (rawInfo == null)
-                        {
-                            DeviceWrapper.ST_IMAGE_INFO emptyInfo = new DeviceWrapper.ST_IMAGE_INFO();
-                            stImgInfo = emptyInfo;
-                        }
+                            stImgInfo = new DeviceWrapper.ST_IMAGE_INFO();
                         else
                             stImgInfo = (DeviceWrapper.ST_IMAGE_INFO)rawInfo;
-                        DeviceWrapper.ST_IMAGE_INFO imageInfo = stImgInfo;
-                        DrawImage(imageInfo);
+                        DrawImage(stImgInfo);
                     }
                 }
                 if (pParam2 != IntPtr.Zero)
@@ -231,17 +226,14 @@ namespace LibWFXDemo_VB
                             mTracing.NguoiDung = mMain.mObjUserLogin;
                             string sOld = "OLD: Guest First Name: " + mObjCurent.GuestFirstName + " - Last Name: " + mObjCurent.GuestLastName + " - Birthday: " + Conversions.ToString(mObjCurent.Birthday) + " - Passport No: " + mObjCurent.Passport;
                             string sNew = "NEW: Guest First Name: " + sFisrtName + " - Last Name: " + sLastName + " - Birthday: " + Conversions.ToString(dateBirth) + " - Passport No: " + PassportNo;
-                            BFOInHouseRoom05.BFOInHouseRoom bfoInHouseRoom = mTracing;
                             BSHotelSercurity.BSTraceInHouse.TypeActionCode enumAction = BSHotelSercurity.BSTraceInHouse.TypeActionCode.UPDATE_INHOUSE_GUEST;
-                            string ttOld = sOld;
-                            string ttNew = sNew;
-                            DateTime tDate1 = new DateTime(599266080000000000L);
-                            DateTime tDate2 = new DateTime(599266080000000000L);
-                            double num1 = 0.0;
-                            double num2 = 0.0;
-                            int i = 0;
-                            int j = 0;
-                            bfoInHouseRoom.WriteValueChange(ref enumAction, ttOld, ttNew, ref tDate1, ref tDate2, ref num1, ref num2, ref i, ref j);
+                            DateTime dOldDate = new DateTime(599266080000000000L);
+                            DateTime dNewDate = new DateTime(599266080000000000L);
+                            double dOldDouble = 0.0;
+                            double dNewDouble = 0.0;
+                            int iOldInteger = 0;
+                            int iNewInteger = 0;
+                            mTracing.WriteValueChange(ref enumAction, sOld, sNew, ref dOldDate, ref dNewDate, ref dOldDouble, ref dNewDouble, ref iOldInteger, ref iNewInteger);
                             BFOInHouseRoom05.BFOInHouseMini obj = mObjCurent;
                             DataRow row = CurrRow;
                             ShowToXceedGrid(ref obj, ref row);
@@ -270,15 +262,11 @@ namespace LibWFXDemo_VB
                 string str;
                 if (enumLibwfxExceptionCode == DeviceWrapper.ENUM_LIBWFX_EXCEPTION_CODE.LIBWFX_EXC_PDF_SAVE_FINSIHED | enumLibwfxExceptionCode == DeviceWrapper.ENUM_LIBWFX_EXCEPTION_CODE.LIBWFX_EXC_TIFF_SAVE_FINSIHED)
                 {
-                    IntPtr Destination = pParam2;
-                    string Origin = Marshal.PtrToStringUni(Destination);
-                    str = Origin + "[SAVE_FINISHED]";
+                    str = Marshal.PtrToStringUni(pParam2) + "[SAVE_FINISHED]";
                 }
                 else
                 {
-                    IntPtr Destination = pParam2;
-                    string Origin = Marshal.PtrToStringUni(Destination);
-                    str = Origin;
+                    str = Marshal.PtrToStringUni(pParam2);
                 }
                 formDemo.WriteLog(str);
             }
@@ -354,7 +342,6 @@ namespace LibWFXDemo_VB
                     format = PixelFormat.Format24bppRgb;
                     break;
             }
-            Convert.ToInt32(nImageSize);
             IntPtr pBuffer = Marshal.AllocHGlobal(Convert.ToInt32(nImageSize));
             FormDemo.CopyMemory(pBuffer, stImgInfo.pRawDate, checked((int)nImageSize));
             Bitmap bmpRaw = checked(new Bitmap((int)ulPixel, (int)ulLine, nStride, format, pBuffer));
@@ -889,9 +876,8 @@ namespace LibWFXDemo_VB
         {
             BFOInHouseRoom05.BFOColInHouseMini mCol = new BFOInHouseRoom05.BFOColInHouseMini();
             mCol.DBWork = mMain.SQLOpen;
-            BFOInHouseRoom05.BFOColInHouseMini bfoColInHouseMini = mCol;
             string strGroupCode = txtGroupCode.Text.Trim();
-            bfoColInHouseMini.LoadByGroupCode(ref strGroupCode, BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom.CHECK_IN);
+            mCol.LoadByGroupCode(ref strGroupCode, BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom.CHECK_IN);
             Is_PreparingGrid = true;
             Grid.DataRows.Clear();
             Is_PreparingGrid = false;
@@ -1133,10 +1119,9 @@ namespace LibWFXDemo_VB
                 MessageBox.Show("Invalid Reservation Number!", mMain.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand);
                 return;
             }
-            BFOInHouseRoom05.BFOColInHouseMini bfoColInHouseMini = mCol;
-            int intFolioNo = Conversions.ToInteger(txtResNo.Text.Trim());
+            int nResNo = Conversions.ToInteger(txtResNo.Text.Trim());
             BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom enumStatus = BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom.CHECK_IN;
-            bfoColInHouseMini.LoadByParent_Sort_BySOPhong_CapDo(ref intFolioNo, enumStatus);
+            mCol.LoadByParent_Sort_BySOPhong_CapDo(ref nResNo, enumStatus);
             Is_PreparingGrid = true;
             Grid.DataRows.Clear();
             Is_PreparingGrid = false;
@@ -1149,10 +1134,9 @@ namespace LibWFXDemo_VB
         {
             BFOInHouseRoom05.BFOColInHouseMini mCol = new BFOInHouseRoom05.BFOColInHouseMini();
             mCol.DBWork = mMain.SQLOpen;
-            BFOInHouseRoom05.BFOColInHouseMini bfoColInHouseMini = mCol;
             string strRoom = txtRoomNo.Text.Trim();
             BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom enumStatus = BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom.CHECK_IN;
-            bfoColInHouseMini.LoadByRoom(ref strRoom, enumStatus);
+            mCol.LoadByRoom(ref strRoom, enumStatus);
             Is_PreparingGrid = true;
             Grid.DataRows.Clear();
             Is_PreparingGrid = false;
