@@ -1,6 +1,6 @@
 -- 022_BFOInHouseRoom05: stays (DATA_FOTransactRooms), their nightly rates and extra charges, the look-ups a stay loads,
 -- and the procedures of the jobs brought up (stay record, light and full stay lists, occupied rooms, field updaters).
--- Column order of each reader is the order the loaders read (see BFOInHouseRoom.10.vb GetObject, BFOColInHouseMini.4.vb).
+-- Column order of each reader is the order the loaders read (see BFOInHouseRoom.GetObject.vb GetObject, BFOColInHouseMini.GetObject.vb).
 CREATE TABLE [dbo].[DATA_FOTransactRooms] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [Parent] int NOT NULL DEFAULT 0,
@@ -373,7 +373,7 @@ CREATE PROCEDURE [dbo].[DATA_FOTransactionRoomsLoadRoomOccupied] @mvarNgayDau da
     WHERE Status IN (0, 1) AND Room > 0 AND ArrivalDate < @mvarNgayCuoi AND DepartureDate > @mvarNgayDau
     ORDER BY ID
 GO
--- Light stay layout (BFOInHouseMini / BFOColInHouseMini, 74 columns, BFOColInHouseMini.4.vb GetObject), one inline function for all its loaders.
+-- Light stay layout (BFOInHouseMini / BFOColInHouseMini, 74 columns, BFOColInHouseMini.GetObject.vb GetObject), one inline function for all its loaders.
 CREATE FUNCTION [dbo].[FOTransactionMini] ()
 RETURNS TABLE AS RETURN (
     SELECT TS.ID, TS.Parent, ISNULL(P.So, N'') AS Room, ISNULL(LP.Ma, N'') AS RoomType, ISNULL(G.FistName, N'') AS GuestFirstName,
