@@ -127,10 +127,10 @@ Public Class BFOEvents_Control
         Next
     End Function
     Public Shared Function Show(ByRef mColTKTK As BFOColTaiKhoanThongKe, ByVal mTyGiaNgamDinh As Double, ByRef mColOption As BLColHotelOptions, ByRef mColLocation As BLColMaTenParent, ByRef mObjNhomHang As DMUC_CHNhomHang_Cls, ByRef mColAllMenu As BLColVatTu1, ByRef mObj As BFOEvents, ByRef mColEventType As BLColMaTenParent, ByRef mColSource As BLColMaTenParent, ByRef mColEventMarket As BLColMaTenParent, Optional ByRef frmCaption As String = "", Optional ByRef mObjLogin As BSNguoiDung = Nothing, Optional ByVal dNgay As Date = #1/1/1900#, Optional ByRef mObjLocationSelected As BLMaTenParent = Nothing) As Boolean
-        Dim ff As New frmFOEvents
+        Dim frm As New frmFOEvents
         Try
 
-            With ff
+            With frm
                 If Trim(frmCaption) <> "" Then .Text = frmCaption
                 ' A date of 1/1/1900 means no date was passed, so the event keeps its own date.
                 If dNgay <> #1/1/1900# Then mObj.NgayThang = dNgay
@@ -187,17 +187,17 @@ Public Class BFOEvents_Control
                 End If
                 .Dispose()
             End With
-            ff = Nothing
+            frm = Nothing
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Events", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
     End Function
     Public Shared Function InputData(ByRef SQLOpen As SqlClient.SqlConnection, ByRef mCol As BFOColEvents, ByRef mObjLogin As BSNguoiDung, Optional ByRef frmCaption As String = "", Optional ByRef bIsSaveInput As Boolean = True) As Boolean
-        Dim ff As New frmFOEvents
+        Dim frm As New frmFOEvents
         Try
 
-            With ff
+            With frm
                 ' Set to True before the dialog opens. After it closes, the return value is
                 ' whatever the form left in this flag, and it is forced to True on OK.
                 .InputData = True
@@ -215,9 +215,9 @@ Public Class BFOEvents_Control
                     .InputData = True
                 End If
             End With
-            InputData = ff.InputData
-            ff.Dispose()
-            ff = Nothing
+            InputData = frm.InputData
+            frm.Dispose()
+            frm = Nothing
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Events", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
