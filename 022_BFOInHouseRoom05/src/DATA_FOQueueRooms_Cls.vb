@@ -293,19 +293,19 @@ Public Class DATA_FOQueueRooms_Cls
             mytran.Commit()
             ' With IsSpyAction False no audit entry is written. It defaults to True.
             If mvarIsSpyAction = True Then
-                Dim xx As New BSHotelSercurity.BSTheoDoiHanhDong
-                xx.DBWork = DBWork
-                xx.DataIOMethod = DataIOMethod
-                xx.Parent = mvarNguoiDung
-                xx.ObjectID = mvarID
+                Dim objSpy As New BSHotelSercurity.BSTheoDoiHanhDong
+                objSpy.DBWork = DBWork
+                objSpy.DataIOMethod = DataIOMethod
+                objSpy.Parent = mvarNguoiDung
+                objSpy.ObjectID = mvarID
                 If IsUpdate = True Then
-                    xx.ActionID = 4 'update
+                    objSpy.ActionID = 4 'update
                 Else
-                    xx.ActionID = 1 'insert
+                    objSpy.ActionID = 1 'insert
                 End If
-                xx.TableID = 131 'bang room queue
-                GetServeDate(xx.NgayThang, DBWork)
-                xx.Save()
+                objSpy.TableID = 131 'bang room queue
+                GetServeDate(objSpy.NgayThang, DBWork)
+                objSpy.Save()
             End If
             Save = True
         Catch ex As Exception
