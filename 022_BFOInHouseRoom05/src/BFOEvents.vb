@@ -955,18 +955,18 @@ Public Class BFOEvents
             ' ObjectID is the key just assigned, so this must stay below the read of the output
             ' parameter.
             If mvarIsSpyAction Then
-                Dim rID As New BSHotelSercurity.BSTheoDoiHanhDong
-                rID.DBWork = Me.DBWork
-                rID.DataIOMethod = Me.DataIOMethod
-                rID.Parent = mvarNguoiDung
-                rID.ObjectID = mvarID
-                If IsUpdateMode Then rID.ActionID = 4 Else rID.ActionID = 1
+                Dim objSpy As New BSHotelSercurity.BSTheoDoiHanhDong
+                objSpy.DBWork = Me.DBWork
+                objSpy.DataIOMethod = Me.DataIOMethod
+                objSpy.Parent = mvarNguoiDung
+                objSpy.ObjectID = mvarID
+                If IsUpdateMode Then objSpy.ActionID = 4 Else objSpy.ActionID = 1
 
-                rID.TableID = 200
+                objSpy.TableID = 200
 
-                BSHotelSercurity.BSHSubFunctions.GetServeDate(rID.NgayThang, Me.DBWork)
+                BSHotelSercurity.BSHSubFunctions.GetServeDate(objSpy.NgayThang, Me.DBWork)
 
-                rID.Save()
+                objSpy.Save()
             End If
             ' The deposits are saved after the event row is committed and after the log entry.
             ' This runs on every save, whether or not logging is on.
