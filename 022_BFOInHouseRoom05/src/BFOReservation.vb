@@ -1157,17 +1157,17 @@ Public Class BFOReservation
                 If mvarID = 0 Then mvarID = objCmd.Parameters("@mvarID").Value
 
                 If mvarIsSpyAction Then
-                    Dim IsAc As New BSTheoDoiHanhDong With {.DBWork = DBWork, .DataIOMethod = DataIOMethod}
-                    IsAc.Parent = mvarNguoiDung
-                    IsAc.ObjectID = mvarID
+                    Dim objTrc As New BSTheoDoiHanhDong With {.DBWork = DBWork, .DataIOMethod = DataIOMethod}
+                    objTrc.Parent = mvarNguoiDung
+                    objTrc.ObjectID = mvarID
                     If IsUpdate Then
-                        IsAc.ActionID = 8
+                        objTrc.ActionID = 8
                     Else
-                        IsAc.ActionID = 6
+                        objTrc.ActionID = 6
                     End If
-                    IsAc.TableID = 39
-                    BSHotelSercurity.BSHSubFunctions.GetServeDate(IsAc.NgayThang, DBWork)
-                    IsAc.Save()
+                    objTrc.TableID = 39
+                    BSHotelSercurity.BSHSubFunctions.GetServeDate(objTrc.NgayThang, DBWork)
+                    objTrc.Save()
                 End If
 
                 objScope.Complete()
