@@ -376,26 +376,26 @@ Friend Class DATA_FOTransactRooms_Pickup_Frm
 
                 ' The combo texts are read before Clear so each combo can get back its earlier
                 ' choice. A combo that was empty gets the new vehicle instead.
-                Dim temp As String = ""
-                Dim temp1 As String = ""
-                temp = cboPickupVehicles.Text
-                temp1 = cboPickupVehiclesDep.Text
+                Dim sPickupVehicle As String = ""
+                Dim sPickupVehicleDep As String = ""
+                sPickupVehicle = cboPickupVehicles.Text
+                sPickupVehicleDep = cboPickupVehiclesDep.Text
 
                 cboPickupVehicles.Items.Clear()
                 cboPickupVehiclesDep.Items.Clear()
                 mObjColCarsPickup.ShowToComboBox(Me.cboPickupVehicles)
                 mObjColCarsPickup.ShowToComboBox(Me.cboPickupVehiclesDep)
 
-                If temp = "" Then
+                If sPickupVehicle = "" Then
                     cboPickupVehicles.SelectedIndex = cboPickupVehicles.FindStringExact(objTempNew.BienSo.Trim)
                 Else
-                    cboPickupVehicles.SelectedIndex = cboPickupVehicles.FindStringExact(temp.Trim)
+                    cboPickupVehicles.SelectedIndex = cboPickupVehicles.FindStringExact(sPickupVehicle.Trim)
                 End If
 
-                If temp1 = "" Then
+                If sPickupVehicleDep = "" Then
                     cboPickupVehiclesDep.SelectedIndex = cboPickupVehiclesDep.FindStringExact(objTempNew.BienSo.Trim)
                 Else
-                    cboPickupVehiclesDep.SelectedIndex = cboPickupVehiclesDep.FindStringExact(temp1.Trim)
+                    cboPickupVehiclesDep.SelectedIndex = cboPickupVehiclesDep.FindStringExact(sPickupVehicleDep.Trim)
                 End If
 
             End If
