@@ -109,7 +109,7 @@ Friend Class frmFOEvents
         End Try
         Try
             If txtNgayThang.Text.Trim <> "" Then
-                Dim dgt As Date = txtNgayThang.Text.Trim
+                Dim TestDate As Date = txtNgayThang.Text.Trim
             End If
         Catch ex As Exception
             sMsg = "Invalid NgayThang!"
