@@ -43,24 +43,24 @@ Partial Public Class BFOInHouseRoom
     Public ReadOnly Property CheckOutTime() As String
         Get
             ' Hour and minute are not zero-padded, so 14:05 reads "14:5" and 9:00 reads "9:0".
-            Return CInt(mvarDepartureDate.Hour) & ":" & CInt(mvarDepartureDate.Minute)
+            Return mvarDepartureDate.Hour & ":" & mvarDepartureDate.Minute
         End Get
     End Property
     Public ReadOnly Property CheckInTime() As String
         Get
-            Return CInt(mvarArrivalDate.Hour) & ":" & CInt(mvarArrivalDate.Minute)
+            Return mvarArrivalDate.Hour & ":" & mvarArrivalDate.Minute
         End Get
     End Property
     Public ReadOnly Property DepDate() As Date
         Get
             ' Only the day is kept and the time becomes midnight, so comparisons ignore the
             ' check-out hour.
-            DepDate = CType(mvarDepartureDate.Date, Date)
+            DepDate = mvarDepartureDate.Date
         End Get
     End Property
     Public ReadOnly Property ArrDate() As Date
         Get
-            ArrDate = CType(mvarArrivalDate.Date, Date)
+            ArrDate = mvarArrivalDate.Date
         End Get
     End Property
     Public Property ID() As Integer
