@@ -189,8 +189,8 @@ Partial Public Class BFOInHouseRoom
 
             ' Load_RoomTypeOnly runs with this object's DBWork and DataIOMethod. Only the room's
             ' ID was set, from column 2.
-            CType(mvarRoom, BLData60.BNHBaseDataClass).DBWork = DBWork
-            CType(mvarRoom, BLData60.BNHBaseDataClass).DataIOMethod = DataIOMethod
+            mvarRoom.DBWork = DBWork
+            mvarRoom.DataIOMethod = DataIOMethod
             mvarRoom.Load_RoomTypeOnly()
             Return True
         Catch ex As Exception
