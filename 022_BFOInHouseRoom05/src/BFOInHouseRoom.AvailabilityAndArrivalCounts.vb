@@ -66,7 +66,7 @@ Partial Public Class BFOInHouseRoom
                 ' The connection is disposed whether the call succeeds or fails, and it is closed
                 ' before the caller sees the count.
                 If mConnect IsNot Nothing Then
-                    CType(mConnect, IDisposable).Dispose()
+                    mConnect.Dispose()
                 End If
             End Try
         Catch ex As System.Exception
