@@ -363,7 +363,7 @@ Public Class BFOColEvents
     Function LoadAll(Optional ByRef prg As Object = Nothing) As Boolean
         Dim SQLString As String
         Dim Cmd As New SqlCommand
-        Dim nRes As SqlDataReader
+        Dim myReader As SqlDataReader
         Dim mObj As BFOEvents
         Dim mColOfData As ArrayList
         Dim vntRow As Object
@@ -376,23 +376,23 @@ Public Class BFOColEvents
             Cmd.Connection = DBWork
             Cmd.CommandType = CommandType.StoredProcedure
 
-            nRes = Cmd.ExecuteReader
+            myReader = Cmd.ExecuteReader
             mColOfData = New ArrayList
             ' All rows are read and the reader closed before any event is built. GetObject
             ' runs further queries on the same DBWork connection, and a SqlConnection allows
             ' only one open reader unless multiple active result sets are enabled.
-            While nRes.Read
+            While myReader.Read
 
                 ' A fresh array per row is required. GetValues fills the array in place, so
                 ' reusing one array would leave every list entry pointing at the last row
                 ' read.
-                ReDim arrFieldValues(nRes.FieldCount - 1)
-                nRes.GetValues(arrFieldValues)
+                ReDim arrFieldValues(myReader.FieldCount - 1)
+                myReader.GetValues(arrFieldValues)
                 mColOfData.Add(arrFieldValues)
 
                 arrFieldValues = Nothing
             End While
-            nRes.Close()
+            myReader.Close()
 
             ' Maximum is the row count, so Value reaches it after the last event. Value is
             ' reset to 0 afterwards.
@@ -428,7 +428,7 @@ Public Class BFOColEvents
     Public Function LoadAll(ByRef IsAccess As Boolean) As Boolean
         Dim SQLString As String
         Dim Cmd As New OleDb.OleDbCommand
-        Dim nRes As OleDb.OleDbDataReader
+        Dim myReader As OleDb.OleDbDataReader
         Dim mColOfData As ArrayList
         Dim mObj As BFOEvents
         Dim vntRow As Object
@@ -442,17 +442,17 @@ Public Class BFOColEvents
 
             ' Rows are collected and the reader closed before GetObject runs its user lookups
             ' on ACCWork.
-            nRes = Cmd.ExecuteReader
+            myReader = Cmd.ExecuteReader
             mColOfData = New ArrayList
-            While nRes.Read
+            While myReader.Read
 
-                ReDim arrFieldValues(nRes.FieldCount - 1)
-                nRes.GetValues(arrFieldValues)
+                ReDim arrFieldValues(myReader.FieldCount - 1)
+                myReader.GetValues(arrFieldValues)
                 mColOfData.Add(arrFieldValues)
 
                 arrFieldValues = Nothing
             End While
-            nRes.Close()
+            myReader.Close()
             For Each vntRow In mColOfData
                 GetObject(mObj, vntRow, True)
                 Add(mObj)
@@ -489,7 +489,7 @@ Public Class BFOColEvents
     Function LoadByParent(ByRef Parent As Integer, Optional ByRef prg As Object = Nothing) As Boolean
         Dim SQLString As String
         Dim Cmd As New SqlCommand
-        Dim nRes As SqlDataReader
+        Dim myReader As SqlDataReader
         Dim mColOfData As ArrayList
         Dim mObj As BFOEvents
         Dim vntRow As Object
@@ -503,17 +503,17 @@ Public Class BFOColEvents
             Cmd.Parameters.AddWithValue("@mvarParent", Parent)
             Cmd.CommandType = CommandType.StoredProcedure
 
-            nRes = Cmd.ExecuteReader
+            myReader = Cmd.ExecuteReader
             mColOfData = New ArrayList
-            While nRes.Read
+            While myReader.Read
 
-                ReDim arrFieldValues(nRes.FieldCount - 1)
-                nRes.GetValues(arrFieldValues)
+                ReDim arrFieldValues(myReader.FieldCount - 1)
+                myReader.GetValues(arrFieldValues)
                 mColOfData.Add(arrFieldValues)
 
                 arrFieldValues = Nothing
             End While
-            nRes.Close()
+            myReader.Close()
 
             If prg IsNot Nothing Then
                 prg.Maximum = mColOfData.Count
@@ -541,7 +541,7 @@ Public Class BFOColEvents
     Public Function LoadByParent(ByRef Parent As Integer, ByRef IsAccess As Boolean) As Boolean
         Dim SQLString As String
         Dim Cmd As New OleDb.OleDbCommand
-        Dim nRes As OleDb.OleDbDataReader
+        Dim myReader As OleDb.OleDbDataReader
         Dim mColOfData As ArrayList
         Dim mObj As BFOEvents
         Dim vntRow As Object
@@ -555,17 +555,17 @@ Public Class BFOColEvents
             Cmd.Parameters.AddWithValue("@mvarParent", Parent)
             Cmd.CommandType = CommandType.StoredProcedure
 
-            nRes = Cmd.ExecuteReader
+            myReader = Cmd.ExecuteReader
             mColOfData = New ArrayList
-            While nRes.Read
+            While myReader.Read
 
-                ReDim arrFieldValues(nRes.FieldCount - 1)
-                nRes.GetValues(arrFieldValues)
+                ReDim arrFieldValues(myReader.FieldCount - 1)
+                myReader.GetValues(arrFieldValues)
                 mColOfData.Add(arrFieldValues)
 
                 arrFieldValues = Nothing
             End While
-            nRes.Close()
+            myReader.Close()
             For Each vntRow In mColOfData
                 GetObject(mObj, vntRow, True)
                 Add(mObj)
@@ -588,7 +588,7 @@ Public Class BFOColEvents
                                 Optional ByRef prg As Object = Nothing) As Boolean
         Dim SQLString As String
         Dim Cmd As New SqlCommand
-        Dim nRes As SqlDataReader
+        Dim myReader As SqlDataReader
         Dim mColOfData As ArrayList
         Dim mObj As BFOEvents
         Dim vntRow As Object
@@ -603,17 +603,17 @@ Public Class BFOColEvents
             Cmd.Parameters.AddWithValue("@mvarNgayCuoi", NgayCuoi)
             Cmd.CommandType = CommandType.StoredProcedure
 
-            nRes = Cmd.ExecuteReader
+            myReader = Cmd.ExecuteReader
             mColOfData = New ArrayList
-            While nRes.Read
+            While myReader.Read
 
-                ReDim arrFieldValues(nRes.FieldCount - 1)
-                nRes.GetValues(arrFieldValues)
+                ReDim arrFieldValues(myReader.FieldCount - 1)
+                myReader.GetValues(arrFieldValues)
                 mColOfData.Add(arrFieldValues)
 
                 arrFieldValues = Nothing
             End While
-            nRes.Close()
+            myReader.Close()
 
             If Not prg Is Nothing Then
                 prg.Maximum = mColOfData.Count
@@ -644,7 +644,7 @@ Public Class BFOColEvents
                                      Optional ByRef prg As Object = Nothing) As Boolean
         Dim SQLString As String
         Dim Cmd As New SqlCommand
-        Dim nRes As SqlDataReader
+        Dim myReader As SqlDataReader
         Dim mColOfData As ArrayList
         Dim mObj As BFOEvents
         Dim vntRow As Object
@@ -661,17 +661,17 @@ Public Class BFOColEvents
 
             Cmd.CommandType = CommandType.StoredProcedure
 
-            nRes = Cmd.ExecuteReader
+            myReader = Cmd.ExecuteReader
             mColOfData = New ArrayList
-            While nRes.Read
+            While myReader.Read
 
-                ReDim arrFieldValues(nRes.FieldCount - 1)
-                nRes.GetValues(arrFieldValues)
+                ReDim arrFieldValues(myReader.FieldCount - 1)
+                myReader.GetValues(arrFieldValues)
                 mColOfData.Add(arrFieldValues)
 
                 arrFieldValues = Nothing
             End While
-            nRes.Close()
+            myReader.Close()
 
             If Not prg Is Nothing Then
                 prg.Maximum = mColOfData.Count
@@ -702,7 +702,7 @@ Public Class BFOColEvents
 
         Dim SQLString As String
         Dim Cmd As New OleDb.OleDbCommand
-        Dim nRes As OleDb.OleDbDataReader
+        Dim myReader As OleDb.OleDbDataReader
         Dim mColOfData As ArrayList
         Dim mObj As BFOEvents
         Dim vntRow As Object
@@ -718,17 +718,17 @@ Public Class BFOColEvents
             Cmd.Parameters.AddWithValue("@mvarNgayCuoi", NgayCuoi)
             Cmd.CommandType = CommandType.StoredProcedure
 
-            nRes = Cmd.ExecuteReader
+            myReader = Cmd.ExecuteReader
             mColOfData = New ArrayList
-            While nRes.Read
+            While myReader.Read
 
-                ReDim arrFieldValues(nRes.FieldCount - 1)
-                nRes.GetValues(arrFieldValues)
+                ReDim arrFieldValues(myReader.FieldCount - 1)
+                myReader.GetValues(arrFieldValues)
                 mColOfData.Add(arrFieldValues)
 
                 arrFieldValues = Nothing
             End While
-            nRes.Close()
+            myReader.Close()
             For Each vntRow In mColOfData
                 GetObject(mObj, vntRow, True)
                 Add(mObj)
