@@ -242,11 +242,11 @@ Partial Friend Class frmRateCode
 
                 txtTGTN2.Text = IIf(.TGTN2 <> #1/1/1900#, .TGTN2, Date.Now)
                 'Ngày 
-                Dim sNgay As Date
+                Dim dNgay As Date
                 Try
-                    Call BSHSubFunctions.GetServeDate(sNgay, mvarObjCurrent.DBWork)
+                    Call BSHSubFunctions.GetServeDate(dNgay, mvarObjCurrent.DBWork)
                 Catch E As Exception
-                    sNgay = Now() ' Mặc nhiên , không hiểu sao vô đây có DBWork bị thay đổi
+                    dNgay = Now() ' Mặc nhiên , không hiểu sao vô đây có DBWork bị thay đổi
                 End Try
 
                 ' Unset dates default to the server date through the server date one year later.
@@ -255,12 +255,12 @@ Partial Friend Class frmRateCode
                 If mvarObjCurrent.DateFrom > #1/1/1900# Then
                     dtpArrival.Value = mvarObjCurrent.DateFrom
                 Else
-                    dtpArrival.Value = sNgay.Date
+                    dtpArrival.Value = dNgay.Date
                 End If
                 If mvarObjCurrent.DateTo > #1/1/1900# Then
                     dtpDeparture.Value = mvarObjCurrent.DateTo
                 Else
-                    dtpDeparture.Value = sNgay.AddYears(1).Date
+                    dtpDeparture.Value = dNgay.AddYears(1).Date
                 End If
                 ShowRateCodeDetails()
                 cboMarket.SelectedIndex = cboMarket.FindStringExact(.Market.Ten.Trim)
