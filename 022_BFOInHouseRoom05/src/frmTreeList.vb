@@ -231,11 +231,11 @@ Public Class frmTreeList
     ''' </summary>
     Public Function CreateInputVatTu1(Optional ByRef mColAdd As BLKVatTu60.BLColVatTu1 = Nothing, Optional ByVal Nhom As BLKVatTu60.DMUC_CHNhomHang_Cls = Nothing) As BLKVatTu60.BLColVatTu1
         Try
-            Dim IsDel As Int32
+            Dim nPhanLoai As Int32
             Dim mCol As New BLKVatTu60.BLColVatTu1("DMUC_CHHangHoaDichVu")
             mCol.DBWork = DBW
             mCol.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNH_IO_QueryData
-            If mCol.InputData(IsDel, Nhom, mCol.Title, "", "") Then
+            If mCol.InputData(nPhanLoai, Nhom, mCol.Title, "", "") Then
                 Dim mObj As BLKVatTu60.BLVatTu1
                 If mColAdd IsNot Nothing Then
                     For Each mObj In mCol
