@@ -278,8 +278,8 @@ Partial Public Class BFOInHouseRoom
             SetValuesChange()
           Else
             objTrace.ActionID = 11
-            Dim strPlainSql As BSTraceInHouse = New BSTraceInHouse
-            With strPlainSql
+            Dim mTrace As BSTraceInHouse = New BSTraceInHouse
+            With mTrace
               .DBWork = DBWork
               .ObjectID = mvarID
               .ActionCode = BSTraceInHouse.TypeActionCode.None
