@@ -8,8 +8,7 @@ Public Class BFOColInHouseCheckRoomVacant
     ''' Yields records in ascending key order.
     ''' </summary>
     Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-        Dim myEnumerator As System.Collections.IEnumerator = mCol.Values.GetEnumerator
-        Return myEnumerator
+        Return mCol.Values.GetEnumerator
     End Function
     Public Sub New()
         mCol = New SortedList

@@ -17,9 +17,7 @@ Public Class BFOColRoomAllotment
     ''' Yields the stored objects, not key-value pairs, in ascending key order.
     ''' </summary>
     Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-        Dim Enumerator As IEnumerator
-        Enumerator = mCol.Values.GetEnumerator
-        GetEnumerator = Enumerator
+        GetEnumerator = mCol.Values.GetEnumerator
     End Function
     'thêm vào tập hợp trang thái đặt
     Public Sub Add(ByRef mObj As BFORoomAllotment)
@@ -74,8 +72,7 @@ Public Class BFOColRoomAllotment
     'trả về số tình trạng đặt
     Public ReadOnly Property Count() As Integer
         Get
-            Dim mSize As Integer = mCol.Count
-            Return mSize
+            Return mCol.Count
         End Get
     End Property
     'hủy tình trạng đặt ra khỏi tập hợp
