@@ -1167,8 +1167,7 @@ NotValid:
     ''' </summary>
     Public Function ReadRegistryKeyLangauge() As Boolean
         Try
-            Dim sData As String = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ZennoLix\FOManagment\UILanguage").GetValue("UILanguage").ToString
-            sPreferredUICulture = sData
+            sPreferredUICulture = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ZennoLix\FOManagment\UILanguage").GetValue("UILanguage").ToString
             Return True
         Catch
             sPreferredUICulture = Nothing
