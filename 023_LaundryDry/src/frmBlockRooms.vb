@@ -396,10 +396,8 @@ Err_Renamed:
     ''' apart.
     ''' </summary>
     Public Sub Combo_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboNguoiDung.SelectedIndexChanged, cboTinhTrang.SelectedIndexChanged
-        Dim bIndexChanged As Boolean
         Try
-            bIndexChanged = True
-            Select Case bIndexChanged
+            Select Case True
                 Case sender Is cboTinhTrang
                     ' ShowObject setting SelectedIndex also raises this handler, so showing an
                     ' object can assign these properties again and enable OK.

@@ -192,12 +192,10 @@ Friend Class frmChiTietGiaoDichQAGL
     End Function
 
     Public Sub Combo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboHangHoa.SelectedIndexChanged
-        Dim l_bln As Boolean
         Try
-            l_bln = True
             ' Select Case True runs the first Case whose comparison is True, here the one naming
             ' the sender.
-            Select Case l_bln
+            Select Case True
                 Case sender Is cboHangHoa
                     mvarObjCurrent.HangHoa = cboHangHoa.SelectedItem
                     If mvarObjCurrent.HangHoa IsNot Nothing Then
@@ -245,9 +243,7 @@ Friend Class frmChiTietGiaoDichQAGL
 
     Private Sub optLaundry_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optDry.CheckedChanged, optLaundry.CheckedChanged, optPressing.CheckedChanged
         Try
-            Dim l_Bln As Boolean
-            l_Bln = True
-            Select Case l_Bln
+            Select Case True
                 Case sender Is optLaundry
                     txtDonGia.Text = mvarObjCurrent.HangHoa.LaundryUSD
                 Case sender Is optDry

@@ -299,12 +299,8 @@ Invalid:
         End Try
     End Function
     Sub Combo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboNguoiDung.SelectedIndexChanged
-        Dim TempMocType As Boolean
         Try
-            TempMocType = True
-            ' TempMocType is always True, so this holds only when the event comes from
-            ' cboNguoiDung.
-            If TempMocType = (sender Is cboNguoiDung) Then
+            If sender Is cboNguoiDung Then
                 mvarObjCurrent.NguoiDung = CType(cboNguoiDung.SelectedItem, ZENLETEC_SECURYTY05.BSNguoiDung)
             End If
             cmdOk.Enabled = True
