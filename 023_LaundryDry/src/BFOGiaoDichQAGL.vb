@@ -417,7 +417,7 @@ Public Class BFOGiaoDichQAGL
             With mFrm
                 'set caption
                 If Trim(frmCaption) <> "" Then .Text = frmCaption 'ex Giao Dich Quan Ao Giat La
-                .mObject = CType(Me, BFOGiaoDichQAGL)
+                .mObject = Me
                 .IsMustInputDetails = bIsMustInputDetails
                 .ColHangHoa = mColHangHoa
                 If Not mObjInHouse Is Nothing Then

@@ -612,14 +612,14 @@ ErrHandler:
                         CType(objRow, Xceed.Grid.CellRow).BeginEdit()
                         Select Case objCTGT.FlagType
                             Case BFOChiTietGiaoDichQAGL.TypeFlagType.Dry
-                                CType(objRow, Xceed.Grid.CellRow).Cells("Dry").Value = CType(objCTGT.SoLuong, Double)
-                                CType(objRow, Xceed.Grid.CellRow).Cells("Total D").Value = Math.Round(CType(objCTGT.SoLuong, Double) * objLaDy.DryCleaningUSD, 2)
+                                CType(objRow, Xceed.Grid.CellRow).Cells("Dry").Value = objCTGT.SoLuong
+                                CType(objRow, Xceed.Grid.CellRow).Cells("Total D").Value = Math.Round(objCTGT.SoLuong * objLaDy.DryCleaningUSD, 2)
                             Case BFOChiTietGiaoDichQAGL.TypeFlagType.Laundry
-                                CType(objRow, Xceed.Grid.CellRow).Cells("Laundry").Value = CType(objCTGT.SoLuong, Double)
-                                CType(objRow, Xceed.Grid.CellRow).Cells("Total L").Value = Math.Round(CType(objCTGT.SoLuong, Double) * objLaDy.LaundryUSD, 2)
+                                CType(objRow, Xceed.Grid.CellRow).Cells("Laundry").Value = objCTGT.SoLuong
+                                CType(objRow, Xceed.Grid.CellRow).Cells("Total L").Value = Math.Round(objCTGT.SoLuong * objLaDy.LaundryUSD, 2)
                             Case BFOChiTietGiaoDichQAGL.TypeFlagType.PreesingOnly
-                                CType(objRow, Xceed.Grid.CellRow).Cells("Pressing").Value = CType(objCTGT.SoLuong, Double)
-                                CType(objRow, Xceed.Grid.CellRow).Cells("Total P").Value = Math.Round(CType(objCTGT.SoLuong, Double) * objLaDy.PressingOnlyUSD, 2)
+                                CType(objRow, Xceed.Grid.CellRow).Cells("Pressing").Value = objCTGT.SoLuong
+                                CType(objRow, Xceed.Grid.CellRow).Cells("Total P").Value = Math.Round(objCTGT.SoLuong * objLaDy.PressingOnlyUSD, 2)
                         End Select
 
                         CType(objRow, Xceed.Grid.CellRow).EndEdit()
