@@ -927,7 +927,7 @@ Public Class BFOGiaoDichQAGL
         mCommand.Parameters.Add("@mvarNightAuditorRun", mvarNightAuditorRun)
         mCommand.Parameters.Add("@mvarTongVND", mvarTongVND)
         Dim myTransact As SqlTransaction
-        Dim myColChiTiet As BFOChiTietGiaoDichQAGL
+        Dim mChiTiet As BFOChiTietGiaoDichQAGL
         Try
             ' Only the header row runs inside the transaction. Line items are saved through their
             ' own Save after the commit.
@@ -945,8 +945,8 @@ Public Class BFOGiaoDichQAGL
             ' Line items are saved one by one after the header has been committed, each with
             ' Parent set to the header ID. A new header therefore passes its freshly assigned ID
             ' to new lines.
-            For Each myColChiTiet In mvarColChiTiet
-                With myColChiTiet
+            For Each mChiTiet In mvarColChiTiet
+                With mChiTiet
                     .DBWork = DBWork
                     .DataIOMethod = Me.DataIOMethod
                     .Parent = mvarID
@@ -1000,7 +1000,7 @@ Public Class BFOGiaoDichQAGL
         mCommand.Parameters.Add("@mvarVATCharge", mvarVATCharge)
         mCommand.Parameters.Add("@mvarNightAuditorRun", mvarNightAuditorRun)
         mCommand.Parameters.Add("@mvarTongVND", mvarTongVND)
-        Dim myColChiTiet As BFOChiTietGiaoDichQAGL
+        Dim mChiTiet As BFOChiTietGiaoDichQAGL
         Try
             mCommand.ExecuteNonQuery()
             If mvarID = 0 Then
@@ -1019,8 +1019,8 @@ Public Class BFOGiaoDichQAGL
                 End Try
             End If
 
-            For Each myColChiTiet In mvarColChiTiet
-                With myColChiTiet
+            For Each mChiTiet In mvarColChiTiet
+                With mChiTiet
                     .Parent = mvarID
                     .Save(True)
                 End With
@@ -1270,7 +1270,7 @@ Public Class BFOGiaoDichQAGL
 
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BFOGiaoDichQAGL
         Dim mGiaoDich As BFOGiaoDichQAGL
-        Dim mColChiTiet As BFOChiTietGiaoDichQAGL
+        Dim mChiTiet As BFOChiTietGiaoDichQAGL
 
         Try
             mGiaoDich = New BFOGiaoDichQAGL
@@ -1278,9 +1278,9 @@ Public Class BFOGiaoDichQAGL
             ' Setting the header and line IDs, and the line parents, to 0 makes the following Save
             ' take the insert path for all of them.
             mGiaoDich.ID = 0
-            For Each mColChiTiet In mGiaoDich.ColChiTiet
-                mColChiTiet.ID = 0
-                mColChiTiet.Parent = 0
+            For Each mChiTiet In mGiaoDich.ColChiTiet
+                mChiTiet.ID = 0
+                mChiTiet.Parent = 0
             Next
             If IsSave Then
                 If Not IsAccess Then
@@ -1307,15 +1307,15 @@ Public Class BFOGiaoDichQAGL
     '    Dang hoan tat
     '-----------------------------------------------------------------------------------------
     Public Overrides Function Delete() As Boolean
-        Dim mColChiTiet As BFOChiTietGiaoDichQAGL
+        Dim mChiTiet As BFOChiTietGiaoDichQAGL
         Dim mCommand As New SqlCommand
         ' A charge that was never saved has no row, so it reports success without touching the
         ' database. Line items are removed before the header row.
         If mvarID = 0 Then Delete = True : Exit Function 'neu chua luu vao sql thi khong lam gi
         ' A single DeleteByParent call removes every line of this parent, so the loop stops after
         ' the first item. With no lines in the collection, nothing is deleted from the line table.
-        For Each mColChiTiet In mvarColChiTiet
-            mColChiTiet.DeleteByParent()
+        For Each mChiTiet In mvarColChiTiet
+            mChiTiet.DeleteByParent()
             Exit For
         Next
         mCommand = New SqlCommand
@@ -1344,15 +1344,15 @@ Public Class BFOGiaoDichQAGL
     '    Dang hoan tat
     '-----------------------------------------------------------------------------------------
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
-        Dim mColChiTiet As BFOChiTietGiaoDichQAGL
+        Dim mChiTiet As BFOChiTietGiaoDichQAGL
         Dim mCommand As New OleDbCommand
         ' A charge that was never saved has no row, so it reports success without touching the
         ' database. Line items are removed before the header row.
         If mvarID = 0 Then Delete = True : Exit Function 'neu chua luu vao sql thi khong lam gi
         ' A single DeleteByParent call removes every line of this parent, so the loop stops after
         ' the first item. With no lines in the collection, nothing is deleted from the line table.
-        For Each mColChiTiet In mvarColChiTiet
-            mColChiTiet.DeleteByParent(True)
+        For Each mChiTiet In mvarColChiTiet
+            mChiTiet.DeleteByParent(True)
             Exit For
         Next
         mCommand = New OleDbCommand
