@@ -51,8 +51,8 @@ Partial Friend Class frmTreeList
 
     Friend Function CreateHeaderListview() As Boolean
         Dim mWidth As Integer = Me.lvListview.Width
-        ' 1 is View.Details, which the columns below need in order to show.
-        Me.lvListview.View = 1
+        ' The columns below show only in the Details view.
+        Me.lvListview.View = View.Details
         Try
             ' Columns take 30% and 60% of the width, for example 429 gives 129 and 257. On an
             ' exception the result is False.
