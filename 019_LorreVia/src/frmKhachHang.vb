@@ -6,11 +6,7 @@ Partial Friend Class frmKhachHang
     End Sub
 
     Private Function CheckValid() As Boolean
-        Dim bResult As Boolean
-        bResult = True
-
-
-        Return bResult
+        Return True
     End Function
 
 #Region " Properties "

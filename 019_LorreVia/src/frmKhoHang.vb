@@ -20,8 +20,7 @@ Partial Friend Class frmKhoHang
     ''' Always True, so the Ten check is the only input gate.
     ''' </summary>
     Private Function CheckValid() As Boolean
-        Dim bolOK As Boolean = True
-        Return bolOK
+        Return True
     End Function
 
     Private mvarCol As BLColKhoHang
