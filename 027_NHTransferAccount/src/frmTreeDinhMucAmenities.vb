@@ -39,14 +39,14 @@ Public Class frmTreeDinhMucAmenities
     ''' 40, giving 80, 160 and 40, so 280 px are used. Returns False if adding the columns throws.
     ''' </summary>
     Public Function CreateHeaderListview() As Boolean
-        Dim dt As Integer
-        dt = Me.lvListview.Width
+        Dim nWidth As Integer
+        nWidth = Me.lvListview.Width
         Me.lvListview.View = View.Details
         Me.lvListview.Columns.Clear()
         Try
-            Me.lvListview.Columns.Add("Mã", 2 * CInt(dt / 10), HorizontalAlignment.Left)
-            Me.lvListview.Columns.Add("Tên", 4 * CInt(dt / 10), HorizontalAlignment.Left)
-            Me.lvListview.Columns.Add("Số lượng", 1 * CInt(dt / 10), HorizontalAlignment.Left)
+            Me.lvListview.Columns.Add("Mã", 2 * CInt(nWidth / 10), HorizontalAlignment.Left)
+            Me.lvListview.Columns.Add("Tên", 4 * CInt(nWidth / 10), HorizontalAlignment.Left)
+            Me.lvListview.Columns.Add("Số lượng", 1 * CInt(nWidth / 10), HorizontalAlignment.Left)
             Me.lvListview.ContextMenu = Me.mnuContextTreeList
             CreateHeaderListview = True
         Catch ex As Exception
