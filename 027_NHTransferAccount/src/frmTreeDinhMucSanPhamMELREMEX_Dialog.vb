@@ -26,16 +26,16 @@ Public Class frmTreeDinhMucSanPhamMELREMEX_Dialog
     ''' 72 and 144 (648 in all), leaving a tenth spare.
     ''' </summary>
     Friend Function CreateHeaderListview() As Boolean
-        Dim s As Integer = lvListview.Width
+        Dim nWidth As Integer = lvListview.Width
         lvListview.View = View.Details
         lvListview.Columns.Clear()
         Try
 
 
-            lvListview.Columns.Add("Mã", CInt(s / 10 * 2), HorizontalAlignment.Left)
-            lvListview.Columns.Add("Tên", CInt(s / 10 * 4), HorizontalAlignment.Left)
-            lvListview.Columns.Add("Đơn vị", CInt(s / 10 * 1), HorizontalAlignment.Left)
-            lvListview.Columns.Add("Số lượng", CInt(s / 10 * 2), HorizontalAlignment.Right)
+            lvListview.Columns.Add("Mã", CInt(nWidth / 10 * 2), HorizontalAlignment.Left)
+            lvListview.Columns.Add("Tên", CInt(nWidth / 10 * 4), HorizontalAlignment.Left)
+            lvListview.Columns.Add("Đơn vị", CInt(nWidth / 10 * 1), HorizontalAlignment.Left)
+            lvListview.Columns.Add("Số lượng", CInt(nWidth / 10 * 2), HorizontalAlignment.Right)
             CreateHeaderListview = True
 
         Catch e As Exception
