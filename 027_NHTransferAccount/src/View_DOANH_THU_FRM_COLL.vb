@@ -519,7 +519,7 @@ Friend Class View_DOANH_THU_FRM_COLL
 
         Dim iRow As Integer
         For iRow = SerarchRowStart To Grid.DataRows.Count - 1
-            Dim mRow As Xceed.Grid.DataRow = CType(Grid.DataRows(iRow), Xceed.Grid.DataRow)
+            Dim mRow As Xceed.Grid.DataRow = Grid.DataRows(iRow)
             Dim cell As Xceed.Grid.Cell
             For Each cell In mRow.Cells
                 ' Cells are compared on their painted text, upper-cased, so formatted numbers
