@@ -214,8 +214,6 @@ Friend Class DMUC_CHTaiKhoanThongKe_FRM_COLL
 
     Private Function AddColumnToGrid() As Boolean
         Try
-            ' ShowToXceedGrid fills this column through the literal "STT", so mConts.GRD_COL_STT
-            ' must equal that string or the cell lookup fails.
             Grid.Columns.Add(New Xceed.Grid.Column(mConts.GRD_COL_STT, GetType(Integer)))
             Grid.Columns.Add(New Xceed.Grid.Column(GRID_COL_ID, GetType(Int32)))
             Grid.Columns.Add(New Xceed.Grid.Column(GRID_COL_PARENT, GetType(Int32)))
@@ -325,7 +323,7 @@ Friend Class DMUC_CHTaiKhoanThongKe_FRM_COLL
             With Grid
                 Dim mRow As Xceed.Grid.DataRow = Grid.DataRows.AddNew
                 mRow.Tag = mObj
-                mRow.Cells("STT").Value = mObj.ID
+                mRow.Cells(mConts.GRD_COL_STT).Value = mObj.ID
                 mRow.Cells(GRID_COL_ID).Value = mObj.ID
                 mRow.Cells(GRID_COL_PARENT).Value = mObj.Parent
                 mRow.Cells(GRID_COL_MA).Value = mObj.Ma
@@ -372,7 +370,7 @@ Friend Class DMUC_CHTaiKhoanThongKe_FRM_COLL
     Private Shared Function ShowToXceedGrid(ByRef mObj As DMUC_CHTaiKhoanThongKe_Cls, ByRef mRow As Xceed.Grid.DataRow) As Boolean
         Try
             mRow.Tag = mObj
-            mRow.Cells("STT").Value = mObj.ID
+            mRow.Cells(mConts.GRD_COL_STT).Value = mObj.ID
             mRow.Cells(GRID_COL_ID).Value = mObj.ID
             mRow.Cells(GRID_COL_PARENT).Value = mObj.Parent
             mRow.Cells(GRID_COL_MA).Value = mObj.Ma
