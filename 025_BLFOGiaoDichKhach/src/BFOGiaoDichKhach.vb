@@ -1167,9 +1167,9 @@ Public Class BFOGiaoDichKhach
            mintCount = mintCount + 1
            ' The default constructor fixes the customer table and the other-service detail table,
            ' including the goods table used to price its lines.
-           mvarKhachHang = New BL05KhachHang1.BLKhachHang1("DMUC_CHKhachHang")
-           mvarChiTietGiaoDichKhac = New BLFOGiaoDichSLGiaVatTu1.BFOColGiaoDichSLGiaVatTu1("DATA_GiaoDichHangHoaDichVu_KhachHang")
-           mvarChiTietGiaoDichKhac.TableNameHangHoa = "DMUC_CHHangHoaDichVu"
+           mvarKhachHang = New BL05KhachHang1.BLKhachHang1(TABLE_KhachHang)
+           mvarChiTietGiaoDichKhac = New BLFOGiaoDichSLGiaVatTu1.BFOColGiaoDichSLGiaVatTu1(TABLE_GiaoDichHHDV_KhachHang)
+           mvarChiTietGiaoDichKhac.TableNameHangHoa = TABLE_HangHoaDichVu
            TableName = "DATA_FOGiaoDichKhach"
        End Sub
 

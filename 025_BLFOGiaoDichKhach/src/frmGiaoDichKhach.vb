@@ -324,7 +324,7 @@ Invalid:
             ' before txtMaKH is written below so that write does not start a lookup.
             bFlagNewCustomer = True
 
-            oObj = New BL05KhachHang1.BLKhachHang1("DMUC_CHKhachHang")
+            oObj = New BL05KhachHang1.BLKhachHang1(TABLE_KhachHang)
             oObj.Title = "Thêm khách hàng"
             ' In input mode the customer is saved through the collection's connection, otherwise
             ' through the edited object's. Every create/delete helper below follows the same rule.
@@ -357,7 +357,7 @@ Invalid:
             ' Runs on every change to the code box, so each keystroke costs one database lookup.
             ' ID 0 after LoadByMa is taken as not found, and focus goes back to the box.
             If bFlagNewCustomer Then Exit Sub
-            oObj = New BL05KhachHang1.BLKhachHang1("DMUC_CHKhachHang")
+            oObj = New BL05KhachHang1.BLKhachHang1(TABLE_KhachHang)
             oObj.Title = "Thêm khách hàng"
             If mvarInputData Then
                 oObj.DBWork = mvarCol.DBWork
@@ -699,7 +699,7 @@ Invalid:
         Dim oCol As BLFOGiaoDichSLGiaVatTu1.BFOColGiaoDichSLGiaVatTu1
         Try
             ' The collection is tied to this table name; rows saved through it land there.
-            oCol = New BLFOGiaoDichSLGiaVatTu1.BFOColGiaoDichSLGiaVatTu1("DATA_GiaoDichHangHoaDichVu_KhachHang")
+            oCol = New BLFOGiaoDichSLGiaVatTu1.BFOColGiaoDichSLGiaVatTu1(TABLE_GiaoDichHHDV_KhachHang)
             oCol.Title = "Dịch vụ khác"
             If mvarInputData Then
                 oCol.DBWork = mvarCol.DBWork
