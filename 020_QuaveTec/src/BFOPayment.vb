@@ -917,14 +917,14 @@ GiaiPhong:
     Private Function GhiMaTK(ByRef mObj As BFOFolio) As Boolean
         Try
             Select Case mvarPaymentBy.ID
-                Case 1
+                Case mConts.mIDCash
                     Select Case mvarDonViTienTe.ID
                         Case 2 : mObj.MaTK = "90002"
                         Case 1 : mObj.MaTK = "90001"
                     End Select
                 Case 3
                     mObj.MaTK = "90008"
-                Case 2
+                Case mConts.mIDCreditCard
                     Select Case mvarCCMadeBy.ID
                         Case 3 : mObj.MaTK = "90005"
                         Case 4 : mObj.MaTK = "90006"
