@@ -44,7 +44,7 @@ Friend Class BFOPrintGiaoDich
             Dim vttint As Byte
             ' This is a numeric running sum of ThanhTien over all three lists, e.g. 300000 +
             ' 150000 = 450000. It stays 0 when every list is empty.
-            Dim TongSoTienString As Double = 0
+            Dim dTongSoTien As Double = 0
             Dim arrObj(5)
             ' Slots follow the column order of tblHoaDon_Details: 0 Ma, 1 Ten, 2 DonVi, 3 SoLuong,
             ' 4 DonGia, 5 ThanhTien. Slot 0 is never filled, so Ma stays empty.
@@ -54,7 +54,7 @@ Friend Class BFOPrintGiaoDich
                 arrObj(3) = vttsua.SoNgayThue
                 arrObj(4) = vttsua.DonGia
                 arrObj(5) = vttsua.TongSoTien
-                TongSoTienString += arrObj(5)
+                dTongSoTien += arrObj(5)
                 tblHoaDon_Details.Rows.Add(arrObj)
                 tblHoaDon_Details.AcceptChanges()
             Next
@@ -68,7 +68,7 @@ Friend Class BFOPrintGiaoDich
                 arrObj(1) = vddh.NgayThang & " - " & vddh.NhaHang.Ten
                 arrObj(4) = vddh.DonGia
                 arrObj(5) = vddh.TongSoTien
-                TongSoTienString += arrObj(5)
+                dTongSoTien += arrObj(5)
                 tblHoaDon_Details.Rows.Add(arrObj)
                 tblHoaDon_Details.AcceptChanges()
             Next
@@ -82,7 +82,7 @@ Friend Class BFOPrintGiaoDich
                 arrObj(3) = vddvkhac.SoLuong
                 arrObj(4) = vddvkhac.DonGia
                 arrObj(5) = vddvkhac.TongSoTien
-                TongSoTienString += arrObj(5)
+                dTongSoTien += arrObj(5)
                 tblHoaDon_Details.Rows.Add(arrObj)
                 tblHoaDon_Details.AcceptChanges()
             Next
@@ -101,9 +101,9 @@ Friend Class BFOPrintGiaoDich
             arrObj1(2) = ObjectPrint.KhachHang.DiaChiText
             arrObj1(3) = ObjectPrint.KhachHang.MaSoThue
             arrObj1(4) = ""
-            arrObj1(5) = TongSoTienString
+            arrObj1(5) = dTongSoTien
             ' The total is spelled out in words with the currency unit appended.
-            arrObj1(6) = sp.ReadNum(TongSoTienString) & " đồng"
+            arrObj1(6) = sp.ReadNum(dTongSoTien) & " đồng"
             tblHoaDon.Rows.Add(arrObj1)
             tblHoaDon.AcceptChanges()
             dsChungTu.Tables.Add(tblHoaDon)
