@@ -40,7 +40,7 @@ Friend Class BFOPrintGiaoDich
             Dim dsChungTu As New DataSet
             Call CreateTables()
             'load bang tblHoaDon_Details'**********************************************************************************************
-            Dim vttsua As BLFOGiaoDichPhong.BFOGiaoDichPhong
+            Dim vPhong As BLFOGiaoDichPhong.BFOGiaoDichPhong
             Dim vttint As Byte
             ' This is a numeric running sum of ThanhTien over all three lists, e.g. 300000 +
             ' 150000 = 450000. It stays 0 when every list is empty.
@@ -48,12 +48,12 @@ Friend Class BFOPrintGiaoDich
             Dim arrObj(5)
             ' Slots follow the column order of tblHoaDon_Details: 0 Ma, 1 Ten, 2 DonVi, 3 SoLuong,
             ' 4 DonGia, 5 ThanhTien. Slot 0 is never filled, so Ma stays empty.
-            For Each vttsua In ObjectPrint.ChiTietPhong
+            For Each vPhong In ObjectPrint.ChiTietPhong
                 arrObj(1) = "Tiền phòng"
                 arrObj(2) = "Phòng"
-                arrObj(3) = vttsua.SoNgayThue
-                arrObj(4) = vttsua.DonGia
-                arrObj(5) = vttsua.TongSoTien
+                arrObj(3) = vPhong.SoNgayThue
+                arrObj(4) = vPhong.DonGia
+                arrObj(5) = vPhong.TongSoTien
                 dTongSoTien += arrObj(5)
                 tblHoaDon_Details.Rows.Add(arrObj)
                 tblHoaDon_Details.AcceptChanges()
