@@ -11,7 +11,7 @@ Partial Public Class BFOColGiaoDichKhach
     Public Function LoadByParent(ByRef Parent As Integer) As Boolean
         Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand
         Dim dr As SqlClient.SqlDataReader
-        Dim Terms As String
+        Dim strProcName As String
         Dim Item As Object
         Dim ListObj As ArrayList
         Dim Values() As Object
@@ -20,8 +20,8 @@ Partial Public Class BFOColGiaoDichKhach
         Try
             ' The stored procedure name is derived from TableName, so TableName must be set before
             ' calling.
-            Terms = TableName + "_Load_ByParent"
-            cmd.CommandText = Terms
+            strProcName = TableName + "_Load_ByParent"
+            cmd.CommandText = strProcName
             cmd.Connection = DBWork
             cmd.Parameters.Add("@mvarParent", Parent)
             cmd.CommandType = CommandType.StoredProcedure
