@@ -33,15 +33,15 @@ Partial Public Class BFOColGiaoDichKhach
             ' child loads issue their own commands on the same ACCWork connection.
             ADR = ACmd.ExecuteReader()
             Dim aListGiaoDich As New ArrayList
-            Dim aGio() As Object
+            Dim aValues() As Object
 
             While ADR.Read()
                 ' A fresh array per row keeps each list entry separate; reusing one array would
                 ' leave every entry holding the last row's values.
-                ReDim aGio(ADR.FieldCount - 1)
-                ADR.GetValues(aGio)
-                aListGiaoDich.Add(aGio)
-                aGio = Nothing
+                ReDim aValues(ADR.FieldCount - 1)
+                ADR.GetValues(aValues)
+                aListGiaoDich.Add(aValues)
+                aValues = Nothing
             End While
             ADR.Close()
 
