@@ -76,17 +76,17 @@ Public Class frmTreeDinhMucAmenities
     End Sub
 
     Private Sub mnuAddObject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAddObject.Click
-        Dim Ctr As BLFOPhong05.BFOPhong
+        Dim oPhong As BLFOPhong05.BFOPhong
         Dim ItemAdd As DMUC_CHDoTieuHaoPhong_Cls
         Dim ColNew As DMUC_CHDoTieuHaoPhong_Col
         Try
             If TypeOf Me.tvTree.SelectedNode.Tag Is BLFOPhong05.BFOPhong Then
-                Ctr = Me.tvTree.SelectedNode.Tag
+                oPhong = Me.tvTree.SelectedNode.Tag
                 ColNew = New DMUC_CHDoTieuHaoPhong_Col
                 ColNew.DBWork = DBW
-                ' InputData fills ColNew with the items entered for the room in Ctr. Only those
+                ' InputData fills ColNew with the items entered for the room in oPhong. Only those
                 ' new items are added to the list.
-                DMUC_CHDoTieuHaoPhong_Ctrl.InputData(DBW, mConts.mColAllNguyenLieu, Ctr, ColNew, UserLogin, "", True)
+                DMUC_CHDoTieuHaoPhong_Ctrl.InputData(DBW, mConts.mColAllNguyenLieu, oPhong, ColNew, UserLogin, "", True)
                 If Not ColNew Is Nothing And ColNew.Count > 0 Then
                     For Each ItemAdd In ColNew
                         DMUC_CHDoTieuHaoPhong_Ctrl.ShowToListView(ItemAdd, Me.lvListview)
@@ -100,7 +100,7 @@ Public Class frmTreeDinhMucAmenities
     End Sub
 
     Private Sub tvTree_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles tvTree.AfterSelect
-        Dim Trv As TreeNode, Ctr As BLFOPhong05.BFOPhong, Item As BLFOPhong05.BFOPhong
+        Dim Trv As TreeNode, oPhong As BLFOPhong05.BFOPhong, Item As BLFOPhong05.BFOPhong
         Dim Col As DMUC_CHDoTieuHaoPhong_Col
         Try
             Trv = Me.tvTree.SelectedNode
@@ -114,10 +114,10 @@ Public Class frmTreeDinhMucAmenities
             End If
             Col = New DMUC_CHDoTieuHaoPhong_Col
             ' Any tag that is not a string is taken to be a room.
-            Ctr = Trv.Tag
+            oPhong = Trv.Tag
             With Col
                 .DBWork = Me.DBW
-                .LoadByRoom(Ctr.ID, Nothing)
+                .LoadByRoom(oPhong.ID, Nothing)
             End With
             ' The list is cleared first, so only the chosen room's items are shown.
             Me.lvListview.Items.Clear()
@@ -130,7 +130,7 @@ Public Class frmTreeDinhMucAmenities
     Public Sub lvListview_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvListview.DoubleClick
         Dim it As DMUC_CHDoTieuHaoPhong_Cls
         Dim oT As Object
-        Dim Ctr As BLFOPhong05.BFOPhong, mcol As DMUC_CHDoTieuHaoPhong_Col
+        Dim oPhong As BLFOPhong05.BFOPhong, mcol As DMUC_CHDoTieuHaoPhong_Col
         Dim Item As DMUC_CHDoTieuHaoPhong_Cls
         Try
             If Me.lvListview.SelectedItems.Count = 0 Then
@@ -147,10 +147,10 @@ Public Class frmTreeDinhMucAmenities
                     If Me.lvListview.SelectedItems(0) Is Nothing Then
                         Exit Sub
                     End If
-                    Ctr = Me.tvTree.SelectedNode.Tag
+                    oPhong = Me.tvTree.SelectedNode.Tag
                     mcol = New DMUC_CHDoTieuHaoPhong_Col
                     mcol.DBWork = Me.DBW
-                    DMUC_CHDoTieuHaoPhong_Ctrl.InputData(DBW, mConts.mColAllNguyenLieu, Ctr, mcol, UserLogin, "", True)
+                    DMUC_CHDoTieuHaoPhong_Ctrl.InputData(DBW, mConts.mColAllNguyenLieu, oPhong, mcol, UserLogin, "", True)
                     If Not mcol Is Nothing And mcol.Count > 0 Then
                         For Each Item In mcol
                             DMUC_CHDoTieuHaoPhong_Ctrl.ShowToListView(Item, Me.lvListview)
@@ -258,16 +258,16 @@ Public Class frmTreeDinhMucAmenities
     End Sub
 
     Private Sub mnuCopyAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCopyAll.Click
-        Dim Trv As TreeNode, Ctr As BLFOPhong05.BFOPhong, Item As BLFOPhong05.BFOPhong
+        Dim Trv As TreeNode, oPhong As BLFOPhong05.BFOPhong, Item As BLFOPhong05.BFOPhong
         Dim Col As DMUC_CHDoTieuHaoPhong_Col, ItemGoc As DMUC_CHDoTieuHaoPhong_Cls
         Dim ItemNew As DMUC_CHDoTieuHaoPhong_Cls
 
         Try
             If TypeOf Me.tvTree.SelectedNode.Tag Is BLFOPhong05.BFOPhong Then
-                Ctr = Me.tvTree.SelectedNode.Tag
+                oPhong = Me.tvTree.SelectedNode.Tag
                 Col = New DMUC_CHDoTieuHaoPhong_Col()
                 Col.DBWork = DBW
-                Col.LoadByRoom(Ctr.ID, Nothing)
+                Col.LoadByRoom(oPhong.ID, Nothing)
                 ' A room with no items shows a message and copies nothing.
                 If Col.Count <= 0 Then
                     MessageBox.Show("Không tìm thấy các đồ tiêu hao trong phòng!", "Truyền số liệu", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -277,7 +277,7 @@ Public Class frmTreeDinhMucAmenities
                 ' room.
                 For Each Item In Me.mvarColPhong
                     '04/12/2006
-                    If Item.Parent = 0 And Item.ID <> Ctr.ID And Item.Loai.ID = Ctr.Loai.ID Then
+                    If Item.Parent = 0 And Item.ID <> oPhong.ID And Item.Loai.ID = oPhong.Loai.ID Then
                         'Khong phai chinh no
                         'Khong nam trong Lux
                         'Cung loai
