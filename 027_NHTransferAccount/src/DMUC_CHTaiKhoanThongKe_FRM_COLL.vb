@@ -130,7 +130,7 @@ Friend Class DMUC_CHTaiKhoanThongKe_FRM_COLL
     ''' because cells are looked up by column name.
     ''' </summary>
     Public Sub PrepareGrid()
-        Dim g As New Xceed.Grid.ColumnManagerRow
+        Dim mHeaderRow As New Xceed.Grid.ColumnManagerRow
         Dim i As Integer
 
         Me.Is_PreparingGrid = True
@@ -149,20 +149,20 @@ Friend Class DMUC_CHTaiKhoanThongKe_FRM_COLL
         Me.Grid.Dock = DockStyle.Fill
         ' The header row is 2.5 times its default height with WordWrap on, so long titles can wrap
         ' over more than one line.
-        g.Height = g.Height * 2.5
+        mHeaderRow.Height = mHeaderRow.Height * 2.5
 
-        g.WordWrap = True
-        g.CanBeCurrent = False
+        mHeaderRow.WordWrap = True
+        mHeaderRow.CanBeCurrent = False
 
-        Grid.FixedHeaderRows.Add(g)
+        Grid.FixedHeaderRows.Add(mHeaderRow)
 
         AddColumnToGrid()
 
         ' Runs after AddColumnToGrid because the column manager row has one cell per column, and
         ' it has no cells before the columns exist.
-        For i = 0 To g.Cells.Count - 1
-            g.Cells(i).HorizontalAlignment = Xceed.Grid.HorizontalAlignment.Center
-            g.Cells(i).VerticalAlignment = Xceed.Grid.VerticalAlignment.Center
+        For i = 0 To mHeaderRow.Cells.Count - 1
+            mHeaderRow.Cells(i).HorizontalAlignment = Xceed.Grid.HorizontalAlignment.Center
+            mHeaderRow.Cells(i).VerticalAlignment = Xceed.Grid.VerticalAlignment.Center
         Next
         Grid.InactiveSelectionBackColor = SystemColors.Highlight
         Grid.InactiveSelectionForeColor = SystemColors.HighlightText
