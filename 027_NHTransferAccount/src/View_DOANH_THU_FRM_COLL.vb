@@ -220,7 +220,7 @@ Friend Class View_DOANH_THU_FRM_COLL
     Public Sub PrepareGrid()
 
         Dim mRow As New Xceed.Grid.ColumnManagerRow
-        Dim np As Integer
+        Dim i As Integer
 
         Is_PreparingGrid = True
         Me.Grid.Visible = False
@@ -243,9 +243,9 @@ Friend Class View_DOANH_THU_FRM_COLL
         AddColumnToGrid()
 
         'Handle Icon and Align on Grid
-        For np = 0 To mRow.Cells.Count - 1
-            mRow.Cells(np).HorizontalAlignment = Xceed.Grid.HorizontalAlignment.Center
-            mRow.Cells(np).VerticalAlignment = Xceed.Grid.VerticalAlignment.Center
+        For i = 0 To mRow.Cells.Count - 1
+            mRow.Cells(i).HorizontalAlignment = Xceed.Grid.HorizontalAlignment.Center
+            mRow.Cells(i).VerticalAlignment = Xceed.Grid.VerticalAlignment.Center
         Next
 
         '        Inactive Selection Background Color
