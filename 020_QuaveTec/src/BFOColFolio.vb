@@ -750,12 +750,12 @@ Public Class BFOColFolio
     'XOAXOA'
     Public Overrides Function Delete() As Boolean
         Dim mObj As BFOFolio
-        Dim salesiter As IDictionaryEnumerator
+        Dim mEnum As IDictionaryEnumerator
 
         Try
-            salesiter = mCol.GetEnumerator
-            While salesiter.MoveNext
-                mObj = salesiter.Value
+            mEnum = mCol.GetEnumerator
+            While mEnum.MoveNext
+                mObj = mEnum.Value
                 ' Each line is deleted through its own DataIOMethod: Delete(True) for DataTable
                 ' lines and Delete() for SQL command lines. Lines with any other method stay in
                 ' the database but are still dropped from memory by RemoveAll.
@@ -778,12 +778,12 @@ Public Class BFOColFolio
     'LUU'
     Public Overrides Function Save() As Boolean
         Dim mObj As BFOFolio
-        Dim salesiter As IDictionaryEnumerator
+        Dim mEnum As IDictionaryEnumerator
 
         Try
-            salesiter = mCol.GetEnumerator
-            While salesiter.MoveNext
-                mObj = salesiter.Value
+            mEnum = mCol.GetEnumerator
+            While mEnum.MoveNext
+                mObj = mEnum.Value
                 ' This uses the same dispatch as Delete, so lines with any other DataIOMethod are
                 ' skipped. The contents stay in memory. A failure stops at that line, and earlier
                 ' lines remain saved.
