@@ -22,28 +22,28 @@ Public Class View_DOANH_THU_CTRL
         End Get
     End Property
     Public Shared Function ShowToListView(ByRef mObj As View_DOANH_THU_Cls, ByRef Lv As Object) As Boolean
-        Dim LvItem As ListView = Nothing
+        Dim myLv As ListView = Nothing
         Try
             Dim myItem As ListViewItem
             If TypeOf (Lv) Is ListView Then
-                LvItem = CType(Lv, ListView)
-                myItem = LvItem.Items.Add("")
+                myLv = CType(Lv, ListView)
+                myItem = myLv.Items.Add("")
                 ' The item starts with one subitem for its text, so four columns give five
                 ' subitems, and index 3 exists for the total.
-                For i As Integer = 1 To LvItem.Columns.Count
+                For i As Integer = 1 To myLv.Columns.Count
                     myItem.SubItems.Add("")
                 Next
             Else
                 ' If a ListViewItem is passed, it is refilled in place, and its owning ListView
                 ' decides the column count, so the item must already belong to a list view.
                 myItem = CType(Lv, ListViewItem)
-                LvItem = myItem.ListView
+                myLv = myItem.ListView
             End If
             With myItem
                 .Tag = mObj
                 ' Only a view with exactly four columns gets its cells filled; with any other
                 ' column count the item keeps its Tag but its text stays blank.
-                Select Case LvItem.Columns.Count
+                Select Case myLv.Columns.Count
 
                     Case 2
                     Case 3
@@ -55,29 +55,29 @@ Public Class View_DOANH_THU_CTRL
                 End Select
             End With
             myItem = Nothing
-            LvItem = Nothing
+            myLv = Nothing
             Return True
         Catch ex As System.Exception
             MessageBox.Show(ex.Message.ToString, "View_DOANH_THU_Cls", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
     Public Shared Function ShowToListView(ByRef mObj As View_DOANH_THU_Cls, ByRef Lv As Object, ByVal nPos As Integer) As Boolean
-        Dim LvItem As ListView = Nothing
+        Dim myLv As ListView = Nothing
         Try
             Dim myItem As ListViewItem
             If TypeOf (Lv) Is ListView Then
-                LvItem = CType(Lv, ListView)
+                myLv = CType(Lv, ListView)
                 ' nPos must be an existing index. No subitems are added here, so the item must
                 ' already have at least four subitems.
-                myItem = LvItem.Items(nPos)
+                myItem = myLv.Items(nPos)
             Else
                 myItem = CType(Lv, ListViewItem)
-                LvItem = myItem.ListView
+                myLv = myItem.ListView
             End If
             With myItem
                 .Tag = mObj
                 ' The same four-column rule applies as in the adding overload.
-                Select Case LvItem.Columns.Count
+                Select Case myLv.Columns.Count
 
                     Case 1
                     Case 2
@@ -90,7 +90,7 @@ Public Class View_DOANH_THU_CTRL
                 End Select
             End With
             myItem = Nothing
-            LvItem = Nothing
+            myLv = Nothing
             Return True
         Catch ex As System.Exception
             MessageBox.Show(ex.Message.ToString, "View_DOANH_THU_Cls", MessageBoxButtons.OK, MessageBoxIcon.Error)
