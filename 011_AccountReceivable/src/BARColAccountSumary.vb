@@ -152,7 +152,7 @@ Public Class BARColAccountSumary
                 ' A new array is needed for every row because the list keeps a reference to it.
                 ' Reusing one array would leave every entry holding the last row's values.
                 ReDim vals(mdrTmp.FieldCount - 1)
-                mdrTmp.GetValues(CType(vals, Object()))
+                mdrTmp.GetValues(vals)
                 mColTemp.Add(vals)
                 vals = Nothing
             End While
@@ -207,7 +207,7 @@ Public Class BARColAccountSumary
 
             While mdrTmp.Read
                 ReDim vals(mdrTmp.FieldCount - 1)
-                mdrTmp.GetValues(CType(vals, Object()))
+                mdrTmp.GetValues(vals)
                 mColTemp.Add(vals)
                 vals = Nothing
             End While
@@ -253,7 +253,7 @@ Public Class BARColAccountSumary
 
             While mdrTmp.Read
                 ReDim vals(mdrTmp.FieldCount - 1)
-                mdrTmp.GetValues(CType(vals, Object()))
+                mdrTmp.GetValues(vals)
                 mColTemp.Add(vals)
                 vals = Nothing
             End While
@@ -299,7 +299,7 @@ Public Class BARColAccountSumary
 
             While mdrTmp.Read
                 ReDim vals(mdrTmp.FieldCount - 1)
-                mdrTmp.GetValues(CType(vals, Object()))
+                mdrTmp.GetValues(vals)
                 mColTemp.Add(vals)
                 vals = Nothing
             End While
@@ -345,7 +345,7 @@ Public Class BARColAccountSumary
 
             While mdrTmp.Read
                 ReDim vals(mdrTmp.FieldCount - 1)
-                mdrTmp.GetValues(CType(vals, Object()))
+                mdrTmp.GetValues(vals)
                 mColTemp.Add(vals)
                 vals = Nothing
             End While
@@ -391,7 +391,7 @@ Public Class BARColAccountSumary
 
             While mdrTmp.Read
                 ReDim vals(mdrTmp.FieldCount - 1)
-                mdrTmp.GetValues(CType(vals, Object()))
+                mdrTmp.GetValues(vals)
                 mColTemp.Add(vals)
                 vals = Nothing
             End While
@@ -436,7 +436,7 @@ Public Class BARColAccountSumary
 
             While mdrTmp.Read
                 ReDim vals(mdrTmp.FieldCount - 1)
-                mdrTmp.GetValues(CType(vals, Object()))
+                mdrTmp.GetValues(vals)
                 mColTemp.Add(vals)
                 vals = Nothing
             End While
@@ -481,7 +481,7 @@ Public Class BARColAccountSumary
 
             While mdrTmp.Read
                 ReDim vals(mdrTmp.FieldCount - 1)
-                mdrTmp.GetValues(CType(vals, Object()))
+                mdrTmp.GetValues(vals)
                 mColTemp.Add(vals)
                 vals = Nothing
             End While
