@@ -267,7 +267,6 @@ Public Class BARColDetails
         Dim mConvertFromRowToObject As BARDetails
         Dim mvarRow As Object
         Dim ValueCol() As Object, mList As ArrayList
-        Dim tmpObject As Object
         Try
             ' The procedure name follows TableName, so a collection built with another table calls
             ' that table's _Load_All.
@@ -304,8 +303,7 @@ Public Class BARColDetails
                 GetObject(mConvertFromRowToObject, mvarRow)
                 Me.Add(mConvertFromRowToObject)
                 If Not prg Is Nothing Then
-                    tmpObject = prg
-                    tmpObject.Value = tmpObject.Value + 1
+                    prg.Value = prg.Value + 1
                 End If
                 mConvertFromRowToObject = Nothing
             Next
@@ -329,7 +327,6 @@ Public Class BARColDetails
         Dim mConvertFromRowToObject As BARDetails
         Dim mvarRow As Object
         Dim ValueCol() As Object, mList As ArrayList
-        Dim tmpObject As Object
         Try
             mStringSql = "AR_Details_ImportFromFO"
             mSQLCommand.CommandText = mStringSql
@@ -356,8 +353,7 @@ Public Class BARColDetails
                 GetObjectImport(mConvertFromRowToObject, mvarRow)
                 Me.Add(mConvertFromRowToObject)
                 If Not prg Is Nothing Then
-                    tmpObject = prg
-                    tmpObject.Value = tmpObject.Value + 1
+                    prg.Value = prg.Value + 1
                 End If
                 mConvertFromRowToObject = Nothing
             Next
@@ -398,7 +394,6 @@ Public Class BARColDetails
         Dim mConvertFromRowToObject As BARDetails
         Dim mvarRow As Object
         Dim ValueCol() As Object, mList As ArrayList
-        Dim tmpObject As Object
         Try
             ' This procedure name is fixed and does not follow TableName.
             mStringSql = "DATA_ARDetails_Load_ByAccountName"
@@ -425,8 +420,7 @@ Public Class BARColDetails
                 GetObject(mConvertFromRowToObject, mvarRow)
                 Me.Add(mConvertFromRowToObject)
                 If Not prg Is Nothing Then
-                    tmpObject = prg
-                    tmpObject.Value = tmpObject.Value + 1
+                    prg.Value = prg.Value + 1
                 End If
                 mConvertFromRowToObject = Nothing
             Next
@@ -448,7 +442,6 @@ Public Class BARColDetails
         Dim mConvertFromRowToObject As BARDetails
         Dim mvarRow As Object
         Dim ValueCol() As Object, mList As ArrayList
-        Dim tmpObject As Object
         Try
             mStringSql = Me.TableName & "_Load_ByParent"
             mSQLCommand.CommandText = mStringSql
@@ -474,8 +467,7 @@ Public Class BARColDetails
                 GetObject(mConvertFromRowToObject, mvarRow)
                 Me.Add(mConvertFromRowToObject)
                 If Not prg Is Nothing Then
-                    tmpObject = prg
-                    tmpObject.Value = tmpObject.Value + 1
+                    prg.Value = prg.Value + 1
                 End If
                 mConvertFromRowToObject = Nothing
             Next
@@ -497,7 +489,6 @@ Public Class BARColDetails
         Dim mConvertFromRowToObject As BARDetails
         Dim mvarRow As Object
         Dim ValueCol() As Object, mList As ArrayList
-        Dim tmpObject As Object
         Try
             ' This procedure name is fixed and does not follow TableName, unlike the overload
             ' without an account.
@@ -527,8 +518,7 @@ Public Class BARColDetails
                 GetObject(mConvertFromRowToObject, mvarRow)
                 Me.Add(mConvertFromRowToObject)
                 If Not prg Is Nothing Then
-                    tmpObject = prg
-                    tmpObject.Value = tmpObject.Value + 1
+                    prg.Value = prg.Value + 1
                 End If
                 mConvertFromRowToObject = Nothing
             Next
@@ -548,7 +538,6 @@ Public Class BARColDetails
         Dim mConvertFromRowToObject As BARDetails
         Dim mvarRow As Object
         Dim ValueCol() As Object, mList As ArrayList
-        Dim tmpObject As Object
         Try
             mStringSql = Me.TableName & "_Load_ByNgayThang"
             mSQLCommand.CommandText = mStringSql
@@ -575,8 +564,7 @@ Public Class BARColDetails
                 GetObject(mConvertFromRowToObject, mvarRow)
                 Me.Add(mConvertFromRowToObject)
                 If Not prg Is Nothing Then
-                    tmpObject = prg
-                    tmpObject.Value = tmpObject.Value + 1
+                    prg.Value = prg.Value + 1
                 End If
                 mConvertFromRowToObject = Nothing
             Next
