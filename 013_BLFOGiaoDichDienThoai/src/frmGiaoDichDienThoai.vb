@@ -38,14 +38,14 @@ Partial Friend Class frmGiaoDichDienThoai
         Dim objEx As System.Exception
         Dim msg As String
         Try
-            Dim abc As Date = CType(txtBatDau.Text.Trim, Date)
+            Dim dBatDau As Date = CType(txtBatDau.Text.Trim, Date)
         Catch objEx
             msg = "BatDau sai"
             GoTo ExitProc
         End Try
 
         Try
-            Dim abc As Date = CType(txtKetThuc.Text.Trim, Date)
+            Dim dKetThuc As Date = CType(txtKetThuc.Text.Trim, Date)
         Catch objEx
             msg = "KetThuc sai"
             GoTo ExitProc
