@@ -218,8 +218,8 @@ DataErr:
         Try
             If sender.SelectedItems(0) Is Nothing Then Exit Sub
             ' Lấy object figure từ vị trí item được kích đúp trên listview
-            Dim obj1 As Object = sender.SelectedItems(0).Tag
-            If TypeOf obj1 Is String Then   ' Tạo giao dịch mới
+            Dim objTag As Object = sender.SelectedItems(0).Tag
+            If TypeOf objTag Is String Then   ' Tạo giao dịch mới
                 ' Xác định giao dịch mới sẽ được kích đúp trên listview nào 
                 ' Khi đó kiểu vật tư tham gia giao dịch cũng xác định theo giao dịch này
                 Dim ObjColInput As BFOColGiaoDichSLGiaVatTu1
@@ -255,7 +255,7 @@ DataErr:
                 End Select
                 ObjUpdate = Nothing
             End If
-            obj1 = Nothing ' Clear object reference
+            objTag = Nothing ' Clear object reference
             Exit Sub
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, mObject.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
