@@ -198,10 +198,9 @@ InvalidInput:
     End Function
     Public Sub Combo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboHangHoa.SelectedIndexChanged
         Try
-            Dim A1 As Boolean = True
             ' Select Case True runs the branch whose condition is true, so the item is taken only
             ' when the event comes from the combo.
-            Select Case A1
+            Select Case True
                 Case sender Is Me.cboHangHoa
                     mvarObjCurrent.HangHoa = Me.cboHangHoa.SelectedItem
                     ' Writing the price raises TextChanged, which recomputes the total.

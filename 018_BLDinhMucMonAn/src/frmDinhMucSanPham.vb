@@ -321,10 +321,9 @@ RaiseError:
     Public Sub Combo_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboHangHoa.SelectedIndexChanged, cboNguoiDung.SelectedIndexChanged, cboNguoiDung2.SelectedIndexChanged
         Try
             '==============================================
-            Dim sender1 As Boolean = True
             ' Select Case True runs the first Case whose expression is True, matching sender by
             ' reference.
-            Select Case sender1
+            Select Case True
                 Case sender Is cboHangHoa
                     mvarObjCurrent.HangHoa = cboHangHoa.SelectedItem
                     Exit Select
