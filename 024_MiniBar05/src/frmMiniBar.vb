@@ -46,8 +46,7 @@ Friend Class frmMiniBar
     End Property
     '-------------------------------------------------------
     Private Function CheckValid() As Boolean
-        Dim Flag As Boolean = True
-        Return Flag
+        Return True
     End Function
     '-------------------------------------------------------
     Public Property Col() As BFOColMiniBar
@@ -163,13 +162,13 @@ Friend Class frmMiniBar
     Private Sub lvChiTietDinhMucHangHoa_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvChiTietDinhMucHangHoa.DoubleClick
         Try
             Dim objDetail As BFOChiTietDinhMucHangHoaMiniBar
-            Dim ObjC As Object
+            Dim objTag As Object
             Dim ColTemp As BFOColChiTietDinhMucHangHoaMiniBar
             If lvChiTietDinhMucHangHoa.SelectedItems(0) Is Nothing Then Exit Sub
-            ObjC = lvChiTietDinhMucHangHoa.SelectedItems(0).Tag
+            objTag = lvChiTietDinhMucHangHoa.SelectedItems(0).Tag
             ' A String tag marks the row that adds new goods. Any other tag is an existing detail,
             ' which is edited in place.
-            If TypeOf ObjC Is String Then
+            If TypeOf objTag Is String Then
                 ColTemp = Me.CreateInputDinhMucHangHoaMiniBar(mvarObjCurrent.ChiTietDinhMucHangHoa)
                 ' Rows are appended only when at least one entry was entered.
                 If Not ColTemp Is Nothing And ColTemp.Count > 0 Then
