@@ -758,22 +758,22 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
 
             oCo.ExecuteNonQuery()
             If mvarID = 0 Then mvarID = oCo.Parameters("@mvarID").Value
-            Dim cmd As BLFOGiaoDichDienThoai.BFOGiaoDichDienThoai
+            Dim objDienThoai As BLFOGiaoDichDienThoai.BFOGiaoDichDienThoai
             ' Children are saved only after the stay row exists, because each takes mvarID as its
             ' Parent. A new stay has its key by this point.
-            For Each cmd In mvarCacGiaoDichDienThoai
-                cmd.Parent = mvarID
-                cmd.Save()
+            For Each objDienThoai In mvarCacGiaoDichDienThoai
+                objDienThoai.Parent = mvarID
+                objDienThoai.Save()
             Next
-            Dim cmd01 As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
-            For Each cmd01 In mvarCacGiaoDichMiniBar
-                cmd01.Parent = mvarID
-                cmd01.Save()
+            Dim objMinibar As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
+            For Each objMinibar In mvarCacGiaoDichMiniBar
+                objMinibar.Parent = mvarID
+                objMinibar.Save()
             Next
-            Dim cmd02 As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
-            For Each cmd02 In mvarCacGiaoDichHHDVKhac
-                cmd02.Parent = mvarID
-                cmd02.Save()
+            Dim objHanghoa As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
+            For Each objHanghoa In mvarCacGiaoDichHHDVKhac
+                objHanghoa.Parent = mvarID
+                objHanghoa.Save()
             Next
             Return True
         Catch ex As Exception
@@ -833,20 +833,20 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
                 End Try
             End If
 
-            Dim cmd As BLFOGiaoDichDienThoai.BFOGiaoDichDienThoai
-            For Each cmd In mvarCacGiaoDichDienThoai
-                cmd.Parent = mvarID
-                cmd.Save(True)
+            Dim objDienThoai As BLFOGiaoDichDienThoai.BFOGiaoDichDienThoai
+            For Each objDienThoai In mvarCacGiaoDichDienThoai
+                objDienThoai.Parent = mvarID
+                objDienThoai.Save(True)
             Next
-            Dim cmd01 As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
-            For Each cmd01 In mvarCacGiaoDichMiniBar
-                cmd01.Parent = mvarID
-                cmd01.Save(True)
+            Dim objMinibar As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
+            For Each objMinibar In mvarCacGiaoDichMiniBar
+                objMinibar.Parent = mvarID
+                objMinibar.Save(True)
             Next
-            Dim cmd02 As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
-            For Each cmd02 In mvarCacGiaoDichHHDVKhac
-                cmd02.Parent = mvarID
-                cmd02.Save(True)
+            Dim objHanghoa As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
+            For Each objHanghoa In mvarCacGiaoDichHHDVKhac
+                objHanghoa.Parent = mvarID
+                objHanghoa.Save(True)
             Next
             Return True
         Catch ex As Exception
@@ -1085,20 +1085,20 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
 
         'Delete child objects first
 
-        Dim clect As BLFOGiaoDichDienThoai.BFOGiaoDichDienThoai
+        Dim objDienThoai As BLFOGiaoDichDienThoai.BFOGiaoDichDienThoai
         ' DeleteByParent is called on the first item only. An empty list makes no call.
-        For Each clect In mvarCacGiaoDichDienThoai
-            clect.DeleteByParent()
+        For Each objDienThoai In mvarCacGiaoDichDienThoai
+            objDienThoai.DeleteByParent()
             Exit For
         Next
-        Dim clect01 As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
-        For Each clect01 In mvarCacGiaoDichMiniBar
-            clect01.DeleteByParent()
+        Dim objMinibar As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
+        For Each objMinibar In mvarCacGiaoDichMiniBar
+            objMinibar.DeleteByParent()
             Exit For
         Next
-        Dim clect02 As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
-        For Each clect02 In mvarCacGiaoDichHHDVKhac
-            clect02.DeleteByParent()
+        Dim objHanghoa As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
+        For Each objHanghoa In mvarCacGiaoDichHHDVKhac
+            objHanghoa.DeleteByParent()
             Exit For
         Next
         'then delete the object
@@ -1127,19 +1127,19 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
 
         'Delete child objects first
 
-        Dim clect As BLFOGiaoDichDienThoai.BFOGiaoDichDienThoai
-        For Each clect In mvarCacGiaoDichDienThoai
-            clect.DeleteByParent(True)
+        Dim objDienThoai As BLFOGiaoDichDienThoai.BFOGiaoDichDienThoai
+        For Each objDienThoai In mvarCacGiaoDichDienThoai
+            objDienThoai.DeleteByParent(True)
             Exit For
         Next
-        Dim clect01 As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
-        For Each clect01 In mvarCacGiaoDichMiniBar
-            clect01.DeleteByParent(True)
+        Dim objMinibar As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
+        For Each objMinibar In mvarCacGiaoDichMiniBar
+            objMinibar.DeleteByParent(True)
             Exit For
         Next
-        Dim clect02 As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
-        For Each clect02 In mvarCacGiaoDichHHDVKhac
-            clect02.DeleteByParent(True)
+        Dim objHanghoa As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
+        For Each objHanghoa In mvarCacGiaoDichHHDVKhac
+            objHanghoa.DeleteByParent(True)
             Exit For
         Next
         'then delete the object
