@@ -636,21 +636,21 @@ Public Overloads Overrides Function Save(ByRef IsAccess As Boolean) As Boolean
     ''' </summary>
     Public Function ShowToListView(ByRef Lv As Object) As Boolean
         Try
-            Dim objLand As System.Windows.Forms.ListViewItem
+            Dim lvItem As System.Windows.Forms.ListViewItem
             Dim ilv As ListView
             If TypeOf Lv Is ListView Then
                 Dim i As Integer
                 ilv = Lv
-                objLand = ilv.Items.Add("")
+                lvItem = ilv.Items.Add("")
                 For i = 1 To ilv.Columns.Count
-                    objLand.SubItems.Add("")
+                    lvItem.SubItems.Add("")
                 Next
             Else
-                objLand = Lv
-                ilv = objLand.ListView
+                lvItem = Lv
+                ilv = lvItem.ListView
             End If
 
-            With objLand
+            With lvItem
                 ' The column count picks the layout: 1 shows the name; 2 shows code and name; 3
                 ' adds the unit; 4 shows code, name, specification and unit. With more columns no
                 ' text is set, only Tag.
@@ -673,7 +673,7 @@ Public Overloads Overrides Function Save(ByRef IsAccess As Boolean) As Boolean
                 ' Tag holds this object, so a selected row leads back to the material behind it.
                 .Tag = Me
             End With
-            objLand = Nothing
+            lvItem = Nothing
             ilv = Nothing
             Return True
         Catch ex As Exception
@@ -688,18 +688,18 @@ Public Overloads Overrides Function Save(ByRef IsAccess As Boolean) As Boolean
     ''' </summary>
     Public Function ShowToListView(ByRef Lv As Object, ByVal nPos As Integer) As Boolean
         Try
-            Dim objLand As System.Windows.Forms.ListViewItem
+            Dim lvItem As System.Windows.Forms.ListViewItem
             Dim ilv As ListView
 
             If TypeOf Lv Is ListView Then
                 ilv = Lv
-                objLand = ilv.Items(nPos)
+                lvItem = ilv.Items(nPos)
             Else
-                objLand = Lv
-                ilv = objLand.ListView
+                lvItem = Lv
+                ilv = lvItem.ListView
             End If
 
-            With objLand
+            With lvItem
                 Select Case ilv.Columns.Count
                     Case 1
                         .Text = Me.mvarTen
@@ -718,7 +718,7 @@ Public Overloads Overrides Function Save(ByRef IsAccess As Boolean) As Boolean
                 End Select
                 .Tag = Me
             End With
-            objLand = Nothing
+            lvItem = Nothing
             ilv = Nothing
             Return True
         Catch ex As Exception
