@@ -313,9 +313,9 @@ Public Class BLDinhNghiaTK
                 mvarA.ObjectID = mvarID
                 ' Edits log ActionID 4 and inserts log ActionID 1, both against TableID 79.
                 If IsEdit Then
-                    mvarA.ActionID = 4
+                    mvarA.ActionID = BSHotelSercurity.BSTheoDoiAction.Edit
                 Else
-                    mvarA.ActionID = 1
+                    mvarA.ActionID = BSHotelSercurity.BSTheoDoiAction.Add
                 End If
                 mvarA.TableID = 79
                 ' The audit timestamp is taken the same way as TGTN, through GetServeDate on
