@@ -306,22 +306,22 @@ Public Class BLDinhNghiaTK
             ' The audit entry is written only after the commit and only while IsSpyAction is True,
             ' which is the default; setting it to False skips logging for bulk work.
             If mvarIsSpyAction Then
-                Dim mvarA As New BSHotelSercurity.BSTheoDoiHanhDong
-                mvarA.DBWork = DBWork
-                mvarA.DataIOMethod = DataIOMethod
-                mvarA.Parent = mvarNguoiDung
-                mvarA.ObjectID = mvarID
+                Dim objTheoDoi As New BSHotelSercurity.BSTheoDoiHanhDong
+                objTheoDoi.DBWork = DBWork
+                objTheoDoi.DataIOMethod = DataIOMethod
+                objTheoDoi.Parent = mvarNguoiDung
+                objTheoDoi.ObjectID = mvarID
                 ' Edits log ActionID 4 and inserts log ActionID 1, both against TableID 79.
                 If IsEdit Then
-                    mvarA.ActionID = BSHotelSercurity.BSTheoDoiAction.Edit
+                    objTheoDoi.ActionID = BSHotelSercurity.BSTheoDoiAction.Edit
                 Else
-                    mvarA.ActionID = BSHotelSercurity.BSTheoDoiAction.Add
+                    objTheoDoi.ActionID = BSHotelSercurity.BSTheoDoiAction.Add
                 End If
-                mvarA.TableID = 79
+                objTheoDoi.TableID = 79
                 ' The audit timestamp is taken the same way as TGTN, through GetServeDate on
                 ' DBWork.
-                BSHotelSercurity.BSHSubFunctions.GetServeDate(mvarA.NgayThang, DBWork)
-                mvarA.Save()
+                BSHotelSercurity.BSHSubFunctions.GetServeDate(objTheoDoi.NgayThang, DBWork)
+                objTheoDoi.Save()
             End If
             Return True
         Catch ex As Exception
