@@ -14,12 +14,12 @@ Friend Class frmGiaoDichNhaHang
     Public Sub New()
         MyBase.New()
         Dim aNhan() As String = {"Ngày tháng", "Nhà hàng", "Đơn giá", "Thành tiền"}
-        Dim aO() As Control = {txtNgayThang, cboNhaHang, txtDonGia, txtTongSoTien}
+        Dim aBoxes() As Control = {txtNgayThang, cboNhaHang, txtDonGia, txtTongSoTien}
         For i As Integer = 0 To 3
             Controls.Add(New Label With {.Text = aNhan(i), .Location = New Point(8, 12 + 28 * i), .Width = 80})
-            aO(i).Name = New String() {"txtNgayThang", "cboNhaHang", "txtDonGia", "txtTongSoTien"}(i)
-            aO(i).SetBounds(92, 8 + 28 * i, 200, 22)
-            Controls.Add(aO(i))
+            aBoxes(i).Name = New String() {"txtNgayThang", "cboNhaHang", "txtDonGia", "txtTongSoTien"}(i)
+            aBoxes(i).SetBounds(92, 8 + 28 * i, 200, 22)
+            Controls.Add(aBoxes(i))
         Next
         cboNhaHang.DropDownStyle = ComboBoxStyle.DropDownList
         cmdOk.Name = "cmdOk" : cmdOk.Text = "Đồng ý" : cmdOk.SetBounds(136, 124, 75, 25) : cmdOk.DialogResult = DialogResult.OK
