@@ -192,19 +192,19 @@ Public Class BFOColGiaoDichSLGiaVatTu1
     ''' TableName is the default one.
     ''' </summary>
     Public Function FindAllChildrent(ByRef ParentID As Integer) As BFOColGiaoDichSLGiaVatTu1
-        Dim mCol1 As BFOColGiaoDichSLGiaVatTu1
+        Dim mColChildren As BFOColGiaoDichSLGiaVatTu1
         Try
-            mCol1 = New BFOColGiaoDichSLGiaVatTu1
+            mColChildren = New BFOColGiaoDichSLGiaVatTu1
             For Each mObj As BFOGiaoDichSLGiaVatTu1 In Me.mCol.Values
                 If mObj.Parent = ParentID Then
-                    mCol1.Add(mObj)
+                    mColChildren.Add(mObj)
                 End If
 
             Next
-            Return mCol1
+            Return mColChildren
         Catch ex As Exception
             MessageBox.Show(ex.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return mCol1
+            Return mColChildren
         End Try
 
     End Function
