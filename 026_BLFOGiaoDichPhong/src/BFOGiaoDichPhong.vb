@@ -48,8 +48,7 @@ Public Class BFOGiaoDichPhong
     End Property
     Property DonViTinh() As TimeSpan
         Get
-            Dim dtvi As TimeSpan = mvarDonViTinh
-            Return dtvi
+            Return mvarDonViTinh
         End Get
         Set(ByVal Value As TimeSpan)
             mvarDonViTinh = Value
