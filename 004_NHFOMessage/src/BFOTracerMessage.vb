@@ -308,11 +308,11 @@ Public Class BFOTracerMessage
     Public Function ShowToListView(ByVal Lv As ListView) As Boolean
         Try
             Dim sText() As String = {Format(mvarNgayThang, "dd/MM/yyyy HH:mm"), mvarRoomNo, Trim(mvarGuestName & " " & mvarFistName), mvarMessageSubject, mvarMessage, mvarDepartment, mvarStatus.ToString()}
-            Dim lv1 As ListViewItem = Lv.Items.Add(sText(0))
+            Dim lvItem As ListViewItem = Lv.Items.Add(sText(0))
             For j As Integer = 1 To Math.Min(Lv.Columns.Count, sText.Length) - 1
-                lv1.SubItems.Add(sText(j))
+                lvItem.SubItems.Add(sText(j))
             Next
-            lv1.Tag = Me
+            lvItem.Tag = Me
             ShowToListView = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
