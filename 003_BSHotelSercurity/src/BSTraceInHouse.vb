@@ -798,7 +798,7 @@ Public Class BSTraceInHouse
                 ' 1900-01-01 default afterwards, the local machine clock is used instead of server
                 ' time.
                 BSHSubFunctions.GetServeDate(Me.mvarTGTN, Me.DBWork)
-                If Me.mvarTGTN = #1/1/1900# Then
+                If Me.mvarTGTN = ZENLETEC_MIN_DATE Then
                     Me.mvarTGTN = Date.Now
                 End If
                 myCommand.Parameters.AddWithValue("@mvarTGTN", Me.mvarTGTN)
@@ -1006,7 +1006,7 @@ Public Class BSTraceInHouse
     ''' Builds and saves one trace row in a single call. SQLOpen becomes DBWork and must be open.
     ''' Optional values left at their defaults are stored as 0, "" or 1900-01-01.
     ''' </summary>
-    Public Shared Function CreateNewTrace(ByRef SQLOpen As SqlClient.SqlConnection, ByVal ObjectID As Integer, ByVal ActionCode As TypeActionCode, ByVal UserName As String, Optional ByVal OldString As String = "", Optional ByVal NewString As String = "", Optional ByVal OldDouble As Double = 0, Optional ByVal NewDouble As Double = 0, Optional ByVal OldDate As DateTime = #1/1/1900#, Optional ByVal NewDate As DateTime = #1/1/1900#, Optional ByVal OldInteger As Integer = 0, Optional ByVal NewInteger As Integer = 0) As Boolean
+    Public Shared Function CreateNewTrace(ByRef SQLOpen As SqlClient.SqlConnection, ByVal ObjectID As Integer, ByVal ActionCode As TypeActionCode, ByVal UserName As String, Optional ByVal OldString As String = "", Optional ByVal NewString As String = "", Optional ByVal OldDouble As Double = 0, Optional ByVal NewDouble As Double = 0, Optional ByVal OldDate As DateTime = ZENLETEC_MIN_DATE, Optional ByVal NewDate As DateTime = ZENLETEC_MIN_DATE, Optional ByVal OldInteger As Integer = 0, Optional ByVal NewInteger As Integer = 0) As Boolean
         Try
             Dim mTraceInHouse As New BSTraceInHouse
             mTraceInHouse.DBWork = SQLOpen
@@ -1021,10 +1021,10 @@ Public Class BSTraceInHouse
             mTraceInHouse.NewString = NewString
             ' 1900-01-01 is the "not given" value and matches the field default, so skipping the
             ' assignment stores the same sentinel.
-            If OldDate <> #1/1/1900# Then
+            If OldDate <> ZENLETEC_MIN_DATE Then
                 mTraceInHouse.OldDate = OldDate
             End If
-            If NewDate <> #1/1/1900# Then
+            If NewDate <> ZENLETEC_MIN_DATE Then
                 mTraceInHouse.NewDate = NewDate
             End If
 
