@@ -97,7 +97,7 @@ Public Class BFORoomType_Ctrl
             lv1.Text = "Add New..."
             ' This row's Tag is a string, not a BFORoomType, so code reading Tag must check the
             ' type before casting.
-            lv1.Tag = "BNH_ADDNEW"
+            lv1.Tag = ADD_NEW_ITEM
             Lv.Items.Add(lv1)
             For j As Integer = 1 To Lv.Columns.Count
                 lv1.SubItems.Add("")
