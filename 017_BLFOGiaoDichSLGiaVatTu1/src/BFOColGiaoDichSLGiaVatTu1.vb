@@ -596,7 +596,7 @@ Public Class BFOColGiaoDichSLGiaVatTu1
 
             ObjLVItem.Text = "<Thêm mới...>"
             ' Callers tell the placeholder row apart from data rows by this Tag.
-            ObjLVItem.Tag = "BNH_ADDNEW"
+            ObjLVItem.Tag = ADD_NEW_ITEM
 
             Lv.Items.Add(ObjLVItem)
 
