@@ -718,7 +718,7 @@ Public Class BFOColMiniBar
             lvItem.Text = "<Thêm mới...>"
             ' The tag marks this row as the add-new entry, so code reading the list can tell it
             ' apart from record rows.
-            lvItem.Tag = "BNH_ADDNEW"
+            lvItem.Tag = ADD_NEW_ITEM
             Lv.Items.Add(lvItem)
             Dim nIndex As Integer
             For nIndex = 1 To Lv.Columns.Count
