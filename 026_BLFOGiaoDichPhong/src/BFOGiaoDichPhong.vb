@@ -1217,23 +1217,23 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
 
         ' Only whole days are charged: a stay of 2 days 20 hours gives 2 × DonGia, and the hours
         ' are dropped.
-        Dim a As TimeSpan = mvarNgayTra.Subtract(mvarNgayDat)
-        If a.Days = 0 Then
-            a = New TimeSpan(mvarDonViTinh.Hours, 0, 0, 0)
+        Dim tsLuuTru As TimeSpan = mvarNgayTra.Subtract(mvarNgayDat)
+        If tsLuuTru.Days = 0 Then
+            tsLuuTru = New TimeSpan(mvarDonViTinh.Hours, 0, 0, 0)
         End If
 
-        Return a.Days * mvarDonGia
+        Return tsLuuTru.Days * mvarDonGia
     End Function
     ''' <summary>
     ''' The count is kept in a Byte, so only 0 to 255 days fit.
     ''' </summary>
     ReadOnly Property SoNgayThue() As Byte
         Get
-            Dim a As TimeSpan = mvarNgayTra.Subtract(mvarNgayDat)
-            If a.Days = 0 Then
-                a = New TimeSpan(24, 0, 0)
+            Dim tsLuuTru As TimeSpan = mvarNgayTra.Subtract(mvarNgayDat)
+            If tsLuuTru.Days = 0 Then
+                tsLuuTru = New TimeSpan(24, 0, 0)
             End If
-            mvarSoNgayThue = a.Days
+            mvarSoNgayThue = tsLuuTru.Days
             Return mvarSoNgayThue
         End Get
     End Property
