@@ -31,7 +31,7 @@ Public Class BFORoomType_Ctrl
                     Case Is = 2
                         .Text = mObj.Ma
                         .SubItems.Item(1).Text = mObj.Ten
-                    Case Is = 3
+                    Case Is >= 3
                         .Text = mObj.Ma
                         .SubItems.Item(1).Text = mObj.Ten
                         .SubItems.Item(2).Text = mObj.DonGia
@@ -69,7 +69,7 @@ Public Class BFORoomType_Ctrl
                     Case Is = 2
                         .Text = mObj.Ma
                         .SubItems.Item(1).Text = mObj.Ten
-                    Case Is = 3
+                    Case Is >= 3
                         .Text = mObj.Ma
                         .SubItems.Item(1).Text = mObj.Ten
                         .SubItems.Item(2).Text = mObj.DonGia
@@ -109,6 +109,7 @@ Public Class BFORoomType_Ctrl
             ShowToListView(mObj, Lv)
             mObj = Nothing
         Next
+        Return True
 
     End Function
 #Region "Show and Select object"
