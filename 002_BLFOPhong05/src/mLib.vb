@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 Module mLib
     Public sPreferredUICulture As String
     Public Const ADD_NEW_ITEM As String = "BNH_ADDNEW"
-    Public Const FORMAT_DATE As String = "dd/mm/yyyy"
+    Public Const FORMAT_DATE As String = "dd/MM/yyyy"
     Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
     Public Const FORMAT_NUMBER As String = "##################"
     Public Const FORMAT_NUMBER_VN As String = "###,###,###,###"
@@ -59,8 +59,8 @@ Module mLib
         dataSet.Tables.Add(dataTable)
 
         ' The outer loop only makes the first Read. The inner loop then copies that row and every
-        ' later one, and the method returns. If there are no rows, the function returns Nothing,
-        ' not an empty data set.
+        ' later one, and the method returns. If there are no rows, the function returns a data set
+        ' with an empty table.
         Do While reader.Read()
             dataTable.NewRow()
             Do
@@ -72,6 +72,7 @@ Module mLib
             Loop While reader.Read()
             Return dataSet
         Loop
+        Return dataSet
     End Function
 
 End Module
