@@ -640,6 +640,7 @@ Public Class BSTraceInHouse
 
             Return True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
@@ -660,7 +661,7 @@ Public Class BSTraceInHouse
             myCommand.Parameters.AddWithValue("@mvarID", Me.mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader
-            Me.GetObject(myReader)
+            If Not Me.GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -885,7 +886,8 @@ Public Class BSTraceInHouse
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BSTraceInHouse
         Try
             Copy = New BSTraceInHouse
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BSTraceInHouse)
+            Copy.mvarCountMe = mvarCount
             Copy.ID = 0
 
             ' Nothing is written unless IsSave is True. IsAccess then picks Save(True) instead of
@@ -1034,8 +1036,7 @@ Public Class BSTraceInHouse
             mTraceInHouse.OldInteger = OldInteger
             ' Save shows no message on failure. Its result is reported only through its return
             ' value.
-            mTraceInHouse.Save()
-            Return True
+            Return mTraceInHouse.Save()
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Create Tracer", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
