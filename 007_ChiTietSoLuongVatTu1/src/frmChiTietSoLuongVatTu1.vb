@@ -11,6 +11,7 @@ Friend Class frmChiTietSoLuongVatTu1
 	Private mvarCol As BLColChiTietSoLuongVatTu1
 	Private mvarInputData As Boolean
 	Private mvarColHangHoa As BLColVatTu1
+	Private mvarSettingMa As Boolean
 	Public Property ColHangHoa() As BLColVatTu1
 		Get
 			ColHangHoa = mvarColHangHoa
@@ -149,9 +150,14 @@ InvalidInput:
 			Select Case Ok
 				Case sender Is cboHangHoa
 					mvarObjCurrent.HangHoa = CType(cboHangHoa.SelectedItem, BLVatTu1)
-					' Writing the code raises txtMa_TextChanged, which looks the item up again
-					' by that code.
-					txtMa.Text = mvarObjCurrent.HangHoa.Ma
+					' Writing the code raises txtMa_TextChanged, which skips its lookup here
+					' so the picked item is kept.
+					Try
+						mvarSettingMa = True
+						txtMa.Text = mvarObjCurrent.HangHoa.Ma
+					Finally
+						mvarSettingMa = False
+					End Try
 			End Select
 			cmdOk.Enabled = True
 		Catch ex As Exception
@@ -162,6 +168,7 @@ InvalidInput:
 	Private Sub txtMa_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtMa.TextChanged
 		Try
 			Dim t As BLVatTu1
+			If mvarSettingMa Then Exit Sub
 			'   &&TIM HANG HOA THEO MA
 			For Each t In mvarColHangHoa
 
