@@ -8,9 +8,12 @@ Public Class BLColDonGiaVatTu
 
     Public Sub Add(ByRef mObj As BLDonGiaVatTu)
         Try
-            ' The key is the current count, so after a Remove it can match an existing key.
-            ' The add then fails with a message and the item is not stored.
-            mCol.Add(mCol.Count, mObj)
+            ' The key starts at the current count and moves past any key already in use.
+            Dim nKey As Integer = mCol.Count
+            While mCol.ContainsKey(nKey)
+                nKey += 1
+            End While
+            mCol.Add(nKey, mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -134,6 +137,7 @@ Public Class BLColDonGiaVatTu
             Else
                 InputData = False
             End If
+            frm.Dispose()
             frm = Nothing
         Catch ex As Exception
             MessageBox.Show(ex.Message)
