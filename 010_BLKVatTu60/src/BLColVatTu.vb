@@ -9,11 +9,9 @@ Public Class BLColVatTu
 #Region " Exposed Methods and Properties "
     Public Sub Add(ByRef mObj As BLVatTu)
         Try
-            ' The key is the current Count, so items added this way get keys 0, 1, 2 in
-            ' insertion order. After a Remove the next Count can equal a key already present.
-            ' SortedList then throws on the duplicate, the message box is shown, and the item
-            ' is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' The key is one more than the largest key present (0 when empty), so items added
+            ' this way get keys 0, 1, 2 in insertion order and never reuse a key still present.
+            mCol.Add(If(mCol.Count = 0, 0, CInt(mCol.GetKey(mCol.Count - 1)) + 1), mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -430,10 +428,14 @@ Public Class BLColVatTu
     End Function
 
     Public Sub Remove(ByRef mObj As BLVatTu)
-        ' Removal looks up the item's ID as the key. It only finds items whose key equals
-        ' their ID, as with the KeyID overload; Count-keyed items are found only when ID
-        ' happens to equal that index.
-        mCol.Remove(mObj.ID)
+        ' Removal finds the item itself among the values, so it works for either key scheme.
+        ' An object not held here falls back to looking up its ID as the key.
+        Dim idx As Integer = mCol.IndexOfValue(mObj)
+        If idx >= 0 Then
+            mCol.RemoveAt(idx)
+        Else
+            mCol.Remove(mObj.ID)
+        End If
     End Sub
 
     Public Sub New()
@@ -465,6 +467,7 @@ Public Class BLColVatTu
                 blnOK = True
             Else : blnOK = False
             End If
+            frmVT.Dispose()
             frmVT = Nothing
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -499,6 +502,7 @@ Public Class BLColVatTu
         For Each obj In mCol.Values
             obj.ShowToListView(Lv)
         Next
+        Return True
     End Function
 
     ''' <summary>
@@ -525,6 +529,7 @@ Public Class BLColVatTu
                 frmLV.Dispose()
                 Return obj
             End If
+            frmLV.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
