@@ -29,12 +29,13 @@ Public Class BLColVatTu1
     Dim mCol As New SortedList
     Public Sub Add(ByRef mObj As BLVatTu1)
         Try
-            ' Keys by the current Count, so items added only through this overload get keys 0, 1,
-            ' 2 and enumerate in insertion order. After a Remove, Count can equal a key still in
-            ' use. For example, with keys 0, 1, 2, removing key 1 leaves Count at 2, and the next
-            ' Add tries key 2 again. SortedList.Add throws on a duplicate key, the message box
-            ' shows, and the item is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' Keys one above the highest key in use, or 0 when empty, so items added only through
+            ' this overload get keys 0, 1, 2 and enumerate in insertion order.
+            If mCol.Count > 0 Then
+                mCol.Add(mCol.GetKey(mCol.Count - 1) + 1, mObj)
+            Else
+                mCol.Add(mCol.Count, mObj)
+            End If
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
@@ -80,9 +81,10 @@ Public Class BLColVatTu1
         GetEnumerator = mCol.Values.GetEnumerator
     End Function
     Public Sub Remove(ByRef mObj As BLVatTu1)
-        ' Looks the entry up by the key mObj.ID, which matches how the ID-keyed Add stores items.
-        ' If no entry has that key, nothing is removed.
-        mCol.Remove(mObj.ID)
+        ' Looks the entry up by the object itself, so it works whichever key it was added under.
+        ' If the object is not in the collection, nothing is removed.
+        Dim idx As Integer = mCol.IndexOfValue(mObj)
+        If idx >= 0 Then mCol.RemoveAt(idx)
     End Sub
 
 #End Region
@@ -138,8 +140,7 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                GetObject(mObj, vntData)
-                Add(mObj)
+                If GetObject(mObj, vntData) Then Add(mObj)
                 mObj = Nothing
             Next
             ' Loads append to what the collection already holds; call RemoveAll first for a fresh
@@ -266,9 +267,7 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                GetObject(mObj, vntData)
-
-                Add(mObj)
+                If GetObject(mObj, vntData) Then Add(mObj)
                 'clear current row object
                 mObj = Nothing
             Next
@@ -384,8 +383,7 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                GetObject(mObj, vntData)
-                Add(mObj)
+                If GetObject(mObj, vntData) Then Add(mObj)
                 'clear current row object
                 mObj = Nothing
             Next
@@ -504,6 +502,7 @@ Public Class BLColVatTu1
                 End If
 
             End With
+            frm.Dispose()
             frm = Nothing
         Catch exp As Exception
             Windows.Forms.MessageBox.Show(exp.Message)
@@ -548,6 +547,8 @@ Public Class BLColVatTu1
         For Each mObj In mCol.Values
             mObj.ShowToListView(Lv)
         Next
+        sRet = True
+        Return sRet
     End Function
     Public Function ChoiseItemFromList(Optional ByRef frmCaption As String = "") As BLVatTu1
         Try
@@ -580,6 +581,7 @@ Public Class BLColVatTu1
                     .Dispose()
                     Return mObj
                 End If
+                .Dispose()
             End With
         Catch exp As Exception
             System.Windows.Forms.MessageBox.Show(exp.ToString, Title, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
@@ -643,8 +645,7 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                GetObject(mObj, vntData)
-                Add(mObj)
+                If GetObject(mObj, vntData) Then Add(mObj)
                 'clear current row object
                 mObj = Nothing
             Next
@@ -691,8 +692,7 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                GetObject(mObj, vntData)
-                Add(mObj)
+                If GetObject(mObj, vntData) Then Add(mObj)
                 'clear current row object
                 mObj = Nothing
             Next
@@ -867,8 +867,7 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                GetObject(mObj, vntData)
-                Add(mObj)
+                If GetObject(mObj, vntData) Then Add(mObj)
                 'clear current row object
                 mObj = Nothing
             Next
@@ -918,8 +917,7 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                GetObject(mObj, vntData)
-                Add(mObj)
+                If GetObject(mObj, vntData) Then Add(mObj)
                 'clear current row object
                 mObj = Nothing
             Next
@@ -970,8 +968,7 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                GetObject(mObj, vntData)
-                Add(mObj)
+                If GetObject(mObj, vntData) Then Add(mObj)
                 'clear current row object
                 mObj = Nothing
             Next
@@ -1067,7 +1064,31 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                GetObject(mObj, vntData)
+                mObj = New BLVatTu1
+
+                mObj.TableName = Me.TableName
+                mObj.DBWork = Me.DBWork
+                mObj.ACCWork = Me.ACCWork
+                mObj.DataIOMethod = Me.DataIOMethod
+                mObj.Title = Me.Title
+
+                mObj.ID = vntData(0)
+                mObj.Parent = vntData(1)
+                mObj.Ma = vntData(2).ToString.Trim
+                mObj.Ten = vntData(3).ToString.Trim
+                mObj.TenNN = vntData(4).ToString.Trim
+                mObj.QuyCach = vntData(5).ToString.Trim
+                mObj.QuyCachNN = vntData(6).ToString.Trim
+                mObj.DonViTinh = vntData(7).ToString.Trim
+                mObj.DonViTinh2 = vntData(8).ToString.Trim
+                mObj.GhiChu1 = vntData(9).ToString.Trim
+                mObj.GhiChu2 = vntData(10).ToString.Trim
+                mObj.NhomHang.ID = vntData(11)
+
+                mObj.NhomHang.DBWork = Me.DBWork
+                mObj.NhomHang.DataIOMethod = Me.DataIOMethod
+
+                mObj.NhomHang.Load(1)
 
                 Add(mObj)
                 mObj = Nothing
