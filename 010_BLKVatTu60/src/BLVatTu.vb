@@ -212,10 +212,13 @@ Public Class BLVatTu
             Else
                 Show = False
             End If
+            dlg.Dispose()
             dlg = Nothing
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message)
             Return False
+        Finally
+            If dlg IsNot Nothing Then dlg.Dispose()
         End Try
     End Function
 
@@ -571,7 +574,7 @@ Public Overloads Overrides Function Save(ByRef IsAccess As Boolean) As Boolean
             For Each VTCT In mvarCacVatTuCauThanh
                 VTCT.Parent = Me.mvarID
 
-                VTCT.Save()
+                VTCT.Save(IsAccess)
             Next
             Return True
         Catch ex As Exception
