@@ -411,10 +411,11 @@ Public Class BLVatTu1
                     Show = False
                 End If
             End With
-            myFrmVatTu1.Dispose() : myFrmVatTu1 = Nothing
         Catch ex As Exception
             MessageBox.Show(ex.Message)
             Show = False
+        Finally
+            myFrmVatTu1.Dispose() : myFrmVatTu1 = Nothing
         End Try
     End Function
     ''' <summary>
@@ -490,6 +491,7 @@ Public Class BLVatTu1
             mvarNhomHang.Load()
             Return True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -508,8 +510,8 @@ Public Class BLVatTu1
             myCommand.Parameters.AddWithValue("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlClient.SqlDataReader = myCommand.ExecuteReader
-            ' GetObject's result is not checked, so this returns True even when no row matched.
-            GetObject(myReader)
+            ' GetObject returns True even when no row matched, so this does too.
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -724,13 +726,14 @@ Public Class BLVatTu1
                     mvarID = tempCommand.ExecuteScalar
                 Catch Ex As Exception
                     MessageBox.Show(Ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
                 tempCommand = Nothing
             End If
             Dim vatTu As BLVatTu1
             For Each vatTu In mvarCacVatTuCauThanh
                 vatTu.Parent = mvarID
-                vatTu.Save()
+                vatTu.Save(IsAccess)
             Next
             Save = True
         Catch ex As Exception
@@ -776,6 +779,7 @@ Public Class BLVatTu1
                 Next
             Else
                 Lvi = CType(Lv, System.Windows.Forms.ListViewItem)
+                lst = Lvi.ListView
             End If
             With Lvi
                 Select Case lst.Columns.Count
@@ -825,6 +829,7 @@ Public Class BLVatTu1
                 Lvi = lst.Items(nPos)
             Else
                 Lvi = CType(Lv, System.Windows.Forms.ListViewItem)
+                lst = Lvi.ListView
             End If
             With Lvi
                 Select Case lst.Columns.Count
