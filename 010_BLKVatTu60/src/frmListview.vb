@@ -163,7 +163,11 @@ Friend Class frmListview
 
                     ' Deletes only when the user answers OK; Cancel leaves the item untouched.
                     If DialogResult.OK = MessageBox.Show("Xoá đối tượng này khỏi cơ sở dữ liệu?" & vbCr & vbCr & "Nếu xoá, bạn sẽ không có cách nào khôi phục lại được!", "Xoá đối tượng", MessageBoxButtons.OKCancel, MessageBoxIcon.Question) Then
-                        Me.mObjSelected.Delete()
+                        If Me.mObjSelected.Delete() Then
+                            Me.mColShow.Remove(Me.mObjSelected)
+                            Me.lvListview.SelectedItems(0).Remove()
+                            Me.mObjSelected = Nothing
+                        End If
                     End If
                 Case "cmdEdit"
                     Me.mObjSelected = Me.lvListview.SelectedItems(0).Tag
@@ -222,6 +226,6 @@ Friend Class frmListview
     End Sub
 
     Private Sub txtMa_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMa.KeyPress
-        sender.text.toupper
+        e.KeyChar = Char.ToUpper(e.KeyChar)
     End Sub
 End Class
