@@ -64,7 +64,7 @@ Friend Class frmVatTu1
     ''' </summary>
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
         If Not CheckValid() Then Exit Sub
-        TakeObject()
+        If Not TakeObject() Then Exit Sub
         If mvarInputData Then
             ' The group is only overwritten when one was supplied, so an item keeps the group it
             ' already had when NhomHang is Nothing.
@@ -212,7 +212,9 @@ Friend Class frmVatTu1
             obj.FullName = txtTenDayDu.Text.Trim()
             obj.AccountCode = txtMaTK.Text.Trim
 
-            obj.NhomHangGUID = NhomHang.Guid
+            If Not NhomHang Is Nothing Then
+                obj.NhomHangGUID = NhomHang.Guid
+            End If
 
             obj = Nothing
             TakeObject = True
