@@ -373,16 +373,16 @@ Public Class BARAcountName
                 mvarARTax = IIf(myReader.IsDBNull(12), "", myReader.GetValue(12))
                 mvarIncludeBactch = IIf(myReader.IsDBNull(13), False, myReader.GetValue(13))
                 mvarPermanentAccount = IIf(myReader.IsDBNull(14), False, myReader.GetValue(14))
-                mvarLastRemiderSent = IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15))
+                mvarLastRemiderSent = IIf(myReader.IsDBNull(15), #1/1/1900#, myReader.GetValue(15))
                 mvarLastReminderText = IIf(myReader.IsDBNull(16), "", myReader.GetValue(16))
 
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(17), 0, myReader.GetValue(17))
                 mvarCapDo = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
-                mvarTGTN = IIf(myReader.IsDBNull(19), 0, myReader.GetValue(19))
+                mvarTGTN = IIf(myReader.IsDBNull(19), #1/1/1900#, myReader.GetValue(19))
                 mvarStatus = IIf(myReader.IsDBNull(20), 0, myReader.GetValue(20))
                 mvarFlagType = IIf(myReader.IsDBNull(21), 0, myReader.GetValue(21))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(22), 0, myReader.GetValue(22))
-                mvarTGTN2 = IIf(myReader.IsDBNull(23), 0, myReader.GetValue(23))
+                mvarTGTN2 = IIf(myReader.IsDBNull(23), #1/1/1900#, myReader.GetValue(23))
                 mvarCode = IIf(myReader.IsDBNull(24), "", myReader.GetValue(24))
                 mvarCode1 = IIf(myReader.IsDBNull(25), "", myReader.GetValue(25))
                 mvarStore = IIf(myReader.IsDBNull(26), 0, myReader.GetValue(26))
@@ -413,6 +413,7 @@ Public Class BARAcountName
             ' False.
             Return True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -438,16 +439,16 @@ Public Class BARAcountName
                 mvarARTax = IIf(myReader.IsDBNull(12), "", myReader.GetValue(12))
                 mvarIncludeBactch = IIf(myReader.IsDBNull(13), False, myReader.GetValue(13))
                 mvarPermanentAccount = IIf(myReader.IsDBNull(14), False, myReader.GetValue(14))
-                mvarLastRemiderSent = IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15))
+                mvarLastRemiderSent = IIf(myReader.IsDBNull(15), #1/1/1900#, myReader.GetValue(15))
                 mvarLastReminderText = IIf(myReader.IsDBNull(16), "", myReader.GetValue(16))
 
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(17), 0, myReader.GetValue(17))
                 mvarCapDo = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
-                mvarTGTN = IIf(myReader.IsDBNull(19), 0, myReader.GetValue(19))
+                mvarTGTN = IIf(myReader.IsDBNull(19), #1/1/1900#, myReader.GetValue(19))
                 mvarStatus = IIf(myReader.IsDBNull(20), 0, myReader.GetValue(20))
                 mvarFlagType = IIf(myReader.IsDBNull(21), 0, myReader.GetValue(21))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(22), 0, myReader.GetValue(22))
-                mvarTGTN2 = IIf(myReader.IsDBNull(23), 0, myReader.GetValue(23))
+                mvarTGTN2 = IIf(myReader.IsDBNull(23), #1/1/1900#, myReader.GetValue(23))
                 mvarCode = IIf(myReader.IsDBNull(24), "", myReader.GetValue(24))
                 mvarCode1 = IIf(myReader.IsDBNull(25), "", myReader.GetValue(25))
                 mvarStore = IIf(myReader.IsDBNull(26), 0, myReader.GetValue(26))
@@ -477,14 +478,15 @@ Public Class BARAcountName
             mvarNguoiDung2.Load()
             Return True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
 
     ''' <summary>
     ''' Loads the row whose key is the current ID, so set ID before calling. On error the
-    ''' function returns False after showing the message. If GetObject fails, Load still returns
-    ''' True, because GetObject reports its own error.
+    ''' function returns False after showing the message. If GetObject fails, Load also returns
+    ''' False; GetObject reports its own error.
     ''' </summary>
     Public Overrides Function Load() As Boolean
         Dim mySelectCMD As New SqlClient.SqlCommand
@@ -500,8 +502,8 @@ Public Class BARAcountName
 
             myRead = mySelectCMD.ExecuteReader
 
-            ' The return value of GetObject is ignored.
-            GetObject(myRead)
+            ' GetObject shows its own message; a failure there makes Load return False.
+            If Not GetObject(myRead) Then Return False
             myRead = Nothing
             mySelectCMD = Nothing
             Return True
@@ -527,7 +529,7 @@ Public Class BARAcountName
             Dim myRead As OleDb.OleDbDataReader
             myRead = SelectCMD.ExecuteReader
 
-            GetObject(myRead, True)
+            If Not GetObject(myRead, True) Then Return False
             myRead = Nothing
             SelectCMD = Nothing
             Return True
@@ -735,7 +737,7 @@ Public Class BARAcountName
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BARAcountName
         Try
             Copy = New BARAcountName
-            Copy = Me
+            Copy = DirectCast(Me.MemberwiseClone(), BARAcountName)
             Copy.ID = 0
             If IsSave Then
                 If Not IsAccess Then
@@ -814,7 +816,7 @@ Public Class BARAcountName
     ' Delete by Parent
     Public Function DeleteByParent() As Boolean
         Dim DeleteCMD As New SqlClient.SqlCommand
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             Return True
         End If
         DeleteCMD = New SqlClient.SqlCommand
@@ -839,7 +841,7 @@ Public Class BARAcountName
     ''' </summary>
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim DeleteCMD As New OleDb.OleDbCommand
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             Return True
         End If
         DeleteCMD = New OleDb.OleDbCommand
