@@ -67,7 +67,7 @@ Public Class BARColAccountSumary
     End Sub
     ''' <summary>
     ''' Besides the row values, this copies the collection's ACCWork, TableName, DataIOMethod and
-    ''' Title onto each item. It reads row columns 0 to 10.
+    ''' Title onto each item. It reads row columns 0 to 12.
     ''' </summary>
     Private Function GetObject(ByRef mObj As BARAccountSumary, ByRef mRow As Object, ByRef IsAccess As Boolean) As Boolean
         Try
@@ -88,8 +88,8 @@ Public Class BARColAccountSumary
             mObj.AccountNumber = IIf(Not IsDBNull(mRow(8)), mRow(8), "")
             mObj.ID = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
-            mObj.AccountType = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
-            mObj.CreditLimit = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
+            mObj.AccountType = IIf(Not IsDBNull(mRow(11)), mRow(11), 0)
+            mObj.CreditLimit = IIf(Not IsDBNull(mRow(12)), mRow(12), 0)
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -182,6 +182,7 @@ Public Class BARColAccountSumary
             End If
             Return True
         Catch ex As Exception
+            If Not mdrTmp Is Nothing Then mdrTmp.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -229,6 +230,7 @@ Public Class BARColAccountSumary
             End If
             Return True
         Catch ex As Exception
+            If Not mdrTmp Is Nothing Then mdrTmp.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -275,6 +277,7 @@ Public Class BARColAccountSumary
             End If
             Return True
         Catch ex As Exception
+            If Not mdrTmp Is Nothing Then mdrTmp.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -321,6 +324,7 @@ Public Class BARColAccountSumary
             End If
             Return True
         Catch ex As Exception
+            If Not mdrTmp Is Nothing Then mdrTmp.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -367,6 +371,7 @@ Public Class BARColAccountSumary
             End If
             Return True
         Catch ex As Exception
+            If Not mdrTmp Is Nothing Then mdrTmp.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -413,6 +418,7 @@ Public Class BARColAccountSumary
             End If
             Return True
         Catch ex As Exception
+            If Not mdrTmp Is Nothing Then mdrTmp.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -458,6 +464,7 @@ Public Class BARColAccountSumary
             End If
             Return True
         Catch ex As Exception
+            If Not mdrTmp Is Nothing Then mdrTmp.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -503,6 +510,7 @@ Public Class BARColAccountSumary
             End If
             Return True
         Catch ex As Exception
+            If Not mdrTmp Is Nothing Then mdrTmp.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
