@@ -435,7 +435,7 @@ Public Class BARDetails
                 mvarDebitor = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarDebitorOrigin = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
                 mvarGuestName = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
-                mvarNgayThang = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
+                mvarNgayThang = IIf(myReader.IsDBNull(9), #12/30/1899#, myReader.GetValue(9))
                 mvarDescription = IIf(myReader.IsDBNull(10), "", myReader.GetValue(10))
                 mvarDebit = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
                 mvarCredit = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
@@ -443,9 +443,9 @@ Public Class BARDetails
                 mvarTypeCode = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15))
                 mvarCapDo = IIf(myReader.IsDBNull(16), 0, myReader.GetValue(16))
-                mvarTGTN = IIf(myReader.IsDBNull(17), 0, myReader.GetValue(17))
+                mvarTGTN = IIf(myReader.IsDBNull(17), #12/30/1899#, myReader.GetValue(17))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
-                mvarTGTN2 = IIf(myReader.IsDBNull(19), 0, myReader.GetValue(19))
+                mvarTGTN2 = IIf(myReader.IsDBNull(19), #12/30/1899#, myReader.GetValue(19))
                 mvarGhiChu = IIf(myReader.IsDBNull(20), "", myReader.GetValue(20))
                 mvarInvoice = IIf(myReader.IsDBNull(21), "", myReader.GetValue(21))
                 mvarStatus = IIf(myReader.IsDBNull(22), 0, myReader.GetValue(22))
@@ -475,6 +475,7 @@ Public Class BARDetails
             mvarNguoiDung2.Load(True)
             Return True
         Catch ex As Exception
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -490,7 +491,7 @@ Public Class BARDetails
                 mvarDebitor = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarDebitorOrigin = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
                 mvarGuestName = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
-                mvarNgayThang = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
+                mvarNgayThang = IIf(myReader.IsDBNull(9), #12/30/1899#, myReader.GetValue(9))
                 mvarDescription = IIf(myReader.IsDBNull(10), "", myReader.GetValue(10))
                 mvarDebit = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
                 mvarCredit = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
@@ -498,9 +499,9 @@ Public Class BARDetails
                 mvarTypeCode = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15))
                 mvarCapDo = IIf(myReader.IsDBNull(16), 0, myReader.GetValue(16))
-                mvarTGTN = IIf(myReader.IsDBNull(17), 0, myReader.GetValue(17))
+                mvarTGTN = IIf(myReader.IsDBNull(17), #12/30/1899#, myReader.GetValue(17))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
-                mvarTGTN2 = IIf(myReader.IsDBNull(19), 0, myReader.GetValue(19))
+                mvarTGTN2 = IIf(myReader.IsDBNull(19), #12/30/1899#, myReader.GetValue(19))
                 mvarGhiChu = IIf(myReader.IsDBNull(20), "", myReader.GetValue(20))
                 mvarInvoice = IIf(myReader.IsDBNull(21), "", myReader.GetValue(21))
                 mvarStatus = IIf(myReader.IsDBNull(22), 0, myReader.GetValue(22))
@@ -527,6 +528,7 @@ Public Class BARDetails
             mvarNguoiDung2.Load()
             Return True
         Catch ex As Exception
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -678,7 +680,7 @@ Public Class BARDetails
             Return True
         Catch ex As Exception
             ' Undoes the insert or update if ExecuteNonQuery or Commit fails.
-            myTransaction.Rollback()
+            If myTransaction IsNot Nothing AndAlso myTransaction.Connection IsNot Nothing Then myTransaction.Rollback()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
@@ -932,7 +934,7 @@ Public Class BARDetails
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BARDetails
         Try
             Copy = New BARDetails
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BARDetails)
             Copy.ID = 0
             If IsSave Then If Not IsAccess Then Copy.Save() Else Copy.Save(True)
         Catch ex As Exception
