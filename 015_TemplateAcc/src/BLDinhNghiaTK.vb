@@ -144,7 +144,7 @@ Public Class BLDinhNghiaTK
             myCommand.Parameters.AddWithValue("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -325,7 +325,7 @@ Public Class BLDinhNghiaTK
             End If
             Return True
         Catch ex As Exception
-            myTrans.Rollback()
+            If myTrans IsNot Nothing AndAlso myTrans.Connection IsNot Nothing Then myTrans.Rollback()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
@@ -393,7 +393,8 @@ Public Class BLDinhNghiaTK
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BLDinhNghiaTK
         Try
             Copy = New BLDinhNghiaTK
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BLDinhNghiaTK)
+            Copy.mvarCountMe = mvarCount
             Copy.ID = 0
             ' With IsSave the result is stored at once, through Access or SQL Server according to
             ' IsAccess; otherwise nothing is written.
@@ -459,7 +460,7 @@ Public Class BLDinhNghiaTK
     ''' </remarks>
     Function DeleteByParent() As Boolean
         Dim myCommand As New Data.SqlClient.SqlCommand
-        If mvarID = 0 Then Return True
+        If mvarID = 0 AndAlso mvarParent = 0 Then Return True
 
         myCommand = New SqlCommand
         myCommand.CommandText = TableName & "_Delete_ByParent"
@@ -476,12 +477,12 @@ Public Class BLDinhNghiaTK
     End Function
 
     ''' <summary>
-    ''' Access version of DeleteByParent; it has the same ID 0 shortcut and the same Parent-wide
-    ''' scope.
+    ''' Access version of DeleteByParent; it has the same ID 0 and Parent 0 shortcut and the same
+    ''' Parent-wide scope.
     ''' </summary>
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim myCommand As New OleDbCommand
-        If mvarID = 0 Then Return True
+        If mvarID = 0 AndAlso mvarParent = 0 Then Return True
 
         myCommand = New OleDbCommand
         myCommand.CommandText = TableName & "_Delete_ByParent"
