@@ -152,8 +152,7 @@ Public Class BLThongTinGiayTo
                 .ShowDialog()
                 ' On Cancel the fields keep their values from before the dialog.
                 If .DialogResult = DialogResult.OK Then
-                    TakeObject()
-                    Show = True
+                    Show = TakeObject()
                 Else
                     Show = False
                 End If
@@ -250,11 +249,10 @@ Public Class BLThongTinGiayTo
     ''' </summary>
     Friend Function TakeObject() As Boolean
         Try
-            mvarSo = txtSo.Text.Trim
             ' CDate parses the text with the current culture. A blank or unreadable date
-            ' throws, the message is shown and False is returned. By then mvarSo is already
-            ' changed, and NoiCap, GhiChu and Ten keep their old values.
+            ' throws, the message is shown and False is returned. No field is changed then.
             mvarNgayThang = CDate(txtNgayThang.Text.Trim)
+            mvarSo = txtSo.Text.Trim
             mvarNoiCap = txtNoiCap.Text.Trim
             mvarGhiChu = txtGhiChu.Text.Trim
             mvarTen = txtTen.Text.Trim
@@ -692,7 +690,7 @@ Public Class BLThongTinGiayTo
         Try
             Copy = New BLThongTinGiayTo
 
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BLThongTinGiayTo)
             Copy.ID = 0                   ' 05/08/2005
 
             ' Save copied object to DB
