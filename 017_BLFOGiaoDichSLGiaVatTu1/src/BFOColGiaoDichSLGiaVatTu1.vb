@@ -28,10 +28,13 @@ Public Class BFOColGiaoDichSLGiaVatTu1
     Public Sub Add(ByRef mObj As BFOGiaoDichSLGiaVatTu1)
         'Add a Object variable to collection
         Try
-            ' The key is the current count, so items added this way get 0, 1, 2... in
-            ' insertion order. If that key is already present, the exception is shown in a
-            ' message box and the item is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' The key starts at the current count, so items added this way get 0, 1, 2... in
+            ' insertion order. If that key is already present, the next free one is used.
+            Dim nKey As Integer = mCol.Count
+            Do While mCol.ContainsKey(nKey)
+                nKey += 1
+            Loop
+            mCol.Add(nKey, mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
