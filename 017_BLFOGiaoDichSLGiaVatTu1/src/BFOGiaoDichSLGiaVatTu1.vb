@@ -181,8 +181,7 @@ Public Class BFOGiaoDichSLGiaVatTu1
                 .ShowDialog()
                 ' Object fields change only on OK; on Cancel they keep their old values.
                 If .DialogResult = DialogResult.OK Then
-                    TakeObject()
-                    Show = True
+                    Show = TakeObject()
                 Else
                     Show = False
                 End If
@@ -256,15 +255,14 @@ Public Class BFOGiaoDichSLGiaVatTu1
                 ' combo with no selection. The list must be filled before this runs.
                 cboHangHoa.SelectedIndex = cboHangHoa.FindStringExact(Me.mvarHangHoa.Ten)
                 txtSoLuong.Text = Me.mvarSoLuong
-                ' The format has only digit placeholders, so the value is rounded to a whole
-                ' number with no grouping (12500.6 shows as "12501"). Zero would format as an
-                ' empty string, which is why zero is written as "0" instead. TakeObject reads the
-                ' number back from this text, so the rounded value is what OK stores.
-                txtDonGia.Text = IIf(Me.mvarDonGia <> 0, Me.mvarDonGia.ToString("############"), 0)
-                txtThanhTien.Text = IIf(Me.mvarThanhTien <> 0, Me.mvarThanhTien.ToString("############"), 0)
-                txtTyLeGiamTru.Text = IIf(Me.mvarTyLeGiamTru <> 0, Me.mvarTyLeGiamTru.ToString("############"), 0)
-                txtSoTienGiamTru.Text = IIf(Me.mvarSoTienGiamTru <> 0, Me.mvarSoTienGiamTru.ToString("############"), 0)
-                txtTongSoTien.Text = IIf(Me.mvarTongSoTien <> 0, Me.mvarTongSoTien.ToString("############"), 0)
+                ' The value is shown in full with no grouping (12500.6 shows as "12500.6"), and
+                ' zero is written as "0". TakeObject reads the number back from this text, so the
+                ' value shown is what OK stores.
+                txtDonGia.Text = IIf(Me.mvarDonGia <> 0, Me.mvarDonGia.ToString(), 0)
+                txtThanhTien.Text = IIf(Me.mvarThanhTien <> 0, Me.mvarThanhTien.ToString(), 0)
+                txtTyLeGiamTru.Text = IIf(Me.mvarTyLeGiamTru <> 0, Me.mvarTyLeGiamTru.ToString(), 0)
+                txtSoTienGiamTru.Text = IIf(Me.mvarSoTienGiamTru <> 0, Me.mvarSoTienGiamTru.ToString(), 0)
+                txtTongSoTien.Text = IIf(Me.mvarTongSoTien <> 0, Me.mvarTongSoTien.ToString(), 0)
                 txtGhiChu.Text = Me.mvarGhiChu
                 ' A line not yet saved (ID 0) cannot be printed, and nothing here enables the
                 ' button again.
@@ -280,16 +278,16 @@ Public Class BFOGiaoDichSLGiaVatTu1
     ' Move datas from form to object
     Friend Function TakeObject() As Boolean
         Try
-            ' CDate and CDbl parse with the current culture. Fields are assigned in order, so a
+            ' CDate and the number conversions parse with the current culture. Fields are assigned in order, so a
             ' parse failure leaves earlier fields updated and later ones unchanged.
             mvarNgayThang = CDate(Me.txtNgayThang.Text.Trim)
             mvarSoLuong = Me.txtSoLuong.Text.Trim
 
-            mvarDonGia = IIf(Me.txtDonGia.Text.Trim <> "", CDbl(Me.txtDonGia.Text.Trim), 0)
-            mvarThanhTien = IIf(Me.txtThanhTien.Text.Trim <> "", CDbl(Me.txtThanhTien.Text.Trim), 0)
-            mvarTyLeGiamTru = IIf(Me.txtTyLeGiamTru.Text.Trim <> "", CDbl(Me.txtTyLeGiamTru.Text.Trim), 0)
-            mvarSoTienGiamTru = IIf(Me.txtSoTienGiamTru.Text.Trim <> "", CDbl(Me.txtSoTienGiamTru.Text.Trim), 0)
-            mvarTongSoTien = IIf(Me.txtTongSoTien.Text.Trim <> "", CDbl(Me.txtTongSoTien.Text.Trim), 0)
+            mvarDonGia = IIf(Me.txtDonGia.Text.Trim <> "", Me.txtDonGia.Text.Trim, 0)
+            mvarThanhTien = IIf(Me.txtThanhTien.Text.Trim <> "", Me.txtThanhTien.Text.Trim, 0)
+            mvarTyLeGiamTru = IIf(Me.txtTyLeGiamTru.Text.Trim <> "", Me.txtTyLeGiamTru.Text.Trim, 0)
+            mvarSoTienGiamTru = IIf(Me.txtSoTienGiamTru.Text.Trim <> "", Me.txtSoTienGiamTru.Text.Trim, 0)
+            mvarTongSoTien = IIf(Me.txtTongSoTien.Text.Trim <> "", Me.txtTongSoTien.Text.Trim, 0)
             mvarGhiChu = Me.txtGhiChu.Text.Trim
             Return True
         Catch ex As Exception
@@ -482,8 +480,8 @@ Public Class BFOGiaoDichSLGiaVatTu1
     ' Load Object where ID = mvarID
     Public Overrides Function Load() As Boolean
         Dim cmd As New SqlCommand
+        Dim dr As SqlDataReader = Nothing
         Try
-            Dim dr As SqlDataReader
             Dim strSPName As String = TableName & "_Load"
             cmd.CommandText = strSPName
             cmd.Connection = DBWork
@@ -496,7 +494,7 @@ Public Class BFOGiaoDichSLGiaVatTu1
                 ' sum, total and note in that order.
                 mvarID = IIf(dr.IsDBNull(0), 0, dr.GetValue(0))
                 mvarParent = IIf(dr.IsDBNull(1), 0, dr.GetValue(1))
-                mvarNgayThang = IIf(dr.IsDBNull(2), 0, dr.GetValue(2))
+                mvarNgayThang = IIf(dr.IsDBNull(2), Nothing, dr.GetValue(2))
                 mvarHangHoa.ID = IIf(dr.IsDBNull(3), 0, dr.GetValue(3))
                 mvarSoLuong = IIf(dr.IsDBNull(4), "", dr.GetValue(4))
                 mvarDonGia = IIf(dr.IsDBNull(5), 0, dr.GetValue(5))
@@ -516,6 +514,7 @@ Public Class BFOGiaoDichSLGiaVatTu1
             Return True
         Catch ex As Exception
             Load = False
+            If Not dr Is Nothing AndAlso Not dr.IsClosed Then dr.Close()
             MessageBox.Show(ex.Message.ToString, Title, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Function
@@ -525,7 +524,7 @@ Public Class BFOGiaoDichSLGiaVatTu1
         ' Only the overload matters; the value of IsAccess is never read. The same holds for the
         ' Access overloads of Save, Delete and DeleteByParent.
         Dim cmd As New OleDbCommand
-        Dim dr As OleDbDataReader
+        Dim dr As OleDbDataReader = Nothing
         Dim strSPName As String
         Try
             strSPName = TableName & "_Load"
@@ -539,7 +538,7 @@ Public Class BFOGiaoDichSLGiaVatTu1
             If dr.Read() Then
                 mvarID = IIf(dr.IsDBNull(0), 0, dr.GetValue(0))
                 mvarParent = IIf(dr.IsDBNull(1), 0, dr.GetValue(1))
-                mvarNgayThang = IIf(dr.IsDBNull(2), 0, dr.GetValue(2))
+                mvarNgayThang = IIf(dr.IsDBNull(2), Nothing, dr.GetValue(2))
                 mvarHangHoa.ID = IIf(dr.IsDBNull(3), 0, dr.GetValue(3))
                 mvarSoLuong = IIf(dr.IsDBNull(4), "", dr.GetValue(4))
                 mvarDonGia = IIf(dr.IsDBNull(5), 0, dr.GetValue(5))
@@ -558,6 +557,7 @@ Public Class BFOGiaoDichSLGiaVatTu1
             Return True
         Catch ex As Exception
             Load = False
+            If Not dr Is Nothing AndAlso Not dr.IsClosed Then dr.Close()
             MessageBox.Show(ex.Message.ToString, Title, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Function
