@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 Module mLib
 	
 	Public Const ADD_NEW_ITEM As String = "BNH_ADDNEW"
-	Public Const FORMAT_DATE As String = "dd/mm/yyyy"
+	Public Const FORMAT_DATE As String = "dd/MM/yyyy"
 	Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
 	Public Const FORMAT_NUMBER As String = "############"
 	Public Const FORMAT_CURRENTCY As String = "### ###.00"
@@ -28,8 +28,14 @@ Module mLib
 		For i = 0 To schemaTable.Rows.Count - 1
 			Dim row As DataRow = schemaTable.Rows(i)
 			Dim colName As String = CStr(row.Item("ColumnName"))
-            ' Columns keep reader order so rows can fill by index. A repeated column name makes
-            ' Add throw.
+            ' Columns keep reader order so rows can fill by index. A repeated column name gets
+            ' a numeric suffix.
+            Dim baseName As String = colName
+            Dim n As Integer = 1
+            While dt.Columns.Contains(colName)
+                colName = baseName & n
+                n = n + 1
+            End While
             Dim col As DataColumn = New DataColumn(colName, row.Item("DataType"))
 			dt.Columns.Add(col)
 		Next
