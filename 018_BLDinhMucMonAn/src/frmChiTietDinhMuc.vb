@@ -294,6 +294,7 @@ InvalidInput:
             If Me.txtTen.Text.Trim = "" Then Exit Sub
             Me.lvChiTiet.Items.Clear()
             mNhomHang = 0
+            If Me.lvNhom.SelectedItems.Count > 0 AndAlso Not IsNothing(Me.lvNhom.SelectedItems(0).Tag) Then mNhomHang = Me.lvNhom.SelectedItems(0).Tag.ID
             For Each mObject In mvarColHangHoa
                 ' Checked means the name only has to contain the text; unchecked means it must
                 ' start with it.
