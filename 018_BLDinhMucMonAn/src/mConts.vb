@@ -61,7 +61,7 @@ Module mConts
     Public Const ZENLETEC_ROOT_TREEVIEW As String = "BNHROOTTREE"
     Public Const ADD_NEW_ITEM As String = "ZENLETEC_ADDNEW"
 
-    Public Const FORMAT_DATE As String = "mm/dd/yyyy"
+    Public Const FORMAT_DATE As String = "MM/dd/yyyy"
     ''' <summary>
     ''' Here hh is the 12-hour clock hour, and MMM takes its month abbreviation from the current
     ''' culture.
