@@ -9,11 +9,11 @@ Public Class BLColHeThongTaiKhoan
     Private mCol As SortedList
     Public Sub Add(ByRef mObj As BLHeThongTaiKhoan)
         Try
-            ' The key is the current count, so keys run 0, 1, 2… in load order. After a Remove the
-            ' count drops and can match a key still in use. For example, with keys 0, 1, 2,
-            ' removing 1 makes the next key 2 again; SortedList then throws on the duplicate and
-            ' the item is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' The key is one more than the largest key in use, so keys run 0, 1, 2… in load order
+            ' and a Remove never makes the next key collide with one still in use.
+            Dim nNextKey As Integer = 0
+            If mCol.Count > 0 Then nNextKey = CInt(mCol.GetKey(mCol.Count - 1)) + 1
+            mCol.Add(nNextKey, mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -314,7 +314,8 @@ Public Class BLColHeThongTaiKhoan
     End Function
     Public Sub Remove(ByRef mObj As BLHeThongTaiKhoan)
         Try
-            mCol.Remove(mObj)
+            Dim nIndex As Integer = mCol.IndexOfValue(mObj)
+            If nIndex >= 0 Then mCol.RemoveAt(nIndex)
         Catch ex As Exception
             MessageBox.Show(ex.ToString(), Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -376,11 +377,13 @@ Public Class BLColHeThongTaiKhoan
             frmList.TypeShow = frmListview.TypeClassShowInForm.ClassNhomHang
             Me.ShowToListView(frmList.lvList)
             frmList.ShowDialog()
-            If frmList.DialogResult.OK Then
+            If frmList.DialogResult = DialogResult.OK Then
                 Return CType(frmList.mObjSelected, BLHeThongTaiKhoan)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            frmList.Dispose()
         End Try
     End Function
     ''' <summary>
