@@ -22,10 +22,14 @@ Public Class BLColKhachHang
 
     Public Sub Add(ByRef mObj As BLKhachHang)
         Try
-            ' The key is the current count, so three adds give keys 0, 1 and 2 and enumeration
+            ' The key starts at the current count, so three adds give keys 0, 1 and 2 and enumeration
             ' follows insertion order. If an entry was removed, the count can equal a key in use;
-            ' SortedList then throws on the duplicate and the item is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' the key is then moved past the keys already taken.
+            Dim nKey As Integer = mCol.Count
+            While mCol.ContainsKey(nKey)
+                nKey += 1
+            End While
+            mCol.Add(nKey, mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -374,9 +378,14 @@ Public Class BLColKhachHang
     End Function
 
     Public Sub Remove(ByRef mObj As BLKhachHang)
-        ' Removes by ID. Entries added through Add(mObj) are keyed by position, so they match only
-        ' when ID equals that position. A key that is not present is ignored.
-        mCol.Remove(mObj.ID)
+        ' Removes the entry holding this object, whatever its key. If the object itself is not
+        ' stored, it removes by ID. A key that is not present is ignored.
+        Dim nIndex As Integer = mCol.IndexOfValue(mObj)
+        If nIndex >= 0 Then
+            mCol.RemoveAt(nIndex)
+        Else
+            mCol.Remove(mObj.ID)
+        End If
     End Sub
 
     ''' <summary>
@@ -447,12 +456,14 @@ Public Class BLColKhachHang
             f.TypeShow = LorreVia.frmListview.TypeClassShowInForm.ClassCoQuan
             ShowToListView(f.lvList, False)
             f.ShowDialog()
-            If f.DialogResult.OK Then
+            If f.DialogResult = System.Windows.Forms.DialogResult.OK Then
                 ChoiseItemInListview = f.mObjSelected
                 Exit Function
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            f.Dispose()
         End Try
     End Function
     ''' <summary>
@@ -466,12 +477,14 @@ Public Class BLColKhachHang
             f.TypeShow = LorreVia.frmListview.TypeClassShowInForm.ClassCoQuan
             ShowToListView(f.lvList, True)
             f.ShowDialog()
-            If f.DialogResult.OK Then
+            If f.DialogResult = System.Windows.Forms.DialogResult.OK Then
                 ChoiseItemInListview = f.mObjSelected
                 Exit Function
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            f.Dispose()
         End Try
     End Function
 
