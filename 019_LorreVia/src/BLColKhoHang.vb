@@ -22,10 +22,13 @@ Public Class BLColKhoHang
     End Property
     Public Sub Add(ByRef mObj As BLKhoHang)
         Try
-            ' Key is the current Count, so plain adds get 0, 1, 2… and enumerate in load order. If
-            ' an item already uses that key, SortedList throws, the message is shown, and the item
-            ' is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' Key starts at the current Count and moves past any key already in use, so plain adds
+            ' get 0, 1, 2… and enumerate in load order.
+            Dim nKey As Integer = mCol.Count
+            While mCol.ContainsKey(nKey)
+                nKey += 1
+            End While
+            mCol.Add(nKey, mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -384,7 +387,8 @@ Public Class BLColKhoHang
         Return mCol.Values.GetEnumerator
     End Function
     Public Sub Remove(ByRef mObj As BLKhoHang)
-        mCol.Remove(mObj.ID)
+        Dim nIndex As Integer = mCol.IndexOfValue(mObj)
+        If nIndex >= 0 Then mCol.RemoveAt(nIndex)
     End Sub
 #End Region
 
@@ -457,12 +461,14 @@ Public Class BLColKhoHang
             Frm.TypeShow = frmListview.TypeClassShowInForm.ClassCoQuan
             ShowToListView(Frm.lvList)
             Frm.ShowDialog()
-            If DialogResult.OK Then
+            If Frm.DialogResult = DialogResult.OK Then
                 ChoiseItemInListview = Frm.mObjSelected
                 Exit Function
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Frm.Dispose()
         End Try
     End Function
     Public Overridable Function ChoiseItemInListview(ByRef AddNew As Boolean, Optional ByVal frmCaption As String = "") As BLKhoHang
@@ -472,12 +478,14 @@ Public Class BLColKhoHang
             Frm.TypeShow = frmListview.TypeClassShowInForm.ClassCoQuan
             ShowToListView(Frm.lvList, True)
             Frm.ShowDialog()
-            If DialogResult.OK Then
+            If Frm.DialogResult = DialogResult.OK Then
                 ChoiseItemInListview = Frm.mObjSelected
                 Exit Function
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Frm.Dispose()
         End Try
     End Function
 
