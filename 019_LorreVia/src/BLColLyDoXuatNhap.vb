@@ -19,9 +19,13 @@ Public Class BLColLyDoXuatNhap
     ' Giao thanh phần thêm phần tử
     Public Sub Add(ByRef mObj As BLLyDoXuatNhap)
         Try
-            ' The key is the current count, which can equal a key still in use after a Remove;
-            ' SortedList then throws and the entry is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' The key starts at the current count and moves past any key still in use after a
+            ' Remove.
+            Dim nKey As Integer = mCol.Count
+            While mCol.ContainsKey(nKey)
+                nKey += 1
+            End While
+            mCol.Add(nKey, mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -59,6 +63,7 @@ Public Class BLColLyDoXuatNhap
             mCommand.Connection = DBWork
             mCommand.CommandType = CommandType.StoredProcedure
             mReader = mCommand.ExecuteReader()
+            Try
             While mReader.Read
                 mObj = New BLLyDoXuatNhap
                 ' Column 0 is the ID and column 1 the name; a null name leaves Ten unset.
@@ -72,7 +77,9 @@ Public Class BLColLyDoXuatNhap
             End While
             ' Reached only when every row was read; on an exception the result stays False.
             LoadAll = True
-            mReader.Close()
+            Finally
+                mReader.Close()
+            End Try
             mCommand = Nothing
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -92,6 +99,7 @@ Public Class BLColLyDoXuatNhap
             mCommand.Connection = ACCWork
             mCommand.CommandType = CommandType.StoredProcedure
             mReader = mCommand.ExecuteReader()
+            Try
             While mReader.Read
                 mObj = New BLLyDoXuatNhap
                 mObj.ID = CInt(mReader.GetValue(0))
@@ -104,7 +112,9 @@ Public Class BLColLyDoXuatNhap
                 mObj = Nothing
             End While
             LoadAll = True
-            mReader.Close()
+            Finally
+                mReader.Close()
+            End Try
             mCommand = Nothing
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -135,8 +145,14 @@ Public Class BLColLyDoXuatNhap
 
 
     Public Sub Remove(ByRef mObj As BLLyDoXuatNhap)
-        ' Finds only entries whose key equals their ID, as set by the KeyID overload.
-        mCol.Remove(mObj.ID)
+        ' Finds the entry with this ID, whichever way it was keyed.
+        Dim i As Integer
+        For i = 0 To mCol.Count - 1
+            If CType(mCol.GetByIndex(i), BLLyDoXuatNhap).ID = mObj.ID Then
+                mCol.RemoveAt(i)
+                Exit Sub
+            End If
+        Next
     End Sub
 
 
@@ -189,6 +205,8 @@ Public Class BLColLyDoXuatNhap
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            frm.Dispose()
         End Try
     End Function
     Public Sub RemoveAll()
