@@ -450,6 +450,8 @@ Public Class BLColNhomHang
             Return frm.mObjSelected
         Catch objExp As Exception
             MessageBox.Show(objExp.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            frm.Dispose()
         End Try
     End Function
     Public Overridable Function ShowToComboBox(ByRef cbShow As ComboBox) As Boolean
