@@ -6,20 +6,22 @@ Public Class BLColPhanLoaiSanPham
     Implements Collections.IEnumerable
 
     ''' <summary>
-    ''' Keys come from whichever Add overload was used: the running count, the object's ID, or a key
+    ''' Keys come from whichever Add overload was used: a running number, the object's ID, or a key
     ''' chosen by the caller. Enumeration follows key order, so insertion order only holds when
-    ''' every entry uses the count key.
+    ''' every entry uses the running key.
     ''' </summary>
     Dim mCol As Collections.SortedList
 
 #Region " Add method "
     Public Sub Add(ByRef mObj As BLPhanLoaiSanPham)
         Try
-            ' The key is the count before adding, so the first object gets 0 and the third gets 2.
-            ' After a Remove the count drops, and the next key can equal one still in use.
-            ' SortedList then throws on the duplicate, the message is shown, and the object is not
-            ' added.
-            mCol.Add(mCol.Count, mObj)
+            ' The key is one more than the largest key held, so the first object gets 0 and the
+            ' third gets 2. After a Remove the next key stays above every key still in use.
+            If mCol.Count = 0 Then
+                mCol.Add(0, mObj)
+            Else
+                mCol.Add(CInt(mCol.GetKey(mCol.Count - 1)) + 1, mObj)
+            End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -96,7 +98,7 @@ Public Class BLColPhanLoaiSanPham
                 mObj.Ma = ObjRes(2)
                 mObj.Ten = ObjRes(3)
                 mObj.GhiChu = ObjRes(4)
-                ' Keys are taken from the count, so objects follow reader order rather than ID.
+                ' Keys rise in the order objects are added, so objects follow reader order rather than ID.
                 ' Item(0) is the first row only when the collection was empty before loading.
                 Add(mObj)
                 mObj = Nothing
@@ -379,11 +381,15 @@ Public Class BLColPhanLoaiSanPham
         GetEnumerator = mCol.Values.GetEnumerator
     End Function
     ''' <summary>
-    ''' Removes the entry whose key equals mObj.ID. That entry is mObj itself only when it was added
-    ''' keyed by ID; with count keys it can be a different object, or none.
+    ''' Removes mObj itself when it is held. Otherwise removes the entry whose key equals mObj.ID,
+    ''' which can be a different object, or none.
     ''' </summary>
     Public Sub Remove(ByRef mObj As BLPhanLoaiSanPham)
-        mCol.Remove(mObj.ID)
+        If mCol.IndexOfValue(mObj) >= 0 Then
+            mCol.RemoveAt(mCol.IndexOfValue(mObj))
+        Else
+            mCol.Remove(mObj.ID)
+        End If
     End Sub
     Public Sub New()
         mCol = New Collections.SortedList
@@ -418,6 +424,7 @@ Public Class BLColPhanLoaiSanPham
             obj.ShowToListView(LV)
             obj = Nothing
         Next
+        ShowToListView = True
     End Function
     Public Overloads Function ChoiseItemInListview(Optional ByVal frmCaption As String = "") As BLPhanLoaiSanPham
         Dim frm As New frmListview
@@ -428,11 +435,13 @@ Public Class BLColPhanLoaiSanPham
             Me.ShowToListView(frm.lvList)
 
             frm.ShowDialog()
-            If DialogResult.OK Then
+            If frm.DialogResult = DialogResult.OK Then
                 Return CType(frm.mObjSelected, BLPhanLoaiSanPham)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            frm.Dispose()
         End Try
     End Function
 
@@ -528,7 +537,9 @@ Public Class BLColPhanLoaiSanPham
             ColTemp = New BLColPhanLoaiSanPham
             For Each mObj In mColFind
                 If mObj.Parent = mObjFind.ID Then
-                    FindAllChildOfObject(mObj, mColFind)
+                    For Each mChild As BLPhanLoaiSanPham In FindAllChildOfObject(mObj, mColFind)
+                        ColTemp.Add(mChild)
+                    Next
                     ColTemp.Add(mObj)
                 End If
             Next
