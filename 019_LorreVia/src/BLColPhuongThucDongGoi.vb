@@ -19,10 +19,12 @@ Public Class BLColPhuongThucDongGoi
     ' Giao thanh phần thêm phần tử
     Public Sub Add(ByRef mObj As BLPhuongThucDongGoi)
         Try
-            ' The key is the current count. After a removal it can repeat a key still in use (keys
-            ' 0,1,2, remove 1, count is 2, key 2 exists), and the Add is then refused with a
-            ' message.
-            mCol.Add(mCol.Count, mObj)
+            ' The key is the current count, moved on past any key still in use after a removal.
+            Dim nKey As Integer = mCol.Count
+            While mCol.ContainsKey(nKey)
+                nKey += 1
+            End While
+            mCol.Add(nKey, mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -51,12 +53,12 @@ Public Class BLColPhuongThucDongGoi
 
 #Region " Collection Load "
     Public Overridable Function LoadAll() As Boolean
+        Dim mReader As SqlDataReader = Nothing
         Try
             Dim mObj As BLPhuongThucDongGoi
             ' For this list the procedure called is "DMUC_CHPhuongThucDongGoi_Load_All".
             Dim sSQL As String = Me.TableName & "_Load_All"
             Dim mCommand As SqlCommand
-            Dim mReader As SqlDataReader
             mCommand = New SqlCommand
             mCommand.CommandText = sSQL
             mCommand.Connection = DBWork
@@ -70,8 +72,7 @@ Public Class BLColPhuongThucDongGoi
                 mObj.DBWork = Me.DBWork
                 mObj.TableName = Me.TableName
                 mObj.DataIOMethod = Me.DataIOMethod
-                ' Loaded entries are keyed by count, so Remove by ID only finds them where the ID
-                ' equals that count.
+                ' Loaded entries are keyed by count; Remove finds them by the entry itself.
                 Me.Add(mObj)
                 mObj = Nothing
             End While
@@ -81,17 +82,19 @@ Public Class BLColPhuongThucDongGoi
             mCommand = Nothing
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If mReader IsNot Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
         End Try
     End Function
     ''' <summary>
     ''' IsAccess only selects this OleDb path over ACCWork; its value is never read.
     ''' </summary>
     Public Function LoadAll(ByVal IsAccess As Boolean) As Boolean
+        Dim mReader As OleDbDataReader = Nothing
         Try
             Dim mObj As BLPhuongThucDongGoi
             Dim sSQL As String = Me.TableName & "_Load_All"
             Dim mCommand As OleDbCommand
-            Dim mReader As OleDbDataReader
             mCommand = New OleDbCommand
             mCommand.CommandText = sSQL
             mCommand.Connection = ACCWork
@@ -113,6 +116,8 @@ Public Class BLColPhuongThucDongGoi
             mCommand = Nothing
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If mReader IsNot Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
         End Try
     End Function
 #End Region
@@ -141,8 +146,13 @@ Public Class BLColPhuongThucDongGoi
 
 
     Public Sub Remove(ByRef mObj As BLPhuongThucDongGoi)
-        ' Looks up by ID, so it removes only entries whose key equals their ID.
-        mCol.Remove(mObj.ID)
+        ' Looks up the entry itself first, and by ID only when it is not held here.
+        Dim nIndex As Integer = mCol.IndexOfValue(mObj)
+        If nIndex >= 0 Then
+            mCol.RemoveAt(nIndex)
+        Else
+            mCol.Remove(mObj.ID)
+        End If
     End Sub
 
 
@@ -195,6 +205,8 @@ Public Class BLColPhuongThucDongGoi
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            frm.Dispose()
         End Try
     End Function
     Public Sub RemoveAll()
