@@ -14,13 +14,17 @@ Public Class BLColPhuongThucThanhToan
 
 
     ''' <summary>
-    ''' The key is the current count, so the first three entries get keys 0, 1 and 2. A duplicate
-    ''' key raises an error, which is shown in a message box, and the entry is not added.
+    ''' The key is the current count, or the next free number above it if that is taken, so the first
+    ''' three entries get keys 0, 1 and 2. An error is shown in a message box, and the entry is not added.
     ''' </summary>
     Public Overloads Sub Add(ByRef mObj As BLPhuongThucThanhToan)
 
         Try
-            mCol.Add(mCol.Count, mObj)
+            Dim nKey As Integer = mCol.Count
+            Do While mCol.ContainsKey(nKey)
+                nKey += 1
+            Loop
+            mCol.Add(nKey, mObj)
 
         Catch ex As Exception
 
@@ -68,6 +72,7 @@ Public Class BLColPhuongThucThanhToan
     ''' </summary>
     Public Overridable Overloads Function LoadAll() As Boolean
 
+        Dim myLoad As SqlClient.SqlDataReader = Nothing
         Try
 
             ' With the default table name this runs DMUC_CHPhuongThucThanhToan_Load_All.
@@ -77,7 +82,7 @@ Public Class BLColPhuongThucThanhToan
             mSqlCmd.Connection = DBWork
             mSqlCmd.CommandType = CommandType.StoredProcedure
 
-            Dim myLoad As SqlClient.SqlDataReader = mSqlCmd.ExecuteReader
+            myLoad = mSqlCmd.ExecuteReader
             Dim mObj As BLPhuongThucThanhToan
             While myLoad.Read
                 mObj = New BLPhuongThucThanhToan
@@ -101,6 +106,8 @@ Public Class BLColPhuongThucThanhToan
 
             MessageBox.Show(ex.Message)
 
+        Finally
+            If Not myLoad Is Nothing Then myLoad.Close()
         End Try
 
     End Function
@@ -111,6 +118,7 @@ Public Class BLColPhuongThucThanhToan
     ''' </summary>
     Public Overloads Function LoadAll(ByVal IsAccess As Boolean) As Boolean
 
+        Dim myLoad As OleDb.OleDbDataReader = Nothing
         Try
 
             Dim mStoreName As String = Me.TableName & "_Load_All"
@@ -119,7 +127,7 @@ Public Class BLColPhuongThucThanhToan
             mSqlCmd.Connection = ACCWork
             mSqlCmd.CommandType = CommandType.StoredProcedure
 
-            Dim myLoad As OleDb.OleDbDataReader = mSqlCmd.ExecuteReader
+            myLoad = mSqlCmd.ExecuteReader
             Dim mObj As BLPhuongThucThanhToan
             While myLoad.Read
                 mObj = New BLPhuongThucThanhToan
@@ -141,6 +149,8 @@ Public Class BLColPhuongThucThanhToan
 
             MessageBox.Show(ex.Message)
 
+        Finally
+            If Not myLoad Is Nothing Then myLoad.Close()
         End Try
 
     End Function
@@ -180,7 +190,8 @@ Public Class BLColPhuongThucThanhToan
 
     Public Sub Remove(ByRef mObj As BLPhuongThucThanhToan)
         'used when removing an element from the collection
-        mCol.Remove(mObj.ID)
+        Dim nIndex As Integer = mCol.IndexOfValue(mObj)
+        If nIndex >= 0 Then mCol.RemoveAt(nIndex)
 
     End Sub
 
@@ -241,6 +252,8 @@ Public Class BLColPhuongThucThanhToan
         Catch ex As Exception
 
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            zfrm.Dispose()
         End Try
     End Function
 
