@@ -13,13 +13,17 @@ Public Class BLColPhuongThucVanChuyen
 
 
     ''' <summary>
-    ''' The key is the current count, so the first three entries get keys 0, 1 and 2. A duplicate
-    ''' key raises an error, which is shown in a message box, and the entry is not added.
+    ''' The key is the current count, or the next free number above it if that is taken, so the first
+    ''' three entries get keys 0, 1 and 2. An error is shown in a message box, and the entry is not added.
     ''' </summary>
     Public Overloads Sub Add(ByRef mObj As BLPhuongThucVanChuyen)
 
         Try
-            mCol.Add(mCol.Count, mObj)
+            Dim nKey As Integer = mCol.Count
+            Do While mCol.ContainsKey(nKey)
+                nKey += 1
+            Loop
+            mCol.Add(nKey, mObj)
 
         Catch ex As Exception
 
@@ -66,6 +70,7 @@ Public Class BLColPhuongThucVanChuyen
     ''' </summary>
     Public Overridable Overloads Function LoadAll() As Boolean
 
+        Dim myLoad As SqlClient.SqlDataReader = Nothing
         Try
 
             ' With the default table name this runs DMUC_CHPhuongThucVanChuyen_Load_All.
@@ -75,7 +80,7 @@ Public Class BLColPhuongThucVanChuyen
             mSqlCmd.Connection = DBWork
             mSqlCmd.CommandType = CommandType.StoredProcedure
 
-            Dim myLoad As SqlClient.SqlDataReader = mSqlCmd.ExecuteReader
+            myLoad = mSqlCmd.ExecuteReader
             Dim mObj As BLPhuongThucVanChuyen
             While myLoad.Read
                 mObj = New BLPhuongThucVanChuyen
@@ -99,6 +104,8 @@ Public Class BLColPhuongThucVanChuyen
 
             MessageBox.Show(ex.Message)
 
+        Finally
+            If myLoad IsNot Nothing Then myLoad.Close()
         End Try
 
     End Function
@@ -109,6 +116,7 @@ Public Class BLColPhuongThucVanChuyen
     ''' </summary>
     Public Overloads Function LoadAll(ByVal IsAccess As Boolean) As Boolean
 
+        Dim myLoad As OleDb.OleDbDataReader = Nothing
         Try
 
             Dim mStoreName As String = Me.TableName & "_Load_All"
@@ -117,7 +125,7 @@ Public Class BLColPhuongThucVanChuyen
             mSqlCmd.Connection = ACCWork
             mSqlCmd.CommandType = CommandType.StoredProcedure
 
-            Dim myLoad As OleDb.OleDbDataReader = mSqlCmd.ExecuteReader
+            myLoad = mSqlCmd.ExecuteReader
             Dim mObj As BLPhuongThucVanChuyen
             While myLoad.Read
                 mObj = New BLPhuongThucVanChuyen
@@ -139,6 +147,8 @@ Public Class BLColPhuongThucVanChuyen
 
             MessageBox.Show(ex.Message)
 
+        Finally
+            If myLoad IsNot Nothing Then myLoad.Close()
         End Try
 
     End Function
@@ -179,7 +189,8 @@ Public Class BLColPhuongThucVanChuyen
 
     Public Sub Remove(ByRef mObj As BLPhuongThucVanChuyen)
         'used when removing an element from the collection
-        mCol.Remove(mObj.ID)
+        Dim idx As Integer = mCol.IndexOfValue(mObj)
+        If idx >= 0 Then mCol.RemoveAt(idx)
 
     End Sub
 
@@ -242,6 +253,8 @@ Public Class BLColPhuongThucVanChuyen
         Catch ex As Exception
 
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            zfrm.Dispose()
         End Try
     End Function
 
