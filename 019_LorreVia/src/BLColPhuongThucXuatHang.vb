@@ -68,6 +68,7 @@ Public Class BLColPhuongThucXuatHang
     ''' </summary>
     Public Overridable Overloads Function LoadAll() As Boolean
 
+        Dim myLoad As SqlClient.SqlDataReader = Nothing
         Try
 
             ' With the default table name this runs DMUC_CHPhuongThucXuatHang_Load_All.
@@ -77,7 +78,7 @@ Public Class BLColPhuongThucXuatHang
             mSqlCmd.Connection = DBWork
             mSqlCmd.CommandType = CommandType.StoredProcedure
 
-            Dim myLoad As SqlClient.SqlDataReader = mSqlCmd.ExecuteReader
+            myLoad = mSqlCmd.ExecuteReader
             Dim mObj As BLPhuongThucXuatHang
             While myLoad.Read
                 mObj = New BLPhuongThucXuatHang
@@ -101,6 +102,8 @@ Public Class BLColPhuongThucXuatHang
 
             MessageBox.Show(ex.Message)
 
+        Finally
+            If Not myLoad Is Nothing Then myLoad.Close()
         End Try
 
     End Function
@@ -111,6 +114,7 @@ Public Class BLColPhuongThucXuatHang
     ''' </summary>
     Public Overloads Function LoadAll(ByVal IsAccess As Boolean) As Boolean
 
+        Dim myLoad As OleDb.OleDbDataReader = Nothing
         Try
 
             Dim mStoreName As String = Me.TableName & "_Load_All"
@@ -119,7 +123,7 @@ Public Class BLColPhuongThucXuatHang
             mSqlCmd.Connection = ACCWork
             mSqlCmd.CommandType = CommandType.StoredProcedure
 
-            Dim myLoad As OleDb.OleDbDataReader = mSqlCmd.ExecuteReader
+            myLoad = mSqlCmd.ExecuteReader
             Dim mObj As BLPhuongThucXuatHang
             While myLoad.Read
                 mObj = New BLPhuongThucXuatHang
@@ -141,6 +145,8 @@ Public Class BLColPhuongThucXuatHang
 
             MessageBox.Show(ex.Message)
 
+        Finally
+            If Not myLoad Is Nothing Then myLoad.Close()
         End Try
 
     End Function
@@ -180,7 +186,8 @@ Public Class BLColPhuongThucXuatHang
 
     Public Sub Remove(ByRef mObj As BLPhuongThucXuatHang)
         'used when removing an element from the collection
-        mCol.Remove(mObj.ID)
+        Dim nIndex As Integer = mCol.IndexOfValue(mObj)
+        If nIndex >= 0 Then mCol.RemoveAt(nIndex)
 
     End Sub
 
@@ -241,6 +248,8 @@ Public Class BLColPhuongThucXuatHang
         Catch ex As Exception
 
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            zfrm.Dispose()
         End Try
     End Function
 
