@@ -390,9 +390,9 @@ Public Class BLColThoiGianDuTruVatTu
         GetEnumerator = CType(mCol.Values, System.Collections.IEnumerable).GetEnumerator()
     End Function
     Public Sub Remove(ByRef mObj As BLThoiGianDuTruVatTu)
-        ' The lookup key is mObj.ID, so this removes the object only when it was stored with the
-        ' ID-keyed Add.
-        mCol.Remove(mObj.ID)
+        ' The entry holding mObj is found by value, so this works whichever Add stored it.
+        Dim nIndex As Integer = mCol.IndexOfValue(mObj)
+        If nIndex >= 0 Then mCol.RemoveAt(nIndex)
     End Sub
     Sub New()
         ' Every stored-procedure name is built from this prefix, so changing it changes all the
@@ -445,6 +445,8 @@ Public Class BLColThoiGianDuTruVatTu
             Exit Function
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            frmLV.Dispose()
         End Try
     End Function
     Public Overridable Function ShowToComboBox(ByRef cbShow As ComboBox) As Boolean
@@ -540,8 +542,8 @@ Public Class BLColThoiGianDuTruVatTu
         End Try
     End Function
     ''' <summary>
-    ''' Each direct child of mObjFind found in mColFind is added to the result, after the recursive
-    ''' call has walked that child's own children.
+    ''' Each direct child of mObjFind found in mColFind is added to the result, after the
+    ''' descendants that the recursive call returns for that child.
     ''' </summary>
     Public Function FindAllChildOfObject(ByRef mObjFind As BLThoiGianDuTruVatTu, ByRef mColFind As BLColThoiGianDuTruVatTu) As BLColThoiGianDuTruVatTu
         Dim mCol As BLColThoiGianDuTruVatTu
@@ -552,7 +554,9 @@ Public Class BLColThoiGianDuTruVatTu
                 ' Parent links must not form a cycle. An entry whose Parent chain leads back to
                 ' itself recurses without end and overflows the stack, which Catch cannot handle.
                 If mObjTMP.Parent = mObjFind.ID Then
-                    FindAllChildOfObject(mObjTMP, mColFind)
+                    For Each mObjChild As BLThoiGianDuTruVatTu In FindAllChildOfObject(mObjTMP, mColFind)
+                        mCol.Add(mObjChild)
+                    Next
                     mCol.Add(mObjTMP)
                 End If
             Next
