@@ -278,6 +278,7 @@ Public Class BLHeThongTaiKhoan
                 Catch ex1 As Exception
                     oCmd = Nothing
                     MessageBox.Show(ex1.Message.ToString & vbCr & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True
