@@ -451,7 +451,7 @@ Public Class BLKhachHang
                 Load = True
             End If
             rd.Close()
-            mvarDiaChi.Load()
+            mvarDiaChi.Load(True)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Load = False
