@@ -489,7 +489,7 @@ Public Class BLKhoHang
                 Load = True
             End If
             recData.Close()
-            mvarDiaChi.Load()
+            mvarDiaChi.Load(True)
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Load = False
