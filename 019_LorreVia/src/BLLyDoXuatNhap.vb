@@ -367,9 +367,11 @@ Public Class BLLyDoXuatNhap
             ' read.
             If lvw Is Nothing Then lvw = lvi.ListView
             nCol = lvw.Columns.Count
-            ' The text is set only for a one-column list. Tag is always set.
-            If nCol = 1 Then
-                .Text = mvarTen
+            ' The text is always set, and the first subitem too when there are two or more
+            ' columns. Tag is always set.
+            .Text = mvarTen
+            If nCol > 1 Then
+                .SubItems(1).Text = mvarTen
             End If
         End With
         lvi = Nothing
