@@ -367,6 +367,7 @@ Public Class BLNhomHang : Inherits BNHBaseDataClass
                     .SubItems().Item(2).Text = mvarGhiChu
             End Select
         End With
+        ShowToListView = True
         tlvwItem = Nothing
         tlsv = Nothing
     End Function
@@ -449,9 +450,9 @@ Public Class BLNhomHang : Inherits BNHBaseDataClass
     Public Function DeleteByParent() As Boolean
         Dim tsqlCMD As New SqlCommand
 
-        ' Returns True without a call when mvarID is 0. Otherwise it removes every row whose
+        ' Returns True without a call when mvarParent is 0. Otherwise it removes every row whose
         ' parent equals mvarParent.
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         tsqlCMD = New SqlCommand
         tsqlCMD.CommandText = TableName & "_Delete_ByParent"
         tsqlCMD.Connection = DBWork
@@ -471,7 +472,7 @@ Public Class BLNhomHang : Inherits BNHBaseDataClass
     Public Function DeleteByParent(ByVal IsAccess As Boolean) As Boolean
         Dim tsqlCMD As New OleDb.OleDbCommand
 
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         tsqlCMD = New OleDb.OleDbCommand
         tsqlCMD.CommandText = TableName & "_Delete_ByParent"
         tsqlCMD.Connection = ACCWork
