@@ -280,6 +280,7 @@ Public Class BLPhuongThucDongGoi
             itemp = uLv.Items.Item(nPos)
         Else
             itemp = Lv
+            uLv = itemp.ListView
         End If
         With itemp
             .Tag = Me
