@@ -284,6 +284,7 @@ Public Class BLPhuongThucThanhToan
             LvItem = Lview.Items.Item(nPos)
         Else
             LvItem = CType(Lv, ListViewItem)
+            Lview = LvItem.ListView
         End If
         With LvItem
             .Tag = Me
