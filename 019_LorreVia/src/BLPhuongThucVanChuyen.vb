@@ -286,6 +286,7 @@ Public Class BLPhuongThucVanChuyen
             mListViewItem = mListView.Items(nPos)
         Else        'Nhay tu cai tim kiem qua la ListViewItem
             mListViewItem = Lv
+            mListView = mListViewItem.ListView
         End If
         '--------- Khoi nay de hien thi ket qua tim kiem
         With mListViewItem
