@@ -104,9 +104,11 @@ Partial Friend Class frmKhoHang
     End Sub
 
     Private Sub txtMa_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtMa.TextChanged, txtTen.TextChanged, txtDiaChiText.TextChanged, txtDienThoai.TextChanged, txtFax.TextChanged, txtGiamDoc.TextChanged, txtKeToanTruong.TextChanged, txtNguoiGiaoDich.TextChanged, txtTaiKhoan.TextChanged, txtMaSoThue.TextChanged, txtWebSite.TextChanged, txtEmail.TextChanged, txtGhiChu.TextChanged
-        ' Only Ten gates OK, and this handler only enables it, never disables.
+        ' Only Ten gates OK: this handler enables it for a non-blank Ten and disables it otherwise.
         If txtTen.Text.ToString.Trim <> "" Then
             Me.cmdOk.Enabled = True
+        Else
+            Me.cmdOk.Enabled = False
         End If
     End Sub
 
