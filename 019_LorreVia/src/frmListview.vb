@@ -260,11 +260,11 @@ Friend Class frmListview
                     lvList.Columns.Add("Tên", (mWidth - 10), HorizontalAlignment.Left)
 
                 Case mvarTypeShow = TypeClassShowInForm.ClassData1
-                    ' With a width of 388 the columns are 78 + 184 + 291 = 553, which is wider
-                    ' than the list.
+                    ' With a width of 388 the columns are 78 + 184 + 116 = 378, which fits
+                    ' the list.
                     lvList.Columns.Add("Số", CInt(2 * mWidth / 10), HorizontalAlignment.Left)
                     lvList.Columns.Add("Tên", CInt(5 * mWidth / 10 - 10), HorizontalAlignment.Left)
-                    lvList.Columns.Add("Ghi chú", CInt(3 * mWidth / 4), HorizontalAlignment.Left)
+                    lvList.Columns.Add("Ghi chú", CInt(3 * mWidth / 10), HorizontalAlignment.Left)
 
             End Select
             Return True
@@ -303,13 +303,16 @@ Friend Class frmListview
 
 
                 Case "cmdDelete"
-                    ' Delete and Edit also overwrite mObjSelected, so it can point at a record
+                    ' Delete and Edit also overwrite mObjSelected; after Edit it can point at a record
                     ' acted on here even if the dialog is then cancelled. The Nothing check only
                     ' covers items without a Tag. An empty selection throws before reaching it.
                     mObjSelected = lvList.SelectedItems(0).Tag
                     If mObjSelected Is Nothing Then Exit Sub
                     If MessageBox.Show("Xoá đối tượng này khỏi cơ sở dữ liệu?" & vbCr & vbCr & "Nếu xoá, bạn sẽ không có cách nào khôi phục lại được!", "Xoá đối tượng", MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = DialogResult.OK Then
-                        mObjSelected.Delete()
+                        If mObjSelected.Delete() Then
+                            lvList.SelectedItems(0).Remove()
+                            mObjSelected = Nothing
+                        End If
                     End If
 
                 Case "cmdEdit"
