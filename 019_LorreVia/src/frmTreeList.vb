@@ -264,6 +264,7 @@ Partial Friend Class frmTreeList
                 End If
 
             Next
+            Return True
 
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, mConts.sTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
