@@ -37,8 +37,8 @@ Module mConts
 
 #Region "Format"
     Public Const ADD_NEW_ITEM As String = "ZENLETEC_ADDNEW"
-    Public Const FORMAT_DATE As String = "mm/dd/yyyy"
-    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
+    Public Const FORMAT_DATE As String = "MM/dd/yyyy"
+    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy HH:mm"
     ''' <summary>
     ''' Zero formats as an empty string because every digit is optional; 1234567 shows as 1,234,567.
     ''' </summary>
