@@ -287,8 +287,8 @@ NotValid:
         Try
             With mvarObjCurrent
                 ' The date 1/1/1900 means no date, so today's date is shown instead. The stored
-                ' date is written month first.
-                txtNgayThang.Text = IIf(.NgayThang <> #1/1/1900#, .NgayThang.ToString("MM/dd/yyyy"), Date.Today)
+                ' date is written in the current culture's short date format.
+                txtNgayThang.Text = IIf(.NgayThang <> #1/1/1900#, .NgayThang.ToShortDateString(), Date.Today)
                 txtCode.Text = .Ma
                 txtDienGiai.Text = .DienGiai
                 ' Amounts are shown with group separators and two decimals, e.g. 1234567.5 as
