@@ -341,7 +341,7 @@ CatchError:
     Friend Function TakeObject() As Boolean
         Try
             'Take object properties
-            mvarObjCurrent.ParentRoot = IIf(txtParentRoot.Text.Trim <> "", CInt(txtParentRoot.Text.Trim), 0)
+            mvarObjCurrent.ParentRoot = If(txtParentRoot.Text.Trim <> "", CInt(txtParentRoot.Text.Trim), 0)
             ' A blank date is stored as 1/1/1900, not left empty.
             If txtNgayThang.Text.Trim <> "" Then
                 mvarObjCurrent.NgayThang = CDate(txtNgayThang.Text.Trim)
@@ -349,25 +349,25 @@ CatchError:
                 mvarObjCurrent.NgayThang = #1/1/1900#
             End If
             mvarObjCurrent.So = txtSo.Text.Trim
-            mvarObjCurrent.SoTien = IIf(txtSoTien.Text.Trim <> "", CDbl(txtSoTien.Text.Trim), 0)
-            mvarObjCurrent.PTThanhToan = IIf(txtPTThanhToan.Text.Trim <> "", CInt(txtPTThanhToan.Text.Trim), 0)
-            mvarObjCurrent.DVTienTe = IIf(txtDVTienTe.Text.Trim <> "", CInt(txtDVTienTe.Text.Trim), 0)
+            mvarObjCurrent.SoTien = If(txtSoTien.Text.Trim <> "", CDbl(txtSoTien.Text.Trim), 0)
+            mvarObjCurrent.PTThanhToan = If(txtPTThanhToan.Text.Trim <> "", CInt(txtPTThanhToan.Text.Trim), 0)
+            mvarObjCurrent.DVTienTe = If(txtDVTienTe.Text.Trim <> "", CInt(txtDVTienTe.Text.Trim), 0)
             'NguoiDung: ComBox :mvarObjCurrent.NguoiDung
-            mvarObjCurrent.CapDo = IIf(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
+            mvarObjCurrent.CapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
             'TGTN: User/App :mvarObjCurrent.TGTN
             mvarObjCurrent.TGTN = Now
             ' CType to an enum does not check that the number is a defined member, so any integer
             ' in these boxes is kept.
-            mvarObjCurrent.Status = CType(IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0), BFOInvoiceVAT.TypeStatusInvoice)
-            mvarObjCurrent.FlagType = CType(IIf(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0), TypeOutetCode)
+            mvarObjCurrent.Status = CType(If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0), BFOInvoiceVAT.TypeStatusInvoice)
+            mvarObjCurrent.FlagType = CType(If(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0), TypeOutetCode)
             mvarObjCurrent.IsContinue = chkIsContinue.Checked
-            mvarObjCurrent.GroupMe = IIf(txtGroupMe.Text.Trim <> "", CInt(txtGroupMe.Text.Trim), 0)
-            mvarObjCurrent.Folio = IIf(txtFolio.Text.Trim <> "", CInt(txtFolio.Text.Trim), 0)
+            mvarObjCurrent.GroupMe = If(txtGroupMe.Text.Trim <> "", CInt(txtGroupMe.Text.Trim), 0)
+            mvarObjCurrent.Folio = If(txtFolio.Text.Trim <> "", CInt(txtFolio.Text.Trim), 0)
             mvarObjCurrent.GuestName = txtGuestName.Text.Trim
             mvarObjCurrent.Company = txtCompany.Text.Trim
             mvarObjCurrent.Address = txtAddress.Text.Trim
             mvarObjCurrent.VATCode = txtVATCode.Text.Trim
-            mvarObjCurrent.InHouse = IIf(txtInHouse.Text.Trim <> "", CInt(txtInHouse.Text.Trim), 0)
+            mvarObjCurrent.InHouse = If(txtInHouse.Text.Trim <> "", CInt(txtInHouse.Text.Trim), 0)
             Return True
         Catch excpt As Exception
             ' This path has no Return, so the function returns False and OK stops. Properties
