@@ -149,13 +149,15 @@ Friend Class frmPayment
         Dim i, total, dig As Integer
         Try
             total = 0
+            sCCNumber = sCCNumber.Replace(" ", "").Replace("-", "")
             Dim nLength As Integer = sCCNumber.Length
             Dim nParity As Integer = nLength Mod 2
             For i = 0 To nLength - 1
                 mychar = sCCNumber(i)
 
-                ' GetNumericValue returns -1 for a non-digit such as a space or dash, and that
-                ' value is added into the total rather than skipped.
+                ' Spaces and dashes between digit groups are removed above; any other non-digit
+                ' makes the number invalid.
+                If Not Char.IsDigit(mychar) Then Return False
                 dig = CInt(Char.GetNumericValue(mychar))
                 ' Luhn check: from the rightmost digit, every second digit is doubled, and nParity
                 ' makes that hold for odd and even lengths. For "79927398713" (length 11, parity
@@ -381,9 +383,9 @@ Friend Class frmPayment
                         txtCCNumber.Enabled = False
                         ' The rate converts between the default currency and the other currency.
                         ' With SoTien 100 and rate 23000, a foreign currency shows 2,300,000.00,
-                        ' and the default currency shows 2,300,000 / 23000 = 100.00.
-                        If mvarTienTeNgamDinh.ID = mvarObjCurrent.DonViTienTe.ID Then
-                            txtSoTienVND.Text = (mvarObjCurrent.SoTien / mvarObjCurrent.ExchangeRate).ToString("###,###,###,###.00")
+                        ' and the default currency shows the amount itself, 100.00.
+                        If mvarTienTeNgamDinh IsNot Nothing AndAlso mvarTienTeNgamDinh.ID = mvarObjCurrent.DonViTienTe.ID Then
+                            txtSoTienVND.Text = mvarObjCurrent.SoTien.ToString("###,###,###,###.00")
                         Else
                             txtSoTienVND.Text = (mvarObjCurrent.SoTien * mvarObjCurrent.ExchangeRate).ToString("###,###,###,###.00")
                         End If
