@@ -263,7 +263,9 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow)
+                If GetObject(mObj, mRow) = False Then
+                    Return False
+                End If
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -297,7 +299,7 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow, True)
+                If Not GetObject(mObj, mRow, True) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -356,7 +358,7 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -394,7 +396,7 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -432,7 +434,7 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -467,7 +469,7 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow, True)
+                If Not GetObject(mObj, mRow, True) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -503,7 +505,7 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -538,7 +540,7 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow, True)
+                If Not GetObject(mObj, mRow, True) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -574,7 +576,7 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -609,7 +611,7 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow, True)
+                If Not GetObject(mObj, mRow, True) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -646,7 +648,7 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -683,7 +685,7 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -721,7 +723,7 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -758,7 +760,7 @@ Public Class BFOColGiaoDichVatTu1
             r.Close()
 
             For Each mRow In mArr
-                GetObject(mObj, mRow, True)
+                If Not GetObject(mObj, mRow, True) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -1139,8 +1141,8 @@ Public Class BFOColGiaoDichVatTu1
         Try
             For Each mObj In Me
                 mObj.Delete(IsAccess)
-                Remove(mObj)
             Next
+            RemoveAll()
 
             Return True
         Catch ex As Exception
