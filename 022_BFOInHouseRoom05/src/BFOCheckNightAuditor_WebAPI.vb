@@ -191,7 +191,7 @@ Public Class BFOCheckNightAuditor_WebAPI
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
-                mvarNgayThang = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
+                mvarNgayThang = IIf(myReader.IsDBNull(3), New Date(1900, 1, 1), myReader.GetValue(3))
                 mvarBatDau = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
                 mvarKetThuc = IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5))
                 mvarServerName = IIf(myReader.IsDBNull(6), "", myReader.GetValue(6))
@@ -209,6 +209,7 @@ Public Class BFOCheckNightAuditor_WebAPI
 
             Return True
         Catch ex As Exception
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -343,7 +344,7 @@ Public Class BFOCheckNightAuditor_WebAPI
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
-                mvarNgayThang = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
+                mvarNgayThang = IIf(myReader.IsDBNull(3), New Date(1900, 1, 1), myReader.GetValue(3))
                 ' 1900-01-01 is the "no date" value used for the date fields throughout this
                 ' class.
                 mvarBatDau = IIf(myReader.IsDBNull(4), New Date(1900, 1, 1), myReader.GetValue(4))
@@ -366,6 +367,7 @@ Public Class BFOCheckNightAuditor_WebAPI
 
             Return True
         Catch ex As Exception
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
