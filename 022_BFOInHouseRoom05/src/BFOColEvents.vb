@@ -189,10 +189,10 @@ Public Class BFOColEvents
 
             mObj.NguoiDung.ID = CInt(IIf(Not IsDBNull(mRow(23)), mRow(23), 0))
             mObj.CapDo = CInt(IIf(Not IsDBNull(mRow(24)), mRow(24), 0))
-            mObj.TGTN = CDate(IIf(Not IsDBNull(mRow(25)), mRow(25), 0))
+            mObj.TGTN = CDate(IIf(Not IsDBNull(mRow(25)), mRow(25), #1/1/1900#))
 
             mObj.NguoiDung2.ID = CInt(IIf(Not IsDBNull(mRow(26)), mRow(26), 0))
-            mObj.TGTN2 = CDate(IIf(Not IsDBNull(mRow(27)), mRow(27), 0))
+            mObj.TGTN2 = CDate(IIf(Not IsDBNull(mRow(27)), mRow(27), #1/1/1900#))
 
             mObj.Account = CStr(IIf(Not IsDBNull(mRow(28)), mRow(28), ""))
             mObj.Person = CStr(IIf(Not IsDBNull(mRow(29)), mRow(29), ""))
@@ -454,7 +454,7 @@ Public Class BFOColEvents
             End While
             myReader.Close()
             For Each vntRow In mColOfData
-                GetObject(mObj, vntRow, True)
+                If Not GetObject(mObj, vntRow, True) Then Return False
                 Add(mObj)
                 mObj = Nothing
             Next
@@ -1066,7 +1066,7 @@ Public Class BFOColEvents
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
 
-            For Each mIteam As BFOEvents In Me
+            For Each mIteam As BFOEvents In New ArrayList(mCol.Values)
                 mIteam.Delete(IsAccess)
                 Me.Remove(mIteam)
             Next
