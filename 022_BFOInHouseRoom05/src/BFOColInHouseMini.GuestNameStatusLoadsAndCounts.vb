@@ -60,6 +60,7 @@ Partial Public Class BFOColInHouseMini
             ' unchanged Count.
             nResult = True
         Catch ex As Exception
+            If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return nResult
@@ -116,6 +117,7 @@ Partial Public Class BFOColInHouseMini
             Loop
             nResult = True
         Catch ex As Exception
+            If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return nResult
@@ -167,6 +169,7 @@ Partial Public Class BFOColInHouseMini
             Loop
             nResult = True
         Catch ex As Exception
+            If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return nResult
@@ -217,6 +220,7 @@ Partial Public Class BFOColInHouseMini
             Loop
             nResult = True
         Catch ex As Exception
+            If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return nResult
@@ -260,6 +264,7 @@ Partial Public Class BFOColInHouseMini
 
             nResult = True
         Catch ex As Exception
+            If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return nResult
@@ -313,6 +318,7 @@ Partial Public Class BFOColInHouseMini
             Loop
             nResult = True
         Catch ex As Exception
+            If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return nResult
@@ -361,6 +367,7 @@ Partial Public Class BFOColInHouseMini
             Loop
             nResult = True
         Catch ex As Exception
+            If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return nResult
@@ -409,6 +416,7 @@ Partial Public Class BFOColInHouseMini
             Loop
             nResult = True
         Catch ex As Exception
+            If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return nResult
@@ -430,7 +438,7 @@ Partial Public Class BFOColInHouseMini
                 .Connection = Me.DBWork
                 .Parameters.AddWithValue("@mvarFistName", FistName)
                 .Parameters.AddWithValue("@mvarStatus", Status)
-                .Parameters.AddWithValue("@mvarCompany", Company)
+                .Parameters.AddWithValue("@mvarCom", Company)
                 .CommandType = CommandType.StoredProcedure
                 mSqlDataReader = .ExecuteReader
             End With
@@ -453,6 +461,7 @@ Partial Public Class BFOColInHouseMini
 
             nResult = True
         Catch ex As Exception
+            If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return nResult
