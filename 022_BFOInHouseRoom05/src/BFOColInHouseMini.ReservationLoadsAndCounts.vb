@@ -55,6 +55,7 @@ Partial Public Class BFOColInHouseMini
             ' ======================================================================
             LoadByReservationCode_Sort_By_CapDo = True
         Catch ex As Exception
+            If myData IsNot Nothing AndAlso Not myData.IsClosed Then myData.Close()
             ' Errors end at this message box and are not rethrown, so callers only see the False
             ' result.
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -101,6 +102,7 @@ Partial Public Class BFOColInHouseMini
 
             LoadLikeReservationCode = True
         Catch ex As Exception
+            If myData IsNot Nothing AndAlso Not myData.IsClosed Then myData.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -142,6 +144,7 @@ Partial Public Class BFOColInHouseMini
 
             LoadLikeReservationCode_FlagType = True
         Catch ex As Exception
+            If myData IsNot Nothing AndAlso Not myData.IsClosed Then myData.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
