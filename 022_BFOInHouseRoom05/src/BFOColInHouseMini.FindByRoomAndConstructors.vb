@@ -34,8 +34,8 @@ Partial Public Class BFOColInHouseMini
             For Each mFOInHouseMini As BFOInHouseMini In Me
                 '1. Neu la mang (ParentMe<>0) thi khong tinh la giuong
                 '2. Neu la tu PhongManager(Mang) thi = 0
-                If mFOInHouseMini.ParentMe = 0 And mFOInHouseMini.RoomType <> "PM" And mFOInHouseMini.RoomType <> "P.M" Then nRoom = nRoom + 1
-                If mFOInHouseMini.ParentMe <> 0 And mFOInHouseMini.RoomType <> "PM" And mFOInHouseMini.RoomType <> "P.M" Then nSharedGuests = nSharedGuests + 1
+                If mFOInHouseMini.ParentMe = 0 And mFOInHouseMini.RoomType.Trim <> "PM" And mFOInHouseMini.RoomType.Trim <> "P.M" Then nRoom = nRoom + 1
+                If mFOInHouseMini.ParentMe <> 0 And mFOInHouseMini.RoomType.Trim <> "PM" And mFOInHouseMini.RoomType.Trim <> "P.M" Then nSharedGuests = nSharedGuests + 1
                 If mFOInHouseMini.RoomType.Trim = "PM" Or mFOInHouseMini.RoomType.Trim = "P.M" Then nDumpRoom = nDumpRoom + 1
             Next
             nTotal = nRoom + nSharedGuests
@@ -54,9 +54,11 @@ Partial Public Class BFOColInHouseMini
             For Each mFOInHouseMini As BFOInHouseMini In Me
                 mFOInHouseMini.Load()
             Next
+            Return True
         Catch ex As Exception
             MessageBox.Show(ex.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+        Return False
     End Function
     Function FindByRoomNumber(ByRef sRoomNumber As String) As BFOInHouseMini
         Try
