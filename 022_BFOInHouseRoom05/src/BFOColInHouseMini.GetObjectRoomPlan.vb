@@ -95,8 +95,8 @@ Partial Public Class BFOColInHouseMini
                 mObj.guestProvince = IIf(IsDBNull(mRow(64)) = False, mRow(64), "")
                 mObj.guestDistrict = IIf(IsDBNull(mRow(65)) = False, mRow(65), "")
                 mObj.guestVillage = IIf(IsDBNull(mRow(66)) = False, mRow(66), "")
-                mObj.guestAddress = IIf(IsDBNull(mRow(68)) = False, mRow(68), "")
-                mObj.guestSoNhaDuong = IIf(IsDBNull(mRow(69)) = False, mRow(69), "")
+                mObj.guestAddress = IIf(IsDBNull(mRow(67)) = False, mRow(67), "")
+                mObj.guestSoNhaDuong = IIf(IsDBNull(mRow(68)) = False, mRow(68), "")
                 mObj.Birthday = IIf(IsDBNull(mRow(69)) = False, mRow(69), #1/1/1900#)
                 mObj.guestPhone = IIf(IsDBNull(mRow(70)) = False, mRow(70), "")
             Catch ex As Exception
