@@ -26,7 +26,7 @@ Partial Public Class BFOColInHouseMini
             ' SQL NULL. The call then fails unless the procedure gives the parameter a default.
             mySqlcmd.Parameters.AddWithValue("@mvarGuestName", GuestName)
             mySqlcmd.CommandType = CommandType.StoredProcedure
-            Dim myReader As SqlClient.SqlDataReader = mySqlcmd.ExecuteReader
+            Using myReader As SqlClient.SqlDataReader = mySqlcmd.ExecuteReader
             Dim mArr As New ArrayList
             While myReader.Read
                 ' A new array is needed for every row. GetValues fills the array it is given, so
@@ -51,6 +51,7 @@ Partial Public Class BFOColInHouseMini
                 Add(vOBJ)
                 vOBJ = Nothing
             Next
+            End Using
             ' The function returns True only after every row has been added. An empty result set
             ' adds nothing and still returns True. Any exception leaves the return value at the
             ' Boolean default of False.
@@ -523,8 +524,8 @@ Partial Public Class BFOColInHouseMini
         End Try
     End Function
     ''' <summary>
-    ''' Unlike the other loaders, this one has an empty Catch. A failure shows no message, the
-    ''' caller sees only False, and any rows added before the error stay in the collection.
+    ''' Like the other loaders, a failure shows the error message, the caller sees False, and
+    ''' any rows added before the error stay in the collection.
     ''' </summary>
     Public Function LoadByGroupCode(ByRef sGroupCode As String, ByVal Status As BFOInHouseMini.TypeStatusRoom, ByVal UserID As Integer) As Boolean
         Try
@@ -555,6 +556,7 @@ Partial Public Class BFOColInHouseMini
             Next
             LoadByGroupCode = True
         Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
 End Class
