@@ -393,9 +393,8 @@ Partial Public Class BFOColInHouseMini
                 strInfo &= obj.FullName_VNM & vbCr
             Next
             ' The loop leaves one trailing vbCr, which this call drops. With no items the length
-            ' passed is -1, so Substring throws. The catch then shows the message and the function
-            ' returns Nothing.
-            Return strInfo.Substring(0, strInfo.Length - 1)
+            ' passed is 0, so an empty string is returned.
+            Return strInfo.Substring(0, Math.Max(strInfo.Length - 1, 0))
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
