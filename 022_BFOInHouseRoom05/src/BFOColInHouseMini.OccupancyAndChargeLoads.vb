@@ -5,12 +5,13 @@ Partial Public Class BFOColInHouseMini
     Public Function LoadByStatus_RoomPlan(Optional ByRef prg As ProgressBar = Nothing) As Boolean
         Dim sSQL As String
         Dim myCom As New SqlClient.SqlCommand
+        Dim myReader As SqlClient.SqlDataReader = Nothing
         Try
             sSQL = "DATA_FOTransactionMini_LoadByStatus_RoomPlan"
             myCom.CommandText = sSQL
             myCom.Connection = DBWork
             myCom.CommandType = CommandType.StoredProcedure
-            Dim myReader As SqlClient.SqlDataReader = myCom.ExecuteReader
+            myReader = myCom.ExecuteReader
             Dim myArr As New ArrayList
             Do While myReader.Read
                 Dim obj(myReader.FieldCount - 1) As Object
@@ -39,6 +40,7 @@ Partial Public Class BFOColInHouseMini
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If myReader IsNot Nothing Then myReader.Close()
         End Try
     End Function
     Public Function LoadByStatus_NAT(ByVal Status As BFOInHouseMini.TypeStatusRoom, ByVal nNAT As Integer, Optional ByRef prg As ProgressBar = Nothing) As Boolean
