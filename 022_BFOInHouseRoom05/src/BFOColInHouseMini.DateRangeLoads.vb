@@ -219,7 +219,7 @@ Partial Public Class BFOColInHouseMini : Inherits BLData60.BNHBaseDataClass
                 Add(vCls)
                 vCls = Nothing
             Next
-            LoadByArrivalANDStayOverRoomDate = True
+            LoadByArrivalANDStayOverRoomDate = LoadStayOversRoomsByDate(NgayDau, NgayCuoi)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
