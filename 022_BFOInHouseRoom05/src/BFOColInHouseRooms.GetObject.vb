@@ -25,8 +25,8 @@ Partial Public Class BFOColInHouseRooms
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
             mObj.Room.ID = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
             mObj.Guest.ID = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
-            mObj.ArrivalDate = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
-            mObj.DepartureDate = IIf(Not IsDBNull(mRow(5)), mRow(5), 0)
+            mObj.ArrivalDate = IIf(Not IsDBNull(mRow(4)), mRow(4), New Date(1900, 1, 1))
+            mObj.DepartureDate = IIf(Not IsDBNull(mRow(5)), mRow(5), New Date(1900, 1, 1))
             mObj.Nights = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
             mObj.Audults = IIf(Not IsDBNull(mRow(7)), mRow(7), 0)
             mObj.Childs = IIf(Not IsDBNull(mRow(8)), mRow(8), 0)
@@ -48,7 +48,7 @@ Partial Public Class BFOColInHouseRooms
             mObj.FlagType = IIf(Not IsDBNull(mRow(24)), mRow(24), 0)
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(25)), mRow(25), 0)
             mObj.CapDo = IIf(Not IsDBNull(mRow(26)), mRow(26), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(27)), mRow(27), 0)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(27)), mRow(27), New Date(1900, 1, 1))
             mObj.GroupMaster = IIf(Not IsDBNull(mRow(28)), mRow(28), 0)
             mObj.Balance = IIf(Not IsDBNull(mRow(29)), mRow(29), 0)
             mObj.RoomTypeUgr.ID = IIf(Not IsDBNull(mRow(30)), mRow(30), 0)
@@ -242,6 +242,7 @@ Partial Public Class BFOColInHouseRooms
             ' Called after every field and linked object is set, so whatever it records reflects
             ' the fully loaded stay.
             mObj.GetOldValues()
+            Return True
         Catch ex As Exception
             ' Any failure shows the full exception and ends the method. mObj is left filled only
             ' up to the failing step.
