@@ -15,6 +15,7 @@ Partial Public Class BFOColInHouseRooms
             For Each Item As BFOInHouseRoom In Me
                 Item.UpdateTrangThai(nTrangThai)
             Next
+            UpdateTrangThai = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -78,6 +79,7 @@ Partial Public Class BFOColInHouseRooms
             ' return result
             LoadLikeGuestName = True
         Catch ex As Exception
+            If mDataReader IsNot Nothing AndAlso Not mDataReader.IsClosed Then mDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -429,9 +431,6 @@ Partial Public Class BFOColInHouseRooms
             End If
             ' fetch to collection 
             For Each mValueofEachField In mArrObjectStart
-                If Not prg Is Nothing AndAlso prg.Value = 70 Then
-                    MessageBox.Show("OK")
-                End If
                 Me.GetObject(mObject, mValueofEachField)
                 If Not prg Is Nothing Then prg.Value += 1
                 Me.Add(mObject)
