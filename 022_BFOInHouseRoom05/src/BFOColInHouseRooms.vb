@@ -201,6 +201,7 @@ Partial Public Class BFOColInHouseRooms
             Dim objLed As BFOInHouseRoom
             Dim aList As ArrayList
             aList = New ArrayList
+            Try
             ' Every row is copied into an array, and the reader is closed before any object is
             ' built. SqlClient allows only one open reader per connection unless multiple active
             ' result sets are enabled.
@@ -210,7 +211,9 @@ Partial Public Class BFOColInHouseRooms
                 aList.Add(vals)
                 vals = Nothing
             End While
-            dta.Close()
+            Finally
+                dta.Close()
+            End Try
 
             ' Loaded rows are added to what the collection already holds. Nothing is cleared
             ' first, so loading twice can give duplicate-key messages.
