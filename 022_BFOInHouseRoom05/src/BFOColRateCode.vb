@@ -185,8 +185,9 @@ Public Class BFOColRateCode
                 prg.Value = 0
             End If
             For Each mRow In mArr
-                GetObject(mObj, mRow)
-                Add(mObj)
+                If GetObject(mObj, mRow) Then
+                    Add(mObj)
+                End If
                 If Not prg Is Nothing Then
                     prg.Value += 1
                 End If
@@ -230,8 +231,9 @@ Public Class BFOColRateCode
                 prg.Value = 0
             End If
             For Each mRow In mArr
-                GetObject(mObj, mRow)
-                Add(mObj)
+                If GetObject(mObj, mRow) Then
+                    Add(mObj)
+                End If
                 If Not prg Is Nothing Then
                     prg.Value += 1
                 End If
@@ -274,8 +276,9 @@ Public Class BFOColRateCode
                 prg.Value = 0
             End If
             For Each mRow In mArr
-                GetObject(mObj, mRow)
-                Add(mObj)
+                If GetObject(mObj, mRow) Then
+                    Add(mObj)
+                End If
                 If Not prg Is Nothing Then
                     prg.Value += 1
                 End If
@@ -482,7 +485,7 @@ Public Class BFOColRateCode
     End Function
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
-            For Each Item As BFORateCode In Me
+            For Each Item As BFORateCode In New ArrayList(mCol.Values)
                 Item.Delete(IsAccess)
                 Remove(Item)
             Next
