@@ -59,7 +59,11 @@ Public Class BFOColReservMultiRoomType
     Public Sub Add(ByRef mObj As BFOReservMultiRoomType)
         Try
             ' tạo khóa
-            mCol.Add(mCol.Count, mObj)
+            Dim nKey As Integer = mCol.Count
+            Do While mCol.ContainsKey(nKey)
+                nKey += 1
+            Loop
+            mCol.Add(nKey, mObj)
         Catch ex As System.Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -168,9 +172,8 @@ Public Class BFOColReservMultiRoomType
             ' enumerating its Values would invalidate the enumerator.
             For Each BFOReserv As BFOReservMultiRoomType In New ArrayList(mCol.Values)
                 BFOReserv.Delete(IsAccess)
-                ' This removes by ID, so it only takes out entries that were added under their
-                ' ID as the key.
-                Me.Remove(BFOReserv)
+                ' This removes the entry holding this object, whatever key it was added under.
+                mCol.RemoveAt(mCol.IndexOfValue(BFOReserv))
             Next
             Return True
         Catch ex As Exception
