@@ -22,9 +22,13 @@ Public Class BFOColRoomAllotment
     'thêm vào tập hợp trang thái đặt
     Public Sub Add(ByRef mObj As BFORoomAllotment)
         Try
-            ' The key is the current count, so it is unique only while nothing has been removed; a
-            ' clash is shown in a message box and the object is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' The key starts at the current count and moves past any key already in use; an
+            ' error is shown in a message box and the object is not added.
+            Dim nKey As Integer = mCol.Count
+            Do While mCol.ContainsKey(nKey)
+                nKey += 1
+            Loop
+            mCol.Add(nKey, mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
