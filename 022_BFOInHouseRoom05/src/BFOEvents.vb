@@ -562,7 +562,7 @@ Public Class BFOEvents
                 ' NULL. The DBNull it returns is discarded in favour of the fallback.
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
 
                 mvarDonVi = IIf(myReader.IsDBNull(3), "", myReader.GetValue(3))
                 mvarNumberRef = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
@@ -588,9 +588,9 @@ Public Class BFOEvents
 
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(23), 0, myReader.GetValue(23))
                 mvarCapDo = IIf(myReader.IsDBNull(24), 0, myReader.GetValue(24))
-                mvarTGTN = IIf(myReader.IsDBNull(25), 0, myReader.GetValue(25))
+                mvarTGTN = IIf(myReader.IsDBNull(25), #1/1/1900#, myReader.GetValue(25))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(26), 0, myReader.GetValue(26))
-                mvarTGTN2 = IIf(myReader.IsDBNull(27), 0, myReader.GetValue(27))
+                mvarTGTN2 = IIf(myReader.IsDBNull(27), #1/1/1900#, myReader.GetValue(27))
 
                 mvarAccount = IIf(myReader.IsDBNull(28), "", myReader.GetValue(28))
                 mvarPerson = IIf(myReader.IsDBNull(29), "", myReader.GetValue(29))
@@ -620,6 +620,7 @@ Public Class BFOEvents
 
             GetObject = True
         Catch Ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(Ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -633,7 +634,7 @@ Public Class BFOEvents
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
 
                 mvarDonVi = IIf(myReader.IsDBNull(3), "", myReader.GetValue(3))
                 mvarNumberRef = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
@@ -659,9 +660,9 @@ Public Class BFOEvents
 
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(23), 0, myReader.GetValue(23))
                 mvarCapDo = IIf(myReader.IsDBNull(24), 0, myReader.GetValue(24))
-                mvarTGTN = IIf(myReader.IsDBNull(25), 0, myReader.GetValue(25))
+                mvarTGTN = IIf(myReader.IsDBNull(25), #1/1/1900#, myReader.GetValue(25))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(26), 0, myReader.GetValue(26))
-                mvarTGTN2 = IIf(myReader.IsDBNull(27), 0, myReader.GetValue(27))
+                mvarTGTN2 = IIf(myReader.IsDBNull(27), #1/1/1900#, myReader.GetValue(27))
 
                 mvarAccount = IIf(myReader.IsDBNull(28), "", myReader.GetValue(28))
                 mvarPerson = IIf(myReader.IsDBNull(29), "", myReader.GetValue(29))
@@ -726,6 +727,7 @@ Public Class BFOEvents
 
             GetObject = True
         Catch Ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(Ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -756,6 +758,7 @@ Public Class BFOEvents
             If mvarID > 0 Then
                 mvarDepositeCol.LoadByParent(mvarID, Nothing)
             End If
+            LoadCollectionDeposite = True
         Catch Ex As Exception
             MessageBox.Show(Ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -1123,9 +1126,10 @@ Public Class BFOEvents
         Try
             Copy = New BFOEvents
 
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BFOEvents)
 
             Copy.ID = 0
+            Copy.GUID = Guid.Empty
 
             If IsSave Then
                 If Not IsAccess Then
