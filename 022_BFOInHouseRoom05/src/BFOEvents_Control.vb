@@ -78,7 +78,7 @@ Public Class BFOEvents_Control
                 Lvs = Lvi.ListView
             End If
             With Lvi
-                If mObj.Status = TypeStatusEvent.Cancel Then Lvi.ForeColor = Color.Red
+                If mObj.Status = TypeStatusEvent.Cancel Then Lvi.ForeColor = Color.Red Else Lvi.ForeColor = Lvs.ForeColor
                 .Tag = mObj
                 Select Case Lvs.Columns.Count
                     'Câu lệnh Switch chọn động số căt để hiển thị cho phù hợp
