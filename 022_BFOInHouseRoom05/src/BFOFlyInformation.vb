@@ -120,6 +120,7 @@ Public Class BFOFlyInformation : Inherits BNHBaseDataClass
     Public Overrides Function Load() As Boolean
         Dim mSQLCommand As New SqlClient.SqlCommand
         Dim mvarSQLCommand As String
+        Dim rData As SqlClient.SqlDataReader = Nothing
         Try
             ' With the default table this calls "DATA_FOFlyInformation_Load". The procedure must
             ' return columns in the order ID, Parent, FlyArrival, Arrival, FlyDeparture,
@@ -129,22 +130,23 @@ Public Class BFOFlyInformation : Inherits BNHBaseDataClass
             mSQLCommand.Connection = DBWork
             mSQLCommand.Parameters.AddWithValue("@mvarID", mvarID)
             mSQLCommand.CommandType = CommandType.StoredProcedure
-            Dim rData As SqlClient.SqlDataReader = mSQLCommand.ExecuteReader()
+            rData = mSQLCommand.ExecuteReader()
             ' If no row matches, the fields keep their previous values and the function still
             ' returns True.
             If rData.Read Then
                 mvarID = IIf(rData.IsDBNull(0), 0, rData.GetValue(0))
                 mvarParent = IIf(rData.IsDBNull(1), 0, rData.GetValue(1))
                 mvarFlyArrival = IIf(rData.IsDBNull(2), "", rData.GetValue(2))
-                mvarArrival = IIf(rData.IsDBNull(3), 0, rData.GetValue(3))
+                mvarArrival = IIf(rData.IsDBNull(3), #1/1/1900#, rData.GetValue(3))
                 mvarFlyDeparture = IIf(rData.IsDBNull(4), "", rData.GetValue(4))
-                mvarDeparture = IIf(rData.IsDBNull(5), 0, rData.GetValue(5))
+                mvarDeparture = IIf(rData.IsDBNull(5), #1/1/1900#, rData.GetValue(5))
                 mvarRemark = IIf(rData.IsDBNull(6), "", rData.GetValue(6))
             End If
             rData.Close()
             mSQLCommand = Nothing
             Load = True
         Catch ex As Exception
+            If rData IsNot Nothing AndAlso Not rData.IsClosed Then rData.Close()
             Load = False
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -152,6 +154,7 @@ Public Class BFOFlyInformation : Inherits BNHBaseDataClass
     Public Overrides Function Load(ByRef IsAccess As Boolean) As Boolean
         Dim mSQLCommand As New OleDb.OleDbCommand
         Dim mvarSQLCommand As String
+        Dim rData As OleDb.OleDbDataReader = Nothing
         Try
             ' OleDb binds stored procedure parameters by position, not by name, so only the order
             ' of Parameters.Add calls matters.
@@ -160,20 +163,21 @@ Public Class BFOFlyInformation : Inherits BNHBaseDataClass
             mSQLCommand.Connection = ACCWork
             mSQLCommand.Parameters.AddWithValue("@mvarID", mvarID)
             mSQLCommand.CommandType = CommandType.StoredProcedure
-            Dim rData As OleDb.OleDbDataReader = mSQLCommand.ExecuteReader()
+            rData = mSQLCommand.ExecuteReader()
             If rData.Read Then
                 mvarID = IIf(rData.IsDBNull(0), 0, rData.GetValue(0))
                 mvarParent = IIf(rData.IsDBNull(1), 0, rData.GetValue(1))
                 mvarFlyArrival = IIf(rData.IsDBNull(2), "", rData.GetValue(2))
-                mvarArrival = IIf(rData.IsDBNull(3), 0, rData.GetValue(3))
+                mvarArrival = IIf(rData.IsDBNull(3), #1/1/1900#, rData.GetValue(3))
                 mvarFlyDeparture = IIf(rData.IsDBNull(4), "", rData.GetValue(4))
-                mvarDeparture = IIf(rData.IsDBNull(5), 0, rData.GetValue(5))
+                mvarDeparture = IIf(rData.IsDBNull(5), #1/1/1900#, rData.GetValue(5))
                 mvarRemark = IIf(rData.IsDBNull(6), "", rData.GetValue(6))
             End If
             rData.Close()
             mSQLCommand = Nothing
             Load = True
         Catch ex As Exception
+            If rData IsNot Nothing AndAlso Not rData.IsClosed Then rData.Close()
             Load = False
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -307,8 +311,18 @@ Public Class BFOFlyInformation : Inherits BNHBaseDataClass
     End Sub
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BFOFlyInformation
         Try
-            Copy = New BFOFlyInformation
-            Copy = Me
+            Copy = New BFOFlyInformation(TableName)
+            Copy.DBWork = DBWork
+            Copy.ACCWork = ACCWork
+            Copy.DataIOMethod = DataIOMethod
+            Copy.Title = Title
+            Copy.Parent = mvarParent
+            Copy.FlyArrival = mvarFlyArrival
+            Copy.Arrival = mvarArrival
+            Copy.FlyDeparture = mvarFlyDeparture
+            Copy.Departure = mvarDeparture
+            Copy.Remark = mvarRemark
+            Copy.ReportFileName = mvarReportFileName
             Copy.ID = 0
             If IsSave Then
                 If Not IsAccess Then
@@ -368,7 +382,7 @@ Public Class BFOFlyInformation : Inherits BNHBaseDataClass
     ''' This removes every row sharing this record's Parent value, not just this one.
     ''' </summary>
     Public Function DeleteByParent() As Boolean
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         Dim mSQLCommand = New SqlClient.SqlCommand
         Dim mvarSQLCommand As String
 
@@ -388,7 +402,7 @@ Public Class BFOFlyInformation : Inherits BNHBaseDataClass
         End Try
     End Function
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         Dim mACCCommand = New OleDb.OleDbCommand, mvarSQLCommand As String
 
         mACCCommand = New OleDb.OleDbCommand
