@@ -14,6 +14,7 @@ Partial Public Class BFOInHouseMini
         mvarColRateDetails = New DATA_FOTransactRoomsRateDetails_Col
         mvarColRateDetails.DBWork = DBWork
         mvarColRateDetails.LoadByParentGUID(mvarGUID, Nothing)
+        Return True
     End Function
 
 
@@ -237,7 +238,7 @@ Partial Public Class BFOInHouseMini
             Return GetStatusRoom()
         End Get
         Set(ByVal Value As String)
-            mvarStatusRoom = mvarStatusRoom
+            mvarStatusRoom = Value
         End Set
     End Property
     Property CapDo() As Integer
