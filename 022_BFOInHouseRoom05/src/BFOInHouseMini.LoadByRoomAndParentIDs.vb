@@ -212,25 +212,28 @@ Partial Public Class BFOInHouseMini
             myCommand.Parameters.AddWithValue("@mvarParent", nParent)
             myCommand.CommandType = System.Data.CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader()
-            Dim nID As Integer
-            Dim Rate As Double
-            While myReader.Read()
-                Try
-                    ' A conversion failure on a row sets both values to 0. The ID is then skipped,
-                    ' but the rate of 0 is still added.
-                    nID = IIf(Not IsDBNull(myReader.Item(0)), myReader.Item(0), 0)
-                    Rate = IIf(Not IsDBNull(myReader.Item(1)), myReader.Item(1), 0)
-                Catch ex As Exception
-                    nID = 0
-                    Rate = 0
-                End Try
-                If nID > 0 Then arrID.Add(nID)
-                ' ID and rate are filtered separately, so arrID and arrRate line up by index only
-                ' while every row has a positive ID and a non-negative rate. Rows (5, 80) and
-                ' (NULL, 60) give arrID {5} but arrRate {80, 60}.
-                If Rate >= 0 Then arrRate.Add(Rate)
-            End While
-            myReader.Close()
+            Try
+                Dim nID As Integer
+                Dim Rate As Double
+                While myReader.Read()
+                    Try
+                        ' A conversion failure on a row sets both values to 0, so the row is skipped.
+                        nID = IIf(Not IsDBNull(myReader.Item(0)), myReader.Item(0), 0)
+                        Rate = IIf(Not IsDBNull(myReader.Item(1)), myReader.Item(1), 0)
+                    Catch ex As Exception
+                        nID = 0
+                        Rate = 0
+                    End Try
+                    ' ID and rate are added together, so arrID and arrRate line up by index. Rows
+                    ' without a positive ID and a non-negative rate are skipped as a pair.
+                    If nID > 0 AndAlso Rate >= 0 Then
+                        arrID.Add(nID)
+                        arrRate.Add(Rate)
+                    End If
+                End While
+            Finally
+                myReader.Close()
+            End Try
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Get ID Room Type", MessageBoxButtons.OK, MessageBoxIcon.Error)
