@@ -26,6 +26,7 @@ Partial Public Class BFOInHouseMini
             Dim vReader As SqlClient.SqlDataReader
             Dim nValue As Integer
             vReader = myOLEDBCommand.ExecuteReader
+            Try
             While vReader.Read
                 Try
                     ' IIf evaluates both branches, so CInt also runs on a DBNull value and
@@ -41,7 +42,9 @@ Partial Public Class BFOInHouseMini
                     arrID.Add(nValue)
                 End If
             End While
-            vReader.Close()
+            Finally
+                vReader.Close()
+            End Try
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Get ID InHouse Rooms", MessageBoxButtons.OK, MessageBoxIcon.Error)
