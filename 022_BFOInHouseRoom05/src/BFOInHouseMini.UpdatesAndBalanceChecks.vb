@@ -59,7 +59,6 @@ Partial Public Class BFOInHouseMini
         Dim mySQL As String
         Dim objCommand As New SqlClient.SqlCommand
 
-        mvarStatus = nTrangThai
         objCommand.Parameters.AddWithValue("@mvarID", mvarID)
         objCommand.Parameters.AddWithValue("@mvarTrangThai", nTrangThai)
         mySQL = TableName & "_UpdateTrangThai"
@@ -80,7 +79,6 @@ Partial Public Class BFOInHouseMini
         Dim mySQL As String
         Dim objCommand As New SqlClient.SqlCommand
 
-        mvarStatus = nTrangThai
         objCommand.Parameters.AddWithValue("@mvarID", mvarID)
         objCommand.Parameters.AddWithValue("@mvarTrangThai", nTrangThai)
         objCommand.Parameters.AddWithValue("@mvarNguoiDung", nIDNguoiDung)
@@ -270,6 +268,8 @@ Partial Public Class BFOInHouseMini
             End If
             Return CheckBalaceOfGroup
         Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString, "Check Balance", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return -1
         End Try
     End Function
     Shared Function CheckBalaceInHouse(ByRef DBW As SqlClient.SqlConnection, ByRef nID As Integer) As Double
@@ -487,7 +487,7 @@ Partial Public Class BFOInHouseMini
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return True
+            Return False
         End Try
     End Function
     Shared Function Update_Field(ByRef DBW As SqlClient.SqlConnection, ByVal sFieldName As String, ByVal nValue As Integer, ByVal nIDInHouse As Integer) As Boolean
@@ -504,7 +504,7 @@ Partial Public Class BFOInHouseMini
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return True
+            Return False
         End Try
     End Function
 
