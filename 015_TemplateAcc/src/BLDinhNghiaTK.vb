@@ -192,7 +192,7 @@ Public Class BLDinhNghiaTK
             myCommand.Parameters.AddWithValue("@mvarMa", mvarMa)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myCommand = Nothing
             Return True
         Catch ex As Exception
@@ -218,7 +218,7 @@ Public Class BLDinhNghiaTK
             myCommand.Parameters.AddWithValue("@mvarMa", mvarMa)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myCommand = Nothing
             Return True
         Catch ex As Exception
