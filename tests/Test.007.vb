@@ -18,4 +18,16 @@ Public Class Test_007
         Assert.AreEqual(7, Chay("SELECT d.SoLuong FROM DATA_ChiTietSoLuongVatTu1 d JOIN DMUC_CHVatTu v ON v.ID = d.HangHoa WHERE d.ID = @p0 AND v.Ma = N'S07B'", nID))
     End Sub
 
+    <Test()> _
+    Public Sub J007_1_ItemPickedWhoseCodeStartsAnEarlierCodeIsKept()
+        Chay("INSERT INTO DMUC_CHVatTu (Ma, Ten) VALUES (@p0, @p1)", "K07A1", "Gạo nếp")
+        Chay("INSERT INTO DMUC_CHVatTu (Ma, Ten) VALUES (@p0, @p1)", "K07A", "Gạo tẻ")
+        Khi("frmChiTietSoLuongVatTu1", Sub(f)
+                                           Dim cbo As ComboBox = O(f, "cboHangHoa")
+                                           cbo.SelectedIndex = cbo.FindStringExact("Gạo tẻ")
+                                           Go(f, "txtSoLuong", "2", "cmdOk", "cmdNone")
+                                       End Sub)
+        StringAssert.Contains(vbTab & "K07A" & vbTab & "2" & vbTab, Ra(Sub() Start.Jobs.J007_1(New String() {})))
+    End Sub
+
 End Class
