@@ -73,6 +73,7 @@ ExitLine:
 	Private mvarCol As BFOColGiaoDichSLGiaVatTu1
 	Private mvarInputData As Boolean
 	Private mvarColHangHoa As BLColVatTu1
+	Private mvarSettingMa As Boolean
 
 	Private Sub cmdOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOk.Click
 		If CheckValid = False Then Exit Sub
@@ -144,7 +145,14 @@ ExitLine:
 			Select Case Key
 				Case sender Is cboHangHoa
 					mvarObjCurrent.HangHoa = cboHangHoa.SelectedItem
-					txtMa.Text = mvarObjCurrent.HangHoa.Ma
+					' Writing the code raises txtMa_TextChanged, which skips its lookup here
+					' so the picked item is kept.
+					Try
+						mvarSettingMa = True
+						txtMa.Text = mvarObjCurrent.HangHoa.Ma
+					Finally
+						mvarSettingMa = False
+					End Try
 			End Select
 			' OK stays disabled from Load until an item is picked.
 			cmdOk.Enabled = True
@@ -157,6 +165,7 @@ ExitLine:
 	Private Sub txtMa_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMa.TextChanged
 		Dim objHangHoa As BLVatTu1
 		Try
+			If mvarSettingMa Then Exit Sub
 			For Each objHangHoa In mvarColHangHoa
 				' Picks the first item whose code starts with the typed text, ignoring case. Like
 				' treats ?, # and [ in the input as wildcards, and empty text matches the first
