@@ -42,4 +42,27 @@ Public Class Test_017
         Return e.Handled
     End Function
 
+    <Test()> _
+    Public Sub J017_1_ItemPickedWhoseCodeStartsAnEarlierCodeIsKept()
+        Using cn As SqlConnection = StandIn.Open()
+            For Each sMaTen As String In New String() {"N'K17A1', N'Trà xanh'", "N'K17A', N'Trà đá'"}
+                Dim cmd As New SqlCommand("INSERT INTO DMUC_CHHangHoaDichVu (Ma, Ten) VALUES (" & sMaTen & ")", cn)
+                cmd.ExecuteNonQuery()
+            Next
+            Start.Program.DBWork = cn
+            UI.WhenShown(Of Form)(Sub(f)
+                                      Dim cbo As ComboBox = f.Controls("cboHangHoa")
+                                      cbo.SelectedIndex = cbo.FindStringExact("Trà đá")
+                                      f.Controls("txtSoLuong").Text = "1"
+                                      f.Controls("txtDonGia").Text = "10"
+                                      CType(f.Controls("cmdOk"), Button).PerformClick()
+                                      CType(f.Controls("cmdNone"), Button).PerformClick()
+                                  End Sub)
+            Start.Jobs.J017_1(New String() {"DATA_GiaoDichHangHoaDichVuKhac", "702", "new"})
+            Dim mCol As New BLFOGiaoDichSLGiaVatTu1.BFOColGiaoDichSLGiaVatTu1("DATA_GiaoDichHangHoaDichVuKhac") With {.DBWork = cn, .TableNameHangHoa = "DMUC_CHHangHoaDichVu"}
+            Assert.IsTrue(mCol.LoadByParent(702))
+            Assert.AreEqual("K17A", mCol.Cast(Of BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1)().Single().HangHoa.Ma)
+        End Using
+    End Sub
+
 End Class
