@@ -579,6 +579,7 @@ Public Class BFOColTracerMessage
         For Each mObj As BFOTracerMessage In mCol.Values
             mObj.ShowToListView(Lv)
         Next
+        Return True
     End Function
     Public Function ShowToComboBox(ByRef cbShow As Windows.Forms.ComboBox) As Boolean
         Try
