@@ -797,6 +797,7 @@ Public Class BLColThongTinGiayTo
 			mObj.ShowToListView(Lv)
 			mObj = Nothing
 		Next
+		Return True
 	End Function
 	Public Function ShowToComboBox(ByRef cbShow As System.Windows.Forms.ComboBox) As Boolean
 		Try
