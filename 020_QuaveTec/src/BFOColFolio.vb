@@ -925,6 +925,7 @@ Public Class BFOColFolio
         For Each mObj In mCol.Values
             Call mObj.ShowToListView(Lv)
         Next
+        Return True
     End Function
     'SHOW RA COMBOBOX DANH GIA '''''''''''''''''
     Public Function ShowToComboBox(ByRef cbShow As ComboBox) As Boolean
