@@ -140,6 +140,7 @@ Public Class BFORateCodeDetails_Ctrl
             ShowToListView(mObj, Lv)
             mObj = Nothing
         Next
+        Return True
     End Function
 #End Region
     Public Shared Function Show(ByRef mObj As BFORateCodeDetails, Optional ByRef frmCaption As String = "", Optional ByRef mObjLogin As BSNguoiDung = Nothing) As Boolean
