@@ -118,6 +118,7 @@ Public Class BFORateCode_Ctrl
             ShowToListView(mFO, Lv)
             mFO = Nothing
         Next
+        Return True
     End Function
     Public Shared Function Show(ByRef mObj As BFORateCode, ByRef mColMarket As BLData60.BLColMaTenParent, Optional ByRef frmCaption As String = "", Optional ByRef mObjLogin As BNH_SECURYTY05.BSNguoiDung = Nothing) As Boolean
         Dim frm As frmRateCode
