@@ -103,6 +103,7 @@ Public Class DATA_FOTransactRooms_Pickup_Ctr
             ShowToListView(mObj, Lv)
             mObj = Nothing
         Next
+        Return True
     End Function
     ''' <summary>
     ''' Hiển thị màn hình vào thông tin
