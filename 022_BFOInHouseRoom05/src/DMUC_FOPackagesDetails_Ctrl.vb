@@ -110,6 +110,7 @@ Public Class DMUC_FOPackagesDetails_Ctrl
             ShowToListView(mProp, Lv)
             mProp = Nothing
         Next
+        Return True
     End Function
 
     Public Shared Function Show(ByRef mObj As DMUC_FOPackagesDetails_Cls, ByRef mColTK As NHTransferAccount.DMUC_CHTaiKhoanThongKe_COLL, _
