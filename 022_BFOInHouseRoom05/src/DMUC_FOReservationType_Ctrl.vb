@@ -99,6 +99,7 @@ Public Class DMUC_FOReservationType_Ctrl
             ShowToListView(mObj, Lv)
             mObj = Nothing
         Next
+        Return True
 
     End Function
 
