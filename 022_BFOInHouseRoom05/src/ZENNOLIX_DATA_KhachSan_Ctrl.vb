@@ -124,6 +124,7 @@ Public Class ZENNOLIX_DATA_KhachSan_Ctrl
             ShowToListView(mObj, Lv)
             mObj = Nothing
         Next
+        Return True
     End Function
 
     ''' <summary>
