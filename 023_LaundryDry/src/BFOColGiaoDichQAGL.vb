@@ -998,6 +998,7 @@ Public Class BFOColGiaoDichQAGL
         For Each mObj As BFOGiaoDichQAGL In mCol.Values
             mObj.ShowToListView(Lv)
         Next
+        Return True
     End Function
 
     ''' <summary>
