@@ -989,6 +989,7 @@ Public Class BHSKColRoomStatus
         For Each obj In mCol.Values
             obj.ShowToListView(Lv)
         Next
+        Return True
 
     End Function
 
