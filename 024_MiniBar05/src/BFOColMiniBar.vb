@@ -731,6 +731,7 @@ Public Class BFOColMiniBar
             mObj.ShowToListView(Lv)
             mObj = Nothing
         Next
+        Return True
     End Function
 
 
