@@ -302,6 +302,7 @@ Partial Public Class BFOColGiaoDichKhach
             Lv = vntObject
             Info = Nothing
         Next Info
+        Return True
     End Function
 
     Public Function ShowToComboBox(ByRef cbShow As System.Windows.Forms.ComboBox) As Boolean
