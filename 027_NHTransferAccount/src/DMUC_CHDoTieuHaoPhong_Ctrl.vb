@@ -140,6 +140,7 @@ Public Class DMUC_CHDoTieuHaoPhong_Ctrl : Inherits BNHBaseDataClass
         For Each mObj In mCol
             ShowToListView(mObj, Lv)
         Next
+        Return True
     End Function
 #End Region
     ''' <summary>
