@@ -117,6 +117,7 @@ Public Class View_DOANH_THU_CTRL
         For Each FPTemp As View_DOANH_THU_Cls In mCol
             ShowToListView(FPTemp, Lv)
         Next
+        Return True
 
     End Function
     Public Shared Function Show(ByRef mObj As View_DOANH_THU_Cls, Optional ByRef frmCaption As String = "") As Boolean
