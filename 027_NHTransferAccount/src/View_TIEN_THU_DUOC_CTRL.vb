@@ -143,6 +143,7 @@ Public Class View_TIEN_THU_DUOC_CTRL
             ShowToListView(mObj, Lv)
             mObj = Nothing
         Next
+        Return True
     End Function
     Public Shared Function Show(ByRef mObj As View_TIEN_THU_DUOC_Cls, Optional ByRef frmCaption As String = "") As Boolean
 
