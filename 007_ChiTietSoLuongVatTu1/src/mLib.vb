@@ -3,7 +3,7 @@ Imports System.Data.SqlClient
 Imports System.Windows.Forms
 Module mLib
 	Public Const ADD_NEW_ITEM As String = "ZENLETEC_ADDNEW"
-	Public Const FORMAT_DATE As String = "dd/mm/yyyy"
+	Public Const FORMAT_DATE As String = "dd/MM/yyyy"
 	Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
 	Public Const FORMAT_NUMBER As String = "### ###"
 	Public Const FORMAT_CURRENTCY As String = "### ###.00"
@@ -69,6 +69,6 @@ Module mLib
 
 			Return dsResult
 		End While
-		Return Nothing
+		Return dsResult
 	End Function
 End Module
