@@ -3,7 +3,7 @@ Module mLib
     ''' Empty until assigned by a caller; nothing in this module sets it.
     ''' </summary>
     Public sPreferredUICulture As String
-    Public Const FORMAT_DATE As String = "mm/dd/yyyy"
+    Public Const FORMAT_DATE As String = "MM/dd/yyyy"
     ''' <summary>
     ''' hh is the 12-hour clock and there is no AM/PM marker, so morning and evening times with the
     ''' same digits print alike.
