@@ -6,7 +6,7 @@ Imports System.Data
 Imports System.Data.SqlClient
 Module mLib
     Public Const ADD_NEW_ITEM As String = "BNH_ADDNEW"
-    Public Const FORMAT_DATE As String = "dd/mm/yyyy"
+    Public Const FORMAT_DATE As String = "dd/MM/yyyy"
     Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
     Public Const FORMAT_NUMBER As String = "### ###"
     Public Const FORMAT_CURRENTCY As String = "### ###.00"
@@ -70,6 +70,7 @@ Module mLib
             End While
             Return result
         End While
+        Return result
 
     End Function
 
