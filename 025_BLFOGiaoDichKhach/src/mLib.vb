@@ -4,7 +4,7 @@ Module mLib
     Public Const ADD_NEW_ITEM As String = "ZENLETEC_ADDNEW"
 #End Region
 #Region "Const Format"
-    Public Const FORMAT_DATE As String = "dd/mm/yyyy"
+    Public Const FORMAT_DATE As String = "dd/MM/yyyy"
     Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
     ''' <summary>
     ''' Zero formats as an empty string.
