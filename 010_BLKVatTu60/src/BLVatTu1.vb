@@ -533,7 +533,7 @@ Public Class BLVatTu1
             myCommand.Parameters.AddWithValue("@mvarGuid", mvarGUID)
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlClient.SqlDataReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -555,7 +555,7 @@ Public Class BLVatTu1
             myCommand.Parameters.AddWithValue("@mvarMa", mvarMa)
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlClient.SqlDataReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
