@@ -20,7 +20,7 @@ Public Class DMUC_CHNhomHang_Coll
 
     Public Sub Add(ByRef mObj As DMUC_CHNhomHang_Cls)
         Try
-            mCol.Add(mCol.Count, mObj)
+            mCol.Add(If(mCol.Count = 0, 0, CInt(mCol.GetKey(mCol.Count - 1)) + 1), mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
