@@ -64,6 +64,16 @@ Public Class Test_010
         Assert.AreEqual(New Double() {10000, 12500}, New Double() {gia.DonGiaNhap, gia.DonGiaXuat})
     End Sub
 
+    <Test()> _
+    Public Sub J010_1_GiaGoSaiKhongGhiHang()
+        Chay("INSERT INTO DMUC_CHNhomHang (Parent, Ma, Ten, GhiChu) VALUES (0, @p0, @p1, N'')", "N14", "Trà")
+        Khi("frmVatTu1", Sub(f) Go(f, "txtMa", "H14", "txtTen", "Trà xanh", "txtDonGia", "2O000", "cmdOk", "cmdNone"))
+        Khi("frmListview", Sub(f) Go(f, "cmdCancel"))
+        mLoiCho.Add(": OK")
+        Start.Jobs.J010_1(New String() {"them", "N14"})
+        Assert.AreEqual(0, Chay("SELECT COUNT(*) FROM DMUC_CHVatTu WHERE Ma = @p0", "H14"))
+    End Sub
+
 End Class
 
 ''' <summary>
