@@ -74,6 +74,21 @@ Public Class Test_010
         Assert.AreEqual(0, Chay("SELECT COUNT(*) FROM DMUC_CHVatTu WHERE Ma = @p0", "H14"))
     End Sub
 
+    <Test()> _
+    Public Sub J010_1_BoHangRoiThemGiuDungHang()
+        Chay("INSERT INTO DMUC_CHNhomHang (Parent, Ma, Ten, GhiChu) VALUES (0, @p0, @p1, N'')", "N15", "Bánh")
+        Dim nhom As Object = Chay("SELECT ID FROM DMUC_CHNhomHang WHERE Ma = @p0", "N15")
+        For Each sMa As String In New String() {"H15A", "H15B", "H15C"}
+            Chay("INSERT INTO DMUC_CHVatTu (Ma, Ten, NhomHang) VALUES (@p0, @p0, @p1)", sMa, nhom)
+        Next
+        Dim col As New BLKVatTu60.BLColVatTu1
+        col.DBWork = Start.Program.DBWork
+        col.LoadByNhomHang(CInt(nhom))
+        col.Remove(col.Find("H15A"))
+        col.Add(New BLKVatTu60.BLVatTu1 With {.Ma = "H15D"})
+        Assert.AreEqual(New String() {"H15B", "H15C", "H15D"}, col.Cast(Of BLKVatTu60.BLVatTu1)().Select(Function(o) o.Ma).ToArray())
+    End Sub
+
 End Class
 
 ''' <summary>
