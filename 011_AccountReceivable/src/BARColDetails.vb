@@ -191,7 +191,7 @@ Public Class BARColDetails
             mObj.Debitor = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
             mObj.DebitorOrigin = IIf(Not IsDBNull(mRow(7)), mRow(7), 0)
             mObj.GuestName = IIf(Not IsDBNull(mRow(8)), mRow(8), "")
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(9)), mRow(9), #12/30/1899#)
             mObj.Description = IIf(Not IsDBNull(mRow(10)), mRow(10), "")
             mObj.Debit = IIf(Not IsDBNull(mRow(11)), mRow(11), 0)
             mObj.Credit = IIf(Not IsDBNull(mRow(12)), mRow(12), 0)
@@ -199,9 +199,9 @@ Public Class BARColDetails
             mObj.TypeCode = IIf(Not IsDBNull(mRow(14)), mRow(14), 0)
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(15)), mRow(15), 0)
             mObj.CapDo = IIf(Not IsDBNull(mRow(16)), mRow(16), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(17)), mRow(17), 0)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(17)), mRow(17), #12/30/1899#)
             mObj.NguoiDung2.ID = IIf(Not IsDBNull(mRow(18)), mRow(18), 0)
-            mObj.TGTN2 = IIf(Not IsDBNull(mRow(19)), mRow(19), 0)
+            mObj.TGTN2 = IIf(Not IsDBNull(mRow(19)), mRow(19), #12/30/1899#)
             mObj.GhiChu = IIf(Not IsDBNull(mRow(20)), mRow(20), "") 'So ton trong he thong
 
             mObj.Invoice = IIf(Not IsDBNull(mRow(21)), mRow(21), "")
@@ -312,6 +312,7 @@ Public Class BARColDetails
             End If
             Return True
         Catch ex As Exception
+            If Not mSQLData Is Nothing Then mSQLData.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -362,6 +363,7 @@ Public Class BARColDetails
             End If
             Return True
         Catch ex As Exception
+            If Not mSQLData Is Nothing Then mSQLData.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -429,6 +431,7 @@ Public Class BARColDetails
             End If
             Return True
         Catch ex As Exception
+            If Not mSQLData Is Nothing Then mSQLData.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -476,6 +479,7 @@ Public Class BARColDetails
             End If
             Return True
         Catch ex As Exception
+            If Not mSQLData Is Nothing Then mSQLData.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -527,6 +531,7 @@ Public Class BARColDetails
             End If
             Return True
         Catch ex As Exception
+            If Not mSQLData Is Nothing Then mSQLData.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -573,6 +578,7 @@ Public Class BARColDetails
             End If
             Return True
         Catch ex As Exception
+            If Not mSQLData Is Nothing Then mSQLData.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
