@@ -779,8 +779,8 @@ Public Class BFOColMiniBar
         Try
             For Each mObj In Me
                 mObj.Delete(IsAccess)
-                Me.Remove(mObj)
             Next
+            RemoveAll()
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
