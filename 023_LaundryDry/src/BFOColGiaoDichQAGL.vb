@@ -1046,8 +1046,8 @@ Public Class BFOColGiaoDichQAGL
             ' would invalidate the enumerator.
             For Each mObj As BFOGiaoDichQAGL In New ArrayList(mCol.Values)
                 mObj.Delete(IsAccess)
-                Remove(mObj)
             Next
+            RemoveAll()
             Delete = True
         Catch ex As Exception
             MessageBox.Show(ex.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
