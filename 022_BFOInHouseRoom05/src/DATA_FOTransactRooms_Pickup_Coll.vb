@@ -573,8 +573,8 @@ Public Class DATA_FOTransactRooms_Pickup_Coll
         Try
             For Each mObj As DATA_FOTransactRooms_Pickup_Cls In Me
                 mObj.Delete(IsAccess)
-                Me.Remove(mObj)
             Next
+            RemoveAll()
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
