@@ -9,8 +9,8 @@ Partial Public Class BFOColGiaoDichKhach
         Try
             For Each vItem As BFOGiaoDichKhach In Me
                 vItem.Delete(IsAccess)
-                Me.Remove(vItem)
             Next
+            RemoveAll()
             Return True
         Catch ex As Exception
             ' After the message, the function returns False.
