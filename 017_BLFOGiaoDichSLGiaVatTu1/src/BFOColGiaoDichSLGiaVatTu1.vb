@@ -102,7 +102,7 @@ Public Class BFOColGiaoDichSLGiaVatTu1
                 ' takes the fallback shown on its line.
                 mObj.ID = IIf(Not IsDBNull(RowValues(0)), RowValues(0), 0)
                 mObj.Parent = IIf(Not IsDBNull(RowValues(1)), RowValues(1), 0)
-                mObj.NgayThang = IIf(Not IsDBNull(RowValues(2)), RowValues(2), 0)
+                mObj.NgayThang = IIf(Not IsDBNull(RowValues(2)), RowValues(2), Nothing)
                 mObj.HangHoa.ID = IIf(Not IsDBNull(RowValues(3)), RowValues(3), 0)
                 mObj.SoLuong = IIf(Not IsDBNull(RowValues(4)), RowValues(4), "")
                 mObj.DonGia = IIf(Not IsDBNull(RowValues(5)), RowValues(5), 0)
@@ -161,7 +161,7 @@ Public Class BFOColGiaoDichSLGiaVatTu1
                 End If
                 mObj.ID = IIf(Not IsDBNull(RowValues(0)), RowValues(0), 0)
                 mObj.Parent = IIf(Not IsDBNull(RowValues(1)), RowValues(1), 0)
-                mObj.NgayThang = IIf(Not IsDBNull(RowValues(2)), RowValues(2), 0)
+                mObj.NgayThang = IIf(Not IsDBNull(RowValues(2)), RowValues(2), Nothing)
                 mObj.HangHoa.ID = IIf(Not IsDBNull(RowValues(3)), RowValues(3), 0)
                 mObj.SoLuong = IIf(Not IsDBNull(RowValues(4)), RowValues(4), "")
                 mObj.DonGia = IIf(Not IsDBNull(RowValues(5)), RowValues(5), 0)
@@ -243,7 +243,7 @@ Public Class BFOColGiaoDichSLGiaVatTu1
                 End If
                 mObj.ID = IIf(Not IsDBNull(RowValues(0)), RowValues(0), 0)
                 mObj.Parent = IIf(Not IsDBNull(RowValues(1)), RowValues(1), 0)
-                mObj.NgayThang = IIf(Not IsDBNull(RowValues(2)), RowValues(2), 0)
+                mObj.NgayThang = IIf(Not IsDBNull(RowValues(2)), RowValues(2), Nothing)
                 mObj.HangHoa.ID = IIf(Not IsDBNull(RowValues(3)), RowValues(3), 0)
                 mObj.SoLuong = IIf(Not IsDBNull(RowValues(4)), RowValues(4), "")
                 mObj.DonGia = IIf(Not IsDBNull(RowValues(5)), RowValues(5), 0)
@@ -300,7 +300,7 @@ Public Class BFOColGiaoDichSLGiaVatTu1
                 End If
                 mObj.ID = IIf(Not IsDBNull(RowValues(0)), RowValues(0), 0)
                 mObj.Parent = IIf(Not IsDBNull(RowValues(1)), RowValues(1), 0)
-                mObj.NgayThang = IIf(Not IsDBNull(RowValues(2)), RowValues(2), 0)
+                mObj.NgayThang = IIf(Not IsDBNull(RowValues(2)), RowValues(2), Nothing)
                 mObj.HangHoa.ID = IIf(Not IsDBNull(RowValues(3)), RowValues(3), 0)
                 mObj.SoLuong = IIf(Not IsDBNull(RowValues(4)), RowValues(4), "")
                 mObj.DonGia = IIf(Not IsDBNull(RowValues(5)), RowValues(5), 0)
@@ -357,7 +357,7 @@ Public Class BFOColGiaoDichSLGiaVatTu1
                 End If
                 mObj.ID = IIf(Not IsDBNull(RowValues(0)), RowValues(0), 0)
                 mObj.Parent = IIf(Not IsDBNull(RowValues(1)), RowValues(1), 0)
-                mObj.NgayThang = IIf(Not IsDBNull(RowValues(2)), RowValues(2), 0)
+                mObj.NgayThang = IIf(Not IsDBNull(RowValues(2)), RowValues(2), Nothing)
                 mObj.HangHoa.ID = IIf(Not IsDBNull(RowValues(3)), RowValues(3), 0)
                 mObj.SoLuong = IIf(Not IsDBNull(RowValues(4)), RowValues(4), "")
                 mObj.DonGia = IIf(Not IsDBNull(RowValues(5)), RowValues(5), 0)
@@ -415,7 +415,7 @@ Public Class BFOColGiaoDichSLGiaVatTu1
                 End If
                 mObj.ID = IIf(Not IsDBNull(RowValues(0)), RowValues(0), 0)
                 mObj.Parent = IIf(Not IsDBNull(RowValues(1)), RowValues(1), 0)
-                mObj.NgayThang = IIf(Not IsDBNull(RowValues(2)), RowValues(2), 0)
+                mObj.NgayThang = IIf(Not IsDBNull(RowValues(2)), RowValues(2), Nothing)
                 mObj.HangHoa.ID = IIf(Not IsDBNull(RowValues(3)), RowValues(3), 0)
                 mObj.SoLuong = IIf(Not IsDBNull(RowValues(4)), RowValues(4), "")
                 mObj.DonGia = IIf(Not IsDBNull(RowValues(5)), RowValues(5), 0)
