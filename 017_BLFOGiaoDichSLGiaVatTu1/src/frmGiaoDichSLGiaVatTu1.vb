@@ -78,7 +78,7 @@ ExitLine:
 	Private Sub cmdOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOk.Click
 		If CheckValid = False Then Exit Sub
 		If mvarInputData = True Then
-			mvarObjCurrent.TakeObject()
+			If Not mvarObjCurrent.TakeObject() Then Exit Sub
 			mvarObjCurrent.DBWork = mvarCol.DBWork
 			mvarObjCurrent.DataIOMethod = mvarCol.DataIOMethod
 			mvarObjCurrent.TableName = mvarCol.TableName
