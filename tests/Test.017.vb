@@ -65,4 +65,27 @@ Public Class Test_017
         End Using
     End Sub
 
+    <Test()> _
+    Public Sub J017_1_EditedLineKeepsItsFractionalPriceAndRate()
+        Using cn As SqlConnection = StandIn.Open()
+            Dim cmd As New SqlCommand("INSERT INTO DMUC_CHHangHoaDichVu (Ma, Ten) VALUES (N'BIA17', N'Bia')", cn)
+            cmd.ExecuteNonQuery()
+            ' A line of 2 at 12500.5 less 2.5%, as stored before the edit.
+            cmd.CommandText = "INSERT INTO DATA_GiaoDichHangHoaDichVuKhac (Parent, NgayThang, HangHoa, SoLuong, DonGia, ThanhTien, TyLeGiamTru, SoTienGiamTru, TongSoTien) SELECT 703, '2026-03-01', MAX(ID), N'2', 12500.5, 25001, 2.5, 625.025, 24375.975 FROM DMUC_CHHangHoaDichVu"
+            cmd.ExecuteNonQuery()
+            cmd.CommandText = "SELECT MAX(ID) FROM DATA_GiaoDichHangHoaDichVuKhac"
+            Dim nID As Integer = cmd.ExecuteScalar()
+            Start.Program.DBWork = cn
+            UI.WhenShown(Of Form)(Sub(f)
+                                      f.Controls("txtGhiChu").Text = "sửa ghi chú"
+                                      CType(f.Controls("cmdOk"), Button).PerformClick()
+                                  End Sub)
+            Start.Jobs.J017_1(New String() {"DATA_GiaoDichHangHoaDichVuKhac", "703", nID})
+            Dim r As SqlDataReader = New SqlCommand("SELECT DonGia, TyLeGiamTru, GhiChu FROM DATA_GiaoDichHangHoaDichVuKhac WHERE ID = " & nID, cn).ExecuteReader()
+            r.Read()
+            Assert.AreEqual(New Object() {12500.5, 2.5, "sửa ghi chú"}, New Object() {r.GetDouble(0), r.GetDouble(1), r.GetString(2)})
+            r.Close()
+        End Using
+    End Sub
+
 End Class
