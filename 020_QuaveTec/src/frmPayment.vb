@@ -454,10 +454,10 @@ Friend Class frmPayment
     Friend Function TakeObject() As Boolean
         Try
             With mvarObjCurrent
-                .SoTien = IIf(txtSoTien.Text.Trim <> "", CDbl(txtSoTien.Text.Trim), 0)
-                .FlagType = IIf(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
-                .Status = IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
-                .ExchangeRate = IIf(txtExchangeRate.Text.Trim <> "", CDbl(txtExchangeRate.Text.Trim), 0)
+                .SoTien = If(txtSoTien.Text.Trim <> "", CDbl(txtSoTien.Text.Trim), 0)
+                .FlagType = If(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
+                .Status = If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
+                .ExchangeRate = If(txtExchangeRate.Text.Trim <> "", CDbl(txtExchangeRate.Text.Trim), 0)
             End With
             Return True
         Catch ex As Exception
