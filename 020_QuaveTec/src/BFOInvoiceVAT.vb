@@ -221,14 +221,14 @@ Public Class BFOInvoiceVAT
         Try
             With frm
                 .txtParentRoot.Text = mvarParentRoot
-                .txtNgayThang.Text = IIf(mvarNgayThang <> #1/1/1900#, mvarNgayThang.ToString("MM/dd/yyyy"), "")
+                .txtNgayThang.Text = IIf(mvarNgayThang <> #1/1/1900#, mvarNgayThang.ToShortDateString(), "")
                 .txtSo.Text = mvarSo
                 .txtSoTien.Text = mvarSoTien
                 .txtPTThanhToan.Text = mvarPTThanhToan
                 .txtDVTienTe.Text = mvarDVTienTe
                 .cboNguoiDung.SelectedIndex = .cboNguoiDung.FindStringExact(mvarNguoiDung.UserName)
                 .txtCapDo.Text = mvarCapDo
-                .txtTGTN.Text = IIf(mvarTGTN <> #1/1/1900#, mvarTGTN.ToString("MM/dd/yyyy"), "")
+                .txtTGTN.Text = IIf(mvarTGTN <> #1/1/1900#, mvarTGTN.ToShortDateString(), "")
                 .txtStatus.Text = CInt(mvarStatus)
                 .txtFlagType.Text = mvarFlagType
                 .chkIsContinue.Checked = mvarIsContinue
