@@ -552,12 +552,12 @@ Public Class BFOGroupFolio : Inherits BLData60.BNHBaseDataClass
         Try
             mvarSo = txtSo.Text.Trim
             mvarNgayThang = txtNgayThang.Text.Trim
-            mvarTongSoTien = IIf(txtTongSoTien.Text.Trim <> "", CDbl(txtTongSoTien.Text.Trim), 0)
-            mvarStatus = IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
-            mvarFlagType = IIf(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
-            mvarTongSoDaTT = IIf(txtTongSoDaTT.Text.Trim <> "", CDbl(txtTongSoDaTT.Text.Trim), 0)
+            mvarTongSoTien = If(txtTongSoTien.Text.Trim <> "", CDbl(txtTongSoTien.Text.Trim), 0)
+            mvarStatus = If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
+            mvarFlagType = If(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
+            mvarTongSoDaTT = If(txtTongSoDaTT.Text.Trim <> "", CDbl(txtTongSoDaTT.Text.Trim), 0)
             mvarTGTN = Date.Now
-            mvarCapDo = IIf(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
+            mvarCapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
 
             Return True
         Catch ex As Exception
