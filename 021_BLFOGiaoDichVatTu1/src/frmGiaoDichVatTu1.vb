@@ -421,18 +421,16 @@ Canh_Bao:
                 mvarObjCurrent.So = mLib.GetMaxID(mvarObjCurrent.TableName, mvarObjCurrent.DBWork)
             End If
 
-            ' IIf evaluates both of its arguments, so CDbl runs even when a box is empty. Each
-            ' numeric box must hold text CDbl accepts, and ResetControls and ShowObject write "0"
-            ' for this.
-            mvarObjCurrent.ThanhTien = IIf(txtThanhTien.Text.Trim <> "", CDbl(txtThanhTien.Text.Trim), 0)
-            mvarObjCurrent.TyLeGiamTru = IIf(txtTyLeGiamTru.Text.Trim <> "", CDbl(txtTyLeGiamTru.Text.Trim), 0)
-            mvarObjCurrent.SoTienGiamTru = IIf(txtSoTienGiamTru.Text.Trim <> "", CDbl(txtSoTienGiamTru.Text.Trim), 0)
-            mvarObjCurrent.TongSoTien = IIf(txtTongSoTien.Text.Trim <> "", CDbl(txtTongSoTien.Text.Trim), 0)
+            ' An empty numeric box counts as 0; any other text must be text CDbl accepts.
+            mvarObjCurrent.ThanhTien = If(txtThanhTien.Text.Trim <> "", CDbl(txtThanhTien.Text.Trim), 0)
+            mvarObjCurrent.TyLeGiamTru = If(txtTyLeGiamTru.Text.Trim <> "", CDbl(txtTyLeGiamTru.Text.Trim), 0)
+            mvarObjCurrent.SoTienGiamTru = If(txtSoTienGiamTru.Text.Trim <> "", CDbl(txtSoTienGiamTru.Text.Trim), 0)
+            mvarObjCurrent.TongSoTien = If(txtTongSoTien.Text.Trim <> "", CDbl(txtTongSoTien.Text.Trim), 0)
             mvarObjCurrent.GhiChu = txtGhiChu.Text.Trim
-            mvarObjCurrent.CapDo = IIf(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
+            mvarObjCurrent.CapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
 
-            mvarObjCurrent.ServicesCharge = IIf(txtServicesCharge.Text.Trim <> "", CDbl(txtServicesCharge.Text.Trim), 0)
-            mvarObjCurrent.VATCharge = IIf(txtVATCharge.Text.Trim <> "", CDbl(txtVATCharge.Text.Trim), 0)
+            mvarObjCurrent.ServicesCharge = If(txtServicesCharge.Text.Trim <> "", CDbl(txtServicesCharge.Text.Trim), 0)
+            mvarObjCurrent.VATCharge = If(txtVATCharge.Text.Trim <> "", CDbl(txtVATCharge.Text.Trim), 0)
             mvarObjCurrent.FreeCharge = chkFreeCharge.Checked
 
             Return True
