@@ -301,7 +301,7 @@ NotValid:
 
                 ' Only the date is checked in CheckValid. A bad number here raises in CInt or
                 ' CDbl, and the Catch below reports it.
-                .TSRoomID = IIf(txtTSRoomID.Text.Trim <> "", CInt(txtTSRoomID.Text.Trim), 0)
+                .TSRoomID = If(txtTSRoomID.Text.Trim <> "", CInt(txtTSRoomID.Text.Trim), 0)
                 If txtNgayThang.Text.Trim <> "" Then
                     .NgayThang = CDate(txtNgayThang.Text.Trim)
                 Else
@@ -310,16 +310,16 @@ NotValid:
                     .NgayThang = #1/1/1900#
                 End If
 
-                .RoomTypeID = IIf(txtRoomTypeID.Text.Trim <> "", CInt(txtRoomTypeID.Text.Trim), 0)
+                .RoomTypeID = If(txtRoomTypeID.Text.Trim <> "", CInt(txtRoomTypeID.Text.Trim), 0)
                 .RoomTypeCode = txtRoomTypeCode.Text.Trim
                 .RoomTypeName = txtRoomTypeName.Text.Trim
-                .SoLuong = IIf(txtSoLuong.Text.Trim <> "", CInt(txtSoLuong.Text.Trim), 0)
-                .RoomRate = IIf(txtRoomRate.Text.Trim <> "", CDbl(txtRoomRate.Text.Trim), 0)
+                .SoLuong = If(txtSoLuong.Text.Trim <> "", CInt(txtSoLuong.Text.Trim), 0)
+                .RoomRate = If(txtRoomRate.Text.Trim <> "", CDbl(txtRoomRate.Text.Trim), 0)
                 ' TGTN is always stamped with the current time, whatever the box shows.
                 .TGTN = Date.Now
-                .Status = IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
-                .FlagType = IIf(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
-                .ParentMe = IIf(txtParentMe.Text.Trim <> "", CInt(txtParentMe.Text.Trim), 0)
+                .Status = If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
+                .FlagType = If(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
+                .ParentMe = If(txtParentMe.Text.Trim <> "", CInt(txtParentMe.Text.Trim), 0)
 
             End With
             ' On a failed conversion this stays False, and fields assigned before the failing line
