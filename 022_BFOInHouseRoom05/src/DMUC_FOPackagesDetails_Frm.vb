@@ -249,9 +249,9 @@ Friend Class DMUC_FOPackagesDetails_Frm
             mvarObjCurrent.NgayThang = txtNgayThang.Text.Trim
             ' CDbl throws on text that is not a number, including pasted text. The Catch then
             ' shows the error and the function returns False, so cmdOk_Click stops.
-            mvarObjCurrent.DonGia = IIf(txtDonGia.Text.Trim <> "", CDbl(txtDonGia.Text.Trim), 0)
-            mvarObjCurrent.SoLuong = IIf(txtSoLuong.Text.Trim <> "", CDbl(txtSoLuong.Text.Trim), 0)
-            mvarObjCurrent.ThanhTien = IIf(txtThanhTien.Text.Trim <> "", CDbl(txtThanhTien.Text.Trim), 0)
+            mvarObjCurrent.DonGia = If(txtDonGia.Text.Trim <> "", CDbl(txtDonGia.Text.Trim), 0)
+            mvarObjCurrent.SoLuong = If(txtSoLuong.Text.Trim <> "", CDbl(txtSoLuong.Text.Trim), 0)
+            mvarObjCurrent.ThanhTien = If(txtThanhTien.Text.Trim <> "", CDbl(txtThanhTien.Text.Trim), 0)
             mvarObjCurrent.GhiChu = txtGhiChu.Text.Trim
             Return True
         Catch ex As Exception
