@@ -327,7 +327,7 @@ txtAutoID.KeyPress
             With mvarObjCurrent
 
                 ' An empty box is stored as 0.
-                .Sequency = IIf(txtSequency.Text.Trim <> "", CInt(txtSequency.Text.Trim), 0)
+                .Sequency = If(txtSequency.Text.Trim <> "", CInt(txtSequency.Text.Trim), 0)
                 .Ma = txtMa.Text.Trim
                 .HotelName = txtHotelName.Text.Trim
                 .GhiChu = txtGhiChu.Text.Trim
@@ -339,7 +339,7 @@ txtAutoID.KeyPress
                 Else
                     .CreateDate = #1/1/1900#
                 End If
-                .AutoID = IIf(txtAutoID.Text.Trim <> "", CInt(txtAutoID.Text.Trim), 0)
+                .AutoID = If(txtAutoID.Text.Trim <> "", CInt(txtAutoID.Text.Trim), 0)
                 .MELREMEX_DBName = txtMELREMEX_DBName.Text.Trim
                 .MELREMEX_IPAddress = txtMELREMEX_IPAddress.Text.Trim
                 If txtNgayBatDau.Text.Trim <> "" Then
