@@ -500,11 +500,11 @@ Public Class BHSKDetailSupuvisorCheckList
                 mvarPMRemark = txtPMRemark.Text.Trim
                 ' Blank text becomes 0. Any other text goes through CInt, and an exception there
                 ' is caught below and leaves the function returning False.
-                mvarCapDo = IIf(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
+                mvarCapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
                 ' The check time is always stamped with the local Now on take. Anything typed in
                 ' txtTGTN is ignored.
                 mvarTGTN = Now
-                mvarStatus = IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
+                mvarStatus = If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
                 Return True
             End With
         Catch exp As Exception
