@@ -309,18 +309,18 @@ Public Class BHSKPQuanAoGiatLa
             mvarTenNN = txtTenNN.Text.Trim
             ' CDbl parses by the current culture, so the grouped text that ShowObject wrote must
             ' read back as the same number.
-            mvarLaundryVND = IIf(txtLaundryVND.Text.Trim <> "", CDbl(txtLaundryVND.Text.Trim), 0)
-            mvarLaundryUSD = IIf(txtLaundryUSD.Text.Trim <> "", CDbl(txtLaundryUSD.Text.Trim), 0)
+            mvarLaundryVND = If(txtLaundryVND.Text.Trim <> "", CDbl(txtLaundryVND.Text.Trim), 0)
+            mvarLaundryUSD = If(txtLaundryUSD.Text.Trim <> "", CDbl(txtLaundryUSD.Text.Trim), 0)
 
-            mvarDryCleaningVND = IIf(txtDryCleaningVND.Text.Trim <> "", CDbl(txtDryCleaningVND.Text.Trim), 0)
-            mvarDryCleaningUSD = IIf(txtDryCleaningUSD.Text.Trim <> "", CDbl(txtDryCleaningUSD.Text.Trim), 0)
+            mvarDryCleaningVND = If(txtDryCleaningVND.Text.Trim <> "", CDbl(txtDryCleaningVND.Text.Trim), 0)
+            mvarDryCleaningUSD = If(txtDryCleaningUSD.Text.Trim <> "", CDbl(txtDryCleaningUSD.Text.Trim), 0)
 
-            mvarPressingOnlyVND = IIf(txtPressingOnlyVND.Text.Trim <> "", CDbl(txtPressingOnlyVND.Text.Trim), 0)
-            mvarPressingOnlyUSD = IIf(txtPressingOnlyUSD.Text.Trim <> "", CDbl(txtPressingOnlyUSD.Text.Trim), 0)
+            mvarPressingOnlyVND = If(txtPressingOnlyVND.Text.Trim <> "", CDbl(txtPressingOnlyVND.Text.Trim), 0)
+            mvarPressingOnlyUSD = If(txtPressingOnlyUSD.Text.Trim <> "", CDbl(txtPressingOnlyUSD.Text.Trim), 0)
 
             mvarGhiChu = txtGhiChu.Text.Trim
-            mvarFlagType = IIf(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
-            mvarStatus = IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
+            mvarFlagType = If(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
+            mvarStatus = If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
