@@ -1036,7 +1036,7 @@ Invalid:
             Else
                 mvarObjCurrent.NgayThang = #1/1/1900#
             End If
-            mvarObjCurrent.Floor = CInt(IIf(txtFloor.Text.Trim <> "", CInt(txtFloor.Text.Trim), 0))
+            mvarObjCurrent.Floor = CInt(If(txtFloor.Text.Trim <> "", CInt(txtFloor.Text.Trim), 0))
             mvarObjCurrent.AMSupervisor = txtAMSupervisor.Text.Trim
             mvarObjCurrent.PMSupervisor = txtPMSupervisor.Text.Trim
             mvarObjCurrent.RASectionA = txtRASectionA.Text.Trim
@@ -1058,8 +1058,8 @@ Invalid:
             mvarObjCurrent.VASE = txtVASE.Text.Trim
             mvarObjCurrent.FLOWERPOT = txtFLOWERPOT.Text.Trim
 
-            mvarObjCurrent.Status = CInt(IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0))
-            mvarObjCurrent.CapDo = CInt(IIf(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0))
+            mvarObjCurrent.Status = CInt(If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0))
+            mvarObjCurrent.CapDo = CInt(If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0))
             mvarObjCurrent.Remark = txtRemark.Text.Trim
 
             ' On any conversion error, the function returns False, so cmdOk_Click stops before
