@@ -542,13 +542,13 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
             mvarNgayThang = CDate(txtNgayThang.Text.Trim)
             mvarNgayDat = CDate(txtNgayDat.Text.Trim)
             mvarNgayTra = CDate(txtNgayTra.Text.Trim)
-            mvarDonGia = IIf(txtDonGia.Text.Trim <> "", CDbl(txtDonGia.Text.Trim), 0)
-            mvarThanhTien = IIf(txtThanhTien.Text.Trim <> "", CDbl(txtThanhTien.Text.Trim), 0)
-            mvarTyLeGiamTru = IIf(txtTyLeGiamTru.Text.Trim <> "", CDbl(txtTyLeGiamTru.Text.Trim), 0)
-            mvarSoTienGiam = IIf(txtSoTienGiam.Text.Trim <> "", CDbl(txtSoTienGiam.Text.Trim), 0)
-            mvarTongSoTien = IIf(txtTongSoTien.Text.Trim <> "", CDbl(txtTongSoTien.Text.Trim), 0)
+            mvarDonGia = If(txtDonGia.Text.Trim <> "", CDbl(txtDonGia.Text.Trim), 0)
+            mvarThanhTien = If(txtThanhTien.Text.Trim <> "", CDbl(txtThanhTien.Text.Trim), 0)
+            mvarTyLeGiamTru = If(txtTyLeGiamTru.Text.Trim <> "", CDbl(txtTyLeGiamTru.Text.Trim), 0)
+            mvarSoTienGiam = If(txtSoTienGiam.Text.Trim <> "", CDbl(txtSoTienGiam.Text.Trim), 0)
+            mvarTongSoTien = If(txtTongSoTien.Text.Trim <> "", CDbl(txtTongSoTien.Text.Trim), 0)
             mvarGhiChu = txtGhiChu.Text.Trim
-            mvarCapDo = IIf(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
+            mvarCapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
             ' TGTN is stamped with the time of OK. The text in txtTGTN is not read back.
             mvarTGTN = Date.Now
             Return True
