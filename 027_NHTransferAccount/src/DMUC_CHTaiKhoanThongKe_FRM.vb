@@ -287,10 +287,10 @@ Partial Friend Class DMUC_CHTaiKhoanThongKe_FRM : Inherits System.Windows.Forms.
 
             ' An empty box becomes 0. SoTK1 to SoTK6, FlagType and Status go through CInt, while
             ' SoTK7 to SoTK10 go through CDbl.
-            mvarObjCurrent.SoTK1 = IIf(txtSoTK1.Text.Trim <> "", CInt(txtSoTK1.Text.Trim), 0)
-            mvarObjCurrent.SoTK2 = IIf(txtSoTK2.Text.Trim <> "", CInt(txtSoTK2.Text.Trim), 0)
-            mvarObjCurrent.FlagType = IIf(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
-            mvarObjCurrent.Status = IIf(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
+            mvarObjCurrent.SoTK1 = If(txtSoTK1.Text.Trim <> "", CInt(txtSoTK1.Text.Trim), 0)
+            mvarObjCurrent.SoTK2 = If(txtSoTK2.Text.Trim <> "", CInt(txtSoTK2.Text.Trim), 0)
+            mvarObjCurrent.FlagType = If(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
+            mvarObjCurrent.Status = If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
             mvarObjCurrent.TinhChat = txtTinhChat.Text.Trim
             mvarObjCurrent.MaTK5 = txtMaTK5.Text.Trim
             mvarObjCurrent.MaTK6 = txtMaTK6.Text.Trim
@@ -301,14 +301,14 @@ Partial Friend Class DMUC_CHTaiKhoanThongKe_FRM : Inherits System.Windows.Forms.
             mvarObjCurrent.MaTK11 = txtMaTK11.Text.Trim
             mvarObjCurrent.MaTK12 = txtMaTK12.Text.Trim
 
-            mvarObjCurrent.SoTK3 = IIf(txtSoTK3.Text.Trim <> "", CInt(txtSoTK3.Text.Trim), 0)
-            mvarObjCurrent.SoTK4 = IIf(txtSoTK4.Text.Trim <> "", CInt(txtSoTK4.Text.Trim), 0)
-            mvarObjCurrent.SoTK5 = IIf(txtSoTK5.Text.Trim <> "", CInt(txtSoTK5.Text.Trim), 0)
-            mvarObjCurrent.SoTK6 = IIf(txtSoTK6.Text.Trim <> "", CInt(txtSoTK6.Text.Trim), 0)
-            mvarObjCurrent.SoTK7 = IIf(txtSoTK7.Text.Trim <> "", CDbl(txtSoTK7.Text.Trim), 0)
-            mvarObjCurrent.SoTK8 = IIf(txtSoTK8.Text.Trim <> "", CDbl(txtSoTK8.Text.Trim), 0)
-            mvarObjCurrent.SoTK9 = IIf(txtSoTK9.Text.Trim <> "", CDbl(txtSoTK9.Text.Trim), 0)
-            mvarObjCurrent.SoTK10 = IIf(txtSoTK10.Text.Trim <> "", CDbl(txtSoTK10.Text.Trim), 0)
+            mvarObjCurrent.SoTK3 = If(txtSoTK3.Text.Trim <> "", CInt(txtSoTK3.Text.Trim), 0)
+            mvarObjCurrent.SoTK4 = If(txtSoTK4.Text.Trim <> "", CInt(txtSoTK4.Text.Trim), 0)
+            mvarObjCurrent.SoTK5 = If(txtSoTK5.Text.Trim <> "", CInt(txtSoTK5.Text.Trim), 0)
+            mvarObjCurrent.SoTK6 = If(txtSoTK6.Text.Trim <> "", CInt(txtSoTK6.Text.Trim), 0)
+            mvarObjCurrent.SoTK7 = If(txtSoTK7.Text.Trim <> "", CDbl(txtSoTK7.Text.Trim), 0)
+            mvarObjCurrent.SoTK8 = If(txtSoTK8.Text.Trim <> "", CDbl(txtSoTK8.Text.Trim), 0)
+            mvarObjCurrent.SoTK9 = If(txtSoTK9.Text.Trim <> "", CDbl(txtSoTK9.Text.Trim), 0)
+            mvarObjCurrent.SoTK10 = If(txtSoTK10.Text.Trim <> "", CDbl(txtSoTK10.Text.Trim), 0)
 
             Return True
         Catch ex As Exception
