@@ -532,10 +532,10 @@ Friend Class DMUC_CHTaiKhoanThongKe_FRM_COLL
             mvarObjCurrent.MaTk4 = Me.txtMaTk4.Text.Trim
             ' CInt rounds to the nearest integer, with ties going to even: "12.5" gives 12, "13.5"
             ' gives 14 and "7.6" gives 8.
-            mvarObjCurrent.SoTK1 = IIf(Me.txtSoTK1.Text.Trim <> "", CInt(Me.txtSoTK1.Text.Trim), 0)
-            mvarObjCurrent.SoTK2 = IIf(Me.txtSoTK2.Text.Trim <> "", CInt(Me.txtSoTK2.Text.Trim), 0)
-            mvarObjCurrent.FlagType = IIf(Me.txtFlagType.Text.Trim <> "", CInt(Me.txtFlagType.Text.Trim), 0)
-            mvarObjCurrent.Status = IIf(Me.txtStatus.Text.Trim <> "", CInt(Me.txtStatus.Text.Trim), 0)
+            mvarObjCurrent.SoTK1 = If(Me.txtSoTK1.Text.Trim <> "", CInt(Me.txtSoTK1.Text.Trim), 0)
+            mvarObjCurrent.SoTK2 = If(Me.txtSoTK2.Text.Trim <> "", CInt(Me.txtSoTK2.Text.Trim), 0)
+            mvarObjCurrent.FlagType = If(Me.txtFlagType.Text.Trim <> "", CInt(Me.txtFlagType.Text.Trim), 0)
+            mvarObjCurrent.Status = If(Me.txtStatus.Text.Trim <> "", CInt(Me.txtStatus.Text.Trim), 0)
             mvarObjCurrent.TinhChat = Me.txtTinhChat.Text.Trim
             mvarObjCurrent.MaTK5 = Me.txtMaTK5.Text.Trim
             mvarObjCurrent.MaTK6 = Me.txtMaTK6.Text.Trim
@@ -545,14 +545,14 @@ Friend Class DMUC_CHTaiKhoanThongKe_FRM_COLL
             mvarObjCurrent.MaTK10 = Me.txtMaTK10.Text.Trim
             mvarObjCurrent.MaTK11 = Me.txtMaTK11.Text.Trim
             mvarObjCurrent.MaTK12 = Me.txtMaTK12.Text.Trim
-            mvarObjCurrent.SoTK3 = IIf(Me.txtSoTK3.Text.Trim <> "", CInt(Me.txtSoTK3.Text.Trim), 0)
-            mvarObjCurrent.SoTK4 = IIf(Me.txtSoTK4.Text.Trim <> "", CInt(Me.txtSoTK4.Text.Trim), 0)
-            mvarObjCurrent.SoTK5 = IIf(Me.txtSoTK5.Text.Trim <> "", CInt(Me.txtSoTK5.Text.Trim), 0)
-            mvarObjCurrent.SoTK6 = IIf(Me.txtSoTK6.Text.Trim <> "", CInt(Me.txtSoTK6.Text.Trim), 0)
-            mvarObjCurrent.SoTK7 = IIf(Me.txtSoTK7.Text.Trim <> "", CDbl(Me.txtSoTK7.Text.Trim), 0)
-            mvarObjCurrent.SoTK8 = IIf(Me.txtSoTK8.Text.Trim <> "", CDbl(Me.txtSoTK8.Text.Trim), 0)
-            mvarObjCurrent.SoTK9 = IIf(Me.txtSoTK9.Text.Trim <> "", CDbl(Me.txtSoTK9.Text.Trim), 0)
-            mvarObjCurrent.SoTK10 = IIf(Me.txtSoTK10.Text.Trim <> "", CDbl(Me.txtSoTK10.Text.Trim), 0)
+            mvarObjCurrent.SoTK3 = If(Me.txtSoTK3.Text.Trim <> "", CInt(Me.txtSoTK3.Text.Trim), 0)
+            mvarObjCurrent.SoTK4 = If(Me.txtSoTK4.Text.Trim <> "", CInt(Me.txtSoTK4.Text.Trim), 0)
+            mvarObjCurrent.SoTK5 = If(Me.txtSoTK5.Text.Trim <> "", CInt(Me.txtSoTK5.Text.Trim), 0)
+            mvarObjCurrent.SoTK6 = If(Me.txtSoTK6.Text.Trim <> "", CInt(Me.txtSoTK6.Text.Trim), 0)
+            mvarObjCurrent.SoTK7 = If(Me.txtSoTK7.Text.Trim <> "", CDbl(Me.txtSoTK7.Text.Trim), 0)
+            mvarObjCurrent.SoTK8 = If(Me.txtSoTK8.Text.Trim <> "", CDbl(Me.txtSoTK8.Text.Trim), 0)
+            mvarObjCurrent.SoTK9 = If(Me.txtSoTK9.Text.Trim <> "", CDbl(Me.txtSoTK9.Text.Trim), 0)
+            mvarObjCurrent.SoTK10 = If(Me.txtSoTK10.Text.Trim <> "", CDbl(Me.txtSoTK10.Text.Trim), 0)
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString(), mvarObjCurrent.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
