@@ -474,7 +474,7 @@ Friend Class View_DOANH_THU_FRM_COLL
                 .SoPhong = Me.txtSoPhong.Text.Trim
                 ' A blank total is stored as 0. Text the current culture cannot read as a number
                 ' throws, so the function returns False and UpdateObject stops before saving.
-                .TongSo = IIf(txtTongSo.Text.Trim <> "", CDbl(Me.txtTongSo.Text.Trim), 0)
+                .TongSo = If(txtTongSo.Text.Trim <> "", CDbl(Me.txtTongSo.Text.Trim), 0)
 
             End With
             Return True
