@@ -409,7 +409,7 @@ ExitImmediately:
             ' CDbl reads the text under the current culture, so "1,234.50" gives back 1234.5 where
             ' comma groups and dot marks decimals; non-numeric text throws, the catch shows it,
             ' and the function returns False, which stops UpdateObject.
-            mvarObjCurrent.TongSo = IIf(txtTongSo.Text.Trim() <> "", CDbl(txtTongSo.Text.Trim()), 0)
+            mvarObjCurrent.TongSo = If(txtTongSo.Text.Trim() <> "", CDbl(txtTongSo.Text.Trim()), 0)
             mvarObjCurrent.UserName = txtUserName.Text.Trim
 
             Return True
