@@ -38,4 +38,37 @@ Public Class Test_018
         Assert.IsEmpty(aChong)
     End Sub
 
+    <Test()> _
+    Public Sub J018_1_TimTheoTenChiTrongNhomDangChon()
+        Chay("INSERT INTO DMUC_CHHangHoaDichVu (Ma, Ten) VALUES (@p0, @p1)", "M22", "Lẩu")
+        For Each a As String() In {New String() {"N22A", "L22A", "Rau22 muống"}, New String() {"N22B", "L22B", "Rau22 cải"}}
+            Chay("INSERT INTO DMUC_CHNhomHang (Parent, Ma, Ten, GhiChu) VALUES (0, @p0, @p0, N'')", a(0))
+            Chay("INSERT INTO DMUC_CHHangHoaDichVu (Ma, Ten, NhomHang) SELECT @p0, @p1, ID FROM DMUC_CHNhomHang WHERE Ma = @p2", a(1), a(2), a(0))
+        Next
+        Dim nDong As Integer
+        Khi("frmChiTietDinhMuc", Sub(f)
+                                     CType(O(f, "lvNhom"), ListView).Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "N22B").Selected = True
+                                     Go(f, "txtTen", "Rau22")
+                                     Test_024.SuKien(O(f, "txtTen"), "OnLeave")
+                                     Dim lv As ListView = O(f, "lvChiTiet")
+                                     nDong = lv.Items.Count
+                                     lv.Items(0).Selected = True
+                                     Go(f, "txtSoLuong", "1", "cmdOk", "cmdNone")
+                                 End Sub)
+        StringAssert.Contains("L22B" & vbTab & "Rau22 cải", Ra(Sub() Start.Jobs.J018_1(New String() {"M22"})))
+        Assert.AreEqual(1, nDong)
+    End Sub
+
+    <Test()> _
+    Public Sub J018_2_OSoDeTrongLaSo0()
+        Chay("INSERT INTO DMUC_CHHangHoaDichVu (Ma, Ten) VALUES (@p0, @p1)", "M23", "Xôi")
+        Chay("INSERT INTO DMUC_CHHangHoaDichVu (Ma, Ten) VALUES (@p0, @p1)", "L23", "Gạo nếp")
+        Chay("INSERT INTO DMUC_CHDinhMucSanPham (Parent, HangHoa, SoLuong, DonGia, ThanhTien) SELECT m.ID, l.ID, 1, 5000, 5000 FROM DMUC_CHHangHoaDichVu m, DMUC_CHHangHoaDichVu l WHERE m.Ma = @p0 AND l.Ma = @p1", "M23", "L23")
+        Khi("frmDinhMucSanPham", Sub(f)
+                                     Go(f, "txtSoLuong", "2", "txtDonGia", "", "txtThanhTien", "", "cmdOk")
+                                     If f.DialogResult = DialogResult.None Then Go(f, "cmdCancel")
+                                 End Sub)
+        StringAssert.Contains("L23" & vbTab & "Gạo nếp" & vbTab & "2" & vbTab & "0" & vbTab & "0", Ra(Sub() Start.Jobs.J018_2(New String() {"M23"})))
+    End Sub
+
 End Class
