@@ -239,4 +239,49 @@ Public Class Test_020
     End Function
 #End Region
 
+    <Test()> _
+    Public Sub J020_2_LineDatedAfterThe12thEditedUnderADayFirstCulture()
+        Dim l As New QuaveTec.BFOFolio
+        l.DBWork = cn
+        l.Parent = TaoBill(9207)
+        l.NgayThang = New Date(2026, 12, 25)
+        l.ThanhTien = 100
+        l.Save()
+        Dim cu As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("vi-VN")
+        Try
+            Khi("frmFolio", Sub(f)
+                                Try
+                                    Go(f, "txtThanhTien", "250", "cmdOk")
+                                Catch ex As Exception
+                                    mLoi.Add(ex.Message)
+                                End Try
+                                If f.DialogResult = DialogResult.None Then Go(f, "cmdCancel")
+                            End Sub)
+            Chay(Sub() Start.Jobs.J020_2(New String() {l.Parent, "sua", l.ID}))
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = cu
+        End Try
+        Assert.AreEqual(250.0, Doc("SELECT ThanhTien FROM DATA_FOFolio WHERE ID = " & l.ID))
+    End Sub
+
+    <Test()> _
+    Public Sub J020_4_CardNumberWrittenInGroupsIsAccepted()
+        Dim nBill As Integer = TaoBill(9206)
+        Khi("frmPayment", Sub(f)
+                              CType(O(f, "cboPaymentBy"), ComboBox).SelectedIndex = 1
+                              CType(O(f, "cboCCMadeBy"), ComboBox).SelectedIndex = 0
+                              Go(f, "txtSoTien", "200", "txtCCNumber", "4111 1111 1111 1111", "cmdOk")
+                              If f.DialogResult = DialogResult.None Then Go(f, "cmdCancel")
+                          End Sub)
+        Chay(Sub() Start.Jobs.J020_4(New String() {nBill}))
+        Assert.AreEqual(1, Doc("SELECT COUNT(*) FROM DATA_FOGroupFolioPayment WHERE Parent = " & nBill))
+    End Sub
+
+    <Test()> _
+    Public Sub J020_5_BlankNumberBoxesCountAsZero()
+        Khi("frmInvoiceVAT", Sub(f) Go(f, "txtSo", "HD022", "txtSoTien", "", "txtPTThanhToan", "", "cmdOk", "cmdNone"))
+        StringAssert.Contains("| HD022 | 0 |", Chay(Sub() Start.Jobs.J020_5(New String() {})))
+    End Sub
+
 End Class
