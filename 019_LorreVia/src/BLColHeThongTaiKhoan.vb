@@ -367,6 +367,7 @@ Public Class BLColHeThongTaiKhoan
             objItem.ShowToListView(LV)
             objItem = Nothing
         Next
+        ShowToListView = True
     End Function
     Public Function ChoiseItemInListview(Optional ByVal frmCaption As String = "") As BLHeThongTaiKhoan
         Dim frmList As New frmListview
@@ -551,8 +552,8 @@ Public Class BLColHeThongTaiKhoan
     End Function
 
     Public Function ShowAndChoiseFromTreeList(Optional ByVal frmCaption As String = "") As BLColHeThongTaiKhoan
+        Dim f As New frmTreeList
         Try
-            Dim f As New frmTreeList
             If frmCaption.Trim <> "" Then
                 f.Text = frmCaption
             End If
@@ -567,6 +568,8 @@ Public Class BLColHeThongTaiKhoan
             End With
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString(), Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            f.Dispose()
         End Try
 
     End Function
