@@ -447,6 +447,7 @@ Public Class BLColKhachHang
             End With
             obj = Nothing
         Next
+        ShowToListView = True
     End Function
 
     Public Overridable Function ChoiseItemInListview(Optional ByVal frmCaption As String = "") As BLKhachHang
