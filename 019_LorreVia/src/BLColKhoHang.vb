@@ -453,6 +453,7 @@ Public Class BLColKhoHang
             Obj.ShowToListView(Lv)
             Obj = Nothing
         Next
+        ShowToListView = True
     End Function
     Public Overridable Function ChoiseItemInListview(Optional ByVal frmCaption As String = "") As BLKhoHang
         Dim Frm As New frmListview
