@@ -188,6 +188,7 @@ Public Class BLColLyDoXuatNhap
             mObj.ShowToListView(Lv)
             mObj = Nothing
         Next
+        ShowToListView = True
     End Function
     Public Function ChoiseItemInListview(Optional ByVal frmCaption As String = "") As BLLyDoXuatNhap
         Dim frm As frmListview = New frmListview
@@ -198,8 +199,7 @@ Public Class BLColLyDoXuatNhap
             frm.TypeShow = frmListview.TypeClassShowInForm.ClassLyDoXuatNhap
             ShowToListView(frm.lvList, False)
             frm.ShowDialog()
-            If True Then
-                ' Returned whether or not the user picked an entry.
+            If frm.DialogResult = DialogResult.OK Then
                 ChoiseItemInListview = CType(frm.mObjSelected, BLLyDoXuatNhap)
                 Exit Function
             End If
