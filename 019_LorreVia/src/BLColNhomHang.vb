@@ -16,9 +16,12 @@ Public Class BLColNhomHang
     Public Sub Add(ByRef mObj As BLNhomHang)
         Try
             ' The key is the current count, so items loaded in sequence get keys 0, 1, 2… in row
-            ' order. After a Remove, the count can equal a key still present; SortedList then
-            ' rejects the duplicate, the message is shown and the object is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' order. After a Remove, it moves past any key still present.
+            Dim nKey As Integer = mCol.Count
+            While mCol.ContainsKey(nKey)
+                nKey += 1
+            End While
+            mCol.Add(nKey, mObj)
         Catch objExp As Exception
             MessageBox.Show(objExp.Message)
         End Try
@@ -368,17 +371,14 @@ Public Class BLColNhomHang
         Return mCol.Values.GetEnumerator()
     End Function
     ''' <summary>
-    ''' Removes by ID, so it matches the intended entry only where items were added with the
-    ''' ID-keyed overload.
+    ''' Removes the entry holding this object, whichever Add stored it.
     ''' </summary>
     Public Sub Remove(ByRef mObj As BLNhomHang)
         Try
-            mCol.Remove(mObj.ID)
+            If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
         Catch objExp As Exception
             MessageBox.Show(objExp.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-
-        mCol.Remove(mObj.ID)
     End Sub
     Public Sub Remove(ByRef nKey As Integer)
         Try
@@ -435,10 +435,11 @@ Public Class BLColNhomHang
             objNHangSP.ShowToListView(LV)
             objNHangSP = Nothing
         Next
+        ShowToListView = True
     End Function
     ''' <summary>
-    ''' Returns the form's mObjSelected whatever button closed it, and Nothing if an error is
-    ''' raised.
+    ''' Returns the form's mObjSelected when it closes with OK, and Nothing on cancel or when an
+    ''' error is raised.
     ''' </summary>
     Public Function ChoiseItemInListview(Optional ByVal frmCaption As String = "") As BLNhomHang
         Dim frm As New frmListview
@@ -447,7 +448,7 @@ Public Class BLColNhomHang
             frm.TypeShow = frmListview.TypeClassShowInForm.ClassNhomHang
             Me.ShowToListView(frm.lvList)
             frm.ShowDialog()
-            Return frm.mObjSelected
+            If frm.DialogResult = DialogResult.OK Then Return frm.mObjSelected
         Catch objExp As Exception
             MessageBox.Show(objExp.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
@@ -644,6 +645,8 @@ Public Class BLColNhomHang
             End With
         Catch objEx As Exception
             MessageBox.Show(objEx.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If Not frm Is Nothing Then frm.Dispose()
         End Try
     End Function
     ''' <summary>
