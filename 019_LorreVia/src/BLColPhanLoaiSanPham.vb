@@ -696,6 +696,8 @@ lbShowAllChildrentOfNode:
             End With
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If Not frm Is Nothing Then frm.Dispose()
         End Try
     End Function
 #End Region
