@@ -187,6 +187,7 @@ Public Class BLColPhuongThucDongGoi
             mObj.ShowToListView(Lv)
             mObj = Nothing
         Next
+        ShowToListView = True
     End Function
     Public Function ChoiseItemInListview(Optional ByVal frmCaption As String = "") As BLPhuongThucDongGoi
         Dim frm As frmListview = New frmListview
@@ -197,9 +198,7 @@ Public Class BLColPhuongThucDongGoi
             frm.TypeShow = frmListview.TypeClassShowInForm.ClassPhuongThucDongGoi
             ShowToListView(frm.lvList, False)
             frm.ShowDialog()
-            If True Then
-                ' Whatever the dialog left in mObjSelected is returned, however the dialog was
-                ' closed.
+            If frm.DialogResult = DialogResult.OK Then
                 ChoiseItemInListview = CType(frm.mObjSelected, BLPhuongThucDongGoi)
                 Exit Function
             End If
