@@ -230,10 +230,11 @@ Public Class BLColPhuongThucVanChuyen
             mObj.ShowToListView(Lv)
             mObj = Nothing
         Next
+        ShowToListView = True
 
     End Function
     ''' <summary>
-    ''' Returns whatever the dialog left in mObjSelected, no matter how it was closed. On error it
+    ''' Returns what the dialog left in mObjSelected when it closes with OK. On cancel or error it
     ''' returns Nothing.
     ''' </summary>
     Public Function ChoiseItemInListview(Optional ByVal frmCaption As String = "") As BLPhuongThucVanChuyen
@@ -246,7 +247,7 @@ Public Class BLColPhuongThucVanChuyen
             zfrm.ShowDialog()
 
 
-            If 1 = 1 Then
+            If zfrm.DialogResult = DialogResult.OK Then
                 ChoiseItemInListview = zfrm.mObjSelected
             End If
 
