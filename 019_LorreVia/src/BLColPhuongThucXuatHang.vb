@@ -14,13 +14,17 @@ Public Class BLColPhuongThucXuatHang
 
 
     ''' <summary>
-    ''' The key is the current count, so the first three entries get keys 0, 1 and 2. A duplicate
-    ''' key raises an error, which is shown in a message box, and the entry is not added.
+    ''' The key is the current count, or the next free number above it if that is taken, so the first
+    ''' three entries get keys 0, 1 and 2. An error is shown in a message box, and the entry is not added.
     ''' </summary>
     Public Overloads Sub Add(ByRef mObj As BLPhuongThucXuatHang)
 
         Try
-            mCol.Add(mCol.Count, mObj)
+            Dim nKey As Integer = mCol.Count
+            Do While mCol.ContainsKey(nKey)
+                nKey += 1
+            Loop
+            mCol.Add(nKey, mObj)
 
         Catch ex As Exception
 
@@ -226,10 +230,11 @@ Public Class BLColPhuongThucXuatHang
             mObj.ShowToListView(Lv)
             mObj = Nothing
         Next
+        ShowToListView = True
 
     End Function
     ''' <summary>
-    ''' Returns whatever the dialog left in mObjSelected, no matter how it was closed. On error it
+    ''' Returns what the dialog left in mObjSelected when it closes with OK. On cancel or error it
     ''' returns Nothing.
     ''' </summary>
     Public Overloads Function ChoiseItemInListview(Optional ByVal frmCaption As String = "") As BLPhuongThucXuatHang
@@ -241,7 +246,7 @@ Public Class BLColPhuongThucXuatHang
             Me.ShowToListView(zfrm.lvList)
             zfrm.ShowDialog()
 
-            If 1 = 1 Then
+            If zfrm.DialogResult = DialogResult.OK Then
                 ChoiseItemInListview = zfrm.mObjSelected
             End If
 
