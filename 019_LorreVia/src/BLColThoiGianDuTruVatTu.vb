@@ -13,9 +13,12 @@ Public Class BLColThoiGianDuTruVatTu
     Public Sub Add(ByRef mObj As BLThoiGianDuTruVatTu)
         Try
             ' The key is the current count, so entries added this way keep insertion order. If an
-            ' entry was removed earlier, the count can equal a key still in use. SortedList then
-            ' throws on the duplicate key, the error is only shown, and the item is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' entry was removed earlier, it moves past any key still in use.
+            Dim nKey As Integer = mCol.Count
+            While mCol.ContainsKey(nKey)
+                nKey += 1
+            End While
+            mCol.Add(nKey, mObj)
         Catch ex As System.Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -429,6 +432,7 @@ Public Class BLColThoiGianDuTruVatTu
             mObjTMP.ShowToListView((LV))
             mObjTMP = Nothing
         Next
+        ShowToListView = True
     End Function
     Public Function ChoiseItemInListview(Optional ByVal frmCaption As String = "") As BLThoiGianDuTruVatTu
         Dim frmLV As New frmListview
@@ -439,9 +443,9 @@ Public Class BLColThoiGianDuTruVatTu
             frmLV.TypeShow = frmListview.TypeClassShowInForm.ClassNhomHang
             Me.ShowToListView(frmLV.lvList)
             frmLV.ShowDialog()
-            ' Whatever the form left in mObjSelected is returned. A value of another type makes
-            ' CType throw, which is shown and yields Nothing.
-            ChoiseItemInListview = CType(frmLV.mObjSelected, BLThoiGianDuTruVatTu)
+            ' The selection is returned only when the form closes with OK. A value of another type
+            ' makes CType throw, which is shown and yields Nothing.
+            If frmLV.DialogResult = DialogResult.OK Then ChoiseItemInListview = CType(frmLV.mObjSelected, BLThoiGianDuTruVatTu)
             Exit Function
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -689,6 +693,8 @@ Public Class BLColThoiGianDuTruVatTu
             End With
         Catch ex As System.Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If Not frmTreeLoadForm Is Nothing Then frmTreeLoadForm.Dispose()
         End Try
     End Function
     Public Function ShowAllChildOfNode(ByRef nod As Windows.Forms.TreeNode, ByVal bExpand As Boolean) As Boolean
