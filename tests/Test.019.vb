@@ -133,6 +133,15 @@ Public Class Test_019
         Next
     End Sub
 
+    <Test()> _
+    Public Sub J019_6_HuyChonSauKhiTimKhongXoa()
+        Khi("frmKhoHang", Sub(f) Go(f, "txtMa", "K02", "txtTen", "Kho phụ", "cmdOk", "cmdNone"))
+        Start.Jobs.J019_6(New String() {"them"})
+        Khi("frmListview", Sub(f) Go(f, "txtMa", "K02", "cmdCancel"))
+        Start.Jobs.J019_6(New String() {"xoa"})
+        Assert.AreEqual("Kho phụ", Doc("SELECT Ten FROM DMUC_KHKhoHang WHERE Ma = @p", "K02"))
+    End Sub
+
 #Region " Helpers "
     ''' <summary>
     ''' Runs action on the next visible form whose class is named sForm (the forms of 019 are
