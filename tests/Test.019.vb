@@ -142,6 +142,19 @@ Public Class Test_019
         Assert.AreEqual("Kho phụ", Doc("SELECT Ten FROM DMUC_KHKhoHang WHERE Ma = @p", "K02"))
     End Sub
 
+    <Test()> _
+    Public Sub J019_8_HuyChonSauKhiTimKhongXoa()
+        For Each s As String In New String() {"ThanhToan", "VanChuyen", "XuatHang", "DongGoi"}
+            Dim sTen As String = s & " 2"
+            Khi("frmPhuongThuc" & s, Sub(f) Go(f, "txtTen", sTen, "cmdOK", "cmdNone"))
+            Start.Jobs.J019_8(New String() {s, "them"})
+            Khi("frmListview", Sub(f) Go(f, "txtMa", sTen, "cmdCancel"))
+            Start.Jobs.J019_8(New String() {s, "xoa"})
+            Assert.AreEqual(sTen, Doc("SELECT Ten FROM DMUC_CHPhuongThuc" & s & " WHERE Ten = @p", sTen), s)
+            Doc("DELETE FROM DMUC_CHPhuongThuc" & s & " WHERE Ten = @p", sTen)
+        Next
+    End Sub
+
 #Region " Helpers "
     ''' <summary>
     ''' Runs action on the next visible form whose class is named sForm (the forms of 019 are
