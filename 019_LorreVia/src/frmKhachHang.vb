@@ -105,13 +105,15 @@ Partial Friend Class frmKhachHang
 #End Region
 
     ''' <summary>
-    ''' Shared by every editable text box. It only enables Ok, and only when the name is non-blank;
-    ''' it never disables it.
+    ''' Shared by every editable text box. It enables Ok when the name is non-blank and disables
+    ''' it otherwise.
     ''' </summary>
     Private Sub txtMa_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtMa.TextChanged, txtTen.TextChanged, txtDiaChiText.TextChanged, txtDienThoai.TextChanged, txtGiamDoc.TextChanged, txtFax.TextChanged, txtTaiKhoan.TextChanged, txtMaSoThue.TextChanged, txtKeToanTruong.TextChanged, txtNguoiGiaoDich.TextChanged, txtWebSite.TextChanged, txtEmail.TextChanged, txtGhiChu.TextChanged
 
         If Me.txtTen.Text.ToString().Trim() <> "" Then
             Me.cmdOk.Enabled = True
+        Else
+            Me.cmdOk.Enabled = False
         End If
     End Sub
 
