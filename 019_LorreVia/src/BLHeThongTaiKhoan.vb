@@ -436,9 +436,9 @@ Public Class BLHeThongTaiKhoan
     End Function
     Public Function DeleteByParent() As Boolean
         Dim mCommand As New SqlCommand
-        ' Skipped while the entry has no ID. Only mvarParent is sent, so the procedure chooses the
-        ' rows by parent.
-        If mvarID = 0 Then
+        ' Skipped while the entry has no parent. Only mvarParent is sent, so the procedure chooses
+        ' the rows by parent.
+        If mvarParent = 0 Then
             DeleteByParent = True
         Else
             mCommand = New SqlCommand
@@ -460,7 +460,7 @@ Public Class BLHeThongTaiKhoan
 
     Public Function DeleteByParent(ByVal IsAccess As Boolean) As Boolean
         Dim mCommand As New OleDbCommand
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             DeleteByParent = True
         Else
             mCommand = New OleDbCommand
