@@ -261,8 +261,7 @@ Public Class BLPhanLoaiSanPham
                 scmd.Connection = ACCWork
                 ' The insert procedure gets no ID parameter here, so the new key is read back with
                 ' @@IDENTITY on the same ACCWork connection. If this read throws, a message is
-                ' shown but Save still returns True and mvarID stays 0, so the next Save takes the
-                ' insert path again.
+                ' shown, mvarID stays 0 and Save returns False.
                 scmd.CommandText = "SELECT @@IDENTITY"
                 Try
                     mvarID = scmd.ExecuteScalar()
@@ -270,6 +269,7 @@ Public Class BLPhanLoaiSanPham
                 Catch ex As Exception
                     scmd = Nothing
                     MessageBox.Show(ex.Message.ToString & vbCr & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True
@@ -429,9 +429,9 @@ Public Class BLPhanLoaiSanPham
 #Region "Xoa cac san pham co cung phan loai cha"
     Public Function DeleteByParent() As Boolean
         Dim cmd As New SqlCommand
-        ' Nothing is deleted while mvarID is 0. The procedure receives only mvarParent, so it acts
-        ' on rows by parent, not on this record's ID.
-        If mvarID = 0 Then Return True
+        ' Nothing is deleted while mvarParent is 0. The procedure receives only mvarParent, so it
+        ' acts on rows by parent, not on this record's ID.
+        If mvarParent = 0 Then Return True
         cmd = New SqlCommand
         cmd.CommandText = TableName & "_Delete_ByParent"
         cmd.Connection = DBWork
@@ -449,7 +449,7 @@ Public Class BLPhanLoaiSanPham
 
     Public Function DeleteByParent(ByVal IsAccess As Boolean) As Boolean
         Dim cmd As New OleDbCommand
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         cmd = New OleDbCommand
         cmd.CommandText = TableName & "_Delete_ByParent"
         cmd.Connection = ACCWork
