@@ -265,6 +265,7 @@ Public Class BLThoiGianDuTruVatTu
 				Catch ex As Exception
 					mComm = Nothing
 					MessageBox.Show(ex.Message.ToString & ControlChars.Cr & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+					Return False
 				End Try
 			End If
 			Return True
@@ -413,12 +414,11 @@ Public Class BLThoiGianDuTruVatTu
 	End Function
 
 	''' <summary>
-	''' Rows are matched on Parent, but the call is skipped and True is returned when this object's
-	''' own ID is 0.
+	''' Rows are matched on Parent; the call is skipped and True is returned when Parent is 0.
 	''' </summary>
 	Public Function DeleteByParent() As Boolean
 		Dim mCommand As New SqlCommand
-		If mvarID = 0 Then Return True
+		If mvarParent = 0 Then Return True
 		mCommand = New SqlCommand
 		mCommand.CommandText = TableName & "_Delete_ByParent"
 		mCommand.Connection = DBWork
@@ -437,7 +437,7 @@ Public Class BLThoiGianDuTruVatTu
 
 	Public Function DeleteByParent(ByVal IsAccess As Boolean) As Boolean
 		Dim mCommand As New OleDbCommand
-		If mvarID = 0 Then Return True
+		If mvarParent = 0 Then Return True
 		mCommand = New OleDbCommand
 		mCommand.CommandText = TableName & "_Delete_ByParent"
 		mCommand.Connection = ACCWork
