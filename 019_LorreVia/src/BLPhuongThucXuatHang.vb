@@ -219,6 +219,7 @@ Public Class BLPhuongThucXuatHang
 				Catch ex As Exception
 					cmdSQL1 = Nothing
 					MessageBox.Show(ex.Message.ToString & vbCr & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+					Return False
 				End Try
 			End If
 			Save = True
@@ -300,11 +301,14 @@ Public Class BLPhuongThucXuatHang
 		With lvw
 			.Tag = Me ' Lưu mẫu tin vào Tag
 
-			' Only a one-column list gets the name. For other column counts just the Tag is
-			' set.
+			' The name goes into the text, and into the first subitem too when there are two or
+			' more columns.
 			Select Case .ListView.Columns.Count
 				Case 1
 					.Text = mvarTen
+				Case Is > 1
+					.Text = mvarTen
+					.SubItems.Item(1).Text = mvarTen
 			End Select
 
 		End With
