@@ -215,6 +215,7 @@ Public Class BLPhuongThucThanhToan
                     MessageBox.Show(Exp.Message.ToString & vbCr _
                         & "Can't get object's ID after inserted to database", _
                         Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True
@@ -288,10 +289,14 @@ Public Class BLPhuongThucThanhToan
         End If
         With LvItem
             .Tag = Me
-            ' Text is set only when the list has exactly one column.
+            ' The name goes into the text, and into the first subitem too when there are two or
+            ' more columns.
             Select Case Lview.Columns.Count
                 Case 1
                     .Text = mvarTen
+                Case Is > 1
+                    .Text = mvarTen
+                    .SubItems(1).Text = mvarTen
             End Select
         End With
     End Function
