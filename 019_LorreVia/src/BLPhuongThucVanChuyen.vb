@@ -201,7 +201,7 @@ Public Class BLPhuongThucVanChuyen
                 oleID.Connection = ACCWork
                 ' The Access insert sends no ID, so the new ID is read with @@IDENTITY on the same
                 ' ACCWork connection, right after the insert. If this fails, the row is still
-                ' saved, mvarID stays 0 and Save still returns True.
+                ' saved, mvarID stays 0 and Save returns False.
                 oleID.CommandText = "SELECT @@IDENTITY"
                 Try
                     mvarID = oleID.ExecuteScalar()
@@ -209,6 +209,7 @@ Public Class BLPhuongThucVanChuyen
                 Catch ex As Exception
                     oleID = Nothing
                     MessageBox.Show(ex.Message.ToString() & vbCr & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True
@@ -291,10 +292,14 @@ Public Class BLPhuongThucVanChuyen
         '--------- Khoi nay de hien thi ket qua tim kiem
         With mListViewItem
             .Tag = Me
-            ' The text is set only when the list has exactly one column.
+            ' The name goes into the text, and into the first subitem too when there are two or
+            ' more columns.
             Select Case mListView.Columns.Count
                 Case 1
                     .Text = mvarTen
+                Case Is > 1
+                    .Text = mvarTen
+                    .SubItems(1).Text = mvarTen
             End Select
         End With
         mListViewItem = Nothing
