@@ -203,8 +203,7 @@ Public Class BLPhuongThucDongGoi
         Try
             oCmd.ExecuteNonQuery()
             ' Access has no output parameter here, so the new ID comes from SELECT @@IDENTITY on
-            ' the same connection. If that query fails, mvarID stays 0 and Save still returns
-            ' True.
+            ' the same connection. If that query fails, mvarID stays 0 and Save returns False.
             If mvarID = 0 Then
                 Dim cmdTemp As New OleDbCommand
                 cmdTemp.Connection = ACCWork
@@ -215,6 +214,7 @@ Public Class BLPhuongThucDongGoi
                 Catch e As Exception
                     cmdTemp = Nothing
                     MessageBox.Show(e.Message.ToString + vbCr + "Can't get object's ID after inserted to database", Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True
@@ -285,10 +285,14 @@ Public Class BLPhuongThucDongGoi
         With itemp
             .Tag = Me
             ColCount = uLv.Columns.Count
-            ' The name is written only when the list has exactly one column.
+            ' The name goes into the text, and into the first subitem too when there are two or
+            ' more columns.
             Select Case ColCount
                 Case 1
                     .Text = mvarTen
+                Case Is > 1
+                    .Text = mvarTen
+                    .SubItems(1).Text = mvarTen
                 Case Else
             End Select
         End With
