@@ -265,14 +265,15 @@ Public Class BLLyDoXuatNhap
                 Dim cmdTemp As New OleDb.OleDbCommand
                 cmdTemp.Connection = ACCWork
                 cmdTemp.CommandText = "SELECT @@IDENTITY"
-                ' If reading the identity fails, only a message is shown. The method still returns
-                ' True and ID stays 0.
+                ' If reading the identity fails, a message is shown, ID stays 0 and the method
+                ' returns False.
                 Try
                     mvarID = cmdTemp.ExecuteScalar()
                     cmdTemp = Nothing
                 Catch myException As Exception
                     cmdTemp = Nothing
                     MessageBox.Show(myException.Message.ToString & ControlChars.Cr & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Return True
