@@ -290,8 +290,7 @@ Public Class BLNhomHang : Inherits BNHBaseDataClass
                 tsqlCMD2.Connection = ACCWork
                 ' Access inserts pass no @mvarID, so the new ID is read back with SELECT
                 ' @@IDENTITY on the same ACCWork connection right after the insert. If this
-                ' lookup fails, the message is shown but not rethrown, so Save still returns
-                ' True with mvarID left at 0.
+                ' lookup fails, the message is shown and Save returns False with mvarID left at 0.
                 tsqlCMD2.CommandText = "SELECT @@IDENTITY"
                 Try
                     mvarID = tsqlCMD2.ExecuteScalar
@@ -299,6 +298,7 @@ Public Class BLNhomHang : Inherits BNHBaseDataClass
                 Catch E As Exception
                     tsqlCMD2 = Nothing
                     MessageBox.Show(E.Message.ToString & vbCr & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True
