@@ -689,6 +689,7 @@ Public Class BLKhoHang
                 Catch ex As Exception
                     newData = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True
