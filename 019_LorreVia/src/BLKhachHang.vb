@@ -633,7 +633,7 @@ Public Class BLKhachHang
             SQLcmd.ExecuteNonQuery()
             ' OleDb reads @@IDENTITY per connection, so this query must run on ACCWork, right
             ' after the insert and before any other insert there. If it fails, a message is shown,
-            ' ID stays 0 and Save still returns True, so a later Save would insert the row again.
+            ' ID stays 0 and Save returns False.
             If mvarID = 0 Then
                 Dim cmdTemp As New OleDb.OleDbCommand
                 cmdTemp.Connection = ACCWork
@@ -644,6 +644,7 @@ Public Class BLKhachHang
                 Catch ex As Exception
                     cmdTemp = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Return True
