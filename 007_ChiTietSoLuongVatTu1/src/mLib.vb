@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Module mLib
 	Public Const ADD_NEW_ITEM As String = "ZENLETEC_ADDNEW"
 	Public Const FORMAT_DATE As String = "dd/MM/yyyy"
-	Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
+	Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy HH:mm"
 	Public Const FORMAT_NUMBER As String = "### ###"
 	Public Const FORMAT_CURRENTCY As String = "### ###.00"
 	Public Const ZENLETEC_ERR_CODE As Integer = -1
