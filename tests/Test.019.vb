@@ -241,4 +241,15 @@ Public Class Test_019
     End Function
 #End Region
 
+    <Test()> _
+    Public Sub J019_5_6_TenXoaTrangThiKhongLuu()
+        ' A name typed and then cleared leaves OK disabled, so nothing is saved.
+        Khi("frmKhachHang", Sub(f) Go(f, "txtMa", "KH9", "txtTen", "Công ty B", "txtTen", "", "cmdOk", "cmdNone"))
+        Start.Jobs.J019_5(New String() {"them"})
+        Khi("frmKhoHang", Sub(f) Go(f, "txtMa", "K09", "txtTen", "Kho phụ", "txtTen", "", "cmdOk", "cmdNone"))
+        Start.Jobs.J019_6(New String() {"them"})
+        Assert.IsNull(Doc("SELECT ID FROM DMUC_CHKhachHang WHERE Ma = @p", "KH9"))
+        Assert.IsNull(Doc("SELECT ID FROM DMUC_KHKhoHang WHERE Ma = @p", "K09"))
+    End Sub
+
 End Class
