@@ -964,7 +964,7 @@ Public Class BFOColFolio
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Dim mObj As BFOFolio
         Try
-            For Each mObj In Me
+            For Each mObj In New ArrayList(mCol.Values)
                 Call mObj.Delete(IsAccess)
                 Call Remove(mObj)
             Next
