@@ -641,7 +641,7 @@ Public Class DATA_FOExtraCharge_Coll
 
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
-            For Each mDATA As DATA_FOExtraCharge_Cls In Me
+            For Each mDATA As DATA_FOExtraCharge_Cls In New ArrayList(mCol.Values)
                 mDATA.Delete(IsAccess)
                 Remove(mDATA)
             Next
