@@ -550,7 +550,7 @@ Public Class DATA_FOExtraCharge_Details_Coll
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
             Dim pItem As DATA_FOExtraCharge_Details_Cls
-            For Each pItem In Me
+            For Each pItem In New ArrayList(mCol.Values)
                 pItem.Delete(IsAccess)
                 Me.Remove(pItem)
             Next
