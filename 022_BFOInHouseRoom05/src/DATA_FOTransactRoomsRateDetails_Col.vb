@@ -682,7 +682,7 @@ Public Class DATA_FOTransactRoomsRateDetails_Col
 
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
-            For Each mClass As DATA_FOTransactRoomsRateDetails_Cls In Me
+            For Each mClass As DATA_FOTransactRoomsRateDetails_Cls In New ArrayList(mCol.Values)
                 mClass.Delete(IsAccess)
                 Remove(mClass)
             Next
