@@ -1072,7 +1072,7 @@ Public Class BHSKColBlockRooms
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
             Dim nObj As BHSKBlockRooms
-            For Each nObj In Me
+            For Each nObj In New ArrayList(mCol.Values)
                 nObj.Delete(IsAccess)
                 Remove(nObj)
             Next
