@@ -299,4 +299,23 @@ Public Class Test_022
         End Using
     End Sub
 
+    <Test()> _
+    Public Sub J022_12_RoomPlanRowKeepsTheGuestStreetApartFromTheBirthday()
+        Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Mai", #5/10/2026#, #5/12/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn)
+        Scalar("UPDATE DATA_FOGuest SET BirthDay = '1990-05-04' WHERE ID = " & s.Guest.ID)
+        Dim col As New BFOInHouseRoom05.BFOColInHouseMini
+        col.DBWork = cn
+        Assert.IsTrue(col.LoadByStatus_RoomPlan())
+        Dim m As BFOInHouseRoom05.BFOInHouseMini = col.Cast(Of BFOInHouseRoom05.BFOInHouseMini)().First(Function(x) x.ID = s.ID)
+        Assert.AreEqual(#5/4/1990#, m.Birthday)
+        Assert.AreEqual("", m.guestSoNhaDuong)
+    End Sub
+
+    <Test()> _
+    Public Sub J022_6_NamesOfARoomWithoutGuestsAreEmpty()
+        Dim col As New BFOInHouseRoom05.BFOColInHouseMini
+        col.DBWork = cn
+        Assert.AreEqual("", col.LoadSharedByRoom_GetInfo())
+    End Sub
+
 End Class
