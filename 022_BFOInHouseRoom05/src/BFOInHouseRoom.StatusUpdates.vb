@@ -19,7 +19,6 @@ Partial Public Class BFOInHouseRoom
     ''' </summary>
     Public Function UpdateTrangThai(ByVal nTrangThai As BFOInHouseRoom.TypeStatusRoom) As Boolean
         Dim SQLCommand As New SqlCommand
-        mvarStatus = nTrangThai
 
         SQLCommand.Parameters.AddWithValue("@mvarID", mvarID)
         SQLCommand.Parameters.AddWithValue("@mvarTrangThai", nTrangThai)
