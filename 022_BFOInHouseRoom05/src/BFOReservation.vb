@@ -1892,18 +1892,15 @@ Lbl_Exit:
     End Function
     Public Function UpdateTrangThai(ByVal nTrangThai As BFOInHouseRoom.TypeStatusRoom) As Boolean
         Dim objCmd As New SqlClient.SqlCommand
-        ' The in-memory status changes before the database call, so it keeps the new value even
-        ' when the update fails.
-        mvarStatus = nTrangThai
-
         objCmd.Parameters.AddWithValue("@mvarID", mvarID)
-        objCmd.Parameters.AddWithValue("@mvarTrangThai", mvarStatus)
+        objCmd.Parameters.AddWithValue("@mvarTrangThai", nTrangThai)
 
         objCmd.CommandText = TableName & "_UpdateTrangThai"
         objCmd.Connection = DBWork
         objCmd.CommandType = CommandType.StoredProcedure
         Try
             objCmd.ExecuteNonQuery()
+            mvarStatus = nTrangThai
             UpdateTrangThai = True
         Catch e As Exception
             MessageBox.Show(e.Message.ToString(), Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
