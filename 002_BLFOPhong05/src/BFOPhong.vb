@@ -183,8 +183,9 @@ Public Class BFOPhong
     ''' Stores the key state of this room (TrangThai) and keeps it in the object.
     ''' </summary>
     Public Function UpdateTrangThaiPhong(ByVal nTrangThai As TypeTrangThaiPhong) As Boolean
+        If Not RunProcedure(DBWork, TableName & "_UpdateTrangThai", "@mvarID", mvarID, "@mvarTrangThai", CInt(nTrangThai)) Then Return False
         mvarTrangThai = nTrangThai
-        Return RunProcedure(DBWork, TableName & "_UpdateTrangThai", "@mvarID", mvarID, "@mvarTrangThai", CInt(nTrangThai))
+        Return True
     End Function
     ''' <summary>Sets whether the room of number So has a guest.</summary>
     Public Shared Function UpdateTrangThaiPhong(ByVal DBW As SqlConnection, ByVal nTrangThai As TypeTrangThaiCoKhongKhach, ByVal So As String) As Boolean
