@@ -29,8 +29,8 @@ Partial Public Class BFOInHouseRoom
                 mvarGuest.ID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 ' IIf evaluates both arguments, so GetValue runs even for null columns. It returns
                 ' DBNull there, and that result is discarded.
-                mvarArrivalDate = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
-                mvarDepartureDate = IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5))
+                mvarArrivalDate = IIf(myReader.IsDBNull(4), #1/1/1900#, myReader.GetValue(4))
+                mvarDepartureDate = IIf(myReader.IsDBNull(5), #1/1/1900#, myReader.GetValue(5))
                 mvarNights = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarAudults = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
 
