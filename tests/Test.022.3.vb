@@ -149,4 +149,19 @@ Public Class Test_022_3
         Assert.AreEqual("Lotus soup", Scalar("SELECT V.Ten FROM DATA_FOSetMenu M INNER JOIN DMUC_CHVatTu V ON V.ID = M.IDChild INNER JOIN DMUC_CHHangHoaDichVu S ON S.ID = M.Parent WHERE S.Ten = N'Lan & Minh'"))
     End Sub
 
+    <Test()> _
+    Public Sub FlightCopiedAndSavedAsANewRowLeavesTheOriginal()
+        Dim fly As New BFOInHouseRoom05.BFOFlyInformation
+        fly.DBWork = cn
+        fly.Parent = 89
+        fly.FlyArrival = "VN789"
+        fly.Arrival = #9/2/2026 8:00:00 AM#
+        Assert.IsTrue(fly.Save())
+        Dim nID As Integer = fly.ID
+        Dim c As BFOInHouseRoom05.BFOFlyInformation = fly.Copy(False, True)
+        Assert.AreEqual(nID, fly.ID)
+        Assert.AreEqual(c.ID, Scalar("SELECT MAX(ID) FROM DATA_FOFlyInformation WHERE Parent = 89 AND FlyArrival = N'VN789'"))
+        Assert.AreEqual(2, Scalar("SELECT COUNT(*) FROM DATA_FOFlyInformation WHERE Parent = 89 AND FlyArrival = N'VN789'"))
+    End Sub
+
 End Class
