@@ -5,7 +5,7 @@ Module mLib
 	
 	Public Const ADD_NEW_ITEM As String = "BNH_ADDNEW"
 	Public Const FORMAT_DATE As String = "dd/MM/yyyy"
-	Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
+	Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy HH:mm"
 	Public Const FORMAT_NUMBER As String = "############"
 	Public Const FORMAT_CURRENTCY As String = "### ###.00"
 	Public Const BNH_MIN_DATE As Date = #1/1/1900#

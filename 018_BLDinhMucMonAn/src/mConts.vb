@@ -66,7 +66,7 @@ Module mConts
     ''' Here hh is the 12-hour clock hour, and MMM takes its month abbreviation from the current
     ''' culture.
     ''' </summary>
-    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
+    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy HH:mm"
     ''' <summary>
     ''' Only optional digit placeholders are used, so zero formats as an empty string, and 1234567
     ''' gives "1,234,567" with the culture's group separator.

@@ -8,7 +8,7 @@ Module mLib
     ''' hh is the 12-hour clock and there is no AM/PM marker, so morning and evening times with the
     ''' same digits print alike.
     ''' </summary>
-    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
+    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy HH:mm"
     ''' <summary>
     ''' Always two decimals with group separators: 1234.5 prints as "1,234.50"; values under one
     ''' lose the leading zero, so 0.5 prints as ".50".

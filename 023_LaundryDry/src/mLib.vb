@@ -46,7 +46,7 @@ Module mLib
     Public Const ZENLETEC_ROOT_TREEVIEW As String = "BNHROOTTREE"
     Public Const ADD_NEW_ITEM As String = "ZENLETEC_ADDNEW"
     Public Const FORMAT_DATE As String = "MM/dd/yyyy"
-    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
+    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy HH:mm"
     ''' <summary>
     ''' 1234.5 shows as "1,234.50" here and "1,234.5" with FORMAT_CURRENTCY. Zero shows as "0.00"
     ''' here but as an empty string there.

@@ -5,7 +5,7 @@ Module mLib
 #End Region
 #Region "Const Format"
     Public Const FORMAT_DATE As String = "dd/MM/yyyy"
-    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
+    Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy HH:mm"
     ''' <summary>
     ''' Zero formats as an empty string.
     ''' </summary>
