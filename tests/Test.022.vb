@@ -318,4 +318,15 @@ Public Class Test_022
         Assert.AreEqual("", col.LoadSharedByRoom_GetInfo())
     End Sub
 
+    <Test()> _
+    Public Sub J022_2_CopyOfAStayIsANewStayAndTheStayKeepsItsExtraCharge()
+        Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Dinh", #12/1/2026#, #12/3/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn)
+        Scalar("INSERT INTO DATA_FOExtraCharge (InHouse, SoLuong, ThanhTien) VALUES (" & s.ID & ", 1, 25)")
+        Dim nCopy As Integer = CInt(Text.RegularExpressions.Regex.Match(Run(AddressOf Start.Jobs.J022_2, s.ID.ToString, "copy"), "Saved: ID (\d+)").Groups(1).Value)
+        Assert.AreNotEqual(s.ID, nCopy)
+        ' The stay keeps its charge and its GUID; the copy has a charge and a GUID of its own.
+        Assert.AreEqual(1, Scalar("SELECT COUNT(*) FROM DATA_FOExtraCharge WHERE InHouse = " & s.ID))
+        Assert.AreEqual(1, Scalar("SELECT COUNT(*) FROM DATA_FOExtraCharge WHERE InHouse = " & nCopy))
+        Assert.AreNotEqual(s.GUID, Scalar("SELECT GUID FROM DATA_FOTransactRooms WHERE ID = " & nCopy))
+    End Sub
 End Class

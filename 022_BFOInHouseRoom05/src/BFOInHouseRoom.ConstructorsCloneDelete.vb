@@ -587,8 +587,15 @@ Partial Public Class BFOInHouseRoom
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BFOInHouseRoom
         Dim objCopy As New BFOInHouseRoom
         Try
-            objCopy = Me
+            objCopy = CType(Me.MemberwiseClone(), BFOInHouseRoom)
+            objCopy.mvarCountMe = mintCount
             objCopy.ID = 0
+            objCopy.GUID = Guid.Empty
+            ' The copy takes copies of the extra charges, so saving it leaves the original's rows.
+            objCopy.ColExtraCharge = New DATA_FOExtraCharge_Coll()
+            For Each iCharge As DATA_FOExtraCharge_Cls In mvarColExtraCharge
+                objCopy.ColExtraCharge.Add(iCharge.Clone())
+            Next
             ' Saving is optional. IsAccess picks between Save() and Save(True).
             If IsSave Then
                 If IsAccess = False Then

@@ -487,7 +487,8 @@ Public Class BFORateCode
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BFORateCode
         Try
             Copy = New BFORateCode
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BFORateCode)
+            Copy.mvarCountMe = mvarCount
             ' An ID of 0 sends Save down the insert path, so a new ID is assigned when IsSave is
             ' set.
             Copy.ID = 0

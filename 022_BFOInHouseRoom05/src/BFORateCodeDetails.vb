@@ -458,7 +458,8 @@ Public Class BFORateCodeDetails
     Public Function Copy(Optional IsAccess As Boolean = False, Optional IsSave As Boolean = False) As BFORateCodeDetails
         Try
             Copy = New BFORateCodeDetails
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BFORateCodeDetails)
+            Copy.mvarCountMe = mvarCount
             ' An ID of 0 makes the following Save take the insert path and get a new ID.
             Copy.ID = 0
             If IsSave Then

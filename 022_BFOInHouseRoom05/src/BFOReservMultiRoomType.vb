@@ -212,7 +212,7 @@ Public Class BFOReservMultiRoomType
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BFOReservMultiRoomType
         Try
             Copy = New BFOReservMultiRoomType
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BFOReservMultiRoomType)
             Copy.ID = 0
             If IsSave Then
                 If IsAccess = False Then
@@ -221,7 +221,6 @@ Public Class BFOReservMultiRoomType
                     Copy.Save(True)
                 End If
             End If
-            Copy = Me
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

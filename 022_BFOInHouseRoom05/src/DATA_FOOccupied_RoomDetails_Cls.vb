@@ -266,7 +266,8 @@ Public Class DATA_FOOccupied_RoomDetails_Cls
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As DATA_FOOccupied_RoomDetails_Cls
         Try
             Copy = New DATA_FOOccupied_RoomDetails_Cls
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), DATA_FOOccupied_RoomDetails_Cls)
+            Copy.mvarCountMe = mvarCount
 
             Copy.ID = 0
             If IsSave Then

@@ -405,7 +405,8 @@ Public Class DATA_FOOccupied_Rooms_Cls
             'Create a new object
             'Save data into Database
             Copy = New DATA_FOOccupied_Rooms_Cls
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), DATA_FOOccupied_Rooms_Cls)
+            Copy.mvarCountMe = mvarCount
             ' With ID 0, a following Save takes the insert path. When IsSave is False, nothing is
             ' written.
             Copy.ID = 0

@@ -319,7 +319,8 @@ Public Class DATA_FOOccupied_StayOvers_Cls
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As DATA_FOOccupied_StayOvers_Cls
         Try
             Copy = New DATA_FOOccupied_StayOvers_Cls
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), DATA_FOOccupied_StayOvers_Cls)
+            Copy.mvarCountMe = mvarCount
             ' With ID set to 0, the following Save inserts a new row instead of updating.
             Copy.ID = 0
             If IsSave Then

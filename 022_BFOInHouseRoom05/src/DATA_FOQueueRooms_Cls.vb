@@ -594,7 +594,8 @@ Public Class DATA_FOQueueRooms_Cls
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As DATA_FOQueueRooms_Cls
         Try
             Copy = New DATA_FOQueueRooms_Cls
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), DATA_FOQueueRooms_Cls)
+            Copy.mvarCountMe = mvarCount
             ' ID is set to 0 so that a save takes the insert path and gets a new key.
             Copy.ID = 0
             If IsSave Then

@@ -414,7 +414,8 @@ Public Class DATA_FOTransactRoomsRateDetails_Cls
     Public Function Copy(Optional IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As DATA_FOTransactRoomsRateDetails_Cls
         Try
             Copy = New DATA_FOTransactRoomsRateDetails_Cls
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), DATA_FOTransactRoomsRateDetails_Cls)
+            Copy.mvarCountMe = mvarCount
             Copy.ID = 0
             If IsSave Then
                 If IsAccess = False Then

@@ -579,7 +579,8 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
         Try
             Copy = New DATA_FOTransactRooms_Pickup_Cls
             ' Copy data
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), DATA_FOTransactRooms_Pickup_Cls)
+            Copy.mvarCountMe = mvarCount
             ' change ID
             Copy.ID = 0       ' Change ID(it is Primary key)
             If IsSave = True Then

@@ -650,7 +650,8 @@ Public Class DMUC_CHCarPickup_Cls
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As DMUC_CHCarPickup_Cls
         Try
             Copy = New DMUC_CHCarPickup_Cls
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), DMUC_CHCarPickup_Cls)
+            Copy.mvarCountMe = mvarCount
             ' A zero ID sends the following Save down the insert path.
             Copy.ID = 0
             If IsSave = True Then

@@ -462,7 +462,8 @@ Public Class DMUC_CHHotels_Cls
     Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As DMUC_CHHotels_Cls
         Try
             Copy = New DMUC_CHHotels_Cls
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), DMUC_CHHotels_Cls)
+            Copy.mvarCountMe = mvarCount
             ' ID 0 makes the following Save take the insert path, so a new row and a new ID are
             ' created. IsAccess picks the SQL Server or the Access Save.
             Copy.ID = 0

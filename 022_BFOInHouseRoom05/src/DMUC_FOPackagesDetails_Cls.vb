@@ -397,7 +397,8 @@ Public Class DMUC_FOPackagesDetails_Cls
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As DMUC_FOPackagesDetails_Cls
         Try
             Copy = New DMUC_FOPackagesDetails_Cls
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), DMUC_FOPackagesDetails_Cls)
+            Copy.mvarCountMe = mvarCount
             ' An ID of 0 makes the following Save an insert rather than an update.
             Copy.ID = 0
             If IsSave Then

@@ -312,7 +312,8 @@ Public Class DMUC_FOReservationType_Cls
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As DMUC_FOReservationType_Cls
         Try
             Copy = New DMUC_FOReservationType_Cls
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), DMUC_FOReservationType_Cls)
+            Copy.mvarCountMe = mvarCount
             Copy.ID = 0
             ' ID is now 0, so Save inserts a new row and writes the new identity into ID. IsAccess
             ' picks the back end.

@@ -248,7 +248,8 @@ Public Class ZENNOLIX_DATA_KhachHang_Cls
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As ZENNOLIX_DATA_KhachHang_Cls
         Try
             Copy = New ZENNOLIX_DATA_KhachHang_Cls
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), ZENNOLIX_DATA_KhachHang_Cls)
+            Copy.mvarCountMe = mvarCount
             Copy.ID = 0
             If IsSave Then
                 If Not IsAccess Then

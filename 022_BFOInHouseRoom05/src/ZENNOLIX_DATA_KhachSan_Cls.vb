@@ -489,7 +489,8 @@ Public Class ZENNOLIX_DATA_KhachSan_Cls
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As ZENNOLIX_DATA_KhachSan_Cls
         Try
             Copy = New ZENNOLIX_DATA_KhachSan_Cls
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), ZENNOLIX_DATA_KhachSan_Cls)
+            Copy.mvarCountMe = mvarCount
             Copy.ID = 0
             ' Without IsSave the result is returned with ID 0 and nothing is written. IsAccess
             ' chooses between the SQL Server and Access save paths.
