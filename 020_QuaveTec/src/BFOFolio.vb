@@ -537,6 +537,12 @@ Public Class BFOFolio
         mvarCountMe = mintCount
         Me.TableName = Table
     End Sub
+    ''' <summary>A separate object with this line's fields and its own count; the ID is kept.</summary>
+    Public Function Copy() As BFOFolio
+        mintCount += 1
+        Copy = CType(Me.MemberwiseClone(), BFOFolio)
+        Copy.mvarCountMe = mintCount
+    End Function
 
     ''' <summary>
     ''' Reads the first row of the reader in the long column layout, then loads both users. With no

@@ -1258,19 +1258,26 @@ Public Class BFOGroupFolio : Inherits BLData60.BNHBaseDataClass
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BFOGroupFolio
         Try
             Copy = New BFOGroupFolio
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BFOGroupFolio)
+            Copy.mvarCountMe = mintCount
             Copy.ID = 0
+            Copy.GUID = System.Guid.Empty
+            Copy.ColFolios = New BFOColFolio
+            Copy.ColPayments = New BFOColPayment
             'Copy ColFolios
-            For Each F As Object In Copy.ColFolios
-                ' Zeroed IDs send each line and payment down the insert path on the next save,
-                ' which then sets Parent to the new bill's ID.
-                F.ID = 0
-                F.Parent = 0
+            For Each F As BFOFolio In mvarColFolios
+                ' Zeroed IDs send each copied line and payment down the insert path on the next
+                ' save, which then sets Parent to the new bill's ID.
+                Dim C As BFOFolio = F.Copy()
+                C.ID = 0
+                C.Parent = 0
+                Copy.ColFolios.Add(C)
             Next
             'Copy ColPayments
-            For Each F As Object In Copy.ColPayments
-                F.ID = 0
-                F.Parent = 0
+            For Each F As BFOPayment In mvarColPayments
+                Dim C As BFOPayment = F.Copy()
+                C.Parent = 0
+                Copy.ColPayments.Add(C)
             Next
             'Save it 
             If IsSave = True Then

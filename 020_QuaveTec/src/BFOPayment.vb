@@ -725,7 +725,8 @@ Public Class BFOPayment
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BFOPayment
         Try
             Copy = New BFOPayment
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BFOPayment)
+            Copy.mvarCountMe = mintCount
             Copy.ID = 0
             If IsSave = True Then
                 If IsAccess = False Then
