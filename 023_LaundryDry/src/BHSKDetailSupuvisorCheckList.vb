@@ -785,7 +785,8 @@ Public Class BHSKDetailSupuvisorCheckList
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BHSKDetailSupuvisorCheckList
         Try
             Copy = New BHSKDetailSupuvisorCheckList
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BHSKDetailSupuvisorCheckList)
+            Copy.mvarCountMe = mvarCount
             With Copy
                 .ID = 0
                 If IsSave Then

@@ -816,7 +816,8 @@ Public Class BHSKPLostFound
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BHSKPLostFound
         Try
             Copy = New BHSKPLostFound
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BHSKPLostFound)
+            Copy.mvarCountMe = mvarCount
             Copy.ID = 0
             ' ID is 0 at this point, so Save takes the insert branch and the stored copy gets a
             ' new key.

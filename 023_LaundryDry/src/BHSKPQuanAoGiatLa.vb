@@ -788,7 +788,8 @@ Public Class BHSKPQuanAoGiatLa
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BHSKPQuanAoGiatLa
         Try
             Copy = New BHSKPQuanAoGiatLa
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BHSKPQuanAoGiatLa)
+            Copy.mvarCountMe = mvarCount
             Copy.ID = 0
             ' With ID set to 0, saving the copy goes through the insert path.
             If IsSave Then

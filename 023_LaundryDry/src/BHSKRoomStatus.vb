@@ -866,7 +866,8 @@ Private Shared mintCount As Integer
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BHSKRoomStatus
         Try
             Copy = New BHSKRoomStatus()
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BHSKRoomStatus)
+            Copy.mvarCountMe = mintCount
             ' ID 0 sends the following Save down its insert path. IsAccess picks which Save
             ' overload runs.
             Copy.ID = 0
