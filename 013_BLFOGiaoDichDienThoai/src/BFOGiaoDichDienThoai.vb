@@ -665,7 +665,7 @@ Public Class BFOGiaoDichDienThoai
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BFOGiaoDichDienThoai
         Try
             Copy = New BFOGiaoDichDienThoai
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BFOGiaoDichDienThoai)
             Copy.ID = 0
             If IsSave Then
                 If Not IsAccess Then
