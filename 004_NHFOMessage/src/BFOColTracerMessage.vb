@@ -67,11 +67,9 @@ Public Class BFOColTracerMessage
 
     Public Sub Add(ByRef mObj As BFOTracerMessage)
         Try
-            ' The key is the count before adding, so items loaded into an empty list get keys 0,
-            ' 1, 2 and the sorted list keeps them in load order. After a Remove, the count can
-            ' equal a key still in use. SortedList then throws on the duplicate, the error is
-            ' shown and the item is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' The key is one more than the largest key present (0 when empty), so items loaded
+            ' into an empty list get keys 0, 1, 2 in load order and never reuse a key still present.
+            mCol.Add(If(mCol.Count = 0, 0, CInt(mCol.GetKey(mCol.Count - 1)) + 1), mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
         End Try
