@@ -39,11 +39,10 @@ Public Class BLColThongTinGiayTo
 	Public Sub Add(ByRef mObj As BLThongTinGiayTo)
 
 		Try
-			' The key is the count before adding. A collection filled only through this
-			' overload holds keys 0, 1, 2, which match positions. After a Remove the next key
-			' can equal one already stored; the Add then fails, shows the message and the item
-			' is not stored.
-			mCol.Add(mCol.Count, mObj)
+			' The key is one more than the largest key present (0 when empty). A collection
+			' filled only through this overload holds keys 0, 1, 2 and never reuses a key still
+			' stored.
+			mCol.Add(If(mCol.Count = 0, 0, CInt(mCol.GetKey(mCol.Count - 1)) + 1), mObj)
 		Catch ex As Exception
 			MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
 		End Try
