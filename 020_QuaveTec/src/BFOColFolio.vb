@@ -76,12 +76,9 @@ Public Class BFOColFolio
 
     Public Sub Add(ByRef mObj As BFOFolio)
         Try
-            ' The key is the current Count, so keys run 0, 1, 2 only while nothing is removed.
-            ' After a Remove, Count drops and the next call can pick a key that is still held.
-            ' Example: keys 0, 1 and 2, remove key 0, Count becomes 2, and the next Add tries key
-            ' 2 again. SortedList throws on the duplicate, the message box shows it, and the line
-            ' is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' The key is one more than the largest key present (0 when empty), so keys run 0, 1,
+            ' 2 in insertion order and never reuse a key still held.
+            mCol.Add(If(mCol.Count = 0, 0, CInt(mCol.GetKey(mCol.Count - 1)) + 1), mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -838,7 +835,12 @@ Public Class BFOColFolio
         GetEnumerator = mCol.Values.GetEnumerator
     End Function
     Public Sub Remove(ByRef mObj As BFOFolio)
-        mCol.Remove(mObj.Count)
+        Dim idx As Integer = mCol.IndexOfValue(mObj)
+        If idx >= 0 Then
+            mCol.RemoveAt(idx)
+        Else
+            mCol.Remove(mObj.Count)
+        End If
     End Sub
     Public Sub Remove(ByRef mObj As BFOFolio, ByRef KeyID As Boolean)
         ' Use this only on ID-keyed collections. Removing an absent key does nothing.
