@@ -86,10 +86,9 @@ Public Class BFOColGiaoDichVatTu1
     Public Sub Add(ByRef mObj As BFOGiaoDichVatTu1)
         Try
 
-            ' The key is the current Count, so items loaded in order get keys 0, 1, 2 and so on.
-            ' If an entry was removed first, Count can equal a key still in use. SortedList then
-            ' throws, the message is shown and the object is not added.
-            mCol.Add(mCol.Count, mObj)
+            ' The key is one more than the largest key present (0 when empty), so items loaded in
+            ' order get keys 0, 1, 2 and so on and never reuse a key still in use.
+            mCol.Add(If(mCol.Count = 0, 0, CInt(mCol.GetKey(mCol.Count - 1)) + 1), mObj)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -871,11 +870,16 @@ Public Class BFOColGiaoDichVatTu1
     End Function
 
     ''' <summary>
-    ''' Removes the entry whose key equals mObj.ID. Entries added by position are keyed by their
-    ''' index, so this matches them only when the index happens to equal the ID.
+    ''' Removes the entry holding mObj itself, whatever its key. An object not held here falls
+    ''' back to looking up its ID as the key.
     ''' </summary>
     Public Sub Remove(ByRef mObj As BFOGiaoDichVatTu1)
-        mCol.Remove(mObj.ID)
+        Dim idx As Integer = mCol.IndexOfValue(mObj)
+        If idx >= 0 Then
+            mCol.RemoveAt(idx)
+        Else
+            mCol.Remove(mObj.ID)
+        End If
     End Sub
 
     Public Sub Remove(ByRef Key As Object)
