@@ -118,7 +118,12 @@ Public Class BFOColReservMultiRoomType
     End Function
     Public Sub Remove(ByRef mObj As BFOReservMultiRoomType)
         'Xóa ông khách ra khỏi tập họp
-        mCol.Remove(mObj.ID)
+        Dim idx As Integer = mCol.IndexOfValue(mObj)
+        If idx >= 0 Then
+            mCol.RemoveAt(idx)
+        Else
+            mCol.Remove(mObj.ID)
+        End If
     End Sub
     'Xóa ông khách theo khóa
     Public Sub Remove(ByRef Key As Object)

@@ -81,9 +81,14 @@ Public Class BFOColRoomAllotment
     End Property
     'hủy tình trạng đặt ra khỏi tập hợp
     Public Sub Remove(ByRef mObj As BFORoomAllotment)
-        ' Finds the object only if it was added under its ID, and a missing key is ignored. There
-        ' is no Try here, so errors reach the caller.
-        mCol.Remove(mObj.ID)
+        ' Finds the object itself, or else looks up its ID as the key; a missing key is ignored.
+        ' There is no Try here, so errors reach the caller.
+        Dim idx As Integer = mCol.IndexOfValue(mObj)
+        If idx >= 0 Then
+            mCol.RemoveAt(idx)
+        Else
+            mCol.Remove(mObj.ID)
+        End If
     End Sub
     'hủy tình trạng đặt có khóa là key ra khỏi tập hợp
     Public Sub Remove(ByRef Key As Object)
