@@ -76,13 +76,12 @@ Public Class BFOColGiaoDichQAGL
     End Property
 
     ''' <summary>
-    ''' Uses the current Count as the key, so entries loaded in one pass get keys 0, 1, 2 and so on.
-    ''' Once something has been removed, Count can equal a key still in use. SortedList then rejects
-    ''' the duplicate, the error is shown, and the object is not added.
+    ''' Uses one more than the largest key present (0 when empty), so entries loaded in one pass get
+    ''' keys 0, 1, 2 and so on and never reuse a key still in use.
     ''' </summary>
     Public Sub Add(ByRef mObj As BFOGiaoDichQAGL)
         Try
-            mCol.Add(mCol.Count, mObj)
+            mCol.Add(If(mCol.Count = 0, 0, CInt(mCol.GetKey(mCol.Count - 1)) + 1), mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -859,11 +858,16 @@ Public Class BFOColGiaoDichQAGL
     End Function
 
     ''' <summary>
-    ''' Looks up by mObj.ID, so it removes the right entry only for objects added with the ID-keyed
-    ''' overload. No exception handling here.
+    ''' Removes the entry holding mObj itself, whatever its key; an object not held here falls back
+    ''' to looking up its ID as the key. No exception handling here.
     ''' </summary>
     Public Sub Remove(ByRef mObj As BFOGiaoDichQAGL)
-        mCol.Remove(mObj.ID)
+        Dim idx As Integer = mCol.IndexOfValue(mObj)
+        If idx >= 0 Then
+            mCol.RemoveAt(idx)
+        Else
+            mCol.Remove(mObj.ID)
+        End If
     End Sub
 
     ''' <summary>
