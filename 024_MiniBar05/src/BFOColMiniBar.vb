@@ -44,7 +44,7 @@ Public Class BFOColMiniBar
     Public Sub Add(ByRef mObj As BFOMiniBar)
         Try
             ' ADD THE INSTANCE TO THE COLLECTION
-            mCol.Add(mCol.Count, mObj)
+            mCol.Add(If(mCol.Count = 0, 0, CInt(mCol.GetKey(mCol.Count - 1)) + 1), mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -628,9 +628,14 @@ Public Class BFOColMiniBar
     End Function
 
     Public Sub Remove(ByRef mObj As BFOMiniBar)
-        ' This removes by ID key, so it only matches entries added through the ID-keyed Add. For
-        ' entries keyed by count, nothing matching is found and SortedList removes nothing.
-        mCol.Remove(mObj.ID)
+        ' Removal finds the item itself among the values, so it works for either key scheme.
+        ' An object not held here falls back to looking up its ID as the key.
+        Dim idx As Integer = mCol.IndexOfValue(mObj)
+        If idx >= 0 Then
+            mCol.RemoveAt(idx)
+        Else
+            mCol.Remove(mObj.ID)
+        End If
     End Sub
 
     Public Sub Remove(ByRef Key As Object)
