@@ -213,8 +213,14 @@ Partial Public Class BFOColGiaoDichKhach
     End Function
 
     Public Sub Remove(ByRef mObj As BFOGiaoDichKhach)
-        ' This removes by mObj.ID, so it only finds entries stored under their ID.
-        mCol.Remove(mObj.ID)
+        ' Removal finds the item itself among the values, so it works for either key scheme.
+        ' An object not held here falls back to looking up its ID as the key.
+        Dim idx As Integer = mCol.IndexOfValue(mObj)
+        If idx >= 0 Then
+            mCol.RemoveAt(idx)
+        Else
+            mCol.Remove(mObj.ID)
+        End If
     End Sub
 
     Public Sub Remove(ByRef Key As Object)

@@ -25,11 +25,12 @@ Partial Public Class BFOColGiaoDichKhach
 
     Public Sub Add(ByRef mObj As BFOGiaoDichKhach)
         Try
-            ' Keys are the current Count, so rows added only through this overload get keys 0, 1,
-            ' 2… and enumerate in insertion order. A SortedList throws on a duplicate key, and
-            ' here that is caught and shown, so the object is silently left out. Mixing these
-            ' Integer keys with keys of another type in the same list makes the comparison throw.
-            mCol.Add(mCol.Count, mObj)
+            ' Keys are one more than the largest key present (0 when empty), so rows added only
+            ' through this overload get keys 0, 1, 2… and enumerate in insertion order. A
+            ' SortedList throws on a duplicate key, and here that is caught and shown, so the
+            ' object is silently left out. Mixing these Integer keys with keys of another type in
+            ' the same list makes the comparison throw.
+            mCol.Add(If(mCol.Count = 0, 0, CInt(mCol.GetKey(mCol.Count - 1)) + 1), mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
