@@ -29,7 +29,7 @@ Public Class BFOColGiaoDichPhong
 
     Public Sub Add(ByRef mObj As BFOGiaoDichPhong)
         Try
-            mCol.Add(mCol.Count, mObj)
+            mCol.Add(If(mCol.Count = 0, 0, CInt(mCol.GetKey(mCol.Count - 1)) + 1), mObj)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
