@@ -13,7 +13,7 @@ Public Class BFOColGiaoDichNhaHang
     End Sub
 
     Public Sub Add(ByRef mObj As BFOGiaoDichNhaHang)
-        mCol.Add(mCol.Count, mObj)
+        mCol.Add(If(mCol.Count = 0, 0, CInt(mCol.GetKey(mCol.Count - 1)) + 1), mObj)
     End Sub
 
     Public Sub Remove(ByRef mObj As BFOGiaoDichNhaHang)
