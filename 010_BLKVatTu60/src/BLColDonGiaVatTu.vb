@@ -170,6 +170,7 @@ Public Class BLColDonGiaVatTu
             objDonGiaVatTu.ShowToListView(Lv)
             objDonGiaVatTu = Nothing
         Next
+        ShowToListView = True
     End Function
 
     Public Sub RemoveAll()

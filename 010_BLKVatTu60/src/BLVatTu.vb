@@ -655,8 +655,7 @@ Public Overloads Overrides Function Save(ByRef IsAccess As Boolean) As Boolean
 
             With lvItem
                 ' The column count picks the layout: 1 shows the name; 2 shows code and name; 3
-                ' adds the unit; 4 shows code, name, specification and unit. With more columns no
-                ' text is set, only Tag.
+                ' adds the unit; 4 or more show code, name, specification and unit.
                 Select Case ilv.Columns.Count
                     Case 1
                         .Text = Me.mvarTen
@@ -667,7 +666,7 @@ Public Overloads Overrides Function Save(ByRef IsAccess As Boolean) As Boolean
                         .Text = Me.mvarMa
                         .SubItems(1).Text = Me.mvarTen
                         .SubItems(2).Text = Me.mvarDonViTinh
-                    Case 4
+                    Case Is >= 4
                         .Text = Me.mvarMa
                         .SubItems(1).Text = Me.mvarTen
                         .SubItems(2).Text = Me.mvarQuyCach
@@ -713,7 +712,7 @@ Public Overloads Overrides Function Save(ByRef IsAccess As Boolean) As Boolean
                         .Text = Me.mvarMa
                         .SubItems(1).Text = Me.mvarTen
                         .SubItems(2).Text = Me.mvarDonViTinh
-                    Case 4
+                    Case Is >= 4
                         .Text = Me.mvarMa
                         .SubItems(1).Text = Me.mvarTen
                         .SubItems(2).Text = Me.mvarQuyCach

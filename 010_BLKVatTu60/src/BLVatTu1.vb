@@ -761,8 +761,8 @@ Public Class BLVatTu1
 #Region "Overrides"
     ''' <summary>
     ''' Appends a new row when given a ListView. Which fields are shown depends on the column count:
-    ''' 1 shows Ten; 2 shows Ma, Ten; 3 adds DonViTinh; 4 inserts QuyCach before DonViTinh; 5 adds
-    ''' DonGia. Any other count leaves the row blank.
+    ''' 1 shows Ten; 2 shows Ma, Ten; 3 adds DonViTinh; 4 inserts QuyCach before DonViTinh; 5 or more
+    ''' add DonGia. No columns leave the row blank.
     ''' </summary>
     Public Overloads Function ShowToListView(ByRef Lv As Object) As Boolean
         Try
@@ -797,7 +797,7 @@ Public Class BLVatTu1
                         .SubItems.Item(1).Text = mvarTen
                         .SubItems.Item(2).Text = mvarQuyCach
                         .SubItems.Item(3).Text = mvarDonViTinh
-                    Case 5
+                    Case Is >= 5
                         .Text = mvarMa
                         .SubItems.Item(1).Text = mvarTen
                         .SubItems.Item(2).Text = mvarQuyCach
@@ -847,7 +847,7 @@ Public Class BLVatTu1
                         .SubItems.Item(1).Text = mvarTen
                         .SubItems.Item(2).Text = mvarQuyCach
                         .SubItems.Item(3).Text = mvarDonViTinh
-                    Case 5
+                    Case Is >= 5
                         .Text = mvarMa
                         .SubItems.Item(1).Text = mvarTen
                         .SubItems.Item(2).Text = mvarQuyCach
