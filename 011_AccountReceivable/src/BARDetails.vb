@@ -784,8 +784,8 @@ Public Class BARDetails
     ''' <summary>
     ''' Given a ListView, this adds a new row with one sub-item per column on top of the item text.
     ''' Given a ListViewItem, that item must already have enough sub-items for its view's column
-    ''' count. The column count selects which fields are filled. With 0 or more than 8 columns, only
-    ''' Tag is set.
+    ''' count. The column count selects which fields are filled. With 0 columns, only Tag is set;
+    ''' more than 8 fill the first 8.
     ''' </summary>
     Public Function ShowToListView(ByRef Lv As Object) As Boolean
         Try
@@ -846,7 +846,7 @@ Public Class BARDetails
                         .SubItems(4).Text = mvarNgayThang.Hour & ":" & mvarNgayThang.Minute
                         .SubItems(5).Text = mvarDebit.ToString("###,###,###,###.00")
                         .SubItems(6).Text = mvarAdjustment
-                    Case 8
+                    Case Is >= 8
                         .Text = mvarAccountName.AccountName
                         .SubItems(1).Text = mvarAccountName.AccountNumber
                         .SubItems(2).Text = mvarGuestName
@@ -915,7 +915,7 @@ Public Class BARDetails
                         .SubItems(4).Text = mvarNgayThang.Hour & ":" & mvarNgayThang.Minute
                         .SubItems(5).Text = mvarDebit.ToString("###,###,###,###.00")
                         .SubItems(6).Text = mvarAdjustment
-                    Case 8
+                    Case Is >= 8
                         .Text = mvarAccountName.AccountName
                         .SubItems(1).Text = mvarAccountName.AccountNumber
                         .SubItems(2).Text = mvarGuestName
