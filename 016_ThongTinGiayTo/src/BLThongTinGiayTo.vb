@@ -606,8 +606,8 @@ Public Class BLThongTinGiayTo
 
             With LvItem
                 .Tag = Me
-                ' One or two columns start with So; three or four start with Ten. Any other
-                ' column count fills only Tag.
+                ' One or two columns start with So; three or more start with Ten. No
+                ' columns fill only Tag.
                 Select Case LvItem.ListView.Columns.Count
                     Case 1
                         .Text = mvarSo
@@ -621,7 +621,7 @@ Public Class BLThongTinGiayTo
                         .SubItems(1).Text = mvarSo
                         .SubItems(2).Text = mvarNgayThang
 
-                    Case 4
+                    Case Is >= 4
                         .Text = mvarTen
                         .SubItems(1).Text = mvarSo
                         .SubItems(2).Text = mvarNgayThang
@@ -669,7 +669,7 @@ Public Class BLThongTinGiayTo
                         .SubItems(1).Text = mvarSo
                         .SubItems(2).Text = mvarNgayThang
 
-                    Case 4
+                    Case Is >= 4
                         .Text = mvarTen
                         .SubItems(1).Text = mvarSo
                         .SubItems(2).Text = mvarNgayThang
