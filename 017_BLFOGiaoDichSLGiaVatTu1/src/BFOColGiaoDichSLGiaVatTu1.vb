@@ -614,6 +614,7 @@ Public Class BFOColGiaoDichSLGiaVatTu1
             mObj.ShowToListView(Lv)
 
         Next
+        Return True
     End Function
 
     Public Function ShowToComboBox(ByRef cbShow As ComboBox) As Boolean

@@ -381,7 +381,7 @@ Public Class BFOGiaoDichSLGiaVatTu1
                 .Tag = Me
                 ' The column count decides how many fields appear, in the order date, item name,
                 ' quantity, unit price, amount, total. The discount fields are never shown, and
-                ' with more than six columns only Tag is set.
+                ' more than six columns fill the first six.
                 Select Case vlistview.Columns.Count
                     Case Is = 1
                         .Text = mvarNgayThang
@@ -403,7 +403,7 @@ Public Class BFOGiaoDichSLGiaVatTu1
                         .SubItems(2).Text = mvarSoLuong
                         .SubItems(3).Text = mvarDonGia
                         .SubItems(4).Text = mvarThanhTien
-                    Case Is = 6
+                    Case Is >= 6
                         .Text = mvarNgayThang
                         .SubItems(1).Text = mvarHangHoa.Ten
                         .SubItems(2).Text = mvarSoLuong
@@ -460,7 +460,7 @@ Public Class BFOGiaoDichSLGiaVatTu1
                         .SubItems(2).Text = mvarSoLuong
                         .SubItems(3).Text = mvarDonGia
                         .SubItems(4).Text = mvarThanhTien
-                    Case Is = 6
+                    Case Is >= 6
                         .Text = mvarNgayThang
                         .SubItems(1).Text = mvarHangHoa.Ten
                         .SubItems(2).Text = mvarSoLuong
