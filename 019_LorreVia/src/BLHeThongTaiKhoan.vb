@@ -338,14 +338,14 @@ Public Class BLHeThongTaiKhoan
         With oLvi
             ' The Tag lets a selected row lead back to this object.
             .Tag = Me
-            ' Only 1 to 3 columns are filled; any other count leaves the text unchanged.
+            ' 1 or more columns are filled; no columns leave the text unchanged.
             Select Case oLv.Columns.Count
                 Case 1
                     .text = mvarTen
                 Case 2
                     .text = mvarMa
                     .SubItems(1).text = mvarTen
-                Case 3
+                Case Is >= 3
                     .text = mvarMa
                     .SubItems(1).text = mvarTen
                     .SubItems(2).text = mvarGhiChu
@@ -353,6 +353,7 @@ Public Class BLHeThongTaiKhoan
         End With
         oLvi = Nothing
         oLv = Nothing
+        ShowToListView = True
     End Function
 
     Public Overloads Function ShowToListView(ByRef Lv As Object, ByVal nPos As Integer) As Boolean
@@ -376,7 +377,7 @@ Public Class BLHeThongTaiKhoan
                 Case 2
                     .text = mvarMa
                     .SubItems(1).text = mvarTen
-                Case 3
+                Case Is >= 3
                     .text = mvarMa
                     .SubItems(1).text = mvarTen
                     .SubItems(2).text = mvarGhiChu
@@ -384,6 +385,7 @@ Public Class BLHeThongTaiKhoan
         End With
         oLvi = Nothing
         oLv = Nothing
+        ShowToListView = True
     End Function
 #End Region
 

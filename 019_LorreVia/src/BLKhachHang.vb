@@ -751,8 +751,8 @@ Public Class BLKhachHang
     ''' <summary>
     ''' Lv can be a ListView, which gets a new row, or an existing ListViewItem, which is
     ''' overwritten. Tag keeps this object so the caller can get it back from the row. The layout
-    ''' depends on the column count: 1 shows the name, 2 the code and name, and 3 adds the address
-    ''' text. Any other count leaves the texts as they are.
+    ''' depends on the column count: 1 shows the name, 2 the code and name, and 3 or more add the
+    ''' address text. No columns leave the texts as they are.
     ''' </summary>
     Public Function ShowToListView(ByRef Lv As Object) As Boolean
         Dim LvTemp As ListView
@@ -777,7 +777,7 @@ Public Class BLKhachHang
                 Case 2
                     .Text = mvarMa
                     .SubItems(1).Text = mvarTen
-                Case 3
+                Case Is >= 3
                     .Text = mvarMa
                     .SubItems(1).Text = mvarTen
                     .SubItems(2).Text = mvarDiaChiText
@@ -785,6 +785,7 @@ Public Class BLKhachHang
         End With
         miTemp = Nothing
         LvTemp = Nothing
+        Return True
     End Function
     ''' <summary>
     ''' Rewrites the row at nPos in place instead of adding a new one. nPos must be a valid index
@@ -810,7 +811,7 @@ Public Class BLKhachHang
                 Case 2
                     .Text = mvarMa
                     .SubItems(1).Text = mvarTen
-                Case 3
+                Case Is >= 3
                     .Text = mvarMa
                     .SubItems(1).Text = mvarTen
                     .SubItems(2).Text = mvarDiaChiText

@@ -736,7 +736,7 @@ Public Class BLKhoHang
     ''' <summary>
     ''' Given a ListView, this appends a new row. Given a ListViewItem, it overwrites that row.
     ''' Columns.Count empty subitems are added to the new row, so SubItems(1) and SubItems(2) exist.
-    ''' With 3 columns, the row shows Ma, then Ten, then DiaChiText. With any other column count,
+    ''' With 3 or more columns, the row shows Ma, then Ten, then DiaChiText. With no columns,
     ''' only Tag is set.
     ''' </summary>
     Public Function ShowToListView(ByRef Lv As Object) As Boolean
@@ -764,12 +764,13 @@ Public Class BLKhoHang
                 Case 2
                     .Text = mvarMa
                     .SubItems(1).Text = mvarTen
-                Case 3
+                Case Is >= 3
                     .Text = mvarMa
                     .SubItems(1).Text = mvarTen
                     .SubItems(2).Text = mvarDiaChiText
             End Select            
         End With
+        ShowToListView = True
     End Function
 
     ''' <summary>
@@ -795,12 +796,13 @@ Public Class BLKhoHang
                 Case 2
                     .Text = mvarMa
                     .SubItems(1).Text = mvarTen
-                Case 3
+                Case Is >= 3
                     .Text = mvarMa
                     .SubItems(1).Text = mvarTen
                     .SubItems(2).Text = mvarDiaChiText
             End Select            
         End With
+        ShowToListView = True
     End Function
 
     ''' <summary>

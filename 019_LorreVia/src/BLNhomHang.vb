@@ -353,7 +353,7 @@ Public Class BLNhomHang : Inherits BNHBaseDataClass
 
         With tlvwItem
             .Tag = Me
-            ' 1 column shows Ten; 2 show Ma and Ten; 3 add GhiChu. Any other count sets only
+            ' 1 column shows Ten; 2 show Ma and Ten; 3 or more add GhiChu. No columns set only
             ' Tag.
             Select Case tlsv.Columns.Count
                 Case 1
@@ -361,7 +361,7 @@ Public Class BLNhomHang : Inherits BNHBaseDataClass
                 Case 2
                     .Text = mvarMa
                     .SubItems().Item(1).Text = mvarTen
-                Case 3
+                Case Is >= 3
                     .Text = mvarMa
                     .SubItems().Item(1).Text = mvarTen
                     .SubItems().Item(2).Text = mvarGhiChu
@@ -396,7 +396,7 @@ Public Class BLNhomHang : Inherits BNHBaseDataClass
                 Case 2
                     .Text = mvarMa
                     .SubItems().Item(1).Text = mvarTen
-                Case 3
+                Case Is >= 3
                     .Text = mvarMa
                     .SubItems().Item(1).Text = mvarTen
                     .SubItems().Item(2).Text = mvarGhiChu
@@ -404,6 +404,7 @@ Public Class BLNhomHang : Inherits BNHBaseDataClass
         End With
         tlvwItem = Nothing
         tlsv = Nothing
+        ShowToListView = True
     End Function
     Public Overloads Function Delete() As Boolean
         Dim tsqlCMD As New SqlCommand

@@ -320,7 +320,7 @@ Public Class BLPhanLoaiSanPham
     ''' <summary>
     ''' Given a ListView, appends a new row; given a ListViewItem, rewrites that row in its own
     ''' list. Tag holds this object so a row can be traced back to its record. One column shows the
-    ''' name, two show code and name, three add the notes; any other count leaves the texts blank.
+    ''' name, two show code and name, three or more add the notes; no columns leave the texts blank.
     ''' </summary>
     Public Function ShowToListView(ByVal Lv As Object) As Boolean
         Dim ListV As ListView
@@ -343,7 +343,7 @@ Public Class BLPhanLoaiSanPham
                 Case 2
                     .Text = mvarMa
                     .SubItems(1).Text = mvarTen
-                Case 3
+                Case Is >= 3
                     .Text = mvarMa
                     .SubItems(1).Text = mvarTen
                     .SubItems(2).Text = mvarGhiChu
@@ -351,6 +351,7 @@ Public Class BLPhanLoaiSanPham
         End With
         _ItemAdd = Nothing
         ListV = Nothing
+        ShowToListView = True
     End Function
 
     ''' <summary>
@@ -374,7 +375,7 @@ Public Class BLPhanLoaiSanPham
                 Case 2
                     .Text = mvarMa
                     .SubItems(1).Text = mvarTen
-                Case 3
+                Case Is >= 3
                     .Text = mvarMa
                     .SubItems(1).Text = mvarTen
                     .SubItems(2).Text = mvarGhiChu
@@ -382,6 +383,7 @@ Public Class BLPhanLoaiSanPham
         End With
         _ItemAdd = Nothing
         ListV = Nothing
+        ShowToListView = True
     End Function
 
 #End Region

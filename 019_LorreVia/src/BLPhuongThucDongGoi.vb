@@ -269,6 +269,7 @@ Public Class BLPhuongThucDongGoi
             .Text = mvarTen
             .SubItems(1).Text = mvarTen
         End With
+        Return True
     End Function
     Public Function ShowToListView(ByRef Lv As Object, ByVal nPos As Integer) As Boolean
         Dim itemp As System.Windows.Forms.ListViewItem, ColCount As Integer
@@ -296,6 +297,7 @@ Public Class BLPhuongThucDongGoi
                 Case Else
             End Select
         End With
+        Return True
 
     End Function
 

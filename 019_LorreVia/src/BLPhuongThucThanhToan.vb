@@ -275,6 +275,7 @@ Public Class BLPhuongThucThanhToan
             .SubItems(1).Text = mvarTen
 
         End With
+        Return True
     End Function
     Public Function ShowToListView(ByRef Lv As Object, ByVal nPos As Integer) As Boolean
         Dim LvItem As ListViewItem
@@ -299,6 +300,7 @@ Public Class BLPhuongThucThanhToan
                     .SubItems(1).Text = mvarTen
             End Select
         End With
+        Return True
     End Function
     Public Overrides Function Delete() As Boolean
         Dim Cmd As New SqlClient.SqlCommand

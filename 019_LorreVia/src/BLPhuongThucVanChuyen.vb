@@ -276,6 +276,7 @@ Public Class BLPhuongThucVanChuyen
         End With
         mListViewItem = Nothing
         mListView = Nothing
+        ShowToListView = True
     End Function
 
     Public Function ShowToListView(ByRef Lv As Object, ByVal nPos As Integer) As Boolean
@@ -304,6 +305,7 @@ Public Class BLPhuongThucVanChuyen
         End With
         mListViewItem = Nothing
         mListView = Nothing
+        ShowToListView = True
     End Function
 
 

@@ -286,6 +286,7 @@ Public Class BLPhuongThucXuatHang
 		End With
 
 		lvw = Nothing
+		ShowToListView = True
 	End Function
 
 	'Nạp dữ liệu lên ListView
@@ -314,6 +315,7 @@ Public Class BLPhuongThucXuatHang
 		End With
 
 		lvw = Nothing
+		ShowToListView = True
 	End Function
 	'------------------------------------------------------------------------------------------------------------------------------------------
 	Public Overrides Function Delete() As Boolean

@@ -327,15 +327,15 @@ Public Class BLThoiGianDuTruVatTu
 		With mItem
 			' Tag holds this object so a selected row can be mapped back to its entry.
 			.Tag = Me
-			' The column count picks the layout: 1 shows Ten; 2 shows Ma and Ten; 3 shows Ma, Ten
-			' and GhiChu. Any other count leaves the text empty.
+			' The column count picks the layout: 1 shows Ten; 2 shows Ma and Ten; 3 or more show Ma,
+			' Ten and GhiChu. No columns leave the text empty.
 			Select Case myLv.Columns.Count
 				Case 1
 					.Text = mvarTen
 				Case 2
 					.Text = mvarMa
 					.SubItems(1).Text = mvarTen
-				Case 3
+				Case Is >= 3
 					.Text = mvarMa
 					.SubItems(1).Text = mvarTen
 					.SubItems(2).Text = mvarGhiChu
@@ -343,6 +343,7 @@ Public Class BLThoiGianDuTruVatTu
 		End With
 		mItem = Nothing
 		myLv = Nothing
+		Return True
 	End Function
 
 	Public Function ShowToListView(ByRef Lv As Object, ByVal nPos As Integer) As Boolean
@@ -364,7 +365,7 @@ Public Class BLThoiGianDuTruVatTu
 				Case 2
 					.Text = mvarMa
 					.SubItems(1).Text = mvarTen
-				Case 3
+				Case Is >= 3
 					.Text = mvarMa
 					.SubItems(1).Text = mvarTen
 					.SubItems(2).Text = mvarGhiChu
@@ -372,6 +373,7 @@ Public Class BLThoiGianDuTruVatTu
 		End With
 		mItem = Nothing
 		myLv = Nothing
+		Return True
 	End Function
 
 	Public Overloads Function Delete() As Boolean
