@@ -1154,7 +1154,7 @@ Public Class BFOGroupFolio : Inherits BLData60.BNHBaseDataClass
     ''' <summary>
     ''' Adds a row with one blank subitem per column, so a 3-column view gets Text plus 3
     ''' subitems. Tag keeps this object so a selected row maps back to it. Up to 4 columns are
-    ''' filled in the order So, date, total, paid; with more than 4, only Tag is set. Totals are
+    ''' filled in the order So, date, total, paid; more than 4 fill the first 4. Totals are
     ''' written unformatted, e.g. 1234.5 shows as "1234.5".
     ''' </summary>
     Public Function ShowToListView(ByRef Lv As Object) As Boolean
@@ -1189,7 +1189,7 @@ Public Class BFOGroupFolio : Inherits BLData60.BNHBaseDataClass
                         .SubItems(1).Text = mvarNgayThang
                         .SubItems(2).Text = mvarTongSoTien
 
-                    Case 4
+                    Case Is >= 4
                         .Text = mvarSo
                         .SubItems(1).Text = mvarNgayThang
                         .SubItems(2).Text = mvarTongSoTien
@@ -1238,7 +1238,7 @@ Public Class BFOGroupFolio : Inherits BLData60.BNHBaseDataClass
                         .SubItems(1).Text = mvarNgayThang
                         .SubItems(2).Text = mvarTongSoTien
 
-                    Case 4
+                    Case Is >= 4
                         .Text = mvarSo
                         .SubItems(1).Text = mvarNgayThang
                         .SubItems(2).Text = mvarTongSoTien

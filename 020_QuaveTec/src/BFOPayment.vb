@@ -619,8 +619,8 @@ Public Class BFOPayment
         TableName = Table
     End Sub
     ''' <summary>
-    ''' Fills a list row whose layout is chosen by the list's column count, 1 to 5. With any other
-    ''' count only Tag is set. Passing a ListView appends a new row. Passing a ListViewItem refills
+    ''' Fills a list row whose layout is chosen by the list's column count, 1 to 5 (or more). With no
+    ''' columns only Tag is set. Passing a ListView appends a new row. Passing a ListViewItem refills
     ''' that row.
     ''' </summary>
     Public Function ShowToListView(ByRef Lv As Object) As Boolean
@@ -657,7 +657,7 @@ Public Class BFOPayment
                         .SubItems(1).Text = CStr(mvarSoTien)
                         .SubItems(2).Text = CStr(mvarExchangeRate)
                         .SubItems(3).Text = mvarCCMadeBy.Ten
-                    Case 5
+                    Case Is >= 5
                         .Text = CStr(mvarNgayThang)
                         .SubItems(1).Text = mvarSoPhong
                         .SubItems(2).Text = PaymentFullName
@@ -707,7 +707,7 @@ Public Class BFOPayment
                         .SubItems(1).Text = CStr(mvarSoTien)
                         .SubItems(2).Text = CStr(mvarExchangeRate)
                         .SubItems(3).Text = mvarCCMadeBy.Ten
-                    Case 5
+                    Case Is >= 5
                         .Text = CStr(mvarNgayThang)
                         .SubItems(1).Text = mvarSoPhong
                         .SubItems(2).Text = PaymentFullName
