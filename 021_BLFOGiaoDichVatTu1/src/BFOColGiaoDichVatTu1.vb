@@ -1081,6 +1081,7 @@ Public Class BFOColGiaoDichVatTu1
             mObj.ShowToListView(Lv)
             mObj = Nothing
         Next
+        Return True
     End Function
 
     Public Function ShowToComboBox(ByRef cbShow As ComboBox) As Boolean
