@@ -38,7 +38,7 @@ Public Class BFOEvents_Control
                 If mObj.Status = TypeStatusEvent.Cancel Then Lvi.ForeColor = Color.Red
                 .Tag = mObj
                 ' The column count picks the layout: 4 columns fill date, title, summary and note,
-                ' and 5 add the status text. With any other count, only the color and Tag are set.
+                ' and 5 or more add the status text. With fewer, only the color and Tag are set.
                 Select Case Lvs.Columns.Count
                     'Câu lệnh Switch chọn động số căt để hiển thị cho phù hợp
                     Case 4
@@ -46,7 +46,7 @@ Public Class BFOEvents_Control
                         .SubItems(1).Text = mObj.Title
                         .SubItems(2).Text = mObj.Summaze
                         .SubItems(3).Text = mObj.GhiChu
-                    Case 5
+                    Case Is >= 5
                         .Text = mObj.NgayThang
                         .SubItems(1).Text = mObj.Title
                         .SubItems(2).Text = mObj.Summaze
@@ -87,7 +87,7 @@ Public Class BFOEvents_Control
                         .SubItems(1).Text = mObj.Title
                         .SubItems(2).Text = mObj.Summaze
                         .SubItems(3).Text = mObj.GhiChu
-                    Case 5
+                    Case Is >= 5
                         .Text = mObj.NgayThang
                         .SubItems(1).Text = mObj.Title
                         .SubItems(2).Text = mObj.Summaze
@@ -125,6 +125,7 @@ Public Class BFOEvents_Control
             ShowToListView(mObj, Lv)
             mObj = Nothing
         Next
+        Return True
     End Function
     Public Shared Function Show(ByRef mColTKTK As BFOColTaiKhoanThongKe, ByVal mTyGiaNgamDinh As Double, ByRef mColOption As BLColHotelOptions, ByRef mColLocation As BLColMaTenParent, ByRef mObjNhomHang As DMUC_CHNhomHang_Cls, ByRef mColAllMenu As BLColVatTu1, ByRef mObj As BFOEvents, ByRef mColEventType As BLColMaTenParent, ByRef mColSource As BLColMaTenParent, ByRef mColEventMarket As BLColMaTenParent, Optional ByRef frmCaption As String = "", Optional ByRef mObjLogin As BSNguoiDung = Nothing, Optional ByVal dNgay As Date = #1/1/1900#, Optional ByRef mObjLocationSelected As BLMaTenParent = Nothing) As Boolean
         Dim frm As New frmFOEvents

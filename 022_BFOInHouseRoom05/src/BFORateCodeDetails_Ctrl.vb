@@ -46,7 +46,7 @@ Public Class BFORateCodeDetails_Ctrl
 
             With o
                 .Tag = mObj
-                ' The column count picks the layout. For any other count, only Tag is set and the
+                ' The column count picks the layout. With no columns, only Tag is set and the
                 ' row text stays as it was.
                 Select Case mLv.Columns.Count
                     Case 1 ''Rate
@@ -56,7 +56,7 @@ Public Class BFORateCodeDetails_Ctrl
                         .Text = mObj.Rate
                         .SubItems(1).Text = mObj.Benefit
 
-                    Case 3 ''Room Type, Rate, Benefit
+                    Case Is >= 3 ''Room Type, Rate, Benefit
 
                         .Text = mObj.RoomType.Ma
                         .SubItems(1).Text = mObj.Rate
@@ -97,7 +97,7 @@ Public Class BFORateCodeDetails_Ctrl
                         .Text = mObj.Rate
                         .SubItems(1).Text = mObj.Benefit
 
-                    Case 3 ''Room Type, Rate, Benefit
+                    Case Is >= 3 ''Room Type, Rate, Benefit
 
                         .Text = mObj.RoomType.Ma
                         .SubItems(1).Text = mObj.Rate

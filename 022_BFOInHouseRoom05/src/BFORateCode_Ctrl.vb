@@ -33,7 +33,7 @@ Public Class BFORateCode_Ctrl
             With obj
 
                 .Tag = mObj
-                ' Only lists with 1 to 3 columns get text; any other column count leaves the row
+                ' Lists with one or more columns get text; a list with no columns leaves the row
                 ' blank but still tagged.
                 Select Case Lv2.Columns.Count
                     Case 1
@@ -43,7 +43,7 @@ Public Class BFORateCode_Ctrl
                         .Text = mObj.Ma
                         .SubItems(1).Text = mObj.Ten
 
-                    Case 3
+                    Case Is >= 3
                         .Text = mObj.Ma
                         .SubItems(1).Text = mObj.Ten
                         .SubItems(2).Text = mObj.GhiChu
@@ -81,7 +81,7 @@ Public Class BFORateCode_Ctrl
                     Case 2
                         .Text = mObj.Ma
                         .SubItems(1).Text = mObj.Ten
-                    Case 3
+                    Case Is >= 3
                         .Text = mObj.Ma
                         .SubItems(1).Text = mObj.Ten
                         .SubItems(2).Text = mObj.GhiChu

@@ -40,10 +40,10 @@ Public Class DATA_FOSetMenu_Ctrl
             End If
             With Lvw
                 .Tag = mObj
-                ' Only a three-column view gets code, name and unit price. Any other column count
+                ' A view with three or more columns gets code, name and unit price. Fewer columns
                 ' leaves the row blank, but it is still tagged with the object.
                 Select Case LvView.Columns.Count
-                    Case 3
+                    Case Is >= 3
 
                         .Text = mObj.mvarObejctSetmenuChils.Ma
                         .SubItems(1).Text = mObj.mvarObejctSetmenuChils.Ten
@@ -76,7 +76,7 @@ Public Class DATA_FOSetMenu_Ctrl
             With Lvw
                 .Tag = mObj
                 Select Case LvView.Columns.Count
-                    Case 3
+                    Case Is >= 3
 
                         .Text = mObj.mvarObejctSetmenuChils.Ma
                         .SubItems(1).Text = mObj.mvarObejctSetmenuChils.Ten
@@ -117,6 +117,7 @@ Public Class DATA_FOSetMenu_Ctrl
             ShowToListView(mObject, Lv)
             mObject = Nothing
         Next
+        ShowToListView = True
     End Function
     ''' <summary>
     ''' Returns True only when the dialog closes with OK. The caption is replaced only when it is

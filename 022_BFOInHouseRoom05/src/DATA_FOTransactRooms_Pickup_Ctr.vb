@@ -36,7 +36,7 @@ Public Class DATA_FOTransactRooms_Pickup_Ctr
             End If
             With lvi
                 .Tag = mObj
-                ' Only lists with 1 to 3 columns get text; any other column count leaves the cells
+                ' Lists with one or more columns get text; a list with no columns leaves the cells
                 ' blank, but Tag still holds the object.
                 Select Case ListViewStruct.Columns.Count
                     Case 1
@@ -44,7 +44,7 @@ Public Class DATA_FOTransactRooms_Pickup_Ctr
                     Case 2
                         .Text = mObj.TenDiemDon
                         .SubItems(1).Text = mObj.PickUpVehicleObj.BienSo
-                    Case 3
+                    Case Is >= 3
                         .Text = mObj.TenDiemDon
                         .SubItems(1).Text = mObj.PickUpVehicleObj.BienSo
                         .SubItems(2).Text = mObj.DienThoai
@@ -75,7 +75,7 @@ Public Class DATA_FOTransactRooms_Pickup_Ctr
                     Case 2
                         .Text = mObj.TenDiemDon
                         .SubItems(1).Text = mObj.PickUpVehicleObj.BienSo
-                    Case 3
+                    Case Is >= 3
                         .Text = mObj.TenDiemDon
                         .SubItems(1).Text = mObj.PickUpVehicleObj.BienSo
                         .SubItems(2).Text = mObj.DienThoai

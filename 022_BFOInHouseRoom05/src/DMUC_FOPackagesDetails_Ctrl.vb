@@ -41,10 +41,10 @@ Public Class DMUC_FOPackagesDetails_Ctrl
             End If
             With lvItem
                 .Tag = mObj
-                ' Only a two-column list view is filled in. With any other column count the row
+                ' A list view with two or more columns is filled in. With fewer columns the row
                 ' keeps blank text, though its Tag is still set.
                 Select Case mLv.Columns.Count
-                    Case 2
+                    Case Is >= 2
                         .Text = mObj.MaTK.Ten
                         ' Every digit place in this format is optional, so 1234567 shows as
                         ' "1,234,567" and zero shows as an empty cell.
@@ -73,7 +73,7 @@ Public Class DMUC_FOPackagesDetails_Ctrl
             With lvItem
                 .Tag = mObj
                 Select Case mLv.Columns.Count
-                    Case 2
+                    Case Is >= 2
                         .Text = mObj.MaTK.Ten
                         .SubItems(1).Text = mObj.ThanhTien.ToString("###,###,###,###")
                 End Select

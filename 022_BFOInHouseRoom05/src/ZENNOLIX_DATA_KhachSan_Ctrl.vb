@@ -19,7 +19,7 @@ Public Class ZENNOLIX_DATA_KhachSan_Ctrl
 
     ''' <summary>
     ''' Lv may be a ListView, which gets a new row appended, or an existing ListViewItem, which is
-    ''' refilled in place. Only views with 1 to 3 columns get text; any other column count leaves
+    ''' refilled in place. Views with one or more columns get text; a view with no columns leaves
     ''' the row blank but still tags it. Returns False after showing the error.
     ''' </summary>
     Public Shared Function ShowToListView(ByRef mObj As ZENNOLIX_DATA_KhachSan_Cls, ByRef Lv As Object) As Boolean
@@ -47,7 +47,7 @@ Public Class ZENNOLIX_DATA_KhachSan_Ctrl
                     Case 2
                         .Text = mObj.Ma
                         .SubItems(1).Text = mObj.HotelName
-                    Case 3
+                    Case Is >= 3
                         .Text = mObj.Ma
                         .SubItems(1).Text = mObj.HotelName
                         .SubItems(2).Text = mObj.GhiChu
@@ -84,7 +84,7 @@ Public Class ZENNOLIX_DATA_KhachSan_Ctrl
                     Case 2
                         .Text = mObj.Ma
                         .SubItems(1).Text = mObj.HotelName
-                    Case 3
+                    Case Is >= 3
                         .Text = mObj.Ma
                         .SubItems(1).Text = mObj.HotelName
                         .SubItems(2).Text = mObj.GhiChu

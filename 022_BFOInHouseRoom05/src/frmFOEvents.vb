@@ -904,7 +904,7 @@ NotValid:
 
     ''' <summary>
     ''' Adds a row with one blank subitem per column. Code, name and price are filled only when the
-    ''' list has exactly 3 columns; otherwise the row keeps blank text and only the Tag.
+    ''' list has 3 or more columns; otherwise the row keeps blank text and only the Tag.
     ''' </summary>
     Public Shared Function ShowObjectVatTu1ToListview(ByRef mObj As BLVatTu1, ByRef Lv As Object) As Boolean
         Dim lvItem As ListViewItem
@@ -922,7 +922,7 @@ NotValid:
             With lvItem
                 .Tag = mObj
                 Select Case lvList.Columns.Count
-                    Case 3
+                    Case Is >= 3
                         .Text = mObj.Ma
                         .SubItems(1).Text = mObj.Ten
                         .SubItems(2).Text = mObj.DonGia
@@ -952,7 +952,7 @@ NotValid:
             With lvItem
                 .Tag = mObj
                 Select Case lvList.Columns.Count
-                    Case 3
+                    Case Is >= 3
                         .Text = mObj.Ma
                         .SubItems(1).Text = mObj.Ten
                         .SubItems(2).Text = mObj.DonGia
