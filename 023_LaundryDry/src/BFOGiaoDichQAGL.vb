@@ -1163,8 +1163,8 @@ Public Class BFOGiaoDichQAGL
         End If
     End Sub
     ''' <summary>
-    ''' Adds a new row and fills it according to the column count: 1, 2, 3, 4 or 6 columns. With any
-    ''' other count the row stays blank apart from Tag.
+    ''' Adds a new row and fills it according to the column count: 1, 2, 3, 4, or 6 or more
+    ''' columns. With 0 or 5 columns the row stays blank apart from Tag.
     ''' </summary>
     Public Function ShowToListView(ByRef Lv As Object) As Boolean
         Try
@@ -1199,7 +1199,7 @@ Public Class BFOGiaoDichQAGL
                         .SubItems(1).Text = mvarSo
                         .SubItems(2).Text = mvarTongSoTien
                         .SubItems(3).Text = mvarGhiChu
-                    Case 6
+                    Case Is >= 6
                         .Text = mvarNgayThang
                         .SubItems(1).Text = mvarSo
                         ' The six-column layout looks up the room number in the database for every
@@ -1250,7 +1250,7 @@ Public Class BFOGiaoDichQAGL
                         .SubItems(1).Text = mvarSo
                         .SubItems(2).Text = mvarTongSoTien
                         .SubItems(3).Text = mvarGhiChu
-                    Case 6
+                    Case Is >= 6
                         .Text = mvarNgayThang
                         .SubItems(1).Text = mvarSo
                         .SubItems(2).Text = BFOInHouseRoom05.BFOInHouseRoom.GetRoomNumber(DBWork, mvarParent)

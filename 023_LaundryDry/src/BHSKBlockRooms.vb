@@ -633,8 +633,8 @@ Public Class BHSKBlockRooms
             With myList
                 .Tag = Me
                 ' The layout depends on the column count. One to five columns add room, condition,
-                ' from date, to date and remark in turn. Six columns show status and user in place
-                ' of the remark. Any other count leaves the row blank. Dates become text in the
+                ' from date, to date and remark in turn. Six or more columns show status and user in
+                ' place of the remark. No columns leave the row blank. Dates become text in the
                 ' current culture's format.
                 Select Case cLv.Columns.Count
                     Case 1
@@ -657,7 +657,7 @@ Public Class BHSKBlockRooms
                         .SubItems(2).Text = mvarDateFrom
                         .SubItems(3).Text = mvarDateTo
                         .SubItems(4).Text = mvarRemark
-                    Case 6
+                    Case Is >= 6
                         .Text = mvarRoom.So.Trim
                         .SubItems(1).Text = mvarTinhTrang.Ten
                         .SubItems(2).Text = mvarDateFrom
@@ -711,7 +711,7 @@ Public Class BHSKBlockRooms
                         .SubItems(2).Text = mvarDateFrom
                         .SubItems(3).Text = mvarDateTo
                         .SubItems(4).Text = mvarRemark
-                    Case 6
+                    Case Is >= 6
                         .Text = mvarRoom.So.Trim
                         .SubItems(1).Text = mvarTinhTrang.Ten
                         .SubItems(2).Text = mvarDateFrom

@@ -994,6 +994,7 @@ Public Class BHSKColBlockRooms
             nObj.ShowToListView(Lv)
             nObj = Nothing
         Next
+        Return True
     End Function
 
     ''' <summary>

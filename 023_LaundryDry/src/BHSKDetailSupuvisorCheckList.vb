@@ -375,7 +375,7 @@ Public Class BHSKDetailSupuvisorCheckList
             End If
             With mItem
                 .Tag = Me
-                ' Only 1, 2, 3, 4 and 7 columns are filled. A list with 5, 6 or more than 7
+                ' Only 1, 2, 3, 4 and 7 or more columns are filled. A list with 5 or 6
                 ' columns gets the Tag set but no text written.
                 Select Case lvwHead.Columns.Count
                     Case 1
@@ -392,7 +392,7 @@ Public Class BHSKDetailSupuvisorCheckList
                         .SubItems(1).Text = mvarAMStatus
                         .SubItems(2).Text = mvarAMCheck
                         .SubItems(3).Text = mvarAMRemark
-                    Case 7
+                    Case Is >= 7
                         .Text = mvarRoom.So.Trim
                         .SubItems(1).Text = mvarAMStatus
                         .SubItems(2).Text = mvarAMCheck
@@ -440,7 +440,7 @@ Public Class BHSKDetailSupuvisorCheckList
                         .SubItems(1).Text = mvarAMStatus
                         .SubItems(2).Text = mvarAMCheck
                         .SubItems(3).Text = mvarAMRemark
-                    Case 7
+                    Case Is >= 7
                         .Text = mvarRoom.So.Trim
                         .SubItems(1).Text = mvarAMStatus
                         .SubItems(2).Text = mvarAMCheck

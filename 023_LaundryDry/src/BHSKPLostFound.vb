@@ -695,8 +695,8 @@ Public Class BHSKPLostFound
             With myLvi
                 .Tag = Me
                 ' Columns fill in a fixed order: date found, location, code, description, finder,
-                ' returned date and claimant ID card. A view with more than 7 columns, or none,
-                ' has no cells written, though Tag is still set.
+                ' returned date and claimant ID card. More than 7 columns fill the first 7; a
+                ' view with none has no cells written, though Tag is still set.
                 Select Case myLv.Columns.Count
                     Case 1
                         ' Under Option Strict Off the dates are turned into text in the current
@@ -727,7 +727,7 @@ Public Class BHSKPLostFound
                         .SubItems.Item(3).Text = mvarDescription
                         .SubItems.Item(4).Text = mvarFounderName
                         .SubItems.Item(5).Text = mvarReturnedDate
-                    Case 7
+                    Case Is >= 7
                         .Text = mvarNgayThang
                         .SubItems.Item(1).Text = mvarLocation
                         .SubItems.Item(2).Text = mvarCode
@@ -790,7 +790,7 @@ Public Class BHSKPLostFound
                         .SubItems.Item(3).Text = mvarDescription
                         .SubItems.Item(4).Text = mvarFounderName
                         .SubItems.Item(5).Text = mvarReturnedDate
-                    Case 7
+                    Case Is >= 7
                         .Text = mvarNgayThang
                         .SubItems.Item(1).Text = mvarLocation
                         .SubItems.Item(2).Text = mvarCode

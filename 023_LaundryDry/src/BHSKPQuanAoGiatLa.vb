@@ -652,8 +652,8 @@ Public Class BHSKPQuanAoGiatLa
     End Sub
     ''' <summary>
     ''' The column count of the list view decides which fields are written. 1 gives the name only, 2
-    ''' adds the code, 3 and 4 add laundry prices, 6 adds dry-cleaning and 8 adds pressing. Any
-    ''' other count sets only Tag.
+    ''' adds the code, 3 and 4 add laundry prices, 6 adds dry-cleaning and 8 or more add pressing.
+    ''' Any other count sets only Tag.
     ''' </summary>
     Public Function ShowToListView(ByRef Lv As Object) As Boolean
         Dim mvarListView As System.Windows.Forms.ListView
@@ -700,7 +700,7 @@ Public Class BHSKPQuanAoGiatLa
                         .SubItems(4).Text = mvarDryCleaningUSD
                         .SubItems(5).Text = mvarDryCleaningVND
 
-                    Case 8
+                    Case Is >= 8
                         .Text = mvarMa
                         .SubItems(1).Text = mvarTen
 
@@ -763,7 +763,7 @@ Public Class BHSKPQuanAoGiatLa
 
                         .SubItems(4).Text = mvarDryCleaningUSD
                         .SubItems(5).Text = mvarDryCleaningVND
-                    Case 8
+                    Case Is >= 8
                         .Text = mvarMa
                         .SubItems(1).Text = mvarTen
 

@@ -808,8 +808,8 @@ Private Shared mintCount As Integer
             Dim mLV As ListView
             If TypeOf Lv Is ListView Then
                 mLV = Lv
-                ' Adds a new item tagged with this object. Text is filled only for lists with one
-                ' or two columns; any other column count leaves an item with only its Tag set.
+                ' Adds a new item tagged with this object. Text is filled for lists with one or
+                ' more columns; a list with none leaves an item with only its Tag set.
                 itmX = mLV.Items.Add("")
                 For i = 1 To mLV.Columns.Count
                     itmX.SubItems.Add("")
@@ -822,7 +822,7 @@ Private Shared mintCount As Integer
                 Select Case mLV.Columns.Count
                     Case 1
                         .Text = mvarNgayThang
-                    Case 2
+                    Case Is >= 2
                         .Text = mvarNgayThang
                         .SubItems.Item(1).Text = mvarRoom.So
                 End Select
@@ -851,7 +851,7 @@ Private Shared mintCount As Integer
                 Select Case mLV.Columns.Count
                     Case 1
                         .Text = mvarNgayThang
-                    Case 2
+                    Case Is >= 2
                         .Text = mvarNgayThang
                         .SubItems.Item(1).Text = mvarRoom.So
                 End Select
@@ -981,14 +981,14 @@ Private Shared mintCount As Integer
     Public Function ShowToXceedGrid(ByRef grid As Xceed.Grid.GridControl) As Boolean
 
         Try
-            ' The row is filled only when the grid has exactly 13 columns. Cells are addressed by
+            ' The row is filled only when the grid has at least 13 columns. Cells are addressed by
             ' name, so the grid needs columns R.No, OCC, ED, VC, VD, EA, OOO, OOS, SO, LB, NB, XB
-            ' and Remark. With any other count the row is added holding only its Tag.
+            ' and Remark. With fewer the row is added holding only its Tag.
             Dim row1 As Xceed.Grid.DataRow = grid.DataRows.AddNew
             row1.Tag = Me
             With grid
                 Select Case .Columns.Count
-                    Case 13
+                    Case Is >= 13
                         ' Select Case True picks the first flag that is set, so colour precedence
                         ' is OOO, then OOS, ED and EA. A room both OOO and ED shows red.
                         Select Case True
@@ -1075,7 +1075,7 @@ Private Shared mintCount As Integer
             mRow.Tag = Me
             With mRow.ParentGrid
                 Select Case .Columns.Count
-                    Case 13
+                    Case Is >= 13
                         Select Case True
                             Case mvarOOO
                                 mRow.ForeColor = System.Drawing.Color.Red

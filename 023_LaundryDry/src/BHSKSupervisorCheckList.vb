@@ -859,7 +859,7 @@ Public Class BHSKSupervisorCheckList
 
             With lvItem
                 .Tag = Me
-                ' Only views with 1, 2 or 3 columns are filled. Any other column count sets only
+                ' Views with one or more columns are filled. No columns set only
                 ' Tag, and the item text stays as it was.
                 Select Case myListView.Columns.Count
 
@@ -870,7 +870,7 @@ Public Class BHSKSupervisorCheckList
                     Case 2
                         .Text = mvarNgayThang
                         .SubItems(1).Text = mvarFloor
-                    Case 3
+                    Case Is >= 3
                         .Text = mvarNgayThang
                         .SubItems(1).Text = mvarFloor
                         .SubItems(2).Text = mvarAMSupervisor
@@ -906,7 +906,7 @@ Public Class BHSKSupervisorCheckList
                     Case 2
                         .Text = mvarNgayThang
                         .SubItems(1).Text = mvarFloor
-                    Case 3
+                    Case Is >= 3
                         .Text = mvarNgayThang
                         .SubItems(1).Text = mvarFloor
                         .SubItems(2).Text = mvarAMSupervisor
