@@ -712,10 +712,10 @@ Public Class BFOMiniBar
 
             With Item
                 .Tag = Me
-                ' So is written to the item text only when the list view has exactly one column.
-                ' With any other column count the text stays empty.
+                ' So is written to the item text when the list view has one or more columns.
+                ' With none the text stays empty.
                 Select Case Lvx.Columns.Count
-                    Case 1
+                    Case Is >= 1
                         .Text = mvarSo
                 End Select
 
@@ -747,7 +747,7 @@ Public Class BFOMiniBar
             With Item
                 .Tag = Me
                 Select Case Lvx.Columns.Count
-                    Case 1
+                    Case Is >= 1
                         .Text = mvarSo
                 End Select
 
