@@ -1217,7 +1217,7 @@ Public Class BFOGiaoDichKhach
                    ' Tag holds this object, so the caller can get the transaction back from a
                    ' selected row.
                    .Tag = Me
-                   ' Layout depends only on the column count. With 0 or more than 4 columns, only
+                   ' Layout depends only on the column count. With 0 columns, only
                    ' Tag is set.
                    Select Case Lvs.Columns.Count
                        Case 1
@@ -1229,7 +1229,7 @@ Public Class BFOGiaoDichKhach
                            .Text = CStr(mvarNgayThang)
                            .SubItems(1).Text = mvarKhachHang.Ten
                            .SubItems(2).Text = CStr(mvarTongSoTien)
-                       Case 4
+                       Case Is >= 4
                            .Text = CStr(mvarNgayThang)
                            .SubItems(1).Text = mvarKhachHang.Ten
                            .SubItems(2).Text = mvarChiTietPhong.DanhSachPhong
@@ -1268,7 +1268,7 @@ Public Class BFOGiaoDichKhach
                            .Text = CStr(mvarNgayThang)
                            .SubItems(1).Text = mvarKhachHang.Ten
                            .SubItems(2).Text = CStr(mvarTongSoTien)
-                       Case 4
+                       Case Is >= 4
                            .Text = CStr(mvarNgayThang)
                            .SubItems(1).Text = mvarKhachHang.Ten
                            .SubItems(2).Text = mvarChiTietPhong.DanhSachPhong
