@@ -962,8 +962,8 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
             With litvi
                 ' Tag holds this object so a selected row leads back to its stay.
                 .Tag = Me
-                ' The column count decides how many fields are written. A list with any other
-                ' count gets no text.
+                ' The column count decides how many fields are written. A list with no
+                ' columns gets no text.
                 Select Case colLv.Columns.Count
                     Case 1
                         .Text = mvarPhong.So
@@ -978,7 +978,7 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
                         ' Check-out is left blank while it holds the default Date.
                         If mvarNgayTra <> Nothing Then .SubItems.Item(2).Text = mvarNgayTra
 
-                    Case 4
+                    Case Is >= 4
 
                         .Text = mvarPhong.So
                         .SubItems.Item(1).Text = mvarNgayDat
@@ -1019,7 +1019,7 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
                         .Text = mvarPhong.So
                         .SubItems.Item(1).Text = mvarNgayDat
                         .SubItems.Item(2).Text = mvarNgayTra
-                    Case 4
+                    Case Is >= 4
                         .Text = mvarPhong.So
                         .SubItems.Item(1).Text = mvarNgayDat
                         .SubItems.Item(2).Text = mvarNgayTra
