@@ -49,7 +49,7 @@ Public Class DMUC_CHDoTieuHaoPhong_Ctrl : Inherits BNHBaseDataClass
             End If
             With lvX
                 .Tag = mObj
-                ' Only lists with one to three columns are filled; with any other count the row
+                ' Lists with one or more columns are filled; with none the row
                 ' keeps its Tag but shows blank text.
                 Select Case elvX.Columns.Count
                     Case 1
@@ -57,7 +57,7 @@ Public Class DMUC_CHDoTieuHaoPhong_Ctrl : Inherits BNHBaseDataClass
                     Case 2
                         .Text = mObj.Ma_VT_MELREMEX
                         .SubItems(1).Text = mObj.Ten_VT_MELREMEX
-                    Case 3
+                    Case Is >= 3
                         .Text = mObj.Ma_VT_MELREMEX
                         .SubItems(1).Text = mObj.Ten_VT_MELREMEX
                         .SubItems(2).Text = CStr(mObj.SoLuong)
@@ -95,7 +95,7 @@ Public Class DMUC_CHDoTieuHaoPhong_Ctrl : Inherits BNHBaseDataClass
                     Case 2
                         .Text = mObj.Ma_VT_MELREMEX
                         .SubItems(1).Text = mObj.Ten_VT_MELREMEX
-                    Case 3
+                    Case Is >= 3
                         .Text = mObj.Ma_VT_MELREMEX
                         .SubItems(1).Text = mObj.Ten_VT_MELREMEX
                         .SubItems(2).Text = CStr(mObj.SoLuong)

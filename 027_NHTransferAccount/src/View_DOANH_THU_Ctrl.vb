@@ -41,13 +41,13 @@ Public Class View_DOANH_THU_CTRL
             End If
             With myItem
                 .Tag = mObj
-                ' Only a view with exactly four columns gets its cells filled; with any other
-                ' column count the item keeps its Tag but its text stays blank.
+                ' Only a view with four or more columns gets its cells filled; with fewer
+                ' columns the item keeps its Tag but its text stays blank.
                 Select Case myLv.Columns.Count
 
                     Case 2
                     Case 3
-                    Case 4
+                    Case Is >= 4
                         .Text = mObj.MaTK3
                         .SubItems(1).Text = mObj.GhiChu
                         .SubItems(2).Text = mObj.SoPhong
@@ -76,13 +76,13 @@ Public Class View_DOANH_THU_CTRL
             End If
             With myItem
                 .Tag = mObj
-                ' The same four-column rule applies as in the adding overload.
+                ' The same four-or-more-column rule applies as in the adding overload.
                 Select Case myLv.Columns.Count
 
                     Case 1
                     Case 2
                     Case 3
-                    Case 4
+                    Case Is >= 4
                         .Text = mObj.MaTK3
                         .SubItems(1).Text = mObj.GhiChu
                         .SubItems(2).Text = mObj.SoPhong

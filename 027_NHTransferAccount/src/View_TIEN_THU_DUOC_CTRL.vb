@@ -52,12 +52,12 @@ Public Class View_TIEN_THU_DUOC_CTRL
             End If
             With mLi
                 .Tag = mObj
-                ' Only a six-column view gets values. With 2 or 3 columns the item stays blank but
-                ' still carries the object in Tag.
+                ' Only a view with six or more columns gets values. With 2 or 3 columns the item
+                ' stays blank but still carries the object in Tag.
                 Select Case .ListView.Columns.Count
                     Case 2
                     Case 3
-                    Case 6
+                    Case Is >= 6
                         .Text = mObj.SoPhong
                         .SubItems(1).Text = mObj.FullName
                         .SubItems(2).Text = mObj.MaTK3
@@ -93,7 +93,7 @@ Public Class View_TIEN_THU_DUOC_CTRL
                     Case 1
                     Case 2
                     Case 3
-                    Case 6
+                    Case Is >= 6
                         ' This overwrites an existing item, so that item must already hold at
                         ' least six subitems.
                         .Text = mObj.SoPhong
