@@ -559,12 +559,13 @@ Public Overloads Overrides Function Save(ByRef IsAccess As Boolean) As Boolean
                     ' The new key is read with SELECT @@IDENTITY, not from the output parameter.
                     ' The query must run on the same ACCWork connection right after the insert,
                     ' because @@IDENTITY is tracked per connection. If it fails, the error is
-                    ' shown, mvarID stays 0, and the components get Parent 0.
+                    ' shown, mvarID stays 0, and Save returns False without saving the components.
                     db1.CommandText = "SELECT @@IDENTITY"
                     db1.Connection = Me.ACCWork
                     mvarID = db1.ExecuteScalar
                 Catch ex As Exception
                     MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
                 db1 = Nothing
             End If
