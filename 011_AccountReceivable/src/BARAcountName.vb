@@ -701,13 +701,13 @@ Public Class BARAcountName
                 ' run on ACCWork right after the insert, with no other insert in between.
                 cmdGetID.CommandText = "SELECT @@IDENTITY "
                 Try
-                    ' If this fails, the message is shown but Save still returns True, and ID
-                    ' stays 0.
+                    ' If this fails, the message is shown, ID stays 0 and Save returns False.
                     mvarID = cmdGetID.ExecuteScalar
                     cmdGetID = Nothing
                 Catch ex As Exception
                     cmdGetID = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Return True

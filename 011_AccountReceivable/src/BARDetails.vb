@@ -746,8 +746,8 @@ Public Class BARDetails
                 myCommand2.Connection = Me.ACCWork
                 ' @@IDENTITY returns the last identity value made on this connection. It must run
                 ' on the same ACCWork connection directly after the insert, with no other insert
-                ' in between. If it fails, a message is shown, mvarID stays 0 and the method still
-                ' returns True.
+                ' in between. If it fails, a message is shown, mvarID stays 0 and the method
+                ' returns False.
                 myCommand2.CommandText = "SELECT @@IDENTITY "
                 Try
                     mvarID = myCommand2.ExecuteScalar()
@@ -755,6 +755,7 @@ Public Class BARDetails
                 Catch ex As Exception
                     myCommand2 = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Return True
