@@ -554,9 +554,9 @@ Public Class BFOGiaoDichDienThoai
                     cmdID = Nothing
                 Catch ex As Exception
                     cmdID = Nothing
-                    ' If the key cannot be read, mvarID stays 0 and Save still returns True. A
-                    ' later Save would then insert the record again.
+                    ' If the key cannot be read, mvarID stays 0 and Save returns False.
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True
