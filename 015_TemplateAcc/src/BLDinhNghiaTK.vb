@@ -375,6 +375,7 @@ Public Class BLDinhNghiaTK
                 Catch myEx As Exception
                     myCmd = Nothing
                     MessageBox.Show(myEx.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Return True
