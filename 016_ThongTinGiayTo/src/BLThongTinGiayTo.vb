@@ -507,6 +507,7 @@ Public Class BLThongTinGiayTo
                         ACCCommand = Nothing
 
                         MessageBox.Show(ex.Message.ToString + "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Return False
                     End Try
                 End With
             End If
