@@ -637,6 +637,7 @@ Public Class BFOGiaoDichSLGiaVatTu1
                 Catch exID As Exception
                     cmdID = Nothing
                     MessageBox.Show(exID.Message.ToString & "Can't get object's ID after inserted to database", Title, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True
