@@ -1028,8 +1028,8 @@ Public Class BFOGroupFolio : Inherits BLData60.BNHBaseDataClass
                 CMDID.Connection = Me.ACCWork
                 ' @@IDENTITY is the last identity generated on this connection. It must run on
                 ' the same ACCWork connection, straight after the insert and before any child
-                ' insert. If it fails, mvarID stays 0 and the lines and payments below are
-                ' saved with Parent 0.
+                ' insert. If it fails, mvarID stays 0 and Save returns False before the lines and
+                ' payments below are saved.
                 CMDID.CommandText = "SELECT @@IDENTITY "
                 Try
                     mvarID = CInt(CMDID.ExecuteScalar())
@@ -1037,6 +1037,7 @@ Public Class BFOGroupFolio : Inherits BLData60.BNHBaseDataClass
                 Catch ex As Exception
                     CMDID = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             For Each F As BFOFolio In mvarColFolios

@@ -587,8 +587,9 @@ Public Class BFOPayment
                     myConnectR = Nothing
                 Catch ex As Exception
                     myConnectR = Nothing
-                    ' If the key cannot be read here, mvarID stays 0 and Save still returns True.
+                    ' If the key cannot be read here, mvarID stays 0 and Save returns False.
                     MessageBox.Show(ex.Message.ToString + "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True
