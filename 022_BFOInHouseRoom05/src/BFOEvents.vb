@@ -1084,8 +1084,9 @@ Public Class BFOEvents
                 Catch Ex As Exception
                     nCommand = Nothing
                     ' If the key cannot be read, the message is shown, mvarID stays 0 and Save
-                    ' still returns True.
+                    ' returns False.
                     MessageBox.Show(Ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
 

@@ -239,8 +239,8 @@ Public Class BFOFlyInformation : Inherits BNHBaseDataClass
         Try
             mSQLCommand.ExecuteNonQuery()
             ' @@IDENTITY is read on the same connection straight after the insert, so it returns
-            ' the key that insert just created. A failure here is reported, but Save still returns
-            ' True with ID left at 0.
+            ' the key that insert just created. A failure here is reported, and Save returns False
+            ' with ID left at 0.
             If mvarID = 0 Then
                 Dim cmd As New OleDb.OleDbCommand
                 cmd.Connection = ACCWork
@@ -251,6 +251,7 @@ Public Class BFOFlyInformation : Inherits BNHBaseDataClass
                 Catch ex As Exception
                     cmd = Nothing
                     MessageBox.Show(ex.Message.ToString + "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True

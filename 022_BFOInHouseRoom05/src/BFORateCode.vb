@@ -458,7 +458,7 @@ Public Class BFORateCode
         Try
             myCommand.ExecuteNonQuery()
             ' @@IDENTITY must run on the same connection straight after the insert. If it fails,
-            ' the message is shown, mvarID stays 0, and the details below are saved with parent 0.
+            ' the message is shown, mvarID stays 0, and Save returns False without saving the details.
             If mvarID = 0 Then 'Update back A_ID
                 Dim mvarIDComm As New OleDb.OleDbCommand
                 mvarIDComm.Connection = ACCWork
@@ -469,6 +469,7 @@ Public Class BFORateCode
                 Catch ex As Exception
                     mvarIDComm = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             For Each ChildObj As BFORateCodeDetails In mvarRateCodeDetails

@@ -427,6 +427,7 @@ Public Class BFORateCodeDetails
                 Catch er As Exception
                     builID = Nothing
                     MessageBox.Show(er.Message.ToString + "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True

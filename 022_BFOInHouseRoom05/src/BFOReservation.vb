@@ -1644,6 +1644,7 @@ Public Class BFOReservation
                 Catch ee As Exception
                     actions = Nothing
                     MessageBox.Show((ee.Message.ToString() & "Can't get object's ID after inserted to database"), Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             ' This path saves guests and messages but not room lines.

@@ -305,9 +305,9 @@ Public Class DATA_FOExtraCharge_Details_Cls
                     myCMD2 = Nothing
                 Catch ex As Exception
                     myCMD2 = Nothing
-                    ' A failure here only shows a message. Save still returns True and mvarID
-                    ' stays 0.
+                    ' A failure here shows a message. Save returns False and mvarID stays 0.
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True

@@ -447,7 +447,7 @@ Public Class DATA_FOOccupied_Cls
                 myCommand.Connection = ACCWork
                 ' @@IDENTITY belongs to the connection, so this must run on the same ACCWork
                 ' connection right after the insert, before any other insert on it. If it fails,
-                ' the row stays inserted, ID stays 0 and the method still returns True.
+                ' the row stays inserted, ID stays 0 and the method returns False.
                 myCommand.CommandText = "SELECT @@IDENTITY "
                 Try
                     mvarID = CInt(myCommand.ExecuteScalar())
@@ -455,6 +455,7 @@ Public Class DATA_FOOccupied_Cls
                 Catch ex As Exception
                     myCommand = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Return True

@@ -203,9 +203,9 @@ Public Class DATA_FOOccupied_RoomDetails_Cls
                     cnAC = Nothing
                 Catch ex As Exception
                     cnAC = Nothing
-                    ' A failure here only shows a message. Save still returns True and mvarID
-                    ' stays zero.
+                    ' A failure here shows a message. Save returns False and mvarID stays zero.
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", MyBase.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True

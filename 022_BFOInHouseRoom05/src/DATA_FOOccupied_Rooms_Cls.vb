@@ -350,8 +350,7 @@ Public Class DATA_FOOccupied_Rooms_Cls
         Try
             cmd.ExecuteNonQuery()
             ' @@IDENTITY is per connection, so it has to be queried on the same ACCWork connection
-            ' right after the insert. If this lookup fails, Save still returns True and ID stays
-            ' 0.
+            ' right after the insert. If this lookup fails, Save returns False and ID stays 0.
             If mvarID = 0 Then
                 Dim cmdID As New OleDb.OleDbCommand
                 cmdID.Connection = Me.ACCWork
@@ -362,6 +361,7 @@ Public Class DATA_FOOccupied_Rooms_Cls
                 Catch ex As Exception
                     cmdID = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True

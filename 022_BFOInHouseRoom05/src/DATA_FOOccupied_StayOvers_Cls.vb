@@ -274,7 +274,7 @@ Public Class DATA_FOOccupied_StayOvers_Cls
                 myCommand1.Connection = ACCWork
                 ' @@IDENTITY is kept per connection, so this must run on ACCWork right after the
                 ' insert and before any other insert on that connection. If it fails, a message is
-                ' shown but Save still returns True and ID stays 0.
+                ' shown, Save returns False and ID stays 0.
                 myCommand1.CommandText = "SELECT @@IDENTITY "
                 Try
                     mvarID = myCommand1.ExecuteScalar
@@ -282,6 +282,7 @@ Public Class DATA_FOOccupied_StayOvers_Cls
                 Catch ex As Exception
                     myCommand1 = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True

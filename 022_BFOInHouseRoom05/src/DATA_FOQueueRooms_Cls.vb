@@ -367,7 +367,7 @@ Public Class DATA_FOQueueRooms_Cls
                 Command2.Connection = ACCWork
                 ' @@IDENTITY returns the last autonumber generated on this connection, so it must
                 ' run on ACCWork straight after the insert. If the lookup fails, a message is
-                ' shown and Save still returns True with ID left at 0.
+                ' shown and Save returns False with ID left at 0.
                 Command2.CommandText = "SELECT @@IDENTITY "
                 Try
                     mvarID = Command2.ExecuteScalar
@@ -375,6 +375,7 @@ Public Class DATA_FOQueueRooms_Cls
                 Catch ex As Exception
                     Command2 = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
 

@@ -547,6 +547,7 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
                 Catch ex As Exception
                     myIDCommand = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True

@@ -610,7 +610,7 @@ Public Class DMUC_CHCarPickup_Cls
                 SqlCommand2.Connection = ACCWork
                 ' Must run on the same connection right after the insert, since @@IDENTITY reports
                 ' the last identity created on that connection. If it fails, the row is stored,
-                ' mvarID stays 0 and Save still returns True.
+                ' mvarID stays 0 and Save returns False.
                 SqlCommand2.CommandText = "SELECT @@IDENTITY "
                 Try
                     mvarID = SqlCommand2.ExecuteScalar()
@@ -618,6 +618,7 @@ Public Class DMUC_CHCarPickup_Cls
                 Catch ex As Exception
                     SqlCommand2 = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Return True

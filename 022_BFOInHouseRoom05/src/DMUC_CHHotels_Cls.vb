@@ -421,7 +421,7 @@ Public Class DMUC_CHHotels_Cls
             myCommand.ExecuteNonQuery()
             ' @@IDENTITY is kept per connection, so this must run on ACCWork right after the
             ' insert and before any other insert on that connection. If it fails, the row stays
-            ' inserted and the error is shown. mvarID then keeps 0 and Save still returns True.
+            ' inserted and the error is shown. mvarID then keeps 0 and Save returns False.
             If mvarID = 0 Then     '' Nếu insert vào và trường ID là trường Autonumber thì phải thêm đoạn này. Để Select @@Identity from TableName
                 Dim myCommand1 As New OleDb.OleDbCommand
                 myCommand1.Connection = ACCWork
@@ -432,6 +432,7 @@ Public Class DMUC_CHHotels_Cls
                 Catch ex As Exception
                     myCommand1 = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Return True

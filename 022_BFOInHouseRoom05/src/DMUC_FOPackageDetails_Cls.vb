@@ -555,6 +555,7 @@ Public Class DMUC_FOPackageDetails_Cls
                 Catch ex As Exception
                     tmpCmd = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Return True

@@ -353,13 +353,13 @@ Public Class DMUC_FOPackagesDetails_Cls
                 IDCommand.Connection = ACCWork
                 IDCommand.CommandText = "SELECT @@IDENTITY "
                 Try
-                    ' If this lookup fails, Save still returns True but mvarID stays 0, so the
-                    ' next Save inserts again.
+                    ' If this lookup fails, Save returns False and mvarID stays 0.
                     mvarID = IDCommand.ExecuteScalar
                     IDCommand = Nothing
                 Catch ex As Exception
                     IDCommand = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True

@@ -270,7 +270,7 @@ Public Class DMUC_FOReservationType_Cls
         Try
             myCommand.ExecuteNonQuery()
             ' @@IDENTITY is per connection, so it must run on ACCWork straight after the insert.
-            ' If it fails, the row is already inserted, ID stays 0, and Save still returns True.
+            ' If it fails, the row is already inserted, ID stays 0, and Save returns False.
             If mvarID = 0 Then 'Try get new ID
                 Dim cm As New OleDbCommand
                 cm.Connection = ACCWork
@@ -281,6 +281,7 @@ Public Class DMUC_FOReservationType_Cls
                 Catch ex As Exception
                     cm = Nothing
                     System.Windows.Forms.MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+                    Return False
                 End Try
                 'End try get new ID
             End If

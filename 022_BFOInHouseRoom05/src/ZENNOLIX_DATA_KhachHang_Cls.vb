@@ -234,6 +234,7 @@ Public Class ZENNOLIX_DATA_KhachHang_Cls
                 Catch ex As Exception
                     cmdID = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", MyBase.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Return True

@@ -451,9 +451,10 @@ Public Class ZENNOLIX_DATA_KhachSan_Cls
                     cmdAcc = Nothing
                 Catch ex As Exception
                     cmdAcc = Nothing
-                    ' If reading the ID fails, the row stays inserted, ID stays 0 and Save still
-                    ' returns True. A later Save on this object would then insert again.
+                    ' If reading the ID fails, the row stays inserted, ID stays 0 and Save
+                    ' returns False.
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True
