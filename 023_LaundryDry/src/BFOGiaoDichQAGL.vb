@@ -1008,7 +1008,7 @@ Public Class BFOGiaoDichQAGL
                 myCommandAccess.Connection = Me.ACCWork
                 ' Access has no output parameters, so the new key is read back with SELECT
                 ' @@IDENTITY on the same connection straight after the insert. If that fails,
-                ' mvarID stays 0 and the line items below are saved with Parent 0.
+                ' mvarID stays 0 and Save returns False before the line items below are saved.
                 myCommandAccess.CommandText = "SELECT @@IDENTITY "
                 Try
                     mvarID = myCommandAccess.ExecuteScalar
@@ -1016,6 +1016,7 @@ Public Class BFOGiaoDichQAGL
                 Catch ex As Exception
                     myCommandAccess = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
 

@@ -579,9 +579,10 @@ Public Class BHSKBlockRooms
                     mySQL = Nothing
                 Catch ex As Exception
                     mySQL = Nothing
-                    ' A failure to read the new ID is reported, but the method still returns True
-                    ' and ID stays 0.
+                    ' A failure to read the new ID is reported, the method returns False and ID
+                    ' stays 0.
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Return True

@@ -756,8 +756,8 @@ Public Class BHSKDetailSupuvisorCheckList
                 Dim mmCmd2 As New OleDb.OleDbCommand
                 mmCmd2.Connection = ACCWork
                 ' @@IDENTITY is read on the same connection straight after the insert, since the
-                ' Access path has no output parameter. If this lookup fails, Save still returns
-                ' True and mvarID stays 0.
+                ' Access path has no output parameter. If this lookup fails, Save returns False
+                ' and mvarID stays 0.
                 mmCmd2.CommandText = "SELECT @@IDENTITY "
                 Try
                     mvarID = mmCmd2.ExecuteScalar
@@ -766,6 +766,7 @@ Public Class BHSKDetailSupuvisorCheckList
                     'Xu ly ngoai le
                     mmCmd2 = Nothing
                     MessageBox.Show(exp.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True

@@ -622,6 +622,7 @@ Public Class BHSKPLostFound
                 Catch e As Exception
                     myCmd = Nothing
                     MessageBox.Show(e.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True

@@ -588,6 +588,7 @@ Public Class BHSKPQuanAoGiatLa
                 Catch ex As Exception
                     nCommand = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Return True

@@ -664,13 +664,14 @@ Private Shared mintCount As Integer
                 ' ACCWork right after the insert, before any other insert on that connection.
                 mCommID.CommandText = "SELECT @@IDENTITY "
                 Try
-                    ' If reading the key fails, the row is already written. Save still returns
-                    ' True and ID stays 0, so a later Save on this object would insert again.
+                    ' If reading the key fails, the row is already written. Save returns False
+                    ' and ID stays 0.
                     mvarID = mCommID.ExecuteScalar
                     mCommID = Nothing
                 Catch ex As Exception
                     mCommID = Nothing
                     MessageBox.Show(ex.Message.ToString() + "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
             Save = True

@@ -796,9 +796,9 @@ Public Class BHSKSupervisorCheckList
                     nCommand = Nothing
                 Catch ex As Exception
                     nCommand = Nothing
-                    ' A failure here only shows a message. mvarID stays 0 and Save still returns
-                    ' True, so the caller cannot tell the row was written.
+                    ' A failure here shows a message. mvarID stays 0 and Save returns False.
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
 
