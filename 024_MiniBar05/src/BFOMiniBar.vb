@@ -587,6 +587,7 @@ Public Class BFOMiniBar
                 Catch ex As Exception
                     cmd = Nothing
                     MessageBox.Show(ex.Message.ToString() & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
 
