@@ -1091,13 +1091,14 @@ Public Class BFOGiaoDichKhach
                    ' on that connection.
                    adoCmd.CommandText = "SELECT @@IDENTITY "
                    Try
-                       ' If this read fails, the message below is shown and mvarID stays 0. The
-                       ' detail loops that follow then run with that value as Parent.
+                       ' If this read fails, the message below is shown, mvarID stays 0 and Save
+                       ' returns False before the detail loops that follow.
                        mvarID = CInt(adoCmd.ExecuteScalar)
                        adoCmd = Nothing
                    Catch e As Exception
                        adoCmd = Nothing
                        MessageBox.Show(e.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                       Return False
                    End Try
                End If
                '================================================
