@@ -829,6 +829,7 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
                 Catch ex As Exception
                     co = Nothing
                     MessageBox.Show(ex.Message.ToString & "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return False
                 End Try
             End If
 
