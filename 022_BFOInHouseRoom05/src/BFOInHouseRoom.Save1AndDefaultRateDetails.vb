@@ -289,7 +289,7 @@ Partial Public Class BFOInHouseRoom
                 mvarComm = Nothing
                 Return True
             Catch ex As Exception
-                mvarTran.Rollback()
+                If mvarTran IsNot Nothing AndAlso mvarTran.Connection IsNot Nothing Then mvarTran.Rollback()
                 MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End Try

@@ -410,7 +410,7 @@ Public Class BFORateCode
         Catch ex As Exception
             ' Runs for any failure after the transaction has started, including a failure in the
             ' action log or a detail save.
-            myTrans.Rollback()
+            If myTrans IsNot Nothing AndAlso myTrans.Connection IsNot Nothing Then myTrans.Rollback()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try

@@ -376,7 +376,7 @@ Public Class BFORateCodeDetails
             End If
             Save = True
         Catch ex As Exception
-            myTransaction.Rollback()
+            If myTransaction IsNot Nothing AndAlso myTransaction.Connection IsNot Nothing Then myTransaction.Rollback()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try

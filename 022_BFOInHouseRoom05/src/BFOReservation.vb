@@ -1574,7 +1574,7 @@ Public Class BFOReservation
 
             Save1 = True
         Catch e As Exception
-            objTrans.Rollback()
+            If objTrans IsNot Nothing AndAlso objTrans.Connection IsNot Nothing Then objTrans.Rollback()
             MessageBox.Show(e.Message.ToString(), Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save1 = False
         End Try

@@ -245,7 +245,7 @@ Public Class DATA_FOExtraCharge_Details_Cls
             tran.Commit()
             Save = True
         Catch ex As Exception
-            tran.Rollback()
+            If tran IsNot Nothing AndAlso tran.Connection IsNot Nothing Then tran.Rollback()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try

@@ -398,7 +398,7 @@ Public Class DATA_FOOccupied_Cls
             aTrans.Commit()
             Return True
         Catch ex As Exception
-            aTrans.Rollback()
+            If aTrans IsNot Nothing AndAlso aTrans.Connection IsNot Nothing Then aTrans.Rollback()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try

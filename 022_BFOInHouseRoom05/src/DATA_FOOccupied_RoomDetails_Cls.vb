@@ -158,7 +158,7 @@ Public Class DATA_FOOccupied_RoomDetails_Cls
             mytran.Commit()
             Save = True
         Catch ex As Exception
-            mytran.Rollback()
+            If mytran IsNot Nothing AndAlso mytran.Connection IsNot Nothing Then mytran.Rollback()
             MessageBox.Show(ex.Message.ToString, MyBase.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try

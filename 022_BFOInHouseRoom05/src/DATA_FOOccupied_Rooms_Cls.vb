@@ -313,7 +313,7 @@ Public Class DATA_FOOccupied_Rooms_Cls
             myTran.Commit()
             Return True
         Catch ex As Exception
-            myTran.Rollback()
+            If myTran IsNot Nothing AndAlso myTran.Connection IsNot Nothing Then myTran.Rollback()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try

@@ -235,7 +235,7 @@ Public Class DATA_FOOccupied_StayOvers_Cls
             myTrans.Commit()
             Save = True
         Catch ex As Exception
-            myTrans.Rollback()
+            If myTrans IsNot Nothing AndAlso myTrans.Connection IsNot Nothing Then myTrans.Rollback()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try

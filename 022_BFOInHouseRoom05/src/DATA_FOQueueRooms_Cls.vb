@@ -309,7 +309,7 @@ Public Class DATA_FOQueueRooms_Cls
             End If
             Save = True
         Catch ex As Exception
-            mytran.Rollback()
+            If mytran IsNot Nothing AndAlso mytran.Connection IsNot Nothing Then mytran.Rollback()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try

@@ -365,7 +365,7 @@ Public Class DATA_FOTransactRoomsRateDetails_Cls
             End If
             Save = True
         Catch ex As Exception
-            myTrans.Rollback()
+            If myTrans IsNot Nothing AndAlso myTrans.Connection IsNot Nothing Then myTrans.Rollback()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try

@@ -490,7 +490,7 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
             End If
             Save = True
         Catch ex As Exception
-            myTrans.Rollback()  'nếu có lỗi thì rollback
+            If myTrans IsNot Nothing AndAlso myTrans.Connection IsNot Nothing Then myTrans.Rollback()  'nếu có lỗi thì rollback
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try

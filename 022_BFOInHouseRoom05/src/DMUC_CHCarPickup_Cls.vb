@@ -554,7 +554,7 @@ Public Class DMUC_CHCarPickup_Cls
 
             Return True
         Catch ex As Exception
-            objTrans.Rollback()
+            If objTrans IsNot Nothing AndAlso objTrans.Connection IsNot Nothing Then objTrans.Rollback()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try

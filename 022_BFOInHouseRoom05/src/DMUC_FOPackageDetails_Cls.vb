@@ -494,7 +494,7 @@ Public Class DMUC_FOPackageDetails_Cls
 
             Return True
         Catch ex As Exception
-            myTransaction.Rollback()
+            If myTransaction IsNot Nothing AndAlso myTransaction.Connection IsNot Nothing Then myTransaction.Rollback()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try

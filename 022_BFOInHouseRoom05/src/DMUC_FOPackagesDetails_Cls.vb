@@ -305,7 +305,7 @@ Public Class DMUC_FOPackagesDetails_Cls
             myTran.Commit()
             Save = True
         Catch ex As Exception
-            myTran.Rollback()
+            If myTran IsNot Nothing AndAlso myTran.Connection IsNot Nothing Then myTran.Rollback()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try

@@ -244,7 +244,7 @@ Public Class DMUC_FOReservationType_Cls
             myTrans.Commit()
             Save = True
         Catch ex As Exception
-            myTrans.Rollback()
+            If myTrans IsNot Nothing AndAlso myTrans.Connection IsNot Nothing Then myTrans.Rollback()
             System.Windows.Forms.MessageBox.Show(ex.Message.ToString, Title, Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
             Save = False
         End Try

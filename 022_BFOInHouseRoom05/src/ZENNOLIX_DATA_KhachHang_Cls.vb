@@ -187,7 +187,7 @@ Public Class ZENNOLIX_DATA_KhachHang_Cls
             myTrans.Commit()
             Return True
         Catch ex As Exception
-            myTrans.Rollback()
+            If myTrans IsNot Nothing AndAlso myTrans.Connection IsNot Nothing Then myTrans.Rollback()
             MessageBox.Show(ex.Message.ToString, MyBase.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         cmd = Nothing
