@@ -956,7 +956,7 @@ Public Class BFOGiaoDichQAGL
 
             Save = True
         Catch ex As Exception
-            myTransact.Rollback()
+            If myTransact IsNot Nothing AndAlso myTransact.Connection IsNot Nothing Then myTransact.Rollback()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try

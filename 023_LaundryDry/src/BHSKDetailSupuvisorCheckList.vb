@@ -716,7 +716,7 @@ Public Class BHSKDetailSupuvisorCheckList
             Save = True
         Catch exp As Exception
             'Xu ly ngoai le
-            mmTrans.Rollback()
+            If mmTrans IsNot Nothing AndAlso mmTrans.Connection IsNot Nothing Then mmTrans.Rollback()
             MessageBox.Show(exp.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try

@@ -613,7 +613,7 @@ Private Shared mintCount As Integer
             myTrans.Commit()
             Save = True
         Catch ex As Exception
-            myTrans.Rollback()
+            If myTrans IsNot Nothing AndAlso myTrans.Connection IsNot Nothing Then myTrans.Rollback()
             MessageBox.Show(ex.Message.ToString(), Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try
