@@ -687,7 +687,7 @@ Public Class BSTraceInHouse
             myCommand.Parameters.AddWithValue("@mvarID", Me.mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader
-            Me.GetObject(myReader, True)
+            If Not Me.GetObject(myReader, True) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
