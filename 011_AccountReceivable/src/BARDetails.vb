@@ -533,8 +533,8 @@ Public Class BARDetails
         End Try
     End Function
     ''' <summary>
-    ''' Set ID before calling. Returns True once the command has run, even when no row matched or
-    ''' GetObject showed an error.
+    ''' Set ID before calling. Returns True once the command has run, even when no row matched, and
+    ''' False when GetObject showed an error.
     ''' </summary>
     Public Overrides Function Load() As Boolean
         Dim myCommand As New SqlClient.SqlCommand
@@ -546,7 +546,7 @@ Public Class BARDetails
             myCommand.Parameters.Add("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader
-            Me.GetObject(myReader)
+            If Not Me.GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -568,7 +568,7 @@ Public Class BARDetails
             myCommand.Parameters.Add("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader
-            Me.GetObject(myReader, True)
+            If Not Me.GetObject(myReader, True) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
