@@ -168,7 +168,7 @@ Public Class BLDinhNghiaTK
             myCommand.Parameters.AddWithValue("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -241,7 +241,7 @@ Public Class BLDinhNghiaTK
             myCommand.Parameters.AddWithValue("@mvar", mvarMa)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myCommand = Nothing
             Return True
         Catch ex As Exception
