@@ -719,7 +719,7 @@ Public Class BFOGroupFolio : Inherits BLData60.BNHBaseDataClass
             CMD.Parameters.AddWithValue("@mvarID", mvarID)
             CMD.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader = CMD.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             CMD = Nothing
             Load = True
@@ -760,7 +760,7 @@ Public Class BFOGroupFolio : Inherits BLData60.BNHBaseDataClass
             CMD.Parameters.AddWithValue("@mvarID", mvarID)
             CMD.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDb.OleDbDataReader = CMD.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             CMD = Nothing
             Load = True
@@ -783,7 +783,7 @@ Public Class BFOGroupFolio : Inherits BLData60.BNHBaseDataClass
             CMD.Parameters.AddWithValue("@mvarSo", mvarSo)
             CMD.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader = CMD.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             CMD = Nothing
             LoadBySo = True
         Catch ex As Exception
@@ -804,7 +804,7 @@ Public Class BFOGroupFolio : Inherits BLData60.BNHBaseDataClass
             CMD.Parameters.AddWithValue("@mvarSo", mvarSo)
             CMD.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDb.OleDbDataReader = CMD.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             CMD = Nothing
             LoadByMa = True
         Catch ex As Exception

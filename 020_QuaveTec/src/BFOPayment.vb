@@ -402,9 +402,9 @@ Public Class BFOPayment
 
             myReader = myConnect.ExecuteReader
 
-            ' GetObject's result is not checked, so Load returns True even when no row matched.
+            ' GetObject returns True even when no row matched, and so does Load.
             ' Callers should test ID.
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
 
             myReader = Nothing
 
@@ -434,7 +434,7 @@ Public Class BFOPayment
 
             myReader = myConnect.ExecuteReader
 
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
 
             myReader = Nothing
 
@@ -461,7 +461,7 @@ Public Class BFOPayment
 
             myReader = myConnect.ExecuteReader
 
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
 
             myReader = Nothing
 
@@ -486,7 +486,7 @@ Public Class BFOPayment
 
             myReader = myConnect.ExecuteReader
 
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
 
             myReader = Nothing
 
