@@ -225,10 +225,10 @@ Public Class BFOCheckNightAuditor_WebAPI
 
             Dim myReader As SqlClient.SqlDataReader
             myReader = myCommand.ExecuteReader
-            ' The result of GetObject is ignored, so this returns True whenever the procedure
-            ' runs, even if it returns no row. On an exception the message is shown and the
+            ' This returns True even if the procedure returns no row, and False when GetObject
+            ' fails. On an exception the message is shown and the
             ' function returns False.
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -252,7 +252,7 @@ Public Class BFOCheckNightAuditor_WebAPI
 
             Dim myReader As SqlClient.SqlDataReader
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -276,7 +276,7 @@ Public Class BFOCheckNightAuditor_WebAPI
 
             Dim myReader As SqlClient.SqlDataReader
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -297,7 +297,7 @@ Public Class BFOCheckNightAuditor_WebAPI
 
             Dim myReader As SqlClient.SqlDataReader
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -320,7 +320,7 @@ Public Class BFOCheckNightAuditor_WebAPI
 
             Dim myReader As SqlClient.SqlDataReader
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
 
@@ -386,7 +386,7 @@ Public Class BFOCheckNightAuditor_WebAPI
 
             Dim myReader As SqlClient.SqlDataReader
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
 

@@ -788,14 +788,13 @@ Public Class BFOEvents
 
             myReader = myCommand.ExecuteReader
 
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
 
             myReader = Nothing
 
             myCommand = Nothing
 
-            ' GetObject catches its own errors, so Load returns True once the reader has been
-            ' opened, whatever GetObject reports.
+            ' GetObject catches its own errors and returns False, and Load then returns False too.
             Load = True
 
         Catch Ex As Exception
@@ -824,7 +823,7 @@ Public Class BFOEvents
 
             myReader = myCommand.ExecuteReader
 
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
 
             myReader = Nothing
 

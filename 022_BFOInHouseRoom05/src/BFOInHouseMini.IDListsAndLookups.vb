@@ -508,7 +508,7 @@ Partial Public Class BFOInHouseMini
             cm.CommandType = CommandType.StoredProcedure
             Dim vReader As SqlClient.SqlDataReader
             vReader = cm.ExecuteReader()
-            GetObject(vReader)
+            If Not GetObject(vReader) Then Return False
             vReader = Nothing
             cm = Nothing
             Return True
@@ -532,7 +532,7 @@ Partial Public Class BFOInHouseMini
             cm.CommandType = CommandType.StoredProcedure
             Dim vReader As SqlClient.SqlDataReader
             vReader = cm.ExecuteReader()
-            GetObject(vReader)
+            If Not GetObject(vReader) Then Return False
             vReader = Nothing
             cm = Nothing
             Return True
@@ -557,7 +557,7 @@ Partial Public Class BFOInHouseMini
             cm.CommandType = CommandType.StoredProcedure
             Dim vReader As SqlClient.SqlDataReader
             vReader = cm.ExecuteReader()
-            GetObject(vReader)
+            If Not GetObject(vReader) Then Return False
             vReader = Nothing
             cm = Nothing
             Return True

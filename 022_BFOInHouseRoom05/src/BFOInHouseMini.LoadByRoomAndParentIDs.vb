@@ -112,7 +112,7 @@ Partial Public Class BFOInHouseMini
             myCommand.Parameters.AddWithValue("@mvarSo", So)
             myCommand.CommandType = System.Data.CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
 
@@ -136,7 +136,7 @@ Partial Public Class BFOInHouseMini
             myCommand.Parameters.AddWithValue("@mvarStatus", Status)
             myCommand.CommandType = System.Data.CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
 
@@ -162,7 +162,7 @@ Partial Public Class BFOInHouseMini
             myCommand.Parameters.AddWithValue("@mvarDep", dDep)
             myCommand.CommandType = System.Data.CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
 
@@ -187,7 +187,7 @@ Partial Public Class BFOInHouseMini
             myCommand.Parameters.AddWithValue("@mvarStatus", Status)
             myCommand.CommandType = System.Data.CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
 

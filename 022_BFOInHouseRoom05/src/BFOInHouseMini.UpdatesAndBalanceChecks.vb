@@ -18,7 +18,7 @@ Partial Public Class BFOInHouseMini
             objCommand.CommandType = CommandType.StoredProcedure
             Dim drLoadByRoomAssigned As SqlClient.SqlDataReader
             drLoadByRoomAssigned = objCommand.ExecuteReader
-            GetObject(drLoadByRoomAssigned)
+            If Not GetObject(drLoadByRoomAssigned) Then Return False
             drLoadByRoomAssigned = Nothing
             objCommand = Nothing
             bLoadByRoomAssigned = True
@@ -42,7 +42,7 @@ Partial Public Class BFOInHouseMini
             objCommand.CommandType = CommandType.StoredProcedure
             Dim drLoadByRoomAssigned As SqlClient.SqlDataReader
             drLoadByRoomAssigned = objCommand.ExecuteReader
-            GetObject(drLoadByRoomAssigned)
+            If Not GetObject(drLoadByRoomAssigned) Then Return False
             drLoadByRoomAssigned = Nothing
             objCommand = Nothing
             LoadByRoomAssigned_AutoAssigned_ERROR = True

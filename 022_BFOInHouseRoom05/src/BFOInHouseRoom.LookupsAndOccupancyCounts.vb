@@ -113,7 +113,7 @@ Partial Public Class BFOInHouseRoom
             Dim myReader As SqlDataReader = cm.ExecuteReader
             ' GetObject reads the row from the open reader; the connection is busy until that
             ' reader is finished with.
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
 
             cm = Nothing

@@ -284,9 +284,9 @@ Public Class BFORateCode
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader
-            ' GetObject shows its own errors and does not throw, so Load returns True even when no
-            ' row was found or loading failed.
-            GetObject(myReader)
+            ' GetObject shows its own errors and does not throw. Load returns True even when no row
+            ' was found, and False when loading failed.
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Load = True
@@ -308,7 +308,7 @@ Public Class BFORateCode
             myReader = myCommand.ExecuteReader
             ' Ma must be set before this call. The procedure name comes from TableName, for
             ' example "DMUC_FORateCode_Load_ByMa".
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myCommand = Nothing
             LoadByMa = True
         Catch ex As Exception

@@ -230,7 +230,7 @@ Public Class BFORateCodeDetails
         End Try
     End Function
     ''' <summary>
-    ''' Returns True even when the procedure returns no row. The result of GetObject is not checked.
+    ''' Returns True even when the procedure returns no row, and False when GetObject fails.
     ''' </summary>
     Public Overrides Function Load() As Boolean
         Dim sAction As String
@@ -243,7 +243,7 @@ Public Class BFORateCodeDetails
             myCom.Parameters.AddWithValue("@mvarID", mvarID)
             myCom.CommandType = CommandType.StoredProcedure
             myReader = myCom.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCom = Nothing
             Load = True
@@ -263,7 +263,7 @@ Public Class BFORateCodeDetails
             myCom.Parameters.AddWithValue("@mvarRateCodeID", nIDRateCode)
             myCom.CommandType = CommandType.StoredProcedure
             myReader = myCom.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCom = Nothing
             LoadByRoomTypeCode = True
@@ -284,7 +284,7 @@ Public Class BFORateCodeDetails
             myCom.Parameters.AddWithValue("@dArr", dArr)
             myCom.CommandType = CommandType.StoredProcedure
             myReader = myCom.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCom = Nothing
             LoadByRoomTypeCode = True
@@ -304,7 +304,7 @@ Public Class BFORateCodeDetails
             myCom.Parameters.AddWithValue("@mvarID", mvarID)
             myCom.CommandType = CommandType.StoredProcedure
             myReader = myCom.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             myCom = Nothing
             Load = True

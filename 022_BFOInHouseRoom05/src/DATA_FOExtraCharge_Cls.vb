@@ -535,7 +535,7 @@ Public Class DATA_FOExtraCharge_Cls
             myCommand.Parameters.AddWithValue("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -555,7 +555,7 @@ Public Class DATA_FOExtraCharge_Cls
             myCommand.Parameters.AddWithValue("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True

@@ -126,8 +126,8 @@ Public Class DATA_FOExtraCharge_Details_Cls
     End Function
 
     ''' <summary>
-    ''' Loads by ID. The result of GetObject is ignored, so True is returned even when GetObject
-    ''' showed an error. Errors raised in this method show a message box and return False.
+    ''' Loads by ID. False is returned when GetObject showed an error. Errors raised in this
+    ''' method show a message box and return False.
     ''' </summary>
     Public Overrides Function Load() As Boolean
         Dim myCMD As SqlCommand
@@ -143,7 +143,7 @@ Public Class DATA_FOExtraCharge_Details_Cls
             myCMD.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader = myCMD.ExecuteReader()
 
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
 
             myReader = Nothing
 
@@ -169,7 +169,7 @@ Public Class DATA_FOExtraCharge_Details_Cls
             myCMD.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDbDataReader = myCMD.ExecuteReader()
 
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
 
             myReader = Nothing
 

@@ -314,9 +314,9 @@ Public Class DATA_FOOccupied_Cls
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader
-            ' The Boolean from GetObject is not checked, so Load returns True whenever the command
-            ' runs, including when no row matched mvarID. An exception returns the default False.
-            GetObject(myReader)
+            ' Load returns True when no row matched mvarID, and False when GetObject fails. An
+            ' exception returns the default False.
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -340,7 +340,7 @@ Public Class DATA_FOOccupied_Cls
             Dim myReader As OleDbDataReader
             myReader = myCommand.ExecuteReader
             ' The OleDb reader is passed with True only to pick the OleDb overload of GetObject.
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True

@@ -85,7 +85,7 @@ Public Class DATA_FOOccupied_RoomDetails_Cls
                 myCmd.Parameters.AddWithValue("@mvarID", mvarID)
                 myCmd.CommandType = CommandType.StoredProcedure
                 myReader = myCmd.ExecuteReader()
-                GetObject(myReader)
+                If Not GetObject(myReader) Then Return False
                 myReader = Nothing
                 myCmd = Nothing
                 Return True
@@ -106,7 +106,7 @@ Public Class DATA_FOOccupied_RoomDetails_Cls
                 myCmd.Parameters.AddWithValue("@mvarID", mvarID)
                 myCmd.CommandType = CommandType.StoredProcedure
                 myReader = myCmd.ExecuteReader()
-                GetObject(myReader, True)
+                If Not GetObject(myReader, True) Then Return False
                 myReader = Nothing
                 myCmd = Nothing
                 Return True

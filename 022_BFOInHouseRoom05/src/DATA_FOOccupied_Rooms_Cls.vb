@@ -228,8 +228,7 @@ Public Class DATA_FOOccupied_Rooms_Cls
 
             cmd.CommandType = CommandType.StoredProcedure
 
-            ' The result of GetObject is ignored here.
-            GetObject(cmd.ExecuteReader)
+            If Not GetObject(cmd.ExecuteReader) Then Return False
 
             cmd = Nothing
             Return True
@@ -251,7 +250,7 @@ Public Class DATA_FOOccupied_Rooms_Cls
 
             cmd.CommandType = CommandType.StoredProcedure
 
-            GetObject(cmd.ExecuteReader, True)
+            If Not GetObject(cmd.ExecuteReader, True) Then Return False
 
             cmd = Nothing
             Return True

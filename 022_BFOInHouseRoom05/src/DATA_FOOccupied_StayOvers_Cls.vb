@@ -150,8 +150,8 @@ Public Class DATA_FOOccupied_StayOvers_Cls
         End Try
     End Function
     ''' <summary>
-    ''' The _Load procedure looks the row up by the current ID, so set ID before calling. The result
-    ''' of GetObject is ignored, and when no row matches this still returns True.
+    ''' The _Load procedure looks the row up by the current ID, so set ID before calling. When no row
+    ''' matches this still returns True; when GetObject fails it returns False.
     ''' </summary>
     Public Overrides Function Load() As Boolean
         'Purpose: Load 1 object inform
@@ -165,7 +165,7 @@ Public Class DATA_FOOccupied_StayOvers_Cls
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -185,7 +185,7 @@ Public Class DATA_FOOccupied_StayOvers_Cls
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDb.OleDbDataReader
             myReader = myCommand.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True

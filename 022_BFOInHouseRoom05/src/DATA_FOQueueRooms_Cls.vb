@@ -188,8 +188,8 @@ Public Class DATA_FOQueueRooms_Cls
         End Try
     End Function
     ''' <summary>
-    ''' mvarID must be set before the call. The result of GetObject is not checked, so True means
-    ''' the command ran, not that a row was found. On an error a message is shown and the function
+    ''' mvarID must be set before the call. True means the command ran and GetObject read it,
+    ''' not that a row was found. On an error a message is shown and the function
     ''' returns False.
     ''' </summary>
     Public Overrides Function Load() As Boolean
@@ -200,7 +200,7 @@ Public Class DATA_FOQueueRooms_Cls
             myCommand.Connection = DBWork
             myCommand.Parameters.AddWithValue("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
-            GetObject(myCommand.ExecuteReader)
+            If Not GetObject(myCommand.ExecuteReader) Then Return False
             myCommand = Nothing
             Return True
         Catch ex As Exception
@@ -218,7 +218,7 @@ Public Class DATA_FOQueueRooms_Cls
             myCommand.Connection = ACCWork
             myCommand.Parameters.AddWithValue("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
-            GetObject(myCommand.ExecuteReader, True)
+            If Not GetObject(myCommand.ExecuteReader, True) Then Return False
             myCommand = Nothing
             Return True
         Catch ex As Exception

@@ -251,7 +251,7 @@ Public Class DATA_FOTransactRoomsRateDetails_Cls
             myCommand.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             LoadByParentNgayThang = True
@@ -276,7 +276,7 @@ Public Class DATA_FOTransactRoomsRateDetails_Cls
             myCommand.Parameters.AddWithValue("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Load = True

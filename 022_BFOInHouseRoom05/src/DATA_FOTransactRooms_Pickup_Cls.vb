@@ -368,7 +368,7 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlClient.SqlDataReader = myCommand.ExecuteReader
             'Return object
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing 'giải phóng đối tượng
             myCommand = Nothing 'giải phóng đối tượng
             Load = True
@@ -390,7 +390,7 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
             myCommand.CommandType = CommandType.Text
             Dim myReader As SqlClient.SqlDataReader = myCommand.ExecuteReader
             'Return object
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myCommand = Nothing 'giải phóng đối tượng
             LoadByGUID = True
         Catch ex As Exception
@@ -408,7 +408,7 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDbDataReader = myCommand.ExecuteReader
             'Return object
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing 'giải phóng đối tượng
             myCommand = Nothing 'giải phóng đối tượng
             Load = True

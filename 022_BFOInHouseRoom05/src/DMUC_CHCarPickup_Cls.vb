@@ -359,7 +359,7 @@ Public Class DMUC_CHCarPickup_Cls
             SqlCommand.Parameters.AddWithValue("@mvarID", mvarID)
             SqlCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader = SqlCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             SqlCommand = Nothing
             Return True
@@ -383,7 +383,7 @@ Public Class DMUC_CHCarPickup_Cls
             SqlCommand.Parameters.AddWithValue("@mvarID", mvarID)
             SqlCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDb.OleDbDataReader = SqlCommand.ExecuteReader()
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             SqlCommand = Nothing
             Return True
@@ -407,7 +407,7 @@ Public Class DMUC_CHCarPickup_Cls
             SqlCommand.Parameters.AddWithValue("@mvarMa", mvarMa)
             SqlCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader = SqlCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             SqlCommand = Nothing
             Return True
         Catch ex As Exception
@@ -430,7 +430,7 @@ Public Class DMUC_CHCarPickup_Cls
             SqlCommand.Parameters.AddWithValue("@mvarGUID", mvarGUID.ToString)
             SqlCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader = SqlCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             SqlCommand = Nothing
             Return True
         Catch ex As Exception
@@ -453,7 +453,7 @@ Public Class DMUC_CHCarPickup_Cls
             SqlCommand.Parameters.AddWithValue("@mvar", mvarMa)
             SqlCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDb.OleDbDataReader = SqlCommand.ExecuteReader()
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             SqlCommand = Nothing
             Return True
         Catch ex As Exception

@@ -283,8 +283,8 @@ Public Class DMUC_CHHotels_Cls
     End Function
 
     ''' <summary>
-    ''' ID must be set before calling. The result of GetObject is not checked, so True only means
-    ''' the command ran. With no matching row the fields stay unchanged. The procedure name is
+    ''' ID must be set before calling. True only means the command ran and GetObject read
+    ''' it. With no matching row the fields stay unchanged. The procedure name is
     ''' TableName &amp; "_Load", for example "DMUC_CHHotels_Load".
     ''' </summary>
     Overrides Function Load() As Boolean
@@ -295,7 +295,7 @@ Public Class DMUC_CHHotels_Cls
             myCommand.Connection = DBWork
             myCommand.Parameters.AddWithValue("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
-            GetObject(myCommand.ExecuteReader)
+            If Not GetObject(myCommand.ExecuteReader) Then Return False
             myCommand = Nothing
             Return True
         Catch ex As Exception
@@ -314,7 +314,7 @@ Public Class DMUC_CHHotels_Cls
             myCommand.Connection = ACCWork
             myCommand.Parameters.AddWithValue("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
-            GetObject(myCommand.ExecuteReader, True)
+            If Not GetObject(myCommand.ExecuteReader, True) Then Return False
             myCommand = Nothing
             Return True
         Catch ex As Exception

@@ -370,7 +370,7 @@ Public Class DMUC_FOPackageDetails_Cls
             myCommand.CommandType = CommandType.StoredProcedure
             dtrObject = myCommand.ExecuteReader
 
-            GetObject(dtrObject)
+            If Not GetObject(dtrObject) Then Return False
 
             dtrObject = Nothing
             myCommand = Nothing
@@ -394,7 +394,7 @@ Public Class DMUC_FOPackageDetails_Cls
             myCommand.CommandType = CommandType.StoredProcedure
             dtrObject = myCommand.ExecuteReader
 
-            GetObject(dtrObject, True)
+            If Not GetObject(dtrObject, True) Then Return False
 
             dtrObject = Nothing
             myCommand = Nothing

@@ -223,7 +223,7 @@ Public Class DMUC_FOPackagesDetails_Cls
             mySQLCommand.Parameters.AddWithValue("@mvarID", mvarID)
             mySQLCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlClient.SqlDataReader = mySQLCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             mySQLCommand = Nothing
             Load = True
@@ -242,7 +242,7 @@ Public Class DMUC_FOPackagesDetails_Cls
             mySQLCommand.Parameters.AddWithValue("@mvarID", mvarID)
             mySQLCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDb.OleDbDataReader = mySQLCommand.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             mySQLCommand = Nothing
 

@@ -141,7 +141,7 @@ Public Class DMUC_FOReservationType_Cls
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlClient.SqlDataReader
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Load = True
@@ -162,7 +162,7 @@ Public Class DMUC_FOReservationType_Cls
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDbDataReader
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Load = True
@@ -184,7 +184,7 @@ Public Class DMUC_FOReservationType_Cls
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlClient.SqlDataReader
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myCommand = Nothing
             LoadByMa = True
         Catch ex As Exception
@@ -202,7 +202,7 @@ Public Class DMUC_FOReservationType_Cls
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDbDataReader
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myCommand = Nothing
             LoadByMa = True
         Catch ex As Exception

@@ -112,7 +112,7 @@ Public Class ZENNOLIX_DATA_KhachHang_Cls
             cmd.Parameters.AddWithValue("@mvarID", mvarID)
             cmd.CommandType = Data.CommandType.StoredProcedure
             myReader = cmd.ExecuteReader()
-            Me.GetObject(myReader)
+            If Not Me.GetObject(myReader) Then Return False
             myReader = Nothing
             cmd = Nothing
             Return True
@@ -135,7 +135,7 @@ Public Class ZENNOLIX_DATA_KhachHang_Cls
             cmd.Parameters.AddWithValue("@mvarMa", mvarMa)
             cmd.CommandType = Data.CommandType.StoredProcedure
             myReader = cmd.ExecuteReader()
-            Me.GetObject(myReader)
+            If Not Me.GetObject(myReader) Then Return False
             cmd = Nothing
             Return True
         Catch ex As Exception
