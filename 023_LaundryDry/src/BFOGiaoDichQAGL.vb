@@ -780,7 +780,7 @@ Public Class BFOGiaoDichQAGL
     '-----------------------------------------------------------------------------------------
     Public Overrides Function Load() As Boolean
         ' Runs TableName_Load with @mvarID. It returns True even when no row is found, because
-        ' GetObject's result is not checked.
+        ' GetObject returns True then too.
         Dim mCommand As New SqlCommand
         Try
             Dim mstrSQL As String
@@ -792,7 +792,7 @@ Public Class BFOGiaoDichQAGL
             mCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = mCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             mCommand = Nothing
             Load = True
@@ -820,7 +820,7 @@ Public Class BFOGiaoDichQAGL
             mCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDbDataReader
             myReader = mCommand.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             mCommand = Nothing
             Load = True
@@ -842,7 +842,7 @@ Public Class BFOGiaoDichQAGL
             mCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = mCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             mCommand = Nothing
             LoadBySo = True
         Catch ex As Exception
@@ -866,7 +866,7 @@ Public Class BFOGiaoDichQAGL
             mCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDbDataReader
             myReader = mCommand.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             mCommand = Nothing
             LoadByMa = True
         Catch ex As Exception

@@ -367,8 +367,8 @@ Public Class BHSKBlockRooms
         End Try
     End Function
     ''' <summary>
-    ''' Needs ID set and DBWork open. Returns True even when no row matched, because the result of
-    ''' GetObject is not checked.
+    ''' Needs ID set and DBWork open. Returns True even when no row matched, because GetObject
+    ''' returns True then too.
     ''' </summary>
     Public Overrides Function Load() As Boolean
         Dim myCommand As New SqlCommand
@@ -380,7 +380,7 @@ Public Class BHSKBlockRooms
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -404,7 +404,7 @@ Public Class BHSKBlockRooms
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True
@@ -429,7 +429,7 @@ Public Class BHSKBlockRooms
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Return True

@@ -610,9 +610,9 @@ Public Class BHSKDetailSupuvisorCheckList
             Dim myReader As SqlClient.SqlDataReader
             'Load vao so cat can thiet
             myReader = mmCmd.ExecuteReader
-            ' Load returns True whatever GetObject returns. GetObject reports its own errors by
+            ' Load returns False when GetObject does. GetObject reports its own errors by
             ' message box.
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             mmCmd = Nothing
             Return True
@@ -639,7 +639,7 @@ Public Class BHSKDetailSupuvisorCheckList
 
             'Load vao so cat can thiet
             myReader = mmCmd.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             mmCmd = Nothing
             Return True

@@ -421,9 +421,8 @@ Public Class BHSKPLostFound
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader()
-            ' The result of GetObject is not checked, so Load returns True even when no row
-            ' matched the ID.
-            GetObject(myReader)
+            ' GetObject returns True even when no row matched the ID, and so does Load.
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Load = True
@@ -448,7 +447,7 @@ Public Class BHSKPLostFound
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDbDataReader
             myReader = myCommand.ExecuteReader()
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Load = True

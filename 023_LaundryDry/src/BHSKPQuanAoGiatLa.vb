@@ -403,7 +403,7 @@ Public Class BHSKPQuanAoGiatLa
             mycommand.Parameters.Add("@mvarID", mvarID)
             mycommand.CommandType = CommandType.StoredProcedure
             Dim mydata As SqlDataReader = mycommand.ExecuteReader
-            GetObject(mydata)
+            If Not GetObject(mydata) Then Return False
             mydata = Nothing
             mycommand = Nothing
             Return True
@@ -424,7 +424,7 @@ Public Class BHSKPQuanAoGiatLa
             mycommand.Parameters.Add("@mvarID", mvarID)
             mycommand.CommandType = CommandType.StoredProcedure
             Dim mydata As OleDbDataReader = mycommand.ExecuteReader
-            GetObject(mydata, True)
+            If Not GetObject(mydata, True) Then Return False
             mydata = Nothing
             mycommand = Nothing
             Return True
@@ -446,7 +446,7 @@ Public Class BHSKPQuanAoGiatLa
             mycommand.Parameters.Add("@mvarMa", mvarMa)
             mycommand.CommandType = CommandType.StoredProcedure
             Dim mydata As SqlDataReader = mycommand.ExecuteReader
-            GetObject(mydata)
+            If Not GetObject(mydata) Then Return False
             mycommand = Nothing
             Return True
         Catch ex As Exception
@@ -463,7 +463,7 @@ Public Class BHSKPQuanAoGiatLa
             mycommand.Parameters.Add("@mvar", mvarMa)
             mycommand.CommandType = CommandType.StoredProcedure
             Dim mydata As OleDbDataReader = mycommand.ExecuteReader
-            GetObject(mydata, True)
+            If Not GetObject(mydata, True) Then Return False
             mycommand = Nothing
             Return True
         Catch ex As Exception

@@ -367,7 +367,7 @@ Private Shared mintCount As Integer
             mComm.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = mComm.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             mComm = Nothing
             Return True
@@ -392,7 +392,7 @@ Private Shared mintCount As Integer
             mComm.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = mComm.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             mComm = Nothing
             Return True
@@ -513,7 +513,7 @@ Private Shared mintCount As Integer
             mComm.Parameters.Add("@mvarID", mvarID)
             mComm.CommandType = CommandType.StoredProcedure
             myReader = mComm.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             mComm = Nothing
             Return True
@@ -533,7 +533,7 @@ Private Shared mintCount As Integer
             mComm.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = mComm.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             mComm = Nothing
             Return True
         Catch
@@ -552,7 +552,7 @@ Private Shared mintCount As Integer
             mComm.CommandType = CommandType.StoredProcedure
             Dim myReader As System.Data.OleDb.OleDbDataReader
             myReader = mComm.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             mComm = Nothing
             Return True
         Catch

@@ -538,7 +538,7 @@ Public Class BHSKSupervisorCheckList
             myCommand.Parameters.Add("@mvarID", mvarID)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Load = True
@@ -573,7 +573,7 @@ Public Class BHSKSupervisorCheckList
             myCommand.Parameters.Add("@mvarFloor", nFloor)
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             myCommand = Nothing
             LoadByNgayThangAndFloor = True
@@ -600,7 +600,7 @@ Public Class BHSKSupervisorCheckList
             myCommand.CommandType = CommandType.StoredProcedure
             myReader = myCommand.ExecuteReader
             ' The second argument selects the OleDb reader overload of GetObject.
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             myCommand = Nothing
             Load = True
