@@ -36,6 +36,9 @@ Public Class BFOColGuest
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
+    Public Sub Add(ByVal mObj As BFOGuest)
+        mCol.Add(mCol.Count, mObj)
+    End Sub
     Public Sub New()
         MyBase.New()
         TableName = "DATA_FOGuest"

@@ -315,6 +315,14 @@ Public Class BFOGuest
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
+    ''' <summary>
+    ''' A separate guest with the same details, ID 0 and no GUID, so its Save inserts a new row.
+    ''' </summary>
+    Public Function Copy() As BFOGuest
+        Copy = CType(Me.MemberwiseClone(), BFOGuest)
+        Copy.ID = 0
+        Copy.GUID = Guid.Empty
+    End Function
     Public Overrides Function Delete() As Boolean
         Return Execute("_Delete", "@mvarID", mvarID)
     End Function
