@@ -1749,19 +1749,25 @@ Public Class BFOReservation
         End Try
     End Function
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BFOReservation
-        Dim objGuest As Object
+        Dim objGuest As BFOGuest05.BFOGuest
         Try
             Copy = New BFOReservation
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BFOReservation)
             Copy.ID = 0
-            Copy.Guest.ID = 0
-            For Each objGuest In Copy.Guests
-                objGuest.ID = 0
-                objGuest.Parent = 0
+            Copy.GUID = Guid.Empty
+            ' The copy takes copies of the guest, guests and rooms (ID 0), so the original keeps its rows.
+            Copy.Guest = mvarGuest.Copy()
+            Copy.Guests = New BFOGuest05.BFOColGuest
+            For Each objGuest In mvarGuests
+                Dim objGuestCopy As BFOGuest05.BFOGuest = objGuest.Copy()
+                objGuestCopy.Parent = 0
+                Copy.Guests.Add(objGuestCopy)
             Next
-            For Each objInHouse As Object In Copy.ListInHouseRooms
-                objInHouse.ID = 0
-                objInHouse.Parent = 0
+            Copy.ListInHouseRooms = New BFOColInHouseRooms
+            For Each objInHouse As BFOInHouseRoom In mvarListInHouseRooms
+                Dim objInHouseCopy As BFOInHouseRoom = objInHouse.Copy()
+                objInHouseCopy.Parent = 0
+                Copy.ListInHouseRooms.Add(objInHouseCopy)
             Next
             If IsSave Then
                 If Not IsAccess Then
