@@ -768,18 +768,20 @@ Public Class BFOMiniBar
                         ) As BFOMiniBar
         Try
             Copy = New BFOMiniBar()
-            Copy = Me
+            Copy = CType(Me.MemberwiseClone(), BFOMiniBar)
 
             'Khong sao chep Primary key
             Copy.ID = 0
 
             'Obj huu cap phai thuc hien viec nay.
-            Dim objChiTietDinhMucHangHoa As Object
-            For Each objChiTietDinhMucHangHoa In Copy.ChiTietDinhMucHangHoa
-                ' Zeroing each line's ID and Parent makes their saves insert new rows. Parent is
-                ' set again by the header's Save loop.
-                objChiTietDinhMucHangHoa.ID = 0
-                objChiTietDinhMucHangHoa.Parent = 0
+            Copy.ChiTietDinhMucHangHoa = New BFOColChiTietDinhMucHangHoaMiniBar
+            Dim objChiTietDinhMucHangHoa As BFOChiTietDinhMucHangHoaMiniBar
+            For Each objChiTietDinhMucHangHoa In mvarChiTietDinhMucHangHoa
+                ' Each line's copy has ID 0 and Parent 0, so its save inserts a new row. Parent is
+                ' set again by the header's Save loop; the original lines are left as they are.
+                Dim objCopy As BFOChiTietDinhMucHangHoaMiniBar = objChiTietDinhMucHangHoa.Copy()
+                objCopy.Parent = 0
+                Copy.ChiTietDinhMucHangHoa.Add(objCopy)
             Next
 
             If IsSave Then
