@@ -1035,29 +1035,34 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
 
     End Function
     ''' <summary>
-    ''' Resets the stay and charge IDs so that a later Save writes them as new rows, and saves at
-    ''' once when IsSave is set.
+    ''' Returns a separate stay with copies of its charges, all with ID 0, so that a later Save writes
+    ''' them as new rows and the original keeps its own; saves at once when IsSave is set.
     ''' </summary>
     Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BFOGiaoDichPhong
         Dim mCopy As BFOGiaoDichPhong
         Try
             mCopy = New BFOGiaoDichPhong
-            mCopy = Me
-            ' ID 0 makes Save take the _Insert path. Children with ID 0 and Parent 0 are given the
-            ' new stay's key as Parent when Save runs.
+            mCopy = CType(Me.MemberwiseClone(), BFOGiaoDichPhong)
+            ' ID 0 makes Save take the _Insert path. Copied children with ID 0 and Parent 0 are given
+            ' the new stay's key as Parent when Save runs.
             mCopy.ID = 0
-            Dim objDienThoai, objMinibar, objHanghoa
-            For Each objDienThoai In mCopy.CacGiaoDichDienThoai
-                objDienThoai.ID = 0
-                objDienThoai.Parent = 0
+            mCopy.CacGiaoDichDienThoai = New BLFOGiaoDichDienThoai.BFOColGiaoDichDienThoai With {.TableName = mvarCacGiaoDichDienThoai.TableName}
+            mCopy.CacGiaoDichMiniBar = New BLFOGiaoDichSLGiaVatTu1.BFOColGiaoDichSLGiaVatTu1(mvarCacGiaoDichMiniBar.TableName) With {.TableNameHangHoa = mvarCacGiaoDichMiniBar.TableNameHangHoa}
+            mCopy.CacGiaoDichHHDVKhac = New BLFOGiaoDichSLGiaVatTu1.BFOColGiaoDichSLGiaVatTu1(mvarCacGiaoDichHHDVKhac.TableName) With {.TableNameHangHoa = mvarCacGiaoDichHHDVKhac.TableNameHangHoa}
+            For Each objDienThoai As BLFOGiaoDichDienThoai.BFOGiaoDichDienThoai In mvarCacGiaoDichDienThoai
+                Dim objCopy As BLFOGiaoDichDienThoai.BFOGiaoDichDienThoai = objDienThoai.Copy()
+                objCopy.Parent = 0
+                mCopy.CacGiaoDichDienThoai.Add(objCopy)
             Next
-            For Each objMinibar In mCopy.CacGiaoDichMiniBar
-                objMinibar.ID = 0
-                objMinibar.Parent = 0
+            For Each objMinibar As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1 In mvarCacGiaoDichMiniBar
+                Dim objCopy As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1 = objMinibar.Copy()
+                objCopy.Parent = 0
+                mCopy.CacGiaoDichMiniBar.Add(objCopy)
             Next
-            For Each objHanghoa In mCopy.CacGiaoDichHHDVKhac
-                objHanghoa.ID = 0
-                objHanghoa.Parent = 0
+            For Each objHanghoa As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1 In mvarCacGiaoDichHHDVKhac
+                Dim objCopy As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1 = objHanghoa.Copy()
+                objCopy.Parent = 0
+                mCopy.CacGiaoDichHHDVKhac.Add(objCopy)
             Next
 
             ' Nothing is written unless IsSave is set. IsAccess picks the OleDb path.
