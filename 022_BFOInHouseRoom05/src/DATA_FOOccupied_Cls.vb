@@ -488,8 +488,10 @@ Public Class DATA_FOOccupied_Cls
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As DATA_FOOccupied_Cls
         Try
             Dim obj As New DATA_FOOccupied_Cls
-            obj = Me
+            obj = CType(Me.MemberwiseClone(), DATA_FOOccupied_Cls)
+            obj.mvarCountMe = mvarCount
             obj.ID = 0
+            obj.GUID = Guid.NewGuid()
             If IsSave Then
                 If IsAccess = False Then
                     obj.Save()

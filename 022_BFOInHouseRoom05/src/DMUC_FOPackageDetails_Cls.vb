@@ -590,7 +590,8 @@ Public Class DMUC_FOPackageDetails_Cls
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As DMUC_FOPackageDetails_Cls
         Try
             Dim objNew As New DMUC_FOPackageDetails_Cls
-            objNew = Me
+            objNew = CType(Me.MemberwiseClone(), DMUC_FOPackageDetails_Cls)
+            objNew.mvarCountMe = mvarCount
             objNew.ID = 0
 
             If IsSave Then
