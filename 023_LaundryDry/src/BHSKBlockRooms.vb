@@ -731,7 +731,8 @@ Public Class BHSKBlockRooms
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BHSKBlockRooms
         Try
             Dim myObj As New BHSKBlockRooms
-            myObj = Me
+            myObj = CType(Me.MemberwiseClone(), BHSKBlockRooms)
+            myObj.mvarCountMe = mvarCount
             myObj.ID = 0
             If IsSave Then
                 If Not IsAccess Then
