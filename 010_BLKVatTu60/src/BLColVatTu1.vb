@@ -312,31 +312,7 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                mObj = New BLVatTu1
-
-                mObj.TableName = Me.TableName
-                mObj.DBWork = Me.DBWork
-                mObj.ACCWork = Me.ACCWork
-                mObj.DataIOMethod = Me.DataIOMethod
-                mObj.Title = Me.Title
-
-                mObj.ID = vntData(0)
-                mObj.Parent = vntData(1)
-                mObj.Ma = vntData(2).ToString.Trim
-                mObj.Ten = vntData(3).ToString.Trim
-                mObj.TenNN = vntData(4).ToString.Trim
-                mObj.QuyCach = vntData(5).ToString.Trim
-                mObj.QuyCachNN = vntData(6).ToString.Trim
-                mObj.DonViTinh = vntData(7).ToString.Trim
-                mObj.DonViTinh2 = vntData(8).ToString.Trim
-                mObj.GhiChu1 = vntData(9).ToString.Trim
-                mObj.GhiChu2 = vntData(10).ToString.Trim
-                mObj.NhomHang.ID = vntData(11)
-
-                mObj.NhomHang.DBWork = Me.DBWork
-                mObj.NhomHang.DataIOMethod = Me.DataIOMethod
-
-                mObj.NhomHang.Load(1)
+                GetObjectAccess(mObj, vntData)
 
                 Add(mObj)
                 mObj = Nothing
@@ -427,31 +403,7 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                mObj = New BLVatTu1
-
-                mObj.TableName = Me.TableName
-                mObj.DBWork = Me.DBWork
-                mObj.ACCWork = Me.ACCWork
-                mObj.DataIOMethod = Me.DataIOMethod
-                mObj.Title = Me.Title
-
-                mObj.ID = vntData(0)
-                mObj.Parent = vntData(1)
-                mObj.Ma = vntData(2).ToString.Trim
-                mObj.Ten = vntData(3).ToString.Trim
-                mObj.TenNN = vntData(4).ToString.Trim
-                mObj.QuyCach = vntData(5).ToString.Trim
-                mObj.QuyCachNN = vntData(6).ToString.Trim
-                mObj.DonViTinh = vntData(7).ToString.Trim
-                mObj.DonViTinh2 = vntData(8).ToString.Trim
-                mObj.GhiChu1 = vntData(9).ToString.Trim
-                mObj.GhiChu2 = vntData(10).ToString.Trim
-                mObj.NhomHang.ID = vntData(11)
-
-                mObj.NhomHang.DBWork = Me.DBWork
-                mObj.NhomHang.DataIOMethod = Me.DataIOMethod
-
-                mObj.NhomHang.Load(1)
+                GetObjectAccess(mObj, vntData)
 
                 Add(mObj)
                 mObj = Nothing
@@ -734,31 +686,7 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                mObj = New BLVatTu1
-
-                mObj.TableName = Me.TableName
-                mObj.DBWork = Me.DBWork
-                mObj.ACCWork = Me.ACCWork
-                mObj.DataIOMethod = Me.DataIOMethod
-                mObj.Title = Me.Title
-
-                mObj.ID = vntData(0)
-                mObj.Parent = vntData(1)
-                mObj.Ma = vntData(2).ToString.Trim
-                mObj.Ten = vntData(3).ToString.Trim
-                mObj.TenNN = vntData(4).ToString.Trim
-                mObj.QuyCach = vntData(5).ToString.Trim
-                mObj.QuyCachNN = vntData(6).ToString.Trim
-                mObj.DonViTinh = vntData(7).ToString.Trim
-                mObj.DonViTinh2 = vntData(8).ToString.Trim
-                mObj.GhiChu1 = vntData(9).ToString.Trim
-                mObj.GhiChu2 = vntData(10).ToString.Trim
-                mObj.NhomHang.ID = vntData(11)
-
-                mObj.NhomHang.DBWork = Me.DBWork
-                mObj.NhomHang.DataIOMethod = Me.DataIOMethod
-
-                mObj.NhomHang.Load(1)
+                GetObjectAccess(mObj, vntData)
 
                 Add(mObj)
                 mObj = Nothing
@@ -978,6 +906,36 @@ Public Class BLColVatTu1
         End Try
         Return sRet
     End Function
+    ''' <summary>
+    ''' The Access loaders' row mapper: columns 0 to 11 of vntData, then the item's group is loaded.
+    ''' </summary>
+    Private Sub GetObjectAccess(ByRef mObj As BLVatTu1, ByVal vntData As Object)
+        mObj = New BLVatTu1
+
+        mObj.TableName = Me.TableName
+        mObj.DBWork = Me.DBWork
+        mObj.ACCWork = Me.ACCWork
+        mObj.DataIOMethod = Me.DataIOMethod
+        mObj.Title = Me.Title
+
+        mObj.ID = vntData(0)
+        mObj.Parent = vntData(1)
+        mObj.Ma = vntData(2).ToString.Trim
+        mObj.Ten = vntData(3).ToString.Trim
+        mObj.TenNN = vntData(4).ToString.Trim
+        mObj.QuyCach = vntData(5).ToString.Trim
+        mObj.QuyCachNN = vntData(6).ToString.Trim
+        mObj.DonViTinh = vntData(7).ToString.Trim
+        mObj.DonViTinh2 = vntData(8).ToString.Trim
+        mObj.GhiChu1 = vntData(9).ToString.Trim
+        mObj.GhiChu2 = vntData(10).ToString.Trim
+        mObj.NhomHang.ID = vntData(11)
+
+        mObj.NhomHang.DBWork = Me.DBWork
+        mObj.NhomHang.DataIOMethod = Me.DataIOMethod
+
+        mObj.NhomHang.Load(1)
+    End Sub
     Private Function GetObject(ByRef mObj As BLVatTu1, ByRef mRow As Object) As Boolean
         Try
             mObj = New BLVatTu1
@@ -1064,31 +1022,7 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                mObj = New BLVatTu1
-
-                mObj.TableName = Me.TableName
-                mObj.DBWork = Me.DBWork
-                mObj.ACCWork = Me.ACCWork
-                mObj.DataIOMethod = Me.DataIOMethod
-                mObj.Title = Me.Title
-
-                mObj.ID = vntData(0)
-                mObj.Parent = vntData(1)
-                mObj.Ma = vntData(2).ToString.Trim
-                mObj.Ten = vntData(3).ToString.Trim
-                mObj.TenNN = vntData(4).ToString.Trim
-                mObj.QuyCach = vntData(5).ToString.Trim
-                mObj.QuyCachNN = vntData(6).ToString.Trim
-                mObj.DonViTinh = vntData(7).ToString.Trim
-                mObj.DonViTinh2 = vntData(8).ToString.Trim
-                mObj.GhiChu1 = vntData(9).ToString.Trim
-                mObj.GhiChu2 = vntData(10).ToString.Trim
-                mObj.NhomHang.ID = vntData(11)
-
-                mObj.NhomHang.DBWork = Me.DBWork
-                mObj.NhomHang.DataIOMethod = Me.DataIOMethod
-
-                mObj.NhomHang.Load(1)
+                GetObjectAccess(mObj, vntData)
 
                 Add(mObj)
                 mObj = Nothing
