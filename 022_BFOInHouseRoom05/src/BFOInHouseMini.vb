@@ -300,11 +300,11 @@ Partial Public Class BFOInHouseMini
                     End If
                 End Using
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message.ToString(), "SP_ExtraCharge_GetTotalAmount", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End Using
-        ' This is reached on an error, no row, or a non-numeric result, so callers cannot tell a
-        ' failure from a total of zero.
+        ' This is reached on an error (after the message box), no row, or a non-numeric result,
+        ' so callers cannot tell a failure from a total of zero.
         Return 0
     End Function
     Public Shared Function GetExtraChargeList(ByVal strConnect As String, ByVal nTSRoomID As Int32, ByVal gTSRoomGUID As Guid) As DataTable
@@ -458,11 +458,12 @@ Partial Public Class BFOInHouseMini
     Public Function GetTotalAmountGroup_RoomCharge(ByRef DBW As SqlClient.SqlConnection, ByVal nGroupID As Int32, ByRef dRoomRevFlat As Double, ByRef dRoomRevDetails As Double) As Double
 
         Try
-            ' Each part returns -1 on its own failure instead of throwing, and that value goes
-            ' into the sum. For example, flat -1 and details 250 give 249. Both parts are also
+            ' Each part returns -1 on its own failure instead of throwing, and that -1 is
+            ' returned as the total rather than summed. Both parts are also
             ' handed back ByRef so the caller can show the split.
             dRoomRevFlat = GetTotalAmountGroup_RoomChargeFlat(DBW, nGroupID)
             dRoomRevDetails = GetTotalAmountGroup_RoomChargeDetails(DBW, nGroupID)
+            If dRoomRevFlat = -1 OrElse dRoomRevDetails = -1 Then Return -1
             Return dRoomRevFlat + dRoomRevDetails
         Catch ex As Exception
             Return 0
@@ -704,7 +705,7 @@ Partial Public Class BFOInHouseMini
             Return mvarIsChangedProperty
         End Get
         Set(ByVal nValue As Boolean)
-            mvarIsChangedProperty = False
+            mvarIsChangedProperty = nValue
         End Set
 
     End Property
