@@ -31,7 +31,7 @@ Partial Public Class BFOInHouseMini
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return True
+            Return False
         End Try
     End Function
     ''' <summary>
@@ -59,7 +59,7 @@ Partial Public Class BFOInHouseMini
     ''' <summary>
     ''' Returns Nothing on failure, because the Catch block ends without a Return.
     ''' </summary>
-    Public Shared Function GetSummaryOfGroup_PMS_OTA(ByRef DBW As SqlConnection, ByVal sBookingCode As String, ByVal nTypeStatus As BFOInHouseRoom.TypeStatusRoom, Optional ByVal sError As String = "") As DataTable
+    Public Shared Function GetSummaryOfGroup_PMS_OTA(ByRef DBW As SqlConnection, ByVal sBookingCode As String, ByVal nTypeStatus As BFOInHouseRoom.TypeStatusRoom, Optional ByRef sError As String = "") As DataTable
         Try
             Dim cmd As New SqlCommand
             Dim da As New SqlDataAdapter
@@ -133,7 +133,7 @@ Partial Public Class BFOInHouseMini
         End Try
     End Function
 
-    Public Shared Function GetSummaryOfGroup_PMS_PMS(ByRef DBW As SqlConnection, ByVal nResNo As Integer, ByVal nTypeStatus As BFOInHouseRoom.TypeStatusRoom, Optional ByVal sError As String = "") As DataTable
+    Public Shared Function GetSummaryOfGroup_PMS_PMS(ByRef DBW As SqlConnection, ByVal nResNo As Integer, ByVal nTypeStatus As BFOInHouseRoom.TypeStatusRoom, Optional ByRef sError As String = "") As DataTable
         Try
             Dim cmd As New SqlCommand
             Dim da As New SqlDataAdapter
@@ -153,7 +153,7 @@ Partial Public Class BFOInHouseMini
             sError = ex.ToString
         End Try
     End Function
-    Public Shared Function GetSummaryOfGroup_PMS_PMS_TSRoom(ByRef DBW As SqlConnection, ByVal nTSRoomId As Integer, ByVal nTypeStatus As BFOInHouseRoom.TypeStatusRoom, Optional ByVal sError As String = "") As DataTable
+    Public Shared Function GetSummaryOfGroup_PMS_PMS_TSRoom(ByRef DBW As SqlConnection, ByVal nTSRoomId As Integer, ByVal nTypeStatus As BFOInHouseRoom.TypeStatusRoom, Optional ByRef sError As String = "") As DataTable
         Try
             Dim cmd As New SqlCommand
             Dim da As New SqlDataAdapter
@@ -423,13 +423,13 @@ Partial Public Class BFOInHouseMini
                 dblTotal = 0
             End Try
             If dblTotal <= 0 Then
-                ' A same-day stay (0 days) is charged one night. Times count here. Arrival on the
-                ' 1st at 14:00 and departure on the 4th at 12:00 is 2 days and 22 hours, so with
-                ' no details and a rate of 100 the total is 200.
-                If Me.DepartureDate.Subtract(Me.ArrivalDate).Days = 0 Then
+                ' A same-day stay (0 days) is charged one night. Only the dates count. Arrival on
+                ' the 1st at 14:00 and departure on the 4th at 12:00 is 3 nights, so with no
+                ' details and a rate of 100 the total is 300.
+                If Me.DepartureDate.Date.Subtract(Me.ArrivalDate.Date).Days = 0 Then
                     dblTotal = Me.Rate
                 Else
-                    dblTotal = Me.DepartureDate.Subtract(Me.ArrivalDate).Days * Me.Rate
+                    dblTotal = Me.DepartureDate.Date.Subtract(Me.ArrivalDate.Date).Days * Me.Rate
                 End If
                 bRateVar = False
             Else
@@ -454,10 +454,10 @@ Partial Public Class BFOInHouseMini
             Catch ex As Exception
                 dblTotal = 0
             End Try
-            ' The charges apply once per day. A total of 50 over a 3-day stay gives 150, and a
-            ' same-day stay gives 0.
-            Dim nNoDays As Integer = mvarDepartureDate.Subtract(mvarArrivalDate).Days
-            Return dblTotal * nNoDays
+            ' The charges apply once per night between the dates. A total of 50 over a 3-night
+            ' stay gives 150, and a same-day stay is charged one day, like the room.
+            Dim nNoDays As Integer = mvarDepartureDate.Date.Subtract(mvarArrivalDate.Date).Days
+            Return dblTotal * If(nNoDays = 0, 1, nNoDays)
         Catch ex As Exception
             Return 0
         End Try
