@@ -17,8 +17,8 @@ Partial Public Class BFOInHouseRoom
     ''' </summary>
     Private Function GetObject(ByRef myReader As SqlDataReader) As Boolean
         Try
-            ' If Read returns False, the fields keep their current values. The reader is still
-            ' closed, the linked objects are still loaded, and the method still returns True.
+            ' If Read returns False, the fields keep their current values. The reader is
+            ' closed and the method returns False without loading the linked objects.
             If myReader.Read() Then
                 ' Columns are read by position, so the query must return them in exactly this
                 ' order. Moving a column in the select list shifts values into the wrong fields
@@ -173,6 +173,9 @@ Partial Public Class BFOInHouseRoom
                 Catch ex As Exception
                     'do nothing
                 End Try
+            Else
+                myReader.Close()
+                Return False
             End If
             ' The reader is closed before the linked loads below run their own queries.
             myReader.Close()
