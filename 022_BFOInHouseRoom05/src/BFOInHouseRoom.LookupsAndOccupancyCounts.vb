@@ -87,6 +87,7 @@ Partial Public Class BFOInHouseRoom
 
                 .OldConfirmed = mvarConfirmed
             End With
+            Return True
         Catch vException As Exception
             MessageBox.Show(vException.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -120,8 +121,8 @@ Partial Public Class BFOInHouseRoom
             Return True
         Catch vException As Exception
             MessageBox.Show(vException.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            ' Returns False only when an exception occurs. A query that finds no row still returns
-            ' True.
+            ' Returns False when an exception occurs, and also, through GetObject, when the query
+            ' finds no row.
             Return False
         End Try
     End Function
@@ -323,6 +324,7 @@ Partial Public Class BFOInHouseRoom
     ''' for the trailing separator.
     ''' </summary>
     Public Shared Function GetRoomNumberOfGroup(ByRef DBW As SqlConnection, ByVal nIDGroup As Integer) As String
+        Dim myReader As SqlDataReader = Nothing
         Try
             Dim Cmd As New SqlCommand
             Dim sPro As String
@@ -338,7 +340,6 @@ Partial Public Class BFOInHouseRoom
             Cmd.Connection = DBW
             Cmd.Parameters.AddWithValue("@mvarIDGroup", nIDGroup)
             Cmd.CommandType = CommandType.Text
-            Dim myReader As SqlDataReader
             myReader = Cmd.ExecuteReader
             Dim So As String = ""
             Do While myReader.Read
@@ -350,6 +351,9 @@ Partial Public Class BFOInHouseRoom
             myReader.Close()
             Return So
         Catch vException As Exception
+            If myReader IsNot Nothing Then
+                myReader.Close()
+            End If
             Return ""
         End Try
     End Function
