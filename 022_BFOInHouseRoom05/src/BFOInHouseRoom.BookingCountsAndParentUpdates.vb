@@ -25,6 +25,7 @@ Partial Public Class BFOInHouseRoom
             Dim A As Integer = CInt(Conn.ExecuteScalar)
             Return A
         Catch Exp As Exception
+            Throw
         End Try
     End Function
     Public Shared Function CountRoomBooking_Rate(ByRef DBW As SqlConnection, ByVal nParentID As Int32, ByVal nRoomTypeID As Int32, ByVal dRate As Double) As Integer
@@ -41,6 +42,7 @@ Partial Public Class BFOInHouseRoom
             Dim A As Integer = CInt(Conn.ExecuteScalar)
             Return A
         Catch Exp As Exception
+            Throw
         End Try
     End Function
 
@@ -59,6 +61,7 @@ Partial Public Class BFOInHouseRoom
             Dim A As Integer = CInt(Conn.ExecuteScalar)
             Return A
         Catch Exp As Exception
+            Throw
         End Try
     End Function
 
@@ -76,6 +79,7 @@ Partial Public Class BFOInHouseRoom
             Dim A As Integer = CInt(Conn.ExecuteScalar)
             Return A
         Catch Exp As Exception
+            Throw
         End Try
     End Function
 
@@ -98,6 +102,7 @@ Partial Public Class BFOInHouseRoom
             Dim A As Integer = CInt(Conn.ExecuteScalar)
             Return A
         Catch Exp As Exception
+            Throw
         End Try
     End Function
 
@@ -113,6 +118,7 @@ Partial Public Class BFOInHouseRoom
             Dim A As Integer = CInt(Conn.ExecuteScalar)
             Return A
         Catch Exp As Exception
+            Throw
         End Try
     End Function
 
@@ -129,6 +135,7 @@ Partial Public Class BFOInHouseRoom
             Dim A As Integer = CInt(Conn.ExecuteScalar)
             Return A
         Catch Exp As Exception
+            Throw
         End Try
     End Function
     Public Shared Function CountGuestsBooking(ByRef DBW As SqlConnection, ByVal nParentID As Int32, ByVal dNgayThang As DateTime) As Integer
@@ -144,6 +151,7 @@ Partial Public Class BFOInHouseRoom
             Dim A As Integer = CInt(Conn.ExecuteScalar)
             Return A
         Catch Exp As Exception
+            Throw
         End Try
     End Function
     Public Shared Function CountGuestsBooking(ByRef DBW As SqlConnection, ByVal nParentID As Int32, ByVal dNgayThang As DateTime, ByVal nRoomTypeID As Int32) As Integer
@@ -160,6 +168,7 @@ Partial Public Class BFOInHouseRoom
             Dim A As Integer = CInt(Conn.ExecuteScalar)
             Return A
         Catch Exp As Exception
+            Throw
         End Try
     End Function
     Public Shared Function CountGuestsBooking(ByRef DBW As SqlConnection, ByVal nParentID As Int32, ByVal dNgayThang As DateTime, ByVal nRoomTypeID As Int32, ByVal dRate As Double) As Integer
@@ -176,6 +185,7 @@ Partial Public Class BFOInHouseRoom
             Dim A As Integer = CInt(Conn.ExecuteScalar)
             Return A
         Catch Exp As Exception
+            Throw
         End Try
     End Function
     ''' <summary>
