@@ -185,6 +185,14 @@ Partial Public Class BFOInHouseRoom
         Try
             Dim cmd As New SqlCommand
             Dim cSQL As String = "DATA_FOTransactRooms_Update_Departure"
+            Dim lstID As New System.Collections.Generic.List(Of Integer)
+            Dim cmdSel As New SqlCommand("SELECT ID FROM DATA_FOTransactRooms WHERE Parent=@Parent", DBW)
+            cmdSel.Parameters.AddWithValue("@Parent", nID)
+            Using rd As SqlDataReader = cmdSel.ExecuteReader()
+                While rd.Read()
+                    lstID.Add(CInt(rd("ID")))
+                End While
+            End Using
             cmd.CommandText = cSQL
             cmd.Connection = DBW
             cmd.Parameters.AddWithValue("@mvarID", nID)
@@ -192,7 +200,10 @@ Partial Public Class BFOInHouseRoom
             cmd.Parameters.AddWithValue("@mvarNguoiDung", nIDNguoiDung)
 
             cmd.CommandType = CommandType.StoredProcedure
-            cmd.ExecuteNonQuery()
+            For Each nRoomID As Integer In lstID
+                cmd.Parameters("@mvarID").Value = nRoomID
+                cmd.ExecuteNonQuery()
+            Next
 
             Return True
 
