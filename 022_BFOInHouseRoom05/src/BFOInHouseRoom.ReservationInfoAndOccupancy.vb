@@ -149,7 +149,9 @@ Partial Class  BFOInHouseRoom
                 End If
 
                 '' Truong Fax
-                mvarResContactFax = IIf(rsLoad.IsDBNull(2), "", rsLoad.GetValue(2))
+                If mvarResContactFax.Trim = "" Then
+                    mvarResContactFax = IIf(rsLoad.IsDBNull(2), "", rsLoad.GetValue(2))
+                End If
 
                 '' Truong Email
                 If mvarResContactEmail.Trim = "" Then
