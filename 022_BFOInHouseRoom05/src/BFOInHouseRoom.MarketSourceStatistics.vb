@@ -181,7 +181,7 @@ Partial Public Class BFOInHouseRoom
         Try
             Dim adcom As New SqlClient.SqlCommand
             Dim strSQL As String
-            strSQL = "DATA_FOTransactRooms_GetStayOverGuestsByMareket"
+            strSQL = "DATA_FOTransactRooms_GetStayOverGuestsBySource"
             adcom.CommandText = strSQL
             adcom.Connection = DBW
             adcom.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
