@@ -37,7 +37,7 @@ Partial Public Class BFOInHouseRoom
             SQLCm.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             SQLCm.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
             SQLCm.CommandType = CommandType.StoredProcedure
-            Dim Reader As SqlDataReader = SQLCm.ExecuteReader()
+            Using Reader As SqlDataReader = SQLCm.ExecuteReader()
             ' Only the first row is read. When the procedure returns no row, nRooms and dRevenue
             ' keep whatever the caller passed in, so a caller adding up several calls should set
             ' them to zero first.
@@ -51,6 +51,7 @@ Partial Public Class BFOInHouseRoom
             ' A connection without multiple active result sets allows only one open reader at a
             ' time, so this reader has to be closed before any other command runs on DBW.
             Reader.Close()
+            End Using
         Catch ex As Exception
         End Try
     End Function
@@ -69,12 +70,13 @@ Partial Public Class BFOInHouseRoom
             SQLCm.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             SQLCm.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
             SQLCm.CommandType = CommandType.StoredProcedure
-            Dim Reader As SqlDataReader = SQLCm.ExecuteReader()
+            Using Reader As SqlDataReader = SQLCm.ExecuteReader()
             If Reader.Read Then
                 nRooms = IIf(Reader.IsDBNull(0), 0, Reader.GetValue(0))
                 dRevenue = IIf(Reader.IsDBNull(1), 0, Reader.GetValue(1))
             End If
             Reader.Close()
+            End Using
         Catch ex As Exception
         End Try
     End Function
@@ -99,12 +101,13 @@ Partial Public Class BFOInHouseRoom
                 SQLCm.Parameters.AddWithValue("@mvarConfirmed", 0)
             End If
             SQLCm.CommandType = CommandType.StoredProcedure
-            Dim Reader As SqlDataReader = SQLCm.ExecuteReader()
+            Using Reader As SqlDataReader = SQLCm.ExecuteReader()
             If Reader.Read Then
                 nRooms = IIf(Reader.IsDBNull(0), 0, Reader.GetValue(0))
                 dRevenue = IIf(Reader.IsDBNull(1), 0, Reader.GetValue(1))
             End If
             Reader.Close()
+            End Using
         Catch ex As Exception
         End Try
     End Function
@@ -127,12 +130,13 @@ Partial Public Class BFOInHouseRoom
                 SQLCm.Parameters.AddWithValue("@mvarConfirmed", 0)
             End If
             SQLCm.CommandType = CommandType.StoredProcedure
-            Dim Reader As SqlDataReader = SQLCm.ExecuteReader()
+            Using Reader As SqlDataReader = SQLCm.ExecuteReader()
             If Reader.Read Then
                 nRooms = IIf(Reader.IsDBNull(0), 0, Reader.GetValue(0))
                 dRevenue = IIf(Reader.IsDBNull(1), 0, Reader.GetValue(1))
             End If
             Reader.Close()
+            End Using
         Catch ex As Exception
         End Try
     End Function
@@ -156,12 +160,13 @@ Partial Public Class BFOInHouseRoom
                 SQLCm.Parameters.AddWithValue("@mvarConfirmed", 0)
             End If
             SQLCm.CommandType = CommandType.StoredProcedure
-            Dim Reader As SqlDataReader = SQLCm.ExecuteReader()
+            Using Reader As SqlDataReader = SQLCm.ExecuteReader()
             If Reader.Read Then
                 nRooms = IIf(Reader.IsDBNull(0), 0, Reader.GetValue(0))
                 dRevenue = IIf(Reader.IsDBNull(1), 0, Reader.GetValue(1))
             End If
             Reader.Close()
+            End Using
         Catch ex As Exception
         End Try
     End Function
@@ -174,13 +179,16 @@ Partial Public Class BFOInHouseRoom
             SQLCm.Connection = DBW
             SQLCm.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             SQLCm.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
+            SQLCm.Parameters.AddWithValue("@mvarConfirmed", bConfirmed)
+            SQLCm.Parameters.AddWithValue("@mvarAll", nAll)
             SQLCm.CommandType = CommandType.StoredProcedure
-            Dim Reader As SqlDataReader = SQLCm.ExecuteReader()
+            Using Reader As SqlDataReader = SQLCm.ExecuteReader()
             If Reader.Read Then
                 nRooms = IIf(Reader.IsDBNull(0), 0, Reader.GetValue(0))
                 dRevenue = IIf(Reader.IsDBNull(1), 0, Reader.GetValue(1))
             End If
             Reader.Close()
+            End Using
         Catch ex As Exception
         End Try
     End Function
@@ -196,12 +204,13 @@ Partial Public Class BFOInHouseRoom
             SQLCm.Parameters.AddWithValue("@mvarConfirmed", bConfirmed)
             SQLCm.Parameters.AddWithValue("@mvarAll", nAll)
             SQLCm.CommandType = CommandType.StoredProcedure
-            Dim Reader As SqlDataReader = SQLCm.ExecuteReader()
+            Using Reader As SqlDataReader = SQLCm.ExecuteReader()
             If Reader.Read Then
                 nRooms = IIf(Reader.IsDBNull(0), 0, Reader.GetValue(0))
                 dRevenue = IIf(Reader.IsDBNull(1), 0, Reader.GetValue(1))
             End If
             Reader.Close()
+            End Using
         Catch ex As Exception
         End Try
     End Function
@@ -217,12 +226,13 @@ Partial Public Class BFOInHouseRoom
             SQLCm.Parameters.AddWithValue("@mvarConfirmed", bConfirmed)
             SQLCm.Parameters.AddWithValue("@mvarAll", nAll)
             SQLCm.CommandType = CommandType.StoredProcedure
-            Dim Reader As SqlDataReader = SQLCm.ExecuteReader()
+            Using Reader As SqlDataReader = SQLCm.ExecuteReader()
             If Reader.Read Then
                 nRooms = IIf(Reader.IsDBNull(0), 0, Reader.GetValue(0))
                 dRevenue = IIf(Reader.IsDBNull(1), 0, Reader.GetValue(1))
             End If
             Reader.Close()
+            End Using
         Catch ex As Exception
         End Try
     End Function
@@ -242,12 +252,13 @@ Partial Public Class BFOInHouseRoom
             SQLCm.Parameters.AddWithValue("@mvarConfirmed", bConfirmed)
             SQLCm.Parameters.AddWithValue("@mvarSourceID", nSourceID)
             SQLCm.CommandType = CommandType.StoredProcedure
-            Dim Reader As SqlDataReader = SQLCm.ExecuteReader()
+            Using Reader As SqlDataReader = SQLCm.ExecuteReader()
             If Reader.Read Then
                 nRooms = IIf(Reader.IsDBNull(0), 0, Reader.GetValue(0))
                 dRevenue = IIf(Reader.IsDBNull(1), 0, Reader.GetValue(1))
             End If
             Reader.Close()
+            End Using
         Catch ex As Exception
         End Try
     End Function
