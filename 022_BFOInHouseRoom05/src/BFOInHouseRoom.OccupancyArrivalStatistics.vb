@@ -79,6 +79,7 @@ Partial Public Class BFOInHouseRoom
             cmdW.CommandText = nSQL
             cmdW.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             cmdW.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
+            cmdW.Parameters.AddWithValue("@mvarIncludeDayUse", bIncludesDayUse)
             cmdW.CommandType = CommandType.StoredProcedure
             cmdW.Connection = DBW
             daW.SelectCommand = cmdW
@@ -243,7 +244,7 @@ Partial Public Class BFOInHouseRoom
 
         Try
             Dim cmW As New SqlClient.SqlCommand
-            Dim strSQL As String = "DATA_FOTransactionRoomsForecastRevenue"
+            Dim strSQL As String = "DATA_FOTransactionRoomsActualRevenue"
             cmW.CommandText = strSQL
             cmW.Connection = DBW
             cmW.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
