@@ -35,9 +35,9 @@ Partial Public Class BFOInHouseRoom
             End Try
             ' A missing or NULL sum makes the conversion above throw, so dTotal falls back to 0
             ' and the stay is priced as whole days times Rate. For example, 3 days at a Rate of
-            ' 500 gives 1500. Days counts only full 24-hour spans, so an arrival at 14:00 and a
-            ' departure at 12:00 three days later gives 2, not 3.
-            If dTotal <= 0 Then dTotal = DepartureDate.Subtract(ArrivalDate).Days * Rate
+            ' 500 gives 1500. Days counts the nights between the dates, so an arrival at 14:00 and a
+            ' departure at 12:00 three days later gives 3, because the calendar dates are compared.
+            If dTotal <= 0 Then dTotal = DepartureDate.Date.Subtract(ArrivalDate.Date).Days * Rate
             GetTotalAmountRoomRevenue = dTotal
         Catch ex As Exception
             GetTotalAmountRoomRevenue = 0
@@ -471,7 +471,7 @@ Partial Public Class BFOInHouseRoom
             mCommand.Connection = DBW
             mCommand.CommandType = CommandType.Text
             Return mCommand.ExecuteScalar
-        Catch ex As Exception
+        Catch ex As InvalidCastException
 
         End Try
     End Function
