@@ -321,8 +321,8 @@ Partial Public Class BFOInHouseRoom
 
 #End Region
     ''' <summary>
-    ''' Reads the row for mvarID through the TableName_Load procedure. On an exception it shows the
-    ''' message and returns False, the function's default value.
+    ''' Reads the row for mvarID through the TableName_Load procedure. It returns False when no row
+    ''' matches, and on an exception after showing the message.
     ''' </summary>
     Public Overrides Function Load() As Boolean
         Dim mscmd As New SqlCommand
@@ -335,7 +335,7 @@ Partial Public Class BFOInHouseRoom
             mscmd.CommandType = CommandType.StoredProcedure
             Dim mdData As SqlClient.SqlDataReader
             mdData = mscmd.ExecuteReader
-            Call GetObject(mdData)
+            If Not GetObject(mdData) Then Return False
             mdData = Nothing
             mscmd = Nothing
             Return True
@@ -379,6 +379,7 @@ WHERE        (dbo.DATA_FOTransactRooms.ID = @mvarID) AND (dbo.DATA_FOTransactRoo
             ' still counts as success.
             If Me.Load_SaveOccupied_RoomDetails() Then
                 Call Me.Save_RoomOccupied()
+                Return True
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, MyBase.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
