@@ -234,7 +234,7 @@ Partial Public Class BFOInHouseRoom
                         Dim GroupFolioObj As New QuaveTec.BFOGroupFolio()
                         GroupFolioObj.DBWork = Me.DBWork
                         GroupFolioObj.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.INSERT
-                        GroupFolioObj.NguoiDung = Me.mvarNguoiDung2
+                        GroupFolioObj.NguoiDung = Me.mvarNguoiDung
                         GroupFolioObj.CreateGroupFolio(Me.mvarID, Me.mvarGUID, QuaveTec.BFOGroupFolio.enumGroupFolioType.SINGLE_FOLIO, Nothing)
                     End If
                 End If
@@ -290,10 +290,10 @@ Partial Public Class BFOInHouseRoom
                         iCharge.NguoiDung = mvarNguoiDung
                         iCharge.Save()
 
-                        ' The loop stops after the first saved charge that came from OTA. Any
-                        ' charges after it in the collection are not saved in this call.
+                        ' After a saved charge that came from OTA the loop goes on, so the
+                        ' charges after it in the collection are still saved in this call.
                         If iCharge.IsCreatedFromOTA Then
-                            Exit For
+                            Continue For
                         End If
                     End If
                 Next
@@ -340,12 +340,16 @@ Partial Public Class BFOInHouseRoom
                 ' belong to the transaction.
                 traWork.Complete()
 
-                ' The group cache is cleared only on the success path.
+                ' Disposing the scope commits, so the group cache is cleared after the commit and
+                ' only on the success path.
+                traWork.Dispose()
                 GroupSummaryCacheManager.Invalidate(Me.mvarParent)
                 Return True
             Catch ex As Exception
                 ' Any failure after the command is built ends up here. The user sees the message,
-                ' the caller gets False, and the scope is disposed without Complete.
+                ' the caller gets False, and the scope is disposed without Complete. A new row
+                ' is rolled back, so its ID is cleared.
+                If mvarNew Then Me.mvarID = 0
                 MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End Try
