@@ -258,7 +258,7 @@ Partial Public Class BFOInHouseRoom
             Dim objGroupFolio As New BFOGroupFolio
             objGroupFolio.DBWork = DBWork
             objGroupFolio.DataIOMethod = BNHEnumData.BNHDatabeseIOMethod.SqlDadabase
-            objGroupFolio.NguoiDung = mvarNguoiDung2
+            objGroupFolio.NguoiDung = mvarNguoiDung
             objGroupFolio.CreateGroupFolio(mvarID, mvarGUID, 6, Nothing)
           End If
 
@@ -343,11 +343,14 @@ Partial Public Class BFOInHouseRoom
 
         cmd = Nothing
         scope.Complete()
-        ' Complete only marks the scope. The commit happens when the Using block ends, so the
-        ' cache is invalidated just before the data is committed.
+        ' Complete only marks the scope. Disposing the scope commits, so the cache is invalidated
+        ' after the data is committed.
+        scope.Dispose()
         GroupSummaryCacheManager.Invalidate(mvarParent)
         Return True
       Catch ex As Exception
+        If updateState = False Then mvarID = 0
+        LogError(ex, "ERROR in: SaveWithService " & ex.Message)
         Return False
       End Try
 
