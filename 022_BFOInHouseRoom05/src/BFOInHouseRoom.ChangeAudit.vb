@@ -33,14 +33,14 @@ Partial Public Class BFOInHouseRoom
                 ' for example Trim on a value that is Nothing, skips only that field and the
                 ' comparisons below still run.
                 Try
-                    If mvarOldValues.OldPackageCodes.Trim <> mvarPackageCodes Then
+                    If mvarOldValues.OldPackageCodes.Trim <> mvarPackageCodes.Trim Then
                         WriteValueChange(TypeActionCode.PackageChange, .OldPackageCodes.Trim, mvarPackageCodes.Trim)
                     End If
                 Catch ex As Exception
 
                 End Try
                 Try
-                    If mvarOldValues.OldSpecialCode.Trim <> mvarSpecialsCodes Then
+                    If mvarOldValues.OldSpecialCode.Trim <> mvarSpecialsCodes.Trim Then
                         WriteValueChange(TypeActionCode.SpecialsChange, .OldSpecialCode.Trim, mvarSpecialsCodes.Trim)
                     End If
 
@@ -51,7 +51,7 @@ Partial Public Class BFOInHouseRoom
                     WriteValueChange(TypeActionCode.PaymentMethodChange, .OldPaymentMethod.Trim, PaymentMethod.Ten.Trim)
                     mvarIsChangeMOP = True
                 End If
-                If mvarOldValues.OldGroupCode.Trim <> ResGroupCode Then
+                If mvarOldValues.OldGroupCode.Trim <> ResGroupCode.Trim Then
                     WriteValueChange(TypeActionCode.GroupCodeChange, .OldGroupCode.Trim, ResGroupCode.Trim)
                     mvarIsChangeGroupCode = True
                 End If
@@ -141,7 +141,7 @@ Partial Public Class BFOInHouseRoom
                 If .OldGuestPassport.Trim <> mvarGuest.Passport.Trim Then
                     WriteValueChange(TypeActionCode.GuestPassportChange, .OldGuestPassport.Trim, mvarGuest.Passport.Trim)
                 End If
-                If .OldGuestTitle <> mvarGuest.Titles.Ten.Trim Then
+                If .OldGuestTitle.Trim <> mvarGuest.Titles.Ten.Trim Then
                     WriteValueChange(TypeActionCode.GuestTitleChange, .OldGuestTitle.Trim, mvarGuest.Titles.Ten.Trim)
                 End If
                 If .OldHouseUse <> mvarHouseUse Then
@@ -229,7 +229,7 @@ Partial Public Class BFOInHouseRoom
                     WriteValueChange(TypeActionCode.ReservationByChange, .OldResBookBy.Trim, mvarResBookBy.Trim)
                     mvarIsChangeResBookBy = True
                 End If
-                If .OldResBookTel.Trim <> mvarResBookTel Then
+                If .OldResBookTel.Trim <> mvarResBookTel.Trim Then
                     WriteValueChange(TypeActionCode.ReservationTelChange, .OldResBookTel.Trim, mvarResBookTel.Trim)
                     mvarIsChangeResBookTel = True
                 End If
