@@ -32,7 +32,7 @@ Partial Public Class BFOColInHouseRooms
     ''' <param name="bCountChildrent"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function CountGuest(ByRef IDVietNam As Integer, ByRef GuestVN As Integer, ByVal GuestForeign As Integer, Optional ByRef bCountChildrent As Boolean = True) As Integer
+    Public Function CountGuest(ByRef IDVietNam As Integer, ByRef GuestVN As Integer, ByRef GuestForeign As Integer, Optional ByRef bCountChildrent As Boolean = True) As Integer
         Try
             Dim mInHouse As BFOInHouseRoom
             For Each mInHouse In Me
@@ -59,7 +59,7 @@ Partial Public Class BFOColInHouseRooms
     ''' <param name="RoomForeign">so phong Nuoc ngoai</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function CountRoom(ByRef IDVietNam As Integer, ByRef RoomVN As Integer, ByVal RoomForeign As Integer) As Integer
+    Public Function CountRoom(ByRef IDVietNam As Integer, ByRef RoomVN As Integer, ByRef RoomForeign As Integer) As Integer
         Try
             Dim mInHouse As BFOInHouseRoom
             For Each mInHouse In Me
@@ -116,6 +116,7 @@ Partial Public Class BFOColInHouseRooms
             mSQLCommand.CommandType = CommandType.StoredProcedure
             Dim mReader As SqlClient.SqlDataReader = mSQLCommand.ExecuteReader
             Dim mCol As New System.Collections.ArrayList
+            Try
             While mReader.Read
                 ' A new array is made for each row because GetValues fills the array in place.
                 ' Reusing one array would leave every entry in mCol holding the last row's values.
@@ -125,10 +126,12 @@ Partial Public Class BFOColInHouseRooms
                 ' Erase only clears this local variable. The array already added to mCol is kept.
                 Erase mKQ
             End While
+            Finally
             ' All rows are read and the reader is closed before any object is built. A
             ' SqlConnection without MARS allows only one open reader, so this leaves DBWork free
             ' for further commands.
-            mReader.Close()
+                mReader.Close()
+            End Try
             Dim mInHouseC As BFOInHouseRoom
             ' Rows are appended to this collection, which is not cleared first. Repeated loads add
             ' to it. If an error occurs partway, the rows added so far stay, and the function
@@ -161,13 +164,16 @@ Partial Public Class BFOColInHouseRooms
             mSQLCommand.CommandType = CommandType.StoredProcedure
             Dim mReader As SqlClient.SqlDataReader = mSQLCommand.ExecuteReader
             Dim mCol As New System.Collections.ArrayList
+            Try
             While mReader.Read
                 Dim mKQ(mReader.FieldCount - 1) As Object
                 mReader.GetValues(mKQ)
                 mCol.Add(mKQ)
                 Erase mKQ
             End While
-            mReader.Close()
+            Finally
+                mReader.Close()
+            End Try
             Dim mInHouseC As BFOInHouseRoom
             For Each mKQKH In mCol
                 GetObject(mInHouseC, mKQKH)
@@ -197,13 +203,16 @@ Partial Public Class BFOColInHouseRooms
             mSQLCommand.CommandType = CommandType.StoredProcedure
             Dim mReader As SqlClient.SqlDataReader = mSQLCommand.ExecuteReader
             Dim mCol As New System.Collections.ArrayList
+            Try
             While mReader.Read
                 Dim mKQ(mReader.FieldCount - 1) As Object
                 mReader.GetValues(mKQ)
                 mCol.Add(mKQ)
                 Erase mKQ
             End While
-            mReader.Close()
+            Finally
+                mReader.Close()
+            End Try
             Dim mInHouseC As BFOInHouseRoom
             For Each mKQKH In mCol
                 GetObject(mInHouseC, mKQKH)
