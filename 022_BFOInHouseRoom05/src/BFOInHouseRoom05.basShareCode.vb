@@ -28,6 +28,11 @@ Public Class GroupSummaryCacheManager
     Private Shared _cacheDurationMinutes As Integer = 5
 
     ''' <summary>
+    ''' Số lần invalidate của từng đoàn, dùng để bỏ kết quả load đã cũ
+    ''' </summary>
+    Private Shared _versions As New System.Collections.Concurrent.ConcurrentDictionary(Of Integer, Integer)
+
+    ''' <summary>
     ''' Lấy thông tin booking của đoàn, sử dụng cache nếu có thể
     ''' </summary>
     ''' <param name="nGroupID">ID đoàn (Master Reservation ID)</param>
@@ -52,13 +57,23 @@ Public Class GroupSummaryCacheManager
         End If
 
         ' Cache miss, lấy từ database
-        objSummary = LoadFromDatabase(nGroupID, strConnect)
+        Dim nVersion As Integer = _versions.GetOrAdd(nGroupID, 0)
+        Try
+            objSummary = LoadFromDatabase(nGroupID, strConnect)
+        Catch ex As Exception
+            System.Diagnostics.Trace.TraceError(ex.ToString())
+            Return New GroupSummaryInfo()
+        End Try
 
         ' Thêm vào cache (thread-safe)
         _cache.TryAdd(nGroupID, objSummary)
+        If _versions.GetOrAdd(nGroupID, 0) <> nVersion Then
+            Dim staleValue As GroupSummaryInfo
+            _cache.TryRemove(nGroupID, staleValue)
+        End If
 
-        ' A default summary from a failed or empty load is cached for five minutes like a real
-        ' one.
+        ' A default summary from an empty load is cached for five minutes like a real one; a
+        ' failed load is not cached.
         Return objSummary
     End Function
 
@@ -68,6 +83,7 @@ Public Class GroupSummaryCacheManager
     ''' <param name="nGroupID">ID đoàn cần xóa cache</param>
     Public Shared Sub Invalidate(nGroupID As Integer)
         ' Xóa khỏi cache (thread-safe)
+        _versions.AddOrUpdate(nGroupID, 1, Function(k, v) v + 1)
         Dim removedValue As GroupSummaryInfo
         _cache.TryRemove(nGroupID, removedValue)
     End Sub
@@ -126,14 +142,14 @@ Public Class GroupSummaryCacheManager
     ''' <param name="strConnect">Chuỗi kết nối database</param>
     ''' <returns>Thông tin tổng hợp của đoàn</returns>
     Private Shared Function LoadFromDatabase(nGroupID As Integer, strConnect As String) As GroupSummaryInfo
-        ' If no row is read or any error occurs, this default-valued summary is returned.
+        ' If no row is read, this default-valued summary is returned; errors are rethrown.
         Dim objSummary As New GroupSummaryInfo()
 
         ' Sử dụng TransactionScopeOption.Suppress để không bị merge với TransactionScope bên ngoài
         ' "Task has been canceled" error xảy ra do TransactionScope bị cancel, gây timeout connection
         Using scope As New TransactionScope(TransactionScopeOption.Suppress)
             Using cnn As New System.Data.SqlClient.SqlConnection(strConnect)
-                ' Errors are swallowed, so callers cannot tell a failed load from a group with no
+                ' Errors are rethrown, so callers can tell a failed load from a group with no
                 ' bookings.
                 Try
                     cnn.Open()
@@ -160,6 +176,7 @@ Public Class GroupSummaryCacheManager
                 Catch ex As Exception
                     ' TransactionScopeOption.Suppress đã tránh được hầu hết lỗi transaction
                     ' Không cần xử lý "Task has been canceled" nữa
+                    Throw
                 End Try
             End Using
         End Using
