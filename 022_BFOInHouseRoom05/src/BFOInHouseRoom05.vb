@@ -417,7 +417,7 @@ Partial Public Class BFOInHouseRoom
     ''' </summary>
     Public Shared Async Function GetFromVATCode(ByVal sTax As String, Optional RestURL As String = "https://mst.minvoice.com.vn/api/System/SearchTaxCodeV2?tax=") As Task(Of GetInfoFromTaxCode)
         Try
-            Dim client As HttpClient = New HttpClient()
+            Using client As HttpClient = New HttpClient()
             Dim JSS = New JsonSerializerSettings
             JSS.NullValueHandling = NullValueHandling.Ignore
             JSS.DefaultValueHandling = DefaultValueHandling.Ignore
@@ -427,7 +427,7 @@ Partial Public Class BFOInHouseRoom
             Dim jsonObject As String = JsonConvert.SerializeObject(RestURL, JSS)
             Dim contentPost = New StringContent(jsonObject, Encoding.UTF8, "application/json")
             'GetMethod
-            Dim response As HttpResponseMessage = Await client.GetAsync(RestURL)
+            Using response As HttpResponseMessage = Await client.GetAsync(RestURL)
             Dim jsonString As Object = response.Content.ReadAsStringAsync()
             jsonObject.ToString()
             Dim retObj = New GetInfoFromTaxCode()
@@ -435,6 +435,8 @@ Partial Public Class BFOInHouseRoom
             ' matching field are dropped.
             retObj = JsonConvert.DeserializeObject(Of GetInfoFromTaxCode)(jsonString.Result)
             Return retObj
+            End Using
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Get VAT Code", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -493,7 +495,7 @@ Public Class UniqueRandomString
         Do
             sb.Clear()
             For i As Integer = 1 To 8
-                Dim idx As Integer = rnd.Next(0, 35)
+                Dim idx As Integer = rnd.Next(0, chars.Length)
                 sb.Append(chars.Substring(idx, 1))
             Next
         Loop While allocated.Contains(sb.ToString())
