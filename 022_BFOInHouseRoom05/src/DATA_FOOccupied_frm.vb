@@ -225,7 +225,7 @@ NotValid:
             Me.cmdNone.Visible = False
 
             ' With Done hidden, OK moves to Cancel's spot (x 452) and Cancel to Done's spot (x
-            ' 510), so no gap is left.
+            ' 294).
             Me.cmdOk.Location = Me.cmdCancel.Location
             Me.cmdCancel.Location = Me.cmdNone.Location
         End If
