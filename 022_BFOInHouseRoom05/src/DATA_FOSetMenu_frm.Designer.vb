@@ -13,6 +13,7 @@ Partial Class DATA_FOSetMenu_frm
     Public WithEvents cmdOk As System.Windows.Forms.Button
     Public WithEvents cmdNone As System.Windows.Forms.Button
     Public WithEvents cmdPrint As System.Windows.Forms.Button
+    Public WithEvents cmdHelp As System.Windows.Forms.Button
 
     Friend WithEvents lblID As System.Windows.Forms.Label
     Public WithEvents txtID As System.Windows.Forms.TextBox
@@ -35,6 +36,7 @@ Partial Class DATA_FOSetMenu_frm
         Me.cmdOk = New System.Windows.Forms.Button()
         Me.cmdNone = New System.Windows.Forms.Button()
         Me.cmdPrint = New System.Windows.Forms.Button()
+        Me.cmdHelp = New System.Windows.Forms.Button()
         Me.lblID = New System.Windows.Forms.Label()
         Me.txtID = New System.Windows.Forms.TextBox()
         Me.lblGUID = New System.Windows.Forms.Label()
@@ -69,7 +71,7 @@ Partial Class DATA_FOSetMenu_frm
         'cmdNone
         '
         Me.cmdNone.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdNone.Location = New System.Drawing.Point(510, 147)
+        Me.cmdNone.Location = New System.Drawing.Point(294, 147)
         Me.cmdNone.Name = "cmdNone"
         Me.cmdNone.Size = New System.Drawing.Size(80, 25)
         Me.cmdNone.Text = "&Done"
@@ -82,13 +84,13 @@ Partial Class DATA_FOSetMenu_frm
         Me.cmdPrint.Size = New System.Drawing.Size(80, 25)
         Me.cmdPrint.Text = "&Print"
         '
-        'cmdPrint
+        'cmdHelp
         '
-        Me.cmdPrint.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdPrint.Location = New System.Drawing.Point(200, 147)
-        Me.cmdPrint.Name = "cmdHelp"
-        Me.cmdPrint.Size = New System.Drawing.Size(80, 25)
-        Me.cmdPrint.Text = "&Help"
+        Me.cmdHelp.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.cmdHelp.Location = New System.Drawing.Point(200, 147)
+        Me.cmdHelp.Name = "cmdHelp"
+        Me.cmdHelp.Size = New System.Drawing.Size(80, 25)
+        Me.cmdHelp.Text = "&Help"
         '
         'lblID
         '
@@ -112,7 +114,7 @@ Partial Class DATA_FOSetMenu_frm
         'lblGUID
         '
         Me.lblGUID.AutoSize = True
-        Me.lblGUID.Location = New System.Drawing.Point(37, 42)
+        Me.lblGUID.Location = New System.Drawing.Point(290, 42)
         Me.lblGUID.Name = "lblGUID"
         Me.lblGUID.Size = New System.Drawing.Size(87, 19)
         Me.lblGUID.Text = "GUID"
@@ -120,7 +122,7 @@ Partial Class DATA_FOSetMenu_frm
         '
         'txtGUID
         '
-        Me.txtGUID.Location = New System.Drawing.Point(147, 40)
+        Me.txtGUID.Location = New System.Drawing.Point(400, 40)
         Me.txtGUID.Name = "txtGUID"
         Me.txtGUID.Size = New System.Drawing.Size(116, 23)
         Me.txtGUID.TabIndex = 1
@@ -129,7 +131,7 @@ Partial Class DATA_FOSetMenu_frm
         'lblParent
         '
         Me.lblParent.AutoSize = True
-        Me.lblParent.Location = New System.Drawing.Point(37, 42)
+        Me.lblParent.Location = New System.Drawing.Point(37, 77)
         Me.lblParent.Name = "lblParent"
         Me.lblParent.Size = New System.Drawing.Size(87, 19)
         Me.lblParent.Text = "Parent"
@@ -137,7 +139,7 @@ Partial Class DATA_FOSetMenu_frm
         '
         'txtParent
         '
-        Me.txtParent.Location = New System.Drawing.Point(147, 40)
+        Me.txtParent.Location = New System.Drawing.Point(147, 75)
         Me.txtParent.MaxLength = 30
         Me.txtParent.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtParent.Name = "txtParent"
@@ -148,7 +150,7 @@ Partial Class DATA_FOSetMenu_frm
         'lblParentGUID
         '
         Me.lblParentGUID.AutoSize = True
-        Me.lblParentGUID.Location = New System.Drawing.Point(37, 42)
+        Me.lblParentGUID.Location = New System.Drawing.Point(290, 77)
         Me.lblParentGUID.Name = "lblParentGUID"
         Me.lblParentGUID.Size = New System.Drawing.Size(87, 19)
         Me.lblParentGUID.Text = "ParentGUID"
@@ -156,7 +158,7 @@ Partial Class DATA_FOSetMenu_frm
         '
         'txtParentGUID
         '
-        Me.txtParentGUID.Location = New System.Drawing.Point(147, 40)
+        Me.txtParentGUID.Location = New System.Drawing.Point(400, 75)
         Me.txtParentGUID.Name = "txtParentGUID"
         Me.txtParentGUID.Size = New System.Drawing.Size(116, 23)
         Me.txtParentGUID.TabIndex = 3
@@ -165,7 +167,7 @@ Partial Class DATA_FOSetMenu_frm
         'lblIDChild
         '
         Me.lblIDChild.AutoSize = True
-        Me.lblIDChild.Location = New System.Drawing.Point(37, 42)
+        Me.lblIDChild.Location = New System.Drawing.Point(37, 112)
         Me.lblIDChild.Name = "lblIDChild"
         Me.lblIDChild.Size = New System.Drawing.Size(87, 19)
         Me.lblIDChild.Text = "IDChild"
@@ -173,7 +175,7 @@ Partial Class DATA_FOSetMenu_frm
         '
         'txtIDChild
         '
-        Me.txtIDChild.Location = New System.Drawing.Point(147, 40)
+        Me.txtIDChild.Location = New System.Drawing.Point(147, 110)
         Me.txtIDChild.MaxLength = 30
         Me.txtIDChild.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtIDChild.Name = "txtIDChild"
@@ -184,7 +186,7 @@ Partial Class DATA_FOSetMenu_frm
         'lblGUIDChild
         '
         Me.lblGUIDChild.AutoSize = True
-        Me.lblGUIDChild.Location = New System.Drawing.Point(37, 42)
+        Me.lblGUIDChild.Location = New System.Drawing.Point(290, 112)
         Me.lblGUIDChild.Name = "lblGUIDChild"
         Me.lblGUIDChild.Size = New System.Drawing.Size(87, 19)
         Me.lblGUIDChild.Text = "GUIDChild"
@@ -192,7 +194,7 @@ Partial Class DATA_FOSetMenu_frm
         '
         'txtGUIDChild
         '
-        Me.txtGUIDChild.Location = New System.Drawing.Point(147, 40)
+        Me.txtGUIDChild.Location = New System.Drawing.Point(400, 110)
         Me.txtGUIDChild.Name = "txtGUIDChild"
         Me.txtGUIDChild.Size = New System.Drawing.Size(116, 23)
         Me.txtGUIDChild.TabIndex = 5
@@ -220,6 +222,7 @@ Partial Class DATA_FOSetMenu_frm
         Me.Controls.Add(Me.cmdOk)
         Me.Controls.Add(Me.cmdNone)
         Me.Controls.Add(Me.cmdPrint)
+        Me.Controls.Add(Me.cmdHelp)
 
         Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog

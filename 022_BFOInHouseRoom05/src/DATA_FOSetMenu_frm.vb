@@ -162,8 +162,7 @@ Friend Class DATA_FOSetMenu_frm
         Else
             cmdNone.Enabled = False
             cmdNone.Visible = False
-            ' Done is hidden in edit mode. OK moves into Cancel's slot and Cancel into Done's, so
-            ' the buttons stay packed to the right.
+            ' Done is hidden in edit mode. OK moves into Cancel's slot and Cancel into Done's.
             cmdOk.Location = cmdCancel.Location
             cmdCancel.Location = cmdNone.Location
         End If
