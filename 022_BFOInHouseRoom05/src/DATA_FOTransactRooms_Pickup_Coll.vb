@@ -126,19 +126,19 @@ Public Class DATA_FOTransactRooms_Pickup_Coll
             ' late-bound to the property's type.
             mObj.ID = IIf(IsDBNull(mRow(0)) = False, mRow(0), 0)
             mObj.Parent = IIf(IsDBNull(mRow(1)) = False, mRow(1), 0)
-            mObj.GUID = IIf(IsDBNull(mRow(2)) = False, mRow(2), 0)
+            mObj.GUID = IIf(IsDBNull(mRow(2)) = False, mRow(2), Guid.Empty)
             mObj.Longtitude = IIf(IsDBNull(mRow(3)) = False, mRow(3), 0)
             mObj.Latitude = IIf(IsDBNull(mRow(4)) = False, mRow(4), 0)
             mObj.MaDiemDon = IIf(IsDBNull(mRow(5)) = False, mRow(5), "")
             mObj.TenDiemDon = IIf(IsDBNull(mRow(6)) = False, mRow(6), "")
             mObj.DienThoai = IIf(IsDBNull(mRow(7)) = False, mRow(7), "")
             mObj.GhiChu = IIf(IsDBNull(mRow(8)) = False, mRow(8), "")
-            mObj.PickUpVehicle = IIf(IsDBNull(mRow(9)) = False, mRow(9), 0)
-            mObj.PickUpTime = IIf(IsDBNull(mRow(10)) = False, mRow(10), 0)
+            mObj.PickUpVehicle = IIf(IsDBNull(mRow(9)) = False, mRow(9), Guid.Empty)
+            mObj.PickUpTime = IIf(IsDBNull(mRow(10)) = False, mRow(10), New DateTime(1899, 12, 30))
             mObj.NguoiDung.ID = IIf(IsDBNull(mRow(11)) = False, mRow(11), 0)
-            mObj.TGTN = IIf(IsDBNull(mRow(12)) = False, mRow(12), 0)
+            mObj.TGTN = IIf(IsDBNull(mRow(12)) = False, mRow(12), New DateTime(1899, 12, 30))
             mObj.NguoiDung2.ID = IIf(IsDBNull(mRow(13)) = False, mRow(13), 0)
-            mObj.TGTN2 = IIf(IsDBNull(mRow(14)) = False, mRow(14), 0)
+            mObj.TGTN2 = IIf(IsDBNull(mRow(14)) = False, mRow(14), New DateTime(1899, 12, 30))
             mObj.IsDeleted = IIf(IsDBNull(mRow(15)) = False, mRow(15), 0)
             mObj.Status = IIf(IsDBNull(mRow(16)) = False, mRow(16), 0)
 
@@ -162,7 +162,8 @@ Public Class DATA_FOTransactRooms_Pickup_Coll
 
     ''' <summary>
     ''' SQL Server path, reading columns 0 to 18 by position. On failure it shows the error and
-    ''' returns False, and mObj keeps whatever had been set so far. Callers do not check the result.
+    ''' returns False, and mObj keeps whatever had been set so far. The loads then stop and return
+    ''' False.
     ''' </summary>
     Private Function GetObject(ByRef mObj As DATA_FOTransactRooms_Pickup_Cls, ByRef mRow As Object) As Boolean
         Try
@@ -182,7 +183,7 @@ Public Class DATA_FOTransactRooms_Pickup_Coll
             mObj.DienThoai = IIf(IsDBNull(mRow(7)) = False, mRow(7), "")
             mObj.GhiChu = IIf(IsDBNull(mRow(8)) = False, mRow(8), "")
             mObj.PickUpVehicle = IIf(IsDBNull(mRow(9)) = False, mRow(9), Guid.Empty)
-            mObj.PickUpTime = IIf(IsDBNull(mRow(10)) = False, mRow(10), Guid.Empty)
+            mObj.PickUpTime = IIf(IsDBNull(mRow(10)) = False, mRow(10), New DateTime(1899, 12, 30))
             mObj.NguoiDung.ID = IIf(IsDBNull(mRow(11)) = False, mRow(11), 0)
             ' A null date becomes OLE Automation date 0, the value built here.
             mObj.TGTN = IIf(IsDBNull(mRow(12)) = False, mRow(12), New DateTime(1899, 12, 30))
@@ -240,7 +241,7 @@ Public Class DATA_FOTransactRooms_Pickup_Coll
             End If
             For Each mRow In ar
                 Dim myObj As DATA_FOTransactRooms_Pickup_Cls
-                GetObject(myObj, mRow)
+                If GetObject(myObj, mRow) = False Then Return False
                 Add(myObj)
                 If prg Is Nothing = False Then prg.Value += 1
                 myObj = Nothing
@@ -278,7 +279,7 @@ Public Class DATA_FOTransactRooms_Pickup_Coll
 
             For Each mRow In ar
                 Dim myObj As DATA_FOTransactRooms_Pickup_Cls
-                GetObject(myObj, mRow, True)
+                If GetObject(myObj, mRow, True) = False Then Return False
                 Add(myObj)
                 myObj = Nothing
             Next
@@ -332,7 +333,7 @@ Public Class DATA_FOTransactRooms_Pickup_Coll
             End If
             For Each mRow In ar
                 Dim myObj As DATA_FOTransactRooms_Pickup_Cls
-                GetObject(myObj, mRow)
+                If GetObject(myObj, mRow) = False Then Return False
                 Add(myObj)
                 If prg Is Nothing = False Then prg.Value += 1
                 myObj = Nothing
@@ -368,7 +369,7 @@ Public Class DATA_FOTransactRooms_Pickup_Coll
 
             For Each mRow In ar
                 Dim myObj As DATA_FOTransactRooms_Pickup_Cls
-                GetObject(myObj, mRow, True)
+                If GetObject(myObj, mRow, True) = False Then Return False
                 Add(myObj)
                 myObj = Nothing
             Next
