@@ -59,7 +59,7 @@ Friend Class DATA_FOTransactRooms_Pickup_Frm
             Return mvarColNguoiDung
         End Get
         Set(ByVal Value As BSColNguoiDung)
-            mvarColNguoiDung = mvarColNguoiDung 'update by ref
+            mvarColNguoiDung = Value 'update by ref
         End Set
     End Property
 
@@ -163,7 +163,7 @@ Friend Class DATA_FOTransactRooms_Pickup_Frm
     Private Sub txt_Hilight(ByVal sender As Object, ByVal e As EventArgs) Handles txtDiemTraKhach.GotFocus, txtLongtitude.GotFocus, txtLatitude.GotFocus, txtMaDiemDon.GotFocus, txtTenDiemDon.GotFocus, txtDienThoai.GotFocus, txtGhiChu.GotFocus
         If Not sender.ReadOnly Then sender.BackColor = Drawing.Color.Yellow
     End Sub
-    Private Sub txt_UnHilight(ByVal sender As Object, ByVal e As EventArgs) Handles txtMaDiemDon.LostFocus, txtLongtitude.LostFocus, txtLatitude.LostFocus, txtTenDiemDon.LostFocus, txtDienThoai.LostFocus, txtGhiChu.LostFocus
+    Private Sub txt_UnHilight(ByVal sender As Object, ByVal e As EventArgs) Handles txtDiemTraKhach.LostFocus, txtMaDiemDon.LostFocus, txtLongtitude.LostFocus, txtLatitude.LostFocus, txtTenDiemDon.LostFocus, txtDienThoai.LostFocus, txtGhiChu.LostFocus
         If Not sender.ReadOnly Then sender.BackColor = Drawing.Color.White
     End Sub
 
@@ -265,13 +265,12 @@ Friend Class DATA_FOTransactRooms_Pickup_Frm
         Try
             With mvarObjCurrent
                 If .ID = 0 Then .NguoiDung = mvarUserLogin : .NguoiDung2 = mvarUserLogin
-                ' IIf evaluates both branches, and a zero value shows as "0". The format rounds to
-                ' two decimals and drops the leading zero, so 10.77689 shows as "10.78", 0.5 as
-                ' ".50" and 1234.5 as "1,234.50". TakeObject then reads back the rounded text.
+                ' IIf evaluates both branches, and a zero value shows as "0". The round-trip
+                ' format keeps every digit, so TakeObject reads back the same value.
                 Me.txtLongtitude.Text = IIf(.Longtitude <> 0, _
-                    .Longtitude.ToString("###,###,###,###.00"), 0)
+                    .Longtitude.ToString("R"), 0)
                 Me.txtLatitude.Text = IIf(.Latitude <> 0, _
-                    .Latitude.ToString("###,###,###,###.00"), 0)
+                    .Latitude.ToString("R"), 0)
                 Me.txtMaDiemDon.Text = .MaDiemDon
                 Me.txtTenDiemDon.Text = .TenDiemDon
                 Me.txtDienThoai.Text = .DienThoai
@@ -356,6 +355,7 @@ Friend Class DATA_FOTransactRooms_Pickup_Frm
     Private Sub cboPickupVehicles_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboPickupVehicles.SelectedIndexChanged
         ' The vehicle is written to the object on selection, so TakeObject does not read the
         ' combos.
+        If Me.cboPickupVehicles.SelectedItem Is Nothing Then Exit Sub
         mvarObjCurrent.PickUpVehicleObj = CType(Me.cboPickupVehicles.SelectedItem, DMUC_CHCarPickup_Cls)
         mvarObjCurrent.PickUpVehicle = mvarObjCurrent.PickUpVehicleObj.GUID
         Me.cmdOk.Enabled = True
@@ -424,6 +424,7 @@ Friend Class DATA_FOTransactRooms_Pickup_Frm
 
 
     Private Sub cboPickupVehiclesDep_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboPickupVehiclesDep.SelectedIndexChanged
+        If Me.cboPickupVehiclesDep.SelectedItem Is Nothing Then Exit Sub
         mvarObjCurrent.PickUpVehicleDepartureObj = CType(Me.cboPickupVehiclesDep.SelectedItem, DMUC_CHCarPickup_Cls)
         mvarObjCurrent.PickUpVehicleDeparture = mvarObjCurrent.PickUpVehicleDepartureObj.GUID
         Me.cmdOk.Enabled = True
