@@ -262,6 +262,7 @@ Friend Class DMUC_CHCarPickup_Frm
                 txtDienThoai2.Text = .DienThoai2
                 txtGhiChu.Text = .GhiChu
                 txtGhiChu2.Text = .GhiChu2
+                txtStatus.Text = CStr(.Status)
 
             End With
             Return True
@@ -281,6 +282,7 @@ Friend Class DMUC_CHCarPickup_Frm
                 .DienThoai2 = txtDienThoai2.Text.Trim()
                 .GhiChu = txtGhiChu.Text.Trim()
                 .GhiChu2 = txtGhiChu2.Text.Trim()
+                .Status = Val(txtStatus.Text.Trim())
             End With
             Return True
         Catch ex As Exception
