@@ -21,6 +21,7 @@ Partial Class DMUC_FOPackageDetails_Frm
         Me.cmdOk = New System.Windows.Forms.Button
         Me.cmdNone = New System.Windows.Forms.Button
         Me.cmdPrint = New System.Windows.Forms.Button
+        Me.cmdHelp = New System.Windows.Forms.Button
         Me.lblID = New System.Windows.Forms.Label
         Me.txtID = New System.Windows.Forms.TextBox
         Me.lblGuid = New System.Windows.Forms.Label
@@ -77,7 +78,7 @@ Partial Class DMUC_FOPackageDetails_Frm
         'cmdNone
         '
         Me.cmdNone.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdNone.Location = New System.Drawing.Point(510, 147)
+        Me.cmdNone.Location = New System.Drawing.Point(294, 147)
         Me.cmdNone.Name = "cmdNone"
         Me.cmdNone.Size = New System.Drawing.Size(80, 25)
         Me.cmdNone.Text = "&Done"
@@ -92,11 +93,11 @@ Partial Class DMUC_FOPackageDetails_Frm
         '
         'cmdHelp
         '
-        Me.cmdPrint.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdPrint.Location = New System.Drawing.Point(200, 147)
-        Me.cmdPrint.Name = "cmdHelp"
-        Me.cmdPrint.Size = New System.Drawing.Size(80, 25)
-        Me.cmdPrint.Text = "&Help"
+        Me.cmdHelp.DialogResult = System.Windows.Forms.DialogResult.None
+        Me.cmdHelp.Location = New System.Drawing.Point(200, 147)
+        Me.cmdHelp.Name = "cmdHelp"
+        Me.cmdHelp.Size = New System.Drawing.Size(80, 25)
+        Me.cmdHelp.Text = "&Help"
         '
         'lblID
         '
@@ -437,6 +438,7 @@ Partial Class DMUC_FOPackageDetails_Frm
         Me.Controls.Add(Me.cmdOk)
         Me.Controls.Add(Me.cmdNone)
         Me.Controls.Add(Me.cmdPrint)
+        Me.Controls.Add(Me.cmdHelp)
         Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
@@ -451,6 +453,7 @@ Partial Class DMUC_FOPackageDetails_Frm
     Public WithEvents cmdOk As System.Windows.Forms.Button
     Public WithEvents cmdNone As System.Windows.Forms.Button
     Public WithEvents cmdPrint As System.Windows.Forms.Button
+    Public WithEvents cmdHelp As System.Windows.Forms.Button
     Friend WithEvents lblID As System.Windows.Forms.Label
     Public WithEvents txtID As System.Windows.Forms.TextBox
     Friend WithEvents lblGuid As System.Windows.Forms.Label

@@ -183,7 +183,7 @@ Friend Class DMUC_FOPackageDetails_Frm
             cmdNone.Enabled = False
             cmdNone.Visible = False
             ' With Done hidden, OK moves into Cancel's place (373 to 452) and Cancel moves into
-            ' Done's (452 to 510). Cancel's position must be read before it is moved.
+            ' Done's (452 to 294). Cancel's position must be read before it is moved.
             cmdOk.Location = cmdCancel.Location
             cmdCancel.Location = cmdNone.Location
         End If
