@@ -38,6 +38,7 @@ Public Class DMUC_FOPackagesDetails_Ctrl
                 Next
             Else
                 lvItem = Lv
+                mLv = lvItem.ListView
             End If
             With lvItem
                 .Tag = mObj
@@ -69,6 +70,7 @@ Public Class DMUC_FOPackagesDetails_Ctrl
                 lvItem = mLv.Items(nPos)
             Else
                 lvItem = Lv
+                mLv = lvItem.ListView
             End If
             With lvItem
                 .Tag = mObj
