@@ -62,7 +62,7 @@ Partial Class DMUC_FOReservationType_Frm
     '
     'cmdNone
     '
-    Me.cmdNone.Location = New System.Drawing.Point(510, 147)
+    Me.cmdNone.Location = New System.Drawing.Point(167, 147)
     Me.cmdNone.Name = "cmdNone"
     Me.cmdNone.Size = New System.Drawing.Size(80, 25)
     Me.cmdNone.TabIndex = 6

@@ -155,8 +155,8 @@ Friend Class DMUC_FOReservationType_Frm
     Else
       Me.cmdNone.Enabled = False
       Me.cmdNone.Visible = False
-      ' Order matters: OK takes Cancel's spot before Cancel moves to the hidden Done spot, so OK
-      ' and Cancel sit at the right edge.
+      ' Order matters: OK takes Cancel's spot before Cancel moves to the hidden Done spot, so the
+      ' two do not end up in the same place.
       Me.cmdOk.Location = Me.cmdCancel.Location
       Me.cmdCancel.Location = Me.cmdNone.Location
     End If
