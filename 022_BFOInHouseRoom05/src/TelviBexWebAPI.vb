@@ -219,7 +219,7 @@ Public Class TelviBexWebAPI
                                   ) As Boolean
         ' Each room lands in at most one counter. Revenue counts only checked-in, stayover,
         ' long-stay and extended rooms, so comp and house-use rooms add nothing to dRev.
-        ' VACANT_INSPECTED has no case here, so inspected vacant rooms are in neither nVC nor nVD.
+        ' VACANT_INSPECTED is counted with the cleaned-ready rooms in nVC.
         ' For example, three stayover rooms at rates 100, 120 and 80 add 300 to dRev.
         For Each mPhong As BLFOPhong05.BFOPhongMini In mCol
             Select Case mPhong.RoomStatus
@@ -247,7 +247,7 @@ Public Class TelviBexWebAPI
                 Case BLFOPhong05.PRIRELOREnumConstantStatus.EnumPRIRELORRoomStatus.OCCEXTEND
                     nStay += 1
                     dRev += mPhong.RoomRate
-                Case BLFOPhong05.PRIRELOREnumConstantStatus.EnumPRIRELORRoomStatus.VACANT_CLEANED_READY_AVABLE
+                Case BLFOPhong05.PRIRELOREnumConstantStatus.EnumPRIRELORRoomStatus.VACANT_CLEANED_READY_AVABLE, BLFOPhong05.PRIRELOREnumConstantStatus.EnumPRIRELORRoomStatus.VACANT_INSPECTED
                     nVC += 1
                 Case BLFOPhong05.PRIRELOREnumConstantStatus.EnumPRIRELORRoomStatus.VACANT_DIRTY_AFC
                     nEA += 1
@@ -311,10 +311,9 @@ Public Class TelviBexWebAPI
         Try
             nOCC += 1
             objRmsMini.RoomRate = mObj.Rate
-            ' This compares the full date-time, not just the day. dBusinessDate has no time part
-            ' once GetBussinessDate succeeds, so only an arrival stored at midnight takes this
-            ' branch. Any other arrival goes on to the departure checks below.
-            If mObj.ArrivalDate = dBusinessDate Then
+            ' This compares only the day of arrival with the business date. Any other arrival
+            ' goes on to the departure checks below.
+            If mObj.ArrivalDate.Date = dBusinessDate Then
                 If mObj.ArrivalDate.Date = mObj.DepartureDate.Date Then
                     objRmsMini.RoomStatus = BLFOPhong05.PRIRELOREnumConstantStatus.EnumPRIRELORRoomStatus.OCCDEPAR_RESER
                 Else
