@@ -33,6 +33,7 @@ Public Class clsPrintEvents
             .ViewReport()
             .ShowDialog()
             .Close()
+            .Dispose()
         End With
     End Function
     ''' <summary>
