@@ -195,15 +195,14 @@ NotValid:
         End If
         On Error Resume Next
         If sender Is txtPax Or sender Is txtPrice Then
-            ' Val reads only the leading number, so "1,500" reads as 1. The results are rounded
-            ' into Integer.
-            Dim nPax As Integer = Val(txtPax.Text.Trim)
-            Dim nPrice As Integer = Val(txtPrice.Text.Trim)
+            ' CDbl reads grouped text such as "1,500" under the current culture, as TakeObject
+            ' does. The results are rounded into Integer.
+            Dim nPax As Integer = CDbl(txtPax.Text.Trim)
+            Dim nPrice As Integer = CDbl(txtPrice.Text.Trim)
             Dim nRevenue As Double = Val(txtRevenue.Text.Trim)
-            ' Example: 50 pax × 300,000 = 15,000,000. The product is Integer, so above
-            ' 2,147,483,647 it overflows. On Error Resume Next then skips this assignment, and the
-            ' revenue box is rewritten from Val of its own previous text.
-            nRevenue = nPax * nPrice
+            ' Example: 50 pax × 300,000 = 15,000,000. The product is taken in Double, so it does
+            ' not overflow above 2,147,483,647.
+            nRevenue = CDbl(nPax) * nPrice
             ' A "###" format turns 0 into an empty string, hence the explicit 0.
             txtRevenue.Text = IIf(nRevenue <> 0, nRevenue.ToString("###,###,###,###"), 0)
         End If
@@ -535,7 +534,7 @@ NotValid:
         If lvDeposite.SelectedItems(0) Is Nothing Then Exit Sub
         If TypeOf lvDeposite.SelectedItems(0).Tag Is String Then
             Dim mCol As DATA_FOEventDeposite_Coll = CreateInputDeposite()
-            If mCol.Count > 0 Then
+            If mCol IsNot Nothing AndAlso mCol.Count > 0 Then
                 DATA_FOEventDeposite_Ctrl.ShowToListView(mCol, lvDeposite, False)
                 For Each mObj As DATA_FOEventDeposite_Cls In mCol
                     mObj.Parent = mvarObjCurrent.ID
@@ -1160,6 +1159,7 @@ NotValid:
             rKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ZennoLix\FOManagment\UILanguage")
         End If
         rKey.SetValue("UILanguage", sWrite)
+        rKey.Close()
     End Sub
 
     ''' <summary>
@@ -1224,7 +1224,7 @@ NotValid:
                 Dim mObjVatTu As BLVatTu1 = mObj.mvarObejctSetmenuChils
                 If TypeOf mObject Is String Then
                     Dim mCol As BLColDinhMucSanPhamMELREMEX = CreateInputDinhMuc(mObjVatTu)
-                    If Not mCol Is Nothing And mCol.Count > 0 Then
+                    If Not mCol Is Nothing AndAlso mCol.Count > 0 Then
                         For Each mobj2 As BLDinhMucSanPhamMELREMEX In mCol
                             mobj2.ShowToListView(lvNorm)
                         Next
