@@ -305,10 +305,10 @@ Partial Friend Class frmRateCode
                 .DiscountOther = If(txtDiscountOther.Text.Trim <> "", CDbl(txtDiscountOther.Text.Trim), 0)
                 .DiscountMinibar = If(txtDiscountMinibar.Text.Trim <> "", CDbl(txtDiscountMinibar.Text.Trim), 0)
                 .CapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
-                ' TGTN and TGTN2 always become the current time, so text typed into txtTGTN and
-                ' txtTGTN2 is never read back.
+                ' TGTN becomes the current time on every save and TGTN2, the creation time, only on
+                ' a new record, so text typed into txtTGTN and txtTGTN2 is never read back.
                 .TGTN = Date.Now
-                .TGTN2 = Date.Now
+                If .ID = 0 Then .TGTN2 = Date.Now
                 .DateFrom = dtpArrival.Value.Date
                 .DateTo = dtpDeparture.Value.Date
             End With
