@@ -319,10 +319,10 @@ Friend Class frmRateCodeDetails
             mvarObjCurrent.Rate = If(txtRate.Text.Trim <> "", CDbl(txtRate.Text.Trim), 0)
             mvarObjCurrent.Benefit = txtBenefit.Text.Trim
             mvarObjCurrent.CapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
-            ' Both times are always reset to now, so whatever is typed in txtTGTN and txtTGTN2 is
-            ' never read back.
-            mvarObjCurrent.TGTN = Date.Now
-            mvarObjCurrent.TGTN2 = Date.Now
+            ' Both times are read back from txtTGTN and txtTGTN2, and a blank box takes the
+            ' current time.
+            mvarObjCurrent.TGTN = If(txtTGTN.Text.Trim <> "", CDate(txtTGTN.Text.Trim), Date.Now)
+            mvarObjCurrent.TGTN2 = If(txtTGTN2.Text.Trim <> "", CDate(txtTGTN2.Text.Trim), Date.Now)
             mvarObjCurrent.GhiChu = txtGhiChu.Text.Trim()
             TakeObject = True
         Catch e As Exception
