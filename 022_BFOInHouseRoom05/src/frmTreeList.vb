@@ -81,7 +81,7 @@ Public Class frmTreeList
             ' Passing mColAllNhom keeps the master group list in step, so later lookups and
             ' deletes see the new groups.
             Dim mCol As DMUC_CHNhomHang_Coll = CreateInputNhomHang(mObj, mColAllNhom)
-            If Not mCol Is Nothing And mCol.Count > 0 Then
+            If Not mCol Is Nothing AndAlso mCol.Count > 0 Then
                 ' The node is expanded only when its children were redrawn.
                 If mCol.ShowAllChildOfNode(Me.tvTree.SelectedNode) Then
                     Me.tvTree.SelectedNode.Expand()
@@ -257,7 +257,7 @@ Public Class frmTreeList
             If Me.mObjUserLogIn.CheckRight(BNH_SECURYTY05.BSEnumAction.admin_C2_new, True) = False Then Exit Sub
             Dim mObjNhom As BLKVatTu60.DMUC_CHNhomHang_Cls = Me.tvTree.SelectedNode.Tag
             Dim mColAdd As BLKVatTu60.BLColVatTu1 = CreateInputVatTu1(Me.mColHangBan, mObjNhom)
-            If mColAdd.Count > 0 Then
+            If mColAdd IsNot Nothing AndAlso mColAdd.Count > 0 Then
                 mColAdd.ShowToListView(Me.lvListview, False, "")
             End If
         Catch ex As Exception
@@ -311,7 +311,7 @@ Public Class frmTreeList
                 ' edit right.
                 If Me.mObjUserLogIn.CheckRight(BNH_SECURYTY05.BSEnumAction.admin_C2_new, True) = False Then Exit Sub
                 Dim mColAdd As BLKVatTu60.BLColVatTu1 = CreateInputVatTu1(Me.mColHangBan, Me.tvTree.SelectedNode.Tag)
-                If Not mColAdd Is Nothing And mColAdd.Count > 0 Then
+                If Not mColAdd Is Nothing AndAlso mColAdd.Count > 0 Then
                     Dim mObj As BLKVatTu60.BLVatTu1
                     For Each mObj In mColAdd
                         mObj.ShowToListView(Me.lvListview)
