@@ -13,6 +13,7 @@ Public Class mSubFunction
             regKey = Registry.CurrentUser.CreateSubKey("Software\ZennoLix\FOManagment\UILanguage")
         End If
         regKey.SetValue("UILanguage", sWrite)
+        regKey.Close()
         Return True
     End Function
     ''' <summary>
@@ -21,8 +22,9 @@ Public Class mSubFunction
     ''' </summary>
     Public Shared Function ReadRegistryKeyLangauge() As Boolean
         Try
-            Dim regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\\ZennoLix\\FOManagment\\UILanguage")
-            sPreferredUICulture = regKey.GetValue("UILanguage").ToString
+            Using regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\\ZennoLix\\FOManagment\\UILanguage")
+                sPreferredUICulture = regKey.GetValue("UILanguage").ToString
+            End Using
             Return True
         Catch
             sPreferredUICulture = Nothing
