@@ -105,7 +105,8 @@ Public Class BHSKColRoomStatus
     End Sub
     ''' <summary>
     ''' Builds one record from a row read through the Access connection. The column positions 0 to
-    ''' 20 must match the result set of the stored procedures; a DBNull becomes 0, "" or False.
+    ''' 20 must match the result set of the stored procedures; a DBNull becomes 0, "", False or
+    ''' 1/1/1900.
     ''' </summary>
     Private Function GetObject(ByRef mObj As BHSKRoomStatus, ByRef mRow As Object, ByRef IsAccess As Boolean) As Boolean
         Try
@@ -117,7 +118,7 @@ Public Class BHSKColRoomStatus
             If Not Me.ReportFileName Is Nothing Then mObj.ReportFileName = Me.ReportFileName
             mObj.ID = IIf(IsDBNull(mRow(0)), 0, mRow(0))
             mObj.Parent = IIf(IsDBNull(mRow(1)), 0, mRow(1))
-            mObj.NgayThang = CType(IIf(IsDBNull(mRow(2)), 0, mRow(2)), Date)
+            mObj.NgayThang = CType(IIf(IsDBNull(mRow(2)), #1/1/1900#, mRow(2)), Date)
             mObj.Room.ID = IIf(IsDBNull(mRow(3)), 0, mRow(3))
             mObj.SO = IIf(IsDBNull(mRow(4)), 0, mRow(4))
             mObj.LB = IIf(IsDBNull(mRow(5)), 0, mRow(5))
@@ -127,7 +128,7 @@ Public Class BHSKColRoomStatus
             mObj.GhiChu = IIf(IsDBNull(mRow(9)), "", mRow(9))
             mObj.NguoiDung.ID = (IIf(IsDBNull(mRow(10)), 0, mRow(10)))
             mObj.CapDo = (IIf(IsDBNull(mRow(11)), 0, mRow(11)))
-            mObj.TGTN = CType(IIf(IsDBNull(mRow(12)), 0, mRow(12)), Date)
+            mObj.TGTN = CType(IIf(IsDBNull(mRow(12)), #1/1/1900#, mRow(12)), Date)
             mObj.RoomNo = IIf(IsDBNull(mRow(13)), "", mRow(13))
             mObj.OOO = IIf(IsDBNull(mRow(14)), False, mRow(14))
             mObj.OOS = IIf(IsDBNull(mRow(15)), False, mRow(15))
@@ -184,7 +185,7 @@ Public Class BHSKColRoomStatus
             If Not Me.ReportFileName Is Nothing Then mObj.ReportFileName = Me.ReportFileName
             mObj.ID = IIf(IsDBNull(mRow(0)), 0, mRow(0))
             mObj.Parent = IIf(IsDBNull(mRow(1)), 0, mRow(1))
-            mObj.NgayThang = CType(IIf(IsDBNull(mRow(2)), 0, mRow(2)), Date)
+            mObj.NgayThang = CType(IIf(IsDBNull(mRow(2)), #1/1/1900#, mRow(2)), Date)
             mObj.Room.ID = IIf(IsDBNull(mRow(3)), 0, mRow(3))
             mObj.SO = IIf(IsDBNull(mRow(4)), 0, mRow(4))
             mObj.LB = IIf(IsDBNull(mRow(5)), 0, mRow(5))
@@ -194,7 +195,7 @@ Public Class BHSKColRoomStatus
             mObj.GhiChu = IIf(IsDBNull(mRow(9)), "", mRow(9))
             mObj.NguoiDung.ID = (IIf(IsDBNull(mRow(10)), 0, mRow(10)))
             mObj.CapDo = (IIf(IsDBNull(mRow(11)), 0, mRow(11)))
-            mObj.TGTN = CType(IIf(IsDBNull(mRow(12)), 0, mRow(12)), Date)
+            mObj.TGTN = CType(IIf(IsDBNull(mRow(12)), #1/1/1900#, mRow(12)), Date)
             mObj.RoomNo = IIf(IsDBNull(mRow(13)), "", mRow(13))
             mObj.OOO = IIf(IsDBNull(mRow(14)), False, mRow(14))
             mObj.OOS = IIf(IsDBNull(mRow(15)), False, mRow(15))
@@ -255,13 +256,14 @@ Public Class BHSKColRoomStatus
             mDataReader.Close()
 
             For Each mRow In colDumy
-                GetObject(cls, mRow)
+                If Not GetObject(cls, mRow) Then Return False
                 Me.Add(cls)
                 cls = Nothing
             Next
 
             Return True
         Catch ex As Exception
+            If Not mDataReader Is Nothing AndAlso Not mDataReader.IsClosed Then mDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -292,13 +294,14 @@ Public Class BHSKColRoomStatus
             mDataReader.Close()
 
             For Each mRow In colDumy
-                GetObject(cls, mRow, True)
+                If Not GetObject(cls, mRow, True) Then Return False
                 Me.Add(cls)
                 cls = Nothing
             Next
 
             Return True
         Catch ex As Exception
+            If Not mDataReader Is Nothing AndAlso Not mDataReader.IsClosed Then mDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -348,13 +351,14 @@ Public Class BHSKColRoomStatus
             mDataReader.Close()
 
             For Each mRow In colDumy
-                GetObject(cls, mRow)
+                If Not GetObject(cls, mRow) Then Return False
                 Me.Add(cls)
                 cls = Nothing
             Next
 
             Return True
         Catch ex As Exception
+            If Not mDataReader Is Nothing AndAlso Not mDataReader.IsClosed Then mDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -384,13 +388,14 @@ Public Class BHSKColRoomStatus
             mDataReader.Close()
 
             For Each mRow In colDumy
-                GetObject(cls, mRow, True)
+                If Not GetObject(cls, mRow, True) Then Return False
                 Me.Add(cls)
                 cls = Nothing
             Next
 
             Return True
         Catch ex As Exception
+            If Not mDataReader Is Nothing AndAlso Not mDataReader.IsClosed Then mDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -418,13 +423,14 @@ Public Class BHSKColRoomStatus
             mDataReader.Close()
 
             For Each mRow In colDumy
-                GetObject(cls, mRow)
+                If Not GetObject(cls, mRow) Then Return False
                 Me.Add(cls)
                 cls = Nothing
             Next
 
             Return True
         Catch ex As Exception
+            If Not mDataReader Is Nothing AndAlso Not mDataReader.IsClosed Then mDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -452,13 +458,14 @@ Public Class BHSKColRoomStatus
             mDataReader.Close()
 
             For Each mRow In colDumy
-                GetObject(cls, mRow, True)
+                If Not GetObject(cls, mRow, True) Then Return False
                 Me.Add(cls)
                 cls = Nothing
             Next
 
             Return True
         Catch ex As Exception
+            If Not mDataReader Is Nothing AndAlso Not mDataReader.IsClosed Then mDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -491,13 +498,14 @@ Public Class BHSKColRoomStatus
             mDataReader.Close()
 
             For Each mRow In colDumy
-                GetObject(cls, mRow)
+                If Not GetObject(cls, mRow) Then Return False
                 Me.Add(cls)
                 cls = Nothing
             Next
 
             Return True
         Catch ex As Exception
+            If Not mDataReader Is Nothing AndAlso Not mDataReader.IsClosed Then mDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -525,13 +533,14 @@ Public Class BHSKColRoomStatus
             mDataReader.Close()
 
             For Each mRow In colDumy
-                GetObject(cls, mRow, True)
+                If Not GetObject(cls, mRow, True) Then Return False
                 Me.Add(cls)
                 cls = Nothing
             Next
 
             Return True
         Catch ex As Exception
+            If Not mDataReader Is Nothing AndAlso Not mDataReader.IsClosed Then mDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -561,13 +570,14 @@ Public Class BHSKColRoomStatus
             mDataReader.Close()
 
             For Each mRow In colDumy
-                GetObject(cls, mRow)
+                If Not GetObject(cls, mRow) Then Return False
                 Me.Add(cls)
                 cls = Nothing
             Next
 
             Return True
         Catch ex As Exception
+            If Not mDataReader Is Nothing AndAlso Not mDataReader.IsClosed Then mDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -697,6 +707,7 @@ Public Class BHSKColRoomStatus
                 'Lưu vào cột dữ liệu 
                 Me.Add(cls)
             Next
+            Return Me
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Create Room Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -730,13 +741,14 @@ Public Class BHSKColRoomStatus
             mDataReader.Close()
 
             For Each mRow In colDumy
-                GetObject(cls, mRow)
+                If Not GetObject(cls, mRow) Then Return False
                 Me.Add(cls)
                 cls = Nothing
             Next
 
             Return True
         Catch ex As Exception
+            If Not mDataReader Is Nothing AndAlso Not mDataReader.IsClosed Then mDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -766,13 +778,14 @@ Public Class BHSKColRoomStatus
             mDataReader.Close()
 
             For Each mRow In colDumy
-                GetObject(cls, mRow, True)
+                If Not GetObject(cls, mRow, True) Then Return False
                 Me.Add(cls)
                 cls = Nothing
             Next
 
             Return True
         Catch ex As Exception
+            If Not mDataReader Is Nothing AndAlso Not mDataReader.IsClosed Then mDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
