@@ -402,6 +402,7 @@ Public Class clsPrintGiaoDichQuanAoGiatLa
         frm.ViewReport()
         frm.ShowDialog()
         frm.Close()
+        frm.Dispose()
         frm = Nothing
 
     End Function
