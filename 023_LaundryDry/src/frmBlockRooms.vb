@@ -160,10 +160,11 @@ Friend Class frmBlockRooms
         If Not objPhong Is Nothing Then
             Dim objFindBlock As New BHSKBlockRooms
             objFindBlock.DBWork = mvarObjCurrent.DBWork
-            ' Any loaded record with ID > 0 means the room already has a Block in this range.
+            ' A loaded record with ID > 0, other than the one being edited, means the room already
+            ' has a Block in this range.
             objFindBlock.LoadByRoomID(BHSKBlockRooms.TypeStatus.Block, dDateFrom, dDateTo, objPhong.ID)
             If Not objFindBlock Is Nothing Then
-                If objFindBlock.ID > 0 Then
+                If objFindBlock.ID > 0 And objFindBlock.ID <> mvarObjCurrent.ID Then
                     MessageBox.Show("Room " & objPhong.So.Trim + " is blocked from: " + objFindBlock.DateFrom.Date & " To: " & objFindBlock.DateTo.Date & " by " & objFindBlock.NguoiDung.UserName & vbCrLf & "Please choose other room!", "Block Room", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     ' OK stays disabled until another edit enables it again through the change
                     ' handlers.
@@ -305,8 +306,8 @@ Err_Renamed:
                 Me.cmdUnBlock.Enabled = False
                 Me.cmdOk.Enabled = False
             Else
-                Me.cmdUnBlock.Enabled = True
-                Me.cmdOk.Enabled = True
+                Me.cmdUnBlock.Enabled = Not mvarObjCurrent.IsReadOnly
+                Me.cmdOk.Enabled = Not mvarObjCurrent.IsReadOnly
             End If
             Return True
         Catch ex As Exception
