@@ -202,10 +202,14 @@ Friend Class frmChiTietGiaoDichQAGL
                         optLaundry.Enabled = True
                         optPressing.Enabled = True
                         optDry.Enabled = True
+                        If optLaundry.Checked Then txtDonGia.Text = mvarObjCurrent.HangHoa.LaundryUSD
+                        If optDry.Checked Then txtDonGia.Text = mvarObjCurrent.HangHoa.DryCleaningUSD
+                        If optPressing.Checked Then txtDonGia.Text = mvarObjCurrent.HangHoa.PressingOnlyUSD
                     Else
                         optLaundry.Enabled = False
                         optPressing.Enabled = False
                         optDry.Enabled = False
+                        cmdOk.Enabled = False
                     End If
             End Select
         Catch ex As Exception
