@@ -264,18 +264,20 @@ Public Class frmHSKColRoomStatus
                     Dim mObjPhong As BLFOPhong05.BFOPhongMini
                     For Each mObjPhong In Me.mvarColPhong
                         If mObjPhong.Parent = 0 Then
-                            PrepareData(mObj, mObjPhong, dServer)
-                            mObj.Supervisor = Me.txtSections.Text.Trim
-                            mCol.Add(mObj)
+                            If PrepareData(mObj, mObjPhong, dServer) Then
+                                mObj.Supervisor = Me.txtSections.Text.Trim
+                                mCol.Add(mObj)
+                            End If
                         End If
                     Next
 
                 Else
                     For Each mObjPhong As BLFOPhong05.BFOPhongMini In Me.mvarColPhong
                         If mObjPhong.Floor = CDbl(Me.txtFloor.Text.Trim) And mObjPhong.Parent = 0 Then
-                            PrepareData(mObj, mObjPhong, dServer)
-                            mObj.Supervisor = Me.txtSections.Text.Trim
-                            mCol.Add(mObj)
+                            If PrepareData(mObj, mObjPhong, dServer) Then
+                                mObj.Supervisor = Me.txtSections.Text.Trim
+                                mCol.Add(mObj)
+                            End If
                         End If
                     Next
                 End If
@@ -295,7 +297,7 @@ Public Class frmHSKColRoomStatus
             fRow = Grid.DataRows.AddNew
             fRow.BeginEdit()
             fRow.EndEdit()
-            If mCol.Item(0).Supervisor.Trim <> "" Then
+            If mCol.Count > 0 AndAlso mCol.Item(0).Supervisor.Trim <> "" Then
                 Me.txtSections.Text = mCol.Item(0).Supervisor.Trim
             End If
             Me.Cursor = Cursors.Default
@@ -675,7 +677,7 @@ Public Class frmHSKColRoomStatus
                 ' Each selected entry is deleted from storage and removed from the collection.
                 ' Then every grid row is cleared; cmdShow reloads the list.
                 For Each xRow As Xceed.Grid.DataRow In Grid.DataRows
-                    If xRow.IsSelected Then
+                    If xRow.IsSelected AndAlso Not xRow.Tag Is Nothing Then
                         Dim mObj As BHSKRoomStatus = CType(xRow.Tag, BHSKRoomStatus)
                         mObj.DBWork = mCol.DBWork
                         mObj.Delete()
