@@ -164,14 +164,14 @@ Friend Class frmMiniBar
             Dim objDetail As BFOChiTietDinhMucHangHoaMiniBar
             Dim objTag As Object
             Dim ColTemp As BFOColChiTietDinhMucHangHoaMiniBar
-            If lvChiTietDinhMucHangHoa.SelectedItems(0) Is Nothing Then Exit Sub
+            If lvChiTietDinhMucHangHoa.SelectedItems.Count = 0 Then Exit Sub
             objTag = lvChiTietDinhMucHangHoa.SelectedItems(0).Tag
             ' A String tag marks the row that adds new goods. Any other tag is an existing detail,
             ' which is edited in place.
             If TypeOf objTag Is String Then
                 ColTemp = Me.CreateInputDinhMucHangHoaMiniBar(mvarObjCurrent.ChiTietDinhMucHangHoa)
                 ' Rows are appended only when at least one entry was entered.
-                If Not ColTemp Is Nothing And ColTemp.Count > 0 Then
+                If Not ColTemp Is Nothing AndAlso ColTemp.Count > 0 Then
                     For Each objDetail In ColTemp
                         objDetail.ShowToListView(lvChiTietDinhMucHangHoa)
                     Next
