@@ -15,7 +15,7 @@ Partial Public Class BFOColGiaoDichKhach
 #Region " Các property khai báo kiểu dữ liệu khác "
     Public Overloads Function LoadByNgayThang(ByRef NgayDau As Date, ByRef NgayCuoi As Date) As Boolean
         Dim ICmd As New SqlClient.SqlCommand
-        Dim IRder As SqlClient.SqlDataReader
+        Dim IRder As SqlClient.SqlDataReader = Nothing
         Dim MStrSp As String
         Dim objItem As Object
         Dim arrKetQua As ArrayList
@@ -57,11 +57,11 @@ Partial Public Class BFOColGiaoDichKhach
                 End If
                 With item
                     ' Positions 0 to 16 must match the column order returned by the stored
-                    ' procedure. A null becomes 0 or an empty string.
+                    ' procedure. A null becomes 0, an empty string or Date.MinValue.
                     .ID = IIf(Not IsDBNull(objItem(0)), objItem(0), 0)
                     .Parent = IIf(Not IsDBNull(objItem(1)), objItem(1), 0)
                     .Ma = IIf(Not IsDBNull(objItem(2)), objItem(2), "")
-                    .NgayThang = IIf(Not IsDBNull(objItem(3)), objItem(3), 0)
+                    .NgayThang = IIf(Not IsDBNull(objItem(3)), objItem(3), Date.MinValue)
                     ' Only the customer ID is set here. The full customer record is read by
                     ' Load below, after its connection and table name are set.
                     .KhachHang.ID = IIf(Not IsDBNull(objItem(4)), objItem(4), 0)
@@ -76,7 +76,7 @@ Partial Public Class BFOColGiaoDichKhach
                     .FlagType = IIf(Not IsDBNull(objItem(13)), objItem(13), 0)
                     .NguoiDung.ID = IIf(Not IsDBNull(objItem(14)), objItem(14), 0)
                     .CapDo = IIf(Not IsDBNull(objItem(15)), objItem(15), 0)
-                    .TGTN = IIf(Not IsDBNull(objItem(16)), objItem(16), 0)
+                    .TGTN = IIf(Not IsDBNull(objItem(16)), objItem(16), Date.MinValue)
                     'Load thông tin đối tượng cha
                     .KhachHang.DBWork = Me.DBWork
                     .KhachHang.DataIOMethod = Me.DataIOMethod
@@ -132,6 +132,9 @@ Partial Public Class BFOColGiaoDichKhach
             Next
             Return True
         Catch objExp As Exception
+            If Not IRder Is Nothing AndAlso Not IRder.IsClosed Then
+                IRder.Close()
+            End If
             ' The error is shown to the user and the function returns False.
             MessageBox.Show(objExp.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
