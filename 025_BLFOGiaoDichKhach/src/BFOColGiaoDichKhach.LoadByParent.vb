@@ -10,7 +10,7 @@ Partial Public Class BFOColGiaoDichKhach
     ''' </summary>
     Public Function LoadByParent(ByRef Parent As Integer) As Boolean
         Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand
-        Dim dr As SqlClient.SqlDataReader
+        Dim dr As SqlClient.SqlDataReader = Nothing
         Dim strProcName As String
         Dim Item As Object
         Dim ListObj As ArrayList
@@ -49,11 +49,11 @@ Partial Public Class BFOColGiaoDichKhach
                     tmpBFOGiaoDichKhach.ReportFileName = Me.ReportFileName
                 End If
                 ' Columns are read by position, so this order must match the stored procedure's
-                ' result set. NULL becomes 0 or an empty string.
+                ' result set. NULL becomes 0, an empty string or, for dates, the default date.
                 tmpBFOGiaoDichKhach.ID = IIf(Not IsDBNull(Item(0)), Item(0), 0)
                 tmpBFOGiaoDichKhach.Parent = IIf(Not IsDBNull(Item(1)), Item(1), 0)
                 tmpBFOGiaoDichKhach.Ma = IIf(Not IsDBNull(Item(2)), Item(2), "")
-                tmpBFOGiaoDichKhach.NgayThang = IIf(Not IsDBNull(Item(3)), Item(3), 0)
+                tmpBFOGiaoDichKhach.NgayThang = IIf(Not IsDBNull(Item(3)), Item(3), Nothing)
                 tmpBFOGiaoDichKhach.KhachHang.ID = IIf(Not IsDBNull(Item(4)), Item(4), 0)
                 tmpBFOGiaoDichKhach.TSTienPhong = IIf(Not IsDBNull(Item(5)), Item(5), 0)
                 tmpBFOGiaoDichKhach.TSTienNhaHang = IIf(Not IsDBNull(Item(6)), Item(6), 0)
@@ -66,7 +66,7 @@ Partial Public Class BFOColGiaoDichKhach
                 tmpBFOGiaoDichKhach.FlagType = IIf(Not IsDBNull(Item(13)), Item(13), 0)
                 tmpBFOGiaoDichKhach.NguoiDung.ID = IIf(Not IsDBNull(Item(14)), Item(14), 0)
                 tmpBFOGiaoDichKhach.CapDo = IIf(Not IsDBNull(Item(15)), Item(15), 0)
-                tmpBFOGiaoDichKhach.TGTN = IIf(Not IsDBNull(Item(16)), Item(16), 0)
+                tmpBFOGiaoDichKhach.TGTN = IIf(Not IsDBNull(Item(16)), Item(16), Nothing)
                 tmpBFOGiaoDichKhach.KhachHang.DBWork = Me.DBWork
                 tmpBFOGiaoDichKhach.KhachHang.DataIOMethod = Me.DataIOMethod
                 If Not Me.TableNameKhachHang Is Nothing Then
@@ -111,6 +111,7 @@ Partial Public Class BFOColGiaoDichKhach
             Next
             Return True
         Catch Exce As Exception
+            If Not dr Is Nothing AndAlso Not dr.IsClosed Then dr.Close()
             strExceptionMessage = Exce.Message.ToString
             MessageBox.Show(strExceptionMessage, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
