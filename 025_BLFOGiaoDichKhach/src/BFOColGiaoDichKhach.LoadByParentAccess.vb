@@ -16,7 +16,7 @@ Partial Public Class BFOColGiaoDichKhach
 
     Public Function LoadByParent(ByRef Parent As Integer, ByRef IsAccess As Boolean) As Boolean
         Dim ACmd As New OleDbCommand
-        Dim ADR As OleDbDataReader
+        Dim ADR As OleDbDataReader = Nothing
         Dim StrSQL As String
         Dim AGiaoDich As Object
         Dim GiaoDich As BFOGiaoDichKhach
@@ -54,11 +54,11 @@ Partial Public Class BFOColGiaoDichKhach
                 If Me.ReportFileName IsNot Nothing Then GiaoDich.ReportFileName = Me.ReportFileName
                 With GiaoDich
                     ' Positions 0 to 16 must match the column order returned by the stored
-                    ' procedure. Null columns become 0 or an empty string.
+                    ' procedure. Null columns become 0, an empty string or Date.MinValue.
                     .ID = IIf(Not IsDBNull(AGiaoDich(0)), AGiaoDich(0), 0)
                     .Parent = IIf(Not IsDBNull(AGiaoDich(1)), AGiaoDich(1), 0)
                     .Ma = IIf(Not IsDBNull(AGiaoDich(2)), AGiaoDich(2), "")
-                    .NgayThang = IIf(Not IsDBNull(AGiaoDich(3)), AGiaoDich(3), 0)
+                    .NgayThang = IIf(Not IsDBNull(AGiaoDich(3)), AGiaoDich(3), Date.MinValue)
                     With .KhachHang
                         .ID = IIf(Not IsDBNull(AGiaoDich(4)), AGiaoDich(4), 0)
                     End With
@@ -75,7 +75,7 @@ Partial Public Class BFOColGiaoDichKhach
                         .ID = IIf(Not IsDBNull(AGiaoDich(14)), AGiaoDich(14), 0)
                     End With
                     .CapDo = IIf(Not IsDBNull(AGiaoDich(15)), AGiaoDich(15), 0)
-                    .TGTN = IIf(Not IsDBNull(AGiaoDich(16)), AGiaoDich(16), 0)
+                    .TGTN = IIf(Not IsDBNull(AGiaoDich(16)), AGiaoDich(16), Date.MinValue)
 
                     With .KhachHang
                         .ACCWork = Me.ACCWork
@@ -129,6 +129,7 @@ Partial Public Class BFOColGiaoDichKhach
             ' caught.
             LoadByParent = True
         Catch ex As Exception
+            If Not ADR Is Nothing AndAlso Not ADR.IsClosed Then ADR.Close()
             ' The error is shown and not rethrown, so the caller sees only the False result.
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
