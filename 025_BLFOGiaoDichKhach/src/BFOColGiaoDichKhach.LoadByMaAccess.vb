@@ -22,7 +22,7 @@ Partial Public Class BFOColGiaoDichKhach
                 ByRef IsAccess As Boolean) As Boolean
         Dim TmpObject As BFOGiaoDichKhach
         Dim TmpCommand As New OleDbCommand
-        Dim TmpReader As OleDbDataReader
+        Dim TmpReader As OleDbDataReader = Nothing
         Dim TmpSQL As String
         Dim TmpArray As ArrayList
         Dim TmpRowArray() As Object
@@ -67,7 +67,7 @@ Partial Public Class BFOColGiaoDichKhach
                 TmpObject.ID = IIf(Not IsDBNull(TmpRow(0)), TmpRow(0), 0)
                 TmpObject.Parent = IIf(Not IsDBNull(TmpRow(1)), TmpRow(1), 0)
                 TmpObject.Ma = IIf(Not IsDBNull(TmpRow(2)), TmpRow(2), "")
-                TmpObject.NgayThang = CDate(IIf(Not IsDBNull(TmpRow(3)), TmpRow(3), 0))
+                TmpObject.NgayThang = CDate(IIf(Not IsDBNull(TmpRow(3)), TmpRow(3), Date.MinValue))
                 ' The customer ID must be set here, before KhachHang.Load runs further down.
                 TmpObject.KhachHang.ID = IIf(Not IsDBNull(TmpRow(4)), TmpRow(4), 0)
                 TmpObject.TSTienPhong = CDbl(IIf(Not IsDBNull(TmpRow(5)), TmpRow(5), 0))
@@ -81,7 +81,7 @@ Partial Public Class BFOColGiaoDichKhach
                 TmpObject.FlagType = IIf(Not IsDBNull(TmpRow(13)), TmpRow(13), 0)
                 TmpObject.NguoiDung.ID = IIf(Not IsDBNull(TmpRow(14)), TmpRow(14), 0)
                 TmpObject.CapDo = IIf(Not IsDBNull(TmpRow(15)), TmpRow(15), 0)
-                TmpObject.TGTN = IIf(Not IsDBNull(TmpRow(16)), TmpRow(16), 0)
+                TmpObject.TGTN = IIf(Not IsDBNull(TmpRow(16)), TmpRow(16), Date.MinValue)
 
                 'Khach Hang
                 TmpObject.KhachHang.ACCWork = Me.ACCWork
@@ -147,6 +147,7 @@ Partial Public Class BFOColGiaoDichKhach
             ' A code with no matching rows still returns True with nothing added.
             LoadByMa = True
         Catch e
+            If Not TmpReader Is Nothing AndAlso Not TmpReader.IsClosed Then TmpReader.Close()
             ' On any error the user sees the message and the function returns False.
             MessageBox.Show(e.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
