@@ -11,9 +11,9 @@ Partial Public Class BFOColGiaoDichKhach
     Public Function LoadLikeMa(ByRef Ma As String) As Boolean
         Dim cmd As New SqlCommand
         Dim objFOGiaoDichKhach As BFOGiaoDichKhach
+        Dim rowData As SqlDataReader = Nothing
         Try
 
-            Dim rowData As SqlDataReader
             Dim strSQL As String
             Dim row As Object
             Dim arr As New ArrayList
@@ -53,14 +53,14 @@ Partial Public Class BFOColGiaoDichKhach
                 End If
 
                 ' Columns are read by position, so the procedure's column order must match these
-                ' indexes. NULL becomes 0 or "".
+                ' indexes. NULL becomes 0, "" or an empty date.
                 objFOGiaoDichKhach.ID = IIf(Not IsDBNull(row(0)), row(0), 0)
 
                 objFOGiaoDichKhach.Parent = IIf(Not IsDBNull(row(1)), row(1), 0)
 
                 objFOGiaoDichKhach.Ma = IIf(Not IsDBNull(row(2)), row(2), "")
 
-                objFOGiaoDichKhach.NgayThang = IIf(Not IsDBNull(row(3)), row(3), 0)
+                objFOGiaoDichKhach.NgayThang = IIf(Not IsDBNull(row(3)), row(3), Nothing)
 
                 objFOGiaoDichKhach.KhachHang.ID = IIf(Not IsDBNull(row(4)), row(4), 0)
 
@@ -86,7 +86,7 @@ Partial Public Class BFOColGiaoDichKhach
 
                 objFOGiaoDichKhach.CapDo = IIf(Not IsDBNull(row(15)), row(15), 0)
 
-                objFOGiaoDichKhach.TGTN = IIf(Not IsDBNull(row(16)), row(16), 0)
+                objFOGiaoDichKhach.TGTN = IIf(Not IsDBNull(row(16)), row(16), Nothing)
 
                 ' The detail loads depend on ID, KhachHang.ID and NguoiDung.ID, so they must run
                 ' after those values are assigned.
@@ -136,6 +136,7 @@ Partial Public Class BFOColGiaoDichKhach
 
             LoadLikeMa = True
         Catch ex As Exception
+            If Not rowData Is Nothing AndAlso Not rowData.IsClosed Then rowData.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
