@@ -19,7 +19,7 @@ Partial Public Class BFOColGiaoDichKhach
     ''' </summary>
     Public Function LoadLikeMa(ByRef Ma As String, ByRef IsAccess As Boolean) As Boolean
         Dim Comm As New OleDb.OleDbCommand
-        Dim DtReader As OleDb.OleDbDataReader
+        Dim DtReader As OleDb.OleDbDataReader = Nothing
         Dim IsSuccess As Boolean
         Try
             Dim myGiaoDichKhach As BFOGiaoDichKhach
@@ -53,11 +53,11 @@ Partial Public Class BFOColGiaoDichKhach
                 myGiaoDichKhach.DataIOMethod = DataIOMethod
                 If Not ReportFileName Is Nothing Then myGiaoDichKhach.ReportFileName = ReportFileName
                 ' Columns are read by position, so the procedure must return these 17 fields in
-                ' this order; DBNull becomes 0 or "".
+                ' this order; DBNull becomes 0, "" or Date.MinValue.
                 myGiaoDichKhach.ID = IIf(Not IsDBNull(objGiaoDichKhach(0)), objGiaoDichKhach(0), 0)
                 myGiaoDichKhach.Parent = IIf(Not IsDBNull(objGiaoDichKhach(1)), objGiaoDichKhach(1), 0)
                 myGiaoDichKhach.Ma = IIf(Not IsDBNull(objGiaoDichKhach(2)), objGiaoDichKhach(2), "")
-                myGiaoDichKhach.NgayThang = IIf(Not IsDBNull(objGiaoDichKhach(3)), objGiaoDichKhach(3), 0)
+                myGiaoDichKhach.NgayThang = IIf(Not IsDBNull(objGiaoDichKhach(3)), objGiaoDichKhach(3), Date.MinValue)
                 myGiaoDichKhach.KhachHang.ID = IIf(Not IsDBNull(objGiaoDichKhach(4)), objGiaoDichKhach(4), 0)
                 myGiaoDichKhach.TSTienPhong = IIf(Not IsDBNull(objGiaoDichKhach(5)), objGiaoDichKhach(5), 0)
                 myGiaoDichKhach.TSTienNhaHang = IIf(Not IsDBNull(objGiaoDichKhach(6)), objGiaoDichKhach(6), 0)
@@ -70,7 +70,7 @@ Partial Public Class BFOColGiaoDichKhach
                 myGiaoDichKhach.FlagType = IIf(Not IsDBNull(objGiaoDichKhach(13)), objGiaoDichKhach(13), 0)
                 myGiaoDichKhach.NguoiDung.ID = IIf(Not IsDBNull(objGiaoDichKhach(14)), objGiaoDichKhach(14), 0)
                 myGiaoDichKhach.CapDo = IIf(Not IsDBNull(objGiaoDichKhach(15)), objGiaoDichKhach(15), 0)
-                myGiaoDichKhach.TGTN = IIf(Not IsDBNull(objGiaoDichKhach(16)), objGiaoDichKhach(16), 0)
+                myGiaoDichKhach.TGTN = IIf(Not IsDBNull(objGiaoDichKhach(16)), objGiaoDichKhach(16), Date.MinValue)
                 myGiaoDichKhach.KhachHang.ACCWork = ACCWork
                 myGiaoDichKhach.KhachHang.DataIOMethod = DataIOMethod
                 ' The child table name is overridden only when one is set here; otherwise the
@@ -111,6 +111,7 @@ Partial Public Class BFOColGiaoDichKhach
             Next
             IsSuccess = True
         Catch e As Exception
+            If Not DtReader Is Nothing AndAlso Not DtReader.IsClosed Then DtReader.Close()
             ' On any error the message is shown and False is returned, but transactions already
             ' added stay in the collection.
             MessageBox.Show(e.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
