@@ -115,7 +115,7 @@ Partial Public Class BFOColGiaoDichKhach
                 '-------------------------------------------------------
                 'Truong du lieu 3 la : ngaythang
                 '-------------------------------------------------------
-                Obj.NgayThang = IIf(Not IsDBNull(mElement(3)), mElement(3), 0)
+                Obj.NgayThang = IIf(Not IsDBNull(mElement(3)), mElement(3), Date.MinValue)
                 '-------------------------------------------------------
                 'Truong du lieu 4 la : khachhang
                 '-------------------------------------------------------
@@ -176,7 +176,7 @@ Partial Public Class BFOColGiaoDichKhach
                 '-------------------------------------------------------
                 'Truong du lieu 16 la : tgtn
                 '-------------------------------------------------------
-                Obj.TGTN = IIf(Not IsDBNull(mElement(16)), mElement(16), 0)
+                Obj.TGTN = IIf(Not IsDBNull(mElement(16)), mElement(16), Date.MinValue)
 
                 ' Each child gets the connection and IO method before its Load, and the IDs read
                 ' from columns 4 and 14 must already be assigned, because Load and LoadByParent
@@ -234,6 +234,10 @@ Partial Public Class BFOColGiaoDichKhach
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If Not (mReader Is Nothing) Then
+                If Not mReader.IsClosed Then mReader.Close()
+            End If
         End Try
     End Function
 
