@@ -13,10 +13,13 @@ Friend Class BFOPrintGiaoDich
     Dim tblHoaDon As DataTable = New DataTable
     Dim tblHoaDon_Details As DataTable = New DataTable
     ''' <summary>
-    ''' Adds columns to the class-level tables. A second LOADDATA on the same instance fails on
-    ''' duplicate column names, and the tables already belong to a DataSet.
+    ''' Creates fresh class-level tables and adds their columns, so LOADDATA can be called
+    ''' again on the same instance.
     ''' </summary>
     Private Function CreateTables() As Boolean
+        tblPara = New DataTable
+        tblHoaDon = New DataTable
+        tblHoaDon_Details = New DataTable
         tblPara.Columns.Add("Company", GetType(String))
         tblPara.Columns.Add("DiaChiCongTy", GetType(String))
         tblPara.Columns.Add("MaSoThueBan", GetType(String))
@@ -130,6 +133,7 @@ Friend Class BFOPrintGiaoDich
         frm.ViewReport()
         frm.ShowDialog()
         frm.Close()
+        frm.Dispose()
         frm = Nothing
     End Function
 End Class
