@@ -387,25 +387,25 @@ Invalid:
     ''' </summary>
     Private Sub lvChiTietGiayTo_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvChiTietGiayTo.DoubleClick, lvChiTietPhong.DoubleClick, lvChiTietNhaHang.DoubleClick, lvChiTietGiaoDichKhac.DoubleClick
         Try
-            If sender.SelectedItems(0) Is Nothing Then Exit Sub
+            If sender.SelectedItems.Count = 0 Then Exit Sub
             Dim vTag
             vTag = sender.SelectedItems(0).Tag
             If TypeOf vTag Is String Then
                 Select Case True
                     Case sender Is Me.lvChiTietGiayTo
                         Dim colNew As ThongTinGiayTo.BLColThongTinGiayTo = Me.CreateInputThongTinGiayTo(mvarObjCurrent.ChiTietGiayTo)
-                        If Not colNew Is Nothing And colNew.Count > 0 Then
+                        If Not colNew Is Nothing AndAlso colNew.Count > 0 Then
                             colNew.ShowToListView(sender, False)
                         End If
                     Case sender Is Me.lvChiTietPhong
                         Dim colNew As BLFOGiaoDichPhong.BFOColGiaoDichPhong = Me.CreateInputGiaoDichPhong(mvarObjCurrent.ChiTietPhong)
-                        If Not colNew Is Nothing And colNew.Count > 0 Then
+                        If Not colNew Is Nothing AndAlso colNew.Count > 0 Then
                             colNew.ShowToListView(sender, False)
                             Me.txtTSTienPhong.Text = mvarObjCurrent.ChiTietPhong.TinhTienPhong.ToString
                         End If
                     Case sender Is Me.lvChiTietGiaoDichKhac
                         Dim colNew As BLFOGiaoDichSLGiaVatTu1.BFOColGiaoDichSLGiaVatTu1 = Me.CreateInputGiaoDichKhac(mvarObjCurrent.ChiTietGiaoDichKhac)
-                        If Not colNew Is Nothing And colNew.Count > 0 Then
+                        If Not colNew Is Nothing AndAlso colNew.Count > 0 Then
                             colNew.ShowToListView(sender, False)
                             Me.txtTSTienKhac.Text = mvarObjCurrent.ChiTietGiaoDichKhac.TinhTongSoTien.ToString
                         End If
@@ -413,7 +413,7 @@ Invalid:
                         Dim oNewNa As GiaoDichNhaHang.BFOGiaoDichNhaHang = Me.CreateNewGiaoDichNhaHang(mvarObjCurrent.ChiTietNhaHang)
                         ' CreateNewGiaoDichNhaHang returns the object even when its dialog was
                         ' cancelled. ID > 0 is what marks it as saved.
-                        If Not oNewNa Is Nothing And oNewNa.ID > 0 Then
+                        If Not oNewNa Is Nothing AndAlso oNewNa.ID > 0 Then
                             oNewNa.ShowToListView(sender)
                             Me.txtTSTienNhaHang.Text = mvarObjCurrent.ChiTietNhaHang.TinhTongSoTien
                         End If
