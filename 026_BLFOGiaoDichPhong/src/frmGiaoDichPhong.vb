@@ -216,7 +216,7 @@ DataErr:
     Private Sub lvCacGiaoDich_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvCacGiaoDichMiniBar.DoubleClick, lvCacGiaoDichHHDVKhac.DoubleClick
         ' Xử lý kích đúp sang sửa đổi (update, delete) trên các listview MiniBar, HHDVK
         Try
-            If sender.SelectedItems(0) Is Nothing Then Exit Sub
+            If sender.SelectedItems.Count = 0 Then Exit Sub
             ' Lấy object figure từ vị trí item được kích đúp trên listview
             Dim objTag As Object = sender.SelectedItems(0).Tag
             If TypeOf objTag Is String Then   ' Tạo giao dịch mới
@@ -234,7 +234,7 @@ DataErr:
                 End Select
                 ' Rows are added to the double-clicked list view only when at least one entry came
                 ' back.
-                If Not ObjColInput Is Nothing And ObjColInput.Count > 0 Then ObjColInput.ShowToListView(sender, False)
+                If Not ObjColInput Is Nothing AndAlso ObjColInput.Count > 0 Then ObjColInput.ShowToListView(sender, False)
             Else    ' Sửa đổi đối tượng giao dịch đã có (delete) ko được phép 
                 ' Khi đó cần update trường Trangthai của bảng Giaodichphong
                 Dim ObjUpdate As BFOGiaoDichSLGiaVatTu1
@@ -305,7 +305,7 @@ DataErr:
                 MessageBox.Show("Không tìm thấy phòng này trong danh sách phòng!", mvarObjCurrent.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 sender.select()
                 Exit Sub
-            ElseIf ObjItem.TrangThai = TypeTrangThaiPhong.Key Then
+            ElseIf ObjItem.TrangThai = TypeTrangThaiPhong.Key AndAlso (mvarObjCurrent.Phong Is Nothing OrElse mvarObjCurrent.Phong.So <> ObjItem.So) Then
                 MessageBox.Show("Phòng này đang có khách!", mvarObjCurrent.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 sender.select()
                 Exit Sub
@@ -363,8 +363,8 @@ DataErr:
                 If objMinibar.Delete Then
                     ' An item leaves mColEffect only when its Delete reports success.
                     If Not mColEffect Is Nothing Then mColEffect.Remove(objMinibar)
+                    If Not lvShow Is Nothing Then XoaDongTheoTag(lvShow, objMinibar)
                 End If
-                If Not lvShow Is Nothing Then lvShow.Items.RemoveAt(lvShow.SelectedItems.Item(0).Index)
                 objMinibar = Nothing
             Next
             ' mColDel is always emptied, including of items whose Delete failed.
@@ -374,6 +374,16 @@ DataErr:
             MessageBox.Show(ex.Message.ToString, mvarObjCurrent.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
+    ' Xóa dòng listview có Tag là đối tượng đã cho
+    Private Sub XoaDongTheoTag(ByVal lvShow As ListView, ByVal objTag As Object)
+        Dim lvItem As ListViewItem
+        For Each lvItem In lvShow.Items
+            If lvItem.Tag Is objTag Then
+                lvShow.Items.Remove(lvItem)
+                Exit Sub
+            End If
+        Next
+    End Sub
     ' Tạo mới hàng hóa minibar
     Private Function CreateNewHangHoaMinibar(Optional ByRef mColAdd As BFOColGiaoDichSLGiaVatTu1 = Nothing) As BFOGiaoDichSLGiaVatTu1
         Dim objMinibar As BFOGiaoDichSLGiaVatTu1
@@ -440,8 +450,8 @@ DataErr:
                 ' Xóa 1 đối tượng 
                 If objGdKhac.Delete Then
                     If Not mColEffect Is Nothing Then mColEffect.Remove(objGdKhac)
+                    If Not lvShow Is Nothing Then XoaDongTheoTag(lvShow, objGdKhac)
                 End If
-                If Not lvShow Is Nothing Then lvShow.Items.RemoveAt(lvShow.SelectedItems.Item(0).Index)
                 objGdKhac = Nothing
             Next
             mColDel.RemoveAll()
@@ -469,13 +479,15 @@ DataErr:
         Dim tyle As Double = CType(txtTyLeGiamTru.Text.Trim, Double)
         Dim tiengiam As Double = 0
         ' A discount is derived only when the rate box itself was edited. For example, a rate of
-        ' 10 on 1500000 gives 150000 and a total of 1350000. Any other edit writes the total with
-        ' no deduction and leaves txtSoTienGiam as it was.
+        ' 10 on 1500000 gives 150000 and a total of 1350000. Any other edit deducts the amount
+        ' already in txtSoTienGiam and leaves that box as it was.
         If sender Is Me.txtTyLeGiamTru Then
             tiengiam = thanhtien * tyle / 100
+        Else
+            tiengiam = CType(txtSoTienGiam.Text.Trim, Double)
         End If
         ' A zero discount never overwrites txtSoTienGiam, so a value typed there stays put.
-        If tiengiam <> 0 Then
+        If tiengiam <> 0 And sender Is Me.txtTyLeGiamTru Then
             txtSoTienGiam.Text = CType(tiengiam, String)
         End If
         Dim tongthanhtien As Double = thanhtien - tiengiam
