@@ -192,6 +192,7 @@ Public Class DMUC_CHDoTieuHaoPhong_Ctrl : Inherits BNHBaseDataClass
             End With
             frm = Nothing
         Catch ex As Exception
+            If Not frm Is Nothing Then frm.Dispose()
             MessageBox.Show(ex.Message.ToString, "Error", _
             MessageBoxButtons.OK, MessageBoxIcon.Error)
             Show = False
@@ -250,6 +251,7 @@ Public Class DMUC_CHDoTieuHaoPhong_Ctrl : Inherits BNHBaseDataClass
             frm.Dispose()
             frm = Nothing
         Catch ex As Exception
+            If Not frm Is Nothing Then frm.Dispose()
             MessageBox.Show(ex.Message.ToString, "Error", _
             MessageBoxButtons.OK, MessageBoxIcon.Error)
             InputData = False
