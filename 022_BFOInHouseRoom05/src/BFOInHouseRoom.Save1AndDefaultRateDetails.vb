@@ -207,7 +207,7 @@ Partial Public Class BFOInHouseRoom
                         Dim mvarTemp As New BFOGroupFolio
                         mvarTemp.DBWork = DBWork
                         mvarTemp.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.Insert
-                        mvarTemp.NguoiDung = mvarNguoiDung2
+                        mvarTemp.NguoiDung = mvarNguoiDung
                         mvarTemp.CreateGroupFolio(mvarID, mvarGUID, 6, Nothing)
                     End If
                 End If
