@@ -319,6 +319,60 @@ Public Class Test_022
     End Sub
 
     <Test()> _
+    Public Sub J022_1_AMissingStayOrRoomIsNotLoaded()
+        Dim s As New BFOInHouseRoom05.BFOInHouseRoom
+        s.DBWork = cn
+        s.ID = 987653
+        Assert.IsFalse(s.Load())
+        Assert.IsFalse(s.LoadByRoom("Z999", BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_1_ChargesAfterOneFromOTAAreSavedToo()
+        Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Kieu", #4/1/2026#, #4/3/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn)
+        For Each bOTA As Boolean In New Boolean() {True, False}
+            Dim c As New BFOInHouseRoom05.DATA_FOExtraCharge_Cls
+            c.DBWork = cn
+            c.MaTK = "EC1"
+            c.SoLuong = 1
+            c.IsCreatedFromOTA = bOTA
+            s.ColExtraCharge.Add(c)
+        Next
+        Assert.IsTrue(s.Save())
+        Assert.AreEqual(2, Scalar("SELECT COUNT(*) FROM DATA_FOExtraCharge WHERE InHouse = " & s.ID))
+    End Sub
+
+    <Test()> _
+    Public Sub J022_6_StayFromAfternoonToNoonIsChargedEveryNight()
+        Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Ton", #3/1/2026 2:00:00 PM#, #3/4/2026 12:00:00 PM#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn)
+        Scalar("INSERT INTO DATA_FOExtraCharge (InHouse, SoLuong, ThanhTien) VALUES (" & s.ID & ", 1, 50)")
+        Assert.AreEqual(240.0, s.GetTotalAmountRoomRevenue())
+        Dim m As New BFOInHouseRoom05.BFOInHouseMini
+        m.DBWork = cn
+        m.ID = s.ID
+        m.Load()
+        Assert.AreEqual(240.0, m.GetTotalAmountRoomRevenue())
+        Assert.AreEqual(150.0, m.GetTotalAmountFixCharge())
+    End Sub
+
+    <Test()> _
+    Public Sub J022_7_CountsHandBackTheForeignGuestsAndRooms()
+        Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Smith", #7/5/2026#, #7/6/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn)
+        s.Audults = 2
+        s.Save()
+        Dim col As New BFOInHouseRoom05.BFOColInHouseRooms
+        col.DBWork = cn
+        col.LoadByStatus(1)
+        ' No guest is of the country 987654, so every guest and room is foreign.
+        Dim nGuestVN, nGuestForeign, nRoomVN, nRoomForeign As Integer
+        Dim nGuests As Integer = col.CountGuest(987654, nGuestVN, nGuestForeign)
+        Assert.Greater(nGuests, 1)
+        Assert.AreEqual(New Integer() {0, nGuests}, New Integer() {nGuestVN, nGuestForeign})
+        Assert.AreEqual(col.Count, col.CountRoom(987654, nRoomVN, nRoomForeign))
+        Assert.AreEqual(New Integer() {0, col.Count}, New Integer() {nRoomVN, nRoomForeign})
+    End Sub
+
+    <Test()> _
     Public Sub J022_2_CopyOfAStayIsANewStayAndTheStayKeepsItsExtraCharge()
         Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Dinh", #12/1/2026#, #12/3/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn)
         Scalar("INSERT INTO DATA_FOExtraCharge (InHouse, SoLuong, ThanhTien) VALUES (" & s.ID & ", 1, 25)")
