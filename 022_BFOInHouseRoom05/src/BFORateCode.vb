@@ -571,8 +571,8 @@ Public Class BFORateCode
     End Function
     Public Function DeleteByParent() As Boolean
         Dim myCommand As New SqlCommand
-        ' The guard tests mvarID, but the rows are removed by mvarParrent.
-        If mvarID = 0 Then
+        ' The guard tests mvarParrent, the same value the rows are removed by.
+        If mvarParrent = 0 Then
             DeleteByParent = True
             Exit Function
         End If
@@ -596,7 +596,7 @@ Public Class BFORateCode
     ''' </summary>
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim myCommand As New OleDb.OleDbCommand
-        If mvarID = 0 Then
+        If mvarParrent = 0 Then
             DeleteByParent = True
             Exit Function
         End If
