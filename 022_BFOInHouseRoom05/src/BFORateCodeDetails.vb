@@ -512,12 +512,12 @@ Public Class BFORateCodeDetails
         myCom = Nothing
     End Function
     ''' <summary>
-    ''' Removes every line with the same Parent. It still returns early when this object's own ID is
-    ''' 0, even though only Parent is sent.
+    ''' Removes every line with the same Parent. It returns early when Parent is 0, since only
+    ''' Parent is sent.
     ''' </summary>
     Public Function DeleteByParent() As Boolean
         Dim myCom As New SqlClient.SqlCommand
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         myCom = New SqlClient.SqlCommand
         myCom.CommandText = TableName + "_Delete_ByParent"
         myCom.Connection = DBWork
@@ -534,7 +534,7 @@ Public Class BFORateCodeDetails
     End Function
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim myCom As New OleDb.OleDbCommand
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         myCom = New OleDb.OleDbCommand
         myCom.CommandText = TableName + "_Delete_ByParent"
         myCom.Connection = ACCWork
