@@ -881,6 +881,7 @@ Public Class BFOReservation
             Load = True
         Catch ex As Exception
             Load = False
+            If DBRead IsNot Nothing AndAlso Not DBRead.IsClosed Then DBRead.Close()
             MessageBox.Show(ex.Message.ToString(), Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -1009,6 +1010,7 @@ Public Class BFOReservation
             LoadSmall = True
         Catch ex As Exception
             LoadSmall = False
+            If DBRead IsNot Nothing AndAlso Not DBRead.IsClosed Then DBRead.Close()
         End Try
     End Function
     ''' <summary>
@@ -1315,8 +1317,9 @@ Public Class BFOReservation
                 ' have all saved. Any exception skips it, so work enlisted in the scope is not
                 ' committed.
                 objScope.Complete()
-                ' This runs only when every write succeeded. A failed save leaves the cached
-                ' summary as it was.
+                ' This runs only when every write succeeded, after disposing the scope commits. A
+                ' failed save leaves the cached summary as it was.
+                objScope.Dispose()
                 GroupSummaryCacheManager.Invalidate(mvarID)
                 Save = True
             Catch e As Exception
@@ -2081,11 +2084,11 @@ Lbl_Exit:
 
                         mObjRoom = New BLFOPhong05.BFOPhong
                         mObjRoom.DBWork = DBWork
-                        ' j starts at 1, but the test stops one short of mCol.Count, so the last
-                        ' room in mCol serves only as the waiting-list room. With 3 rooms in mCol
-                        ' and 4 requested, j = 1 and 2 get the first two rooms as Reservation, and
-                        ' j = 3 and 4 both get the third room as WaitingList.
-                        If j <= mCol.Count - 1 Then
+                        ' j starts at 1 and runs up to mCol.Count, so every room in mCol is used
+                        ' as Reservation. With 3 rooms in mCol and 4 requested, j = 1 to 3 get
+                        ' the three rooms as Reservation, and j = 4 gets the third room as
+                        ' WaitingList.
+                        If j <= mCol.Count Then
                             'chon dc phong
                             mObjRoom.ID = mCol.Item(j - 1).ID
                             objIn.Status = BFOInHouseRoom.TypeStatusRoom.Reservation
@@ -2095,6 +2098,7 @@ Lbl_Exit:
                             objIn.Status = BFOInHouseRoom.TypeStatusRoom.WaitingList
                         End If
                         mObjRoom.Load()
+                        objIn.Room = mObjRoom
                         objIn.CurrencyUnit = objIn.Room.DonViTienTe
                         objIn.Comments = Note
                         objIn.Specials = mvarCommentsSpecials
@@ -2243,6 +2247,7 @@ Lbl_Exit:
                         ' needs an entry in mCol.
                         mObjRoom.ID = mCol.Item(j - 1).ID
                         mObjRoom.Load()
+                        objIn.Room = mObjRoom
                         objIn.RoomType = objRTypes.RoomType
                         If mObjRoomUgr IsNot Nothing Then objIn.RoomTypeUgr = mObjRoomUgr
                         objIn.CurrencyUnit = objIn.Room.DonViTienTe
@@ -2558,7 +2563,7 @@ Lbl_Exit:
     Friend Function CheckValidInHouse(ByRef mObj As BFOInHouseRoom) As Boolean
         Try
             For Each objI As BFOInHouseRoom In mvarListInHouseRooms
-                If mObj.Room.ID = 0 Then
+                If objI.Room.ID = 0 Then
                     CheckValidInHouse = False
                     Exit Function
                 End If
