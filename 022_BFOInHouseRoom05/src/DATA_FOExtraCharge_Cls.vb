@@ -737,6 +737,7 @@ Public Class DATA_FOExtraCharge_Cls
         Dim trans As SqlTransaction = Nothing
         ' True only when this method started trans, and only then does it commit or roll back.
         Dim isTransaction As Boolean = False ' <--- CỜ QUAN TRỌNG
+        Dim bFlagUpdate As Boolean = (mvarID <> 0)
 
         ' ID 0 means insert. @mvarID is then an output parameter that returns the new key.
         If mvarID = 0 Then
@@ -804,6 +805,17 @@ Public Class DATA_FOExtraCharge_Cls
 
             If mvarIsSpyAction Then
                 Dim myActionTrace As New BSHotelSercurity.BSTheoDoiHanhDong
+                myActionTrace.DBWork = DBWork
+                myActionTrace.DataIOMethod = DataIOMethod
+                myActionTrace.Parent = mvarNguoiDung
+                myActionTrace.ObjectID = mvarID
+                If bFlagUpdate Then
+                    myActionTrace.ActionID = 4
+                Else
+                    myActionTrace.ActionID = 1
+                End If
+                myActionTrace.TableID = 114
+                BSHotelSercurity.BSHSubFunctions.GetServeDate(myActionTrace.NgayThang, DBWork)
                 myActionTrace.SaveWithTrans(trans)
             End If
 
@@ -908,6 +920,7 @@ Public Class DATA_FOExtraCharge_Cls
                 End If
                 myActionTrace.TableID = 114
                 BSHotelSercurity.BSHSubFunctions.GetServeDate(myActionTrace.NgayThang, DBWork)
+                myActionTrace.Save()
             End If
             myUpdateCMD = Nothing
 
@@ -1002,7 +1015,7 @@ Public Class DATA_FOExtraCharge_Cls
                 newItem.DonGia = mvarDonGia
                 newItem.SoLuong = mvarSoLuong
                 newItem.ThanhTien = mvarThanhTien
-                newItem.AutoPost = CheckAutoPost(d, dArr, dDep.Date)
+                newItem.AutoPost = CheckAutoPost(d, dArr.Date, dDep.Date)
 
                 mvarColDetails.Add(newItem)
             Else
