@@ -209,6 +209,7 @@ Public Class DATA_FOExtraCharge_Details_Coll
             mDetail.TenTK = sTenTK
             Me.Add(mDetail)
         Next
+        Return True
     End Function
     Public Overloads Function LoadByNgayThang(ByRef NgayDau As Date, ByRef NgayCuoi As Date, Optional ByRef prg As Object = Nothing) As Boolean
         Try
