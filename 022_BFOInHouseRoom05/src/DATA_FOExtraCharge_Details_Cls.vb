@@ -49,7 +49,7 @@ Public Class DATA_FOExtraCharge_Details_Cls
                 mvarParentGUID = IIf(myReader.IsDBNull(3), System.Guid.Empty, myReader.GetValue(3))
                 mvarInHouse = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
                 mvarInHouseGUID = IIf(myReader.IsDBNull(5), System.Guid.Empty, myReader.GetValue(5))
-                mvarNgayThang = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
+                mvarNgayThang = IIf(myReader.IsDBNull(6), New Date(1900, 1, 1, 0, 0, 0), myReader.GetValue(6))
                 mvarMaTK = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarTenTK = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarSoLuong = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
@@ -58,9 +58,9 @@ Public Class DATA_FOExtraCharge_Details_Cls
                 ' A null status is read as Active, which is 0.
                 mvarStatus = IIf(myReader.IsDBNull(12), TypeStatus.Active, myReader.GetValue(12))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13))
-                mvarTGTN = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
+                mvarTGTN = IIf(myReader.IsDBNull(14), New Date(1900, 1, 1, 0, 0, 0), myReader.GetValue(14))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15))
-                mvarTGTN2 = IIf(myReader.IsDBNull(16), 0, myReader.GetValue(16))
+                mvarTGTN2 = IIf(myReader.IsDBNull(16), New Date(1900, 1, 1, 0, 0, 0), myReader.GetValue(16))
                 mvarGhiChu = IIf(myReader.IsDBNull(17), "", myReader.GetValue(17))
             End If
 
@@ -80,6 +80,7 @@ Public Class DATA_FOExtraCharge_Details_Cls
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If Not myReader.IsClosed Then myReader.Close()
         End Try
     End Function
 
@@ -96,7 +97,7 @@ Public Class DATA_FOExtraCharge_Details_Cls
                 mvarParentGUID = IIf(myReader.IsDBNull(3), System.Guid.Empty, myReader.GetValue(3))
                 mvarInHouse = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
                 mvarInHouseGUID = IIf(myReader.IsDBNull(5), System.Guid.Empty, myReader.GetValue(5))
-                mvarNgayThang = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
+                mvarNgayThang = IIf(myReader.IsDBNull(6), New Date(1900, 1, 1, 0, 0, 0), myReader.GetValue(6))
                 mvarMaTK = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarTenTK = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarSoLuong = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
@@ -104,13 +105,12 @@ Public Class DATA_FOExtraCharge_Details_Cls
                 mvarThanhTien = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
                 mvarStatus = IIf(myReader.IsDBNull(12), TypeStatus.Active, myReader.GetValue(12))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13))
-                mvarTGTN = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
+                mvarTGTN = IIf(myReader.IsDBNull(14), New Date(1900, 1, 1, 0, 0, 0), myReader.GetValue(14))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15))
-                mvarTGTN2 = IIf(myReader.IsDBNull(16), 0, myReader.GetValue(16))
+                mvarTGTN2 = IIf(myReader.IsDBNull(16), New Date(1900, 1, 1, 0, 0, 0), myReader.GetValue(16))
                 mvarGhiChu = IIf(myReader.IsDBNull(17), "", myReader.GetValue(17))
-                ' This assignment comes after column 6, so column 18 is the date the object ends
-                ' up holding.
-                NgayThang = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
+                ' Column 18 is the in-memory day count.
+                NgayThu = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
                 AutoPost = IIf(myReader.IsDBNull(19), 0, myReader.GetValue(19))
                 TuNgay = IIf(myReader.IsDBNull(20), 0, myReader.GetValue(20))
                 DenNgay = IIf(myReader.IsDBNull(21), 0, myReader.GetValue(21))
@@ -122,6 +122,7 @@ Public Class DATA_FOExtraCharge_Details_Cls
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If Not myReader.IsClosed Then myReader.Close()
         End Try
     End Function
 
@@ -624,7 +625,7 @@ Public Class DATA_FOExtraCharge_Details_Cls
 
     ''' <summary>
     ''' Kept in memory only. Save never writes NgayThu, AutoPost, TuNgay or DenNgay. Only the SQL
-    ''' Load fills the last three, from columns 19 to 21, and nothing shown here sets NgayThu.
+    ''' Load fills them, from columns 18 to 21.
     ''' </summary>
     Private _NgayThu As Integer
     Public Property NgayThu() As Integer
