@@ -238,7 +238,7 @@ Public Class DATA_FOOccupied_Cls
         ' IsAccess argument is not read.
         Try
             ' When no row comes back, every field keeps its previous value and the method still
-            ' returns True. On an exception the message is shown, the reader is not closed here,
+            ' returns True. On an exception the reader is closed, the message is shown,
             ' and the default False is returned.
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
@@ -262,6 +262,7 @@ Public Class DATA_FOOccupied_Cls
             myReader.Close()
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -296,6 +297,7 @@ Public Class DATA_FOOccupied_Cls
             myReader.Close()
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
