@@ -22,6 +22,24 @@ Public Class Test_022_2
     End Sub
 
     <Test()> _
+    Public Sub J022_9_MultiRoomTypeBookingPutsEachLineInItsOwnVacantRoom()
+        Dim n1 As Integer = Scalar("INSERT INTO DMUC_FOPhong (So, Floor, Parent) VALUES (N'M731', N'7', 9731); SELECT SCOPE_IDENTITY()")
+        Dim n2 As Integer = Scalar("INSERT INTO DMUC_FOPhong (So, Floor, Parent) VALUES (N'M732', N'7', 9731); SELECT SCOPE_IDENTITY()")
+        Dim rooms As New BLFOPhong05.BFOColPhongMini
+        rooms.DBWork = cn
+        rooms.LoadByParent(9731)
+        Dim res As New BFOInHouseRoom05.BFOReservation
+        res.DBWork = cn
+        res.NguoiDung = Start.Program.UserLogin
+        res.CreateDefault(#7/31/2026#, #8/2/2026#, "MRT731")
+        res.ColMultiRoomType.Add(New BFOInHouseRoom05.BFOReservMultiRoomType With {.NumberOfRoom = 2, .Rate = 90})
+        Assert.IsTrue(res.CreateInHouseRooms(False, rooms, New BFOInHouseRoom05.BFORateCode, False, New BLFOPhong05.BFOPhong, New BLFOPhong05.BFOColPhong, BFOInHouseRoom05.BFOInHouseRoom.TypeFlag.Reservation))
+        ' Two rooms asked for, two vacant: both lines are booked, each in its own room.
+        Dim sBooked As String = BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation.ToString
+        CollectionAssert.AreEqual({n1 & " " & sBooked, n2 & " " & sBooked}, res.ListInHouseRooms.Cast(Of BFOInHouseRoom05.BFOInHouseRoom)().Select(Function(s) s.Room.ID & " " & s.Status.ToString).ToArray())
+    End Sub
+
+    <Test()> _
     Public Sub J022_10_GroupSummaryCountsMainStaysGuestsRevenueAndMaster()
         Dim nRoom As Integer = Scalar("INSERT INTO DMUC_FOPhong (So, Floor) VALUES (N'G710', N'7'); SELECT SCOPE_IDENTITY()")
         Scalar("INSERT INTO DATA_FOTransactRooms (Parent, Audults, Childs, Rate, Nights, Deposit) VALUES (9710, 2, 1, 100, 2, 50)")
