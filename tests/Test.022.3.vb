@@ -37,6 +37,13 @@ Public Class Test_022_3
     End Function
 
     <Test()> _
+    Public Sub ExtraChargeOfAnAfternoonArrivalPostsItsFirstNightAndIsAudited()
+        Dim c As BFOInHouseRoom05.DATA_FOExtraCharge_Cls = NewExtraBed(173, 1, BFOInHouseRoom05.DATA_FOExtraCharge_Cls.TypeKieuNgay.FirstNight, #10/4/2026 2:00:00 PM#, #10/7/2026 12:00:00 PM#)
+        Assert.AreEqual(1, Scalar("SELECT COUNT(*) FROM DATA_FOExtraCharge_Details WHERE AutoPost = 1 AND NgayThang = '2026-10-04' AND Parent = " & c.ID))
+        Assert.AreEqual(1, Scalar("SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE TableID = 114 AND ActionID = 1 AND ObjectID = " & c.ID))
+    End Sub
+
+    <Test()> _
     Public Sub ExtraBedPeakAddsUpThePostedNightsOfEveryStay()
         Scalar("UPDATE DMUC_CHHotelOptions SET GiaTri = N'EB17' WHERE Ten = N'ExtraBed'")
         Try
