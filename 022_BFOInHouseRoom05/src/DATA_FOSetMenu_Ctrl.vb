@@ -37,6 +37,7 @@ Public Class DATA_FOSetMenu_Ctrl
                 Next
             Else
                 Lvw = Lv
+                LvView = Lvw.ListView
             End If
             With Lvw
                 .Tag = mObj
@@ -72,6 +73,7 @@ Public Class DATA_FOSetMenu_Ctrl
                 Lvw = LvView.Items(nPos)
             Else
                 Lvw = Lv
+                LvView = Lvw.ListView
             End If
             With Lvw
                 .Tag = mObj
