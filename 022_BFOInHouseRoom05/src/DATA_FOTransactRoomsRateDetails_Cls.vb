@@ -230,6 +230,7 @@ Public Class DATA_FOTransactRoomsRateDetails_Cls
             mvarNguoiDung2.Load()
             GetObject = True
         Catch ex As Exception
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -342,12 +343,12 @@ Public Class DATA_FOTransactRoomsRateDetails_Cls
             myTrans = Me.DBWork.BeginTransaction
             myCommand.Transaction = myTrans
             myCommand.ExecuteNonQuery()
-            ' The output key is read before the commit. After this, mvarID is nonzero, so a second
+            myTrans.Commit()
+            ' The output key is read after the commit. After this, mvarID is nonzero, so a second
             ' Save on the same object runs the update procedure.
             If mvarID = 0 Then
                 mvarID = myCommand.Parameters("@mvarID").Value
             End If
-            myTrans.Commit()
             ' The action log is written only after the row is committed, and only when IsSpyAction
             ' is True. ActionID is 1 for an insert and 4 for an update.
             If mvarIsSpyAction Then
