@@ -101,18 +101,18 @@ Public Class DATA_FOTransactRoomsRateDetails_Col
             mObj.Title = Me.Title
             If Not ReportFileName Is Nothing Then mObj.ReportFileName = ReportFileName
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
-            mObj.Guid = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
+            mObj.Guid = IIf(Not IsDBNull(mRow(1)), mRow(1), System.Guid.Empty)
             mObj.Parent = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
-            mObj.ParentGuid = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
+            mObj.ParentGuid = IIf(Not IsDBNull(mRow(3)), mRow(3), System.Guid.Empty)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(4)), mRow(4), #1/1/1900#)
             mObj.Rate = IIf(Not IsDBNull(mRow(5)), mRow(5), 0)
             mObj.RateNET = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
             mObj.PackageCode = IIf(Not IsDBNull(mRow(7)), mRow(7), "")
             mObj.GhiChu = IIf(Not IsDBNull(mRow(8)), mRow(8), "")
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(10)), mRow(10), #1/1/1900#)
             mObj.NguoiDung2.ID = IIf(Not IsDBNull(mRow(11)), mRow(11), 0)
-            mObj.TGTN2 = IIf(Not IsDBNull(mRow(12)), mRow(12), 0)
+            mObj.TGTN2 = IIf(Not IsDBNull(mRow(12)), mRow(12), #1/1/1900#)
             mObj.CapDo = IIf(Not IsDBNull(mRow(13)), mRow(13), 0)
             mObj.FlagType = IIf(Not IsDBNull(mRow(14)), mRow(14), 0)
             With mObj.NguoiDung
