@@ -301,6 +301,7 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
 
             GetObject = True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -354,6 +355,7 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
             mvarNguoiDung2.DataIOMethod = DataIOMethod
             GetObject = True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -467,10 +469,10 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
             myTrans = DBWork.BeginTransaction 'Begin transaction
             myCommand.Transaction = myTrans 'Transaction
             myCommand.ExecuteNonQuery() 'Execute
+            myTrans.Commit() 'commit
             ' The output value is only available after the command has executed. Replacing the 0
             ' makes a second Save update this row instead of inserting another.
             If mvarID = 0 Then mvarID = myCommand.Parameters("@mvarID").Value
-            myTrans.Commit() 'commit
             ' The audit entry is written after the commit, so it is not part of the row's
             ' transaction. The action is Added or Updated according to IsEdit.
             If IsSpyAction Then
@@ -641,7 +643,7 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
     ''' </summary>
     Public Function DeleteByParent() As Boolean
         Dim myCommand As New SqlClient.SqlCommand
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         myCommand = New SqlClient.SqlCommand
         myCommand.CommandText = TableName & "_Delete_ByParent"
         'Open connect
@@ -659,7 +661,7 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
     End Function
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim myCommand As New OleDbCommand
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         myCommand = New OleDbCommand
         myCommand.CommandText = TableName & "_Delete_ByParent"
         'Open connect
