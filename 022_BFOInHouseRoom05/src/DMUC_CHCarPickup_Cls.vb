@@ -298,6 +298,7 @@ Public Class DMUC_CHCarPickup_Cls
             mvarNguoiDung2.Load(True)
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -340,6 +341,7 @@ Public Class DMUC_CHCarPickup_Cls
             mvarNguoiDung2.DataIOMethod = DataIOMethod
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -524,12 +526,11 @@ Public Class DMUC_CHCarPickup_Cls
             SqlCommand.Transaction = objTrans
             'Update du lieu nho Spy
             SqlCommand.ExecuteNonQuery()
-            ' Read before Commit, while still inside the transaction, from the output parameter
-            ' filled by _Insert.
+            objTrans.Commit()
+            ' Read after Commit, from the output parameter filled by _Insert.
             If mvarID = 0 Then
                 mvarID = SqlCommand.Parameters("@mvarID").Value
             End If
-            objTrans.Commit()
             'END TRANSACTION
 
             'Check Spy
