@@ -143,6 +143,7 @@ Public Class DATA_FOQueueRooms_Cls
             mvarNguoiDung2.Load(True)
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -184,6 +185,7 @@ Public Class DATA_FOQueueRooms_Cls
             mvarNguoiDung2.Load()
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -285,12 +287,12 @@ Public Class DATA_FOQueueRooms_Cls
             mytran = DBWork.BeginTransaction
             myCommand.Transaction = mytran
             myCommand.ExecuteNonQuery()
+            mytran.Commit()
             If mvarID = 0 Then
                 ' The output parameter is only filled after ExecuteNonQuery. Reading it before
                 ' this point gives back the 0 passed in.
                 mvarID = myCommand.Parameters("@mvarID").Value
             End If
-            mytran.Commit()
             ' With IsSpyAction False no audit entry is written. It defaults to True.
             If mvarIsSpyAction = True Then
                 Dim objSpy As New BSHotelSercurity.BSTheoDoiHanhDong
