@@ -245,6 +245,7 @@ Public Class DMUC_CHHotels_Cls
             myReader.Close()
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -278,6 +279,7 @@ Public Class DMUC_CHHotels_Cls
             myReader.Close()
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -359,17 +361,17 @@ Public Class DMUC_CHHotels_Cls
         myCommand.Parameters.AddWithValue("@mvarStatus", mvarStatus)
         myCommand.Parameters.AddWithValue("@mvarIPServerLocal", mvarIPServerLocal)
 
-        ' The new ID is taken from the output parameter before Commit. If the procedure fails, the
+        ' The new ID is taken from the output parameter after Commit. If the procedure fails, the
         ' transaction is rolled back, the message is shown and False is returned.
         Dim myTrans As SqlClient.SqlTransaction
         Try
             myTrans = DBWork.BeginTransaction
             myCommand.Transaction = myTrans
             myCommand.ExecuteNonQuery()
+            myTrans.Commit()
             If mvarID = 0 Then
                 mvarID = myCommand.Parameters.Item("@mvarID").Value
             End If
-            myTrans.Commit()
 
             Return True
         Catch ex As Exception
