@@ -287,9 +287,9 @@ Public Class DMUC_FOPackageDetails_Cls
         Try
             If myReader.Read Then
                 mvarID = CType(IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0)), Integer)
-                mvarGuid = CType(IIf(myReader.IsDBNull(1), "", myReader.GetValue(1)), System.Guid)
+                mvarGuid = CType(IIf(myReader.IsDBNull(1), System.Guid.Empty, myReader.GetValue(1)), System.Guid)
                 mvarParent = CType(IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2)), Integer)
-                mvarParentGuid = CType(IIf(myReader.IsDBNull(3), "", myReader.GetValue(3)), System.Data.SqlTypes.SqlGuid)
+                mvarParentGuid = CType(IIf(myReader.IsDBNull(3), System.Data.SqlTypes.SqlGuid.Null, myReader.GetValue(3)), System.Data.SqlTypes.SqlGuid)
                 mvarMaTK = CType(IIf(myReader.IsDBNull(4), "", myReader.GetValue(4)), String)
                 mvarSoLuong = CType(IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5)), Double)
                 mvarDonGia = CType(IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6)), Double)
@@ -297,9 +297,9 @@ Public Class DMUC_FOPackageDetails_Cls
                 mvarTypeCharge = CType(IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8)), Enum_TypeCharge)
                 mvarGhiChu = CType(IIf(myReader.IsDBNull(9), "", myReader.GetValue(9)), String)
                 mvarNguoiDung.ID = CType(IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10)), Integer)
-                mvarTGTN = CType(IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11)), Date)
+                mvarTGTN = CType(IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11)), Date)
                 mvarNguoiDung2.ID = CType(IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12)), Integer)
-                mvarTGTN2 = CType(IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13)), Date)
+                mvarTGTN2 = CType(IIf(myReader.IsDBNull(13), #1/1/1900#, myReader.GetValue(13)), Date)
                 mvarFlagType = CType(IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14)), Integer)
                 mvarStatus = CType(IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15)), TypeStatus)
                 mvarActive = CType(IIf(myReader.IsDBNull(16), False, myReader.GetValue(16)), Boolean)
@@ -314,6 +314,7 @@ Public Class DMUC_FOPackageDetails_Cls
             mvarNguoiDung2.ACCWork = Me.ACCWork : mvarNguoiDung2.DataIOMethod = Me.DataIOMethod : mvarNguoiDung2.Load(True)
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -321,9 +322,9 @@ Public Class DMUC_FOPackageDetails_Cls
         Try
             If myReader.Read Then
                 mvarID = CType(IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0)), Integer)
-                mvarGuid = CType(IIf(myReader.IsDBNull(1), "", myReader.GetValue(1)), System.Guid)
+                mvarGuid = CType(IIf(myReader.IsDBNull(1), System.Guid.Empty, myReader.GetValue(1)), System.Guid)
                 mvarParent = CType(IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2)), Integer)
-                mvarParentGuid = CType(IIf(myReader.IsDBNull(3), "", myReader.GetValue(3)), System.Data.SqlTypes.SqlGuid)
+                mvarParentGuid = CType(IIf(myReader.IsDBNull(3), System.Data.SqlTypes.SqlGuid.Null, myReader.GetValue(3)), System.Data.SqlTypes.SqlGuid)
                 mvarMaTK = CType(IIf(myReader.IsDBNull(4), "", myReader.GetValue(4)), String)
                 mvarSoLuong = CType(IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5)), Double)
                 mvarDonGia = CType(IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6)), Double)
@@ -331,9 +332,9 @@ Public Class DMUC_FOPackageDetails_Cls
                 mvarTypeCharge = CType(IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8)), Enum_TypeCharge)
                 mvarGhiChu = CType(IIf(myReader.IsDBNull(9), "", myReader.GetValue(9)), String)
                 mvarNguoiDung.ID = CType(IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10)), Integer)
-                mvarTGTN = CType(IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11)), Date)
+                mvarTGTN = CType(IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11)), Date)
                 mvarNguoiDung2.ID = CType(IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12)), Integer)
-                mvarTGTN2 = CType(IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13)), Date)
+                mvarTGTN2 = CType(IIf(myReader.IsDBNull(13), #1/1/1900#, myReader.GetValue(13)), Date)
                 mvarFlagType = CType(IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14)), Integer)
                 mvarStatus = CType(IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15)), TypeStatus)
                 mvarActive = CType(IIf(myReader.IsDBNull(16), False, myReader.GetValue(16)), Boolean)
@@ -346,6 +347,7 @@ Public Class DMUC_FOPackageDetails_Cls
 
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -463,12 +465,12 @@ Public Class DMUC_FOPackageDetails_Cls
             myTransaction = DBWork.BeginTransaction
             myCommand.Transaction = myTransaction
             myCommand.ExecuteNonQuery()
+            myTransaction.Commit()
             ' The output value is read after ExecuteNonQuery, because only then does the parameter
             ' hold the key the procedure assigned.
             If mvarID = 0 Then
                 mvarID = myCommand.Parameters("@mvarID").Value
             End If
-            myTransaction.Commit()
 
             If mvarIsSpyAction Then
                 Dim TheodDoiHanhDong As New BSHotelSercurity.BSTheoDoiHanhDong
