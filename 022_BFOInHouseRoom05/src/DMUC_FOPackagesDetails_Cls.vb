@@ -177,6 +177,7 @@ Public Class DMUC_FOPackagesDetails_Cls
             mvarMaTK.Load(True)
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -205,6 +206,7 @@ Public Class DMUC_FOPackagesDetails_Cls
             mvarMaTK.LoadByMa()
             Return True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -294,15 +296,15 @@ Public Class DMUC_FOPackagesDetails_Cls
 
         Dim myTran As SqlClient.SqlTransaction
         Try
-            ' The insert and the read of the new ID run under one transaction. On failure the row
-            ' is rolled back and Save returns False.
+            ' The insert runs under one transaction, and the new ID is read once it is committed.
+            ' On failure the row is rolled back and Save returns False.
             myTran = DBWork.BeginTransaction
             mySQLCommand.Transaction = myTran
             mySQLCommand.ExecuteNonQuery()
+            myTran.Commit()
             If mvarID = 0 Then
                 mvarID = mySQLCommand.Parameters("@mvarID").Value
             End If
-            myTran.Commit()
             Save = True
         Catch ex As Exception
             If myTran IsNot Nothing AndAlso myTran.Connection IsNot Nothing Then myTran.Rollback()
