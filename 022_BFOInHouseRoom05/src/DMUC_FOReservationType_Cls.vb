@@ -106,6 +106,7 @@ Public Class DMUC_FOReservationType_Cls
             myReader.Close()
             GetObject = True
         Catch ex As Exception
+            myReader.Close()
             System.Windows.Forms.MessageBox.Show(ex.Message.ToString, Title, Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Function
@@ -122,6 +123,7 @@ Public Class DMUC_FOReservationType_Cls
             myReader.Close()
             GetObject = True
         Catch ex As Exception
+            myReader.Close()
             System.Windows.Forms.MessageBox.Show(ex.Message.ToString, Title, Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Function
@@ -234,14 +236,13 @@ Public Class DMUC_FOReservationType_Cls
             myCommand.Transaction = myTrans
             'Process
             myCommand.ExecuteNonQuery()
-            If mvarID = 0 Then
-                ' The output value is read before Commit, so a failed commit still rolls back the
-                ' row. ID, however, keeps the new value.
-                mvarID = myCommand.Parameters("@mvarID").Value
-            End If
 
             'Commit Trans
             myTrans.Commit()
+            If mvarID = 0 Then
+                ' The output value is read after Commit, so a failed commit leaves ID at 0.
+                mvarID = myCommand.Parameters("@mvarID").Value
+            End If
             Save = True
         Catch ex As Exception
             If myTrans IsNot Nothing AndAlso myTrans.Connection IsNot Nothing Then myTrans.Rollback()
