@@ -171,4 +171,41 @@ Public Class Test_022_3
         Assert.AreEqual(2, Scalar("SELECT COUNT(*) FROM DATA_FOFlyInformation WHERE Parent = 89 AND FlyArrival = N'VN789'"))
     End Sub
 
+    ''' <summary>
+    ''' A stay's pickup opened again in the pickup dialog, its vehicle edited there with a status typed, and
+    ''' OK pressed: the coordinates are saved back as they were and the vehicle keeps the status.
+    ''' </summary>
+    <Test()> _
+    Public Sub J022_19_PickupOpenedAgainKeepsItsCoordinatesAndItsVehicleTheStatusTyped()
+        Dim car As New BFOInHouseRoom05.DMUC_CHCarPickup_Cls
+        car.DBWork = cn
+        car.NguoiDung = Start.Program.UserLogin
+        car.Ma = "C31"
+        car.BienSo = "30F-31031"
+        car.LaiXeTen = "Nam"
+        Assert.IsTrue(car.Save())
+        Dim pick As New BFOInHouseRoom05.DATA_FOTransactRooms_Pickup_Cls
+        pick.DBWork = cn
+        pick.NguoiDung = Start.Program.UserLogin
+        pick.Parent = 31
+        pick.Longtitude = 105.804817
+        pick.Latitude = 21.028511
+        pick.PickUpVehicle = car.GUID
+        Assert.IsTrue(pick.Save())
+        Dim cars As New BFOInHouseRoom05.DMUC_CHCarPickup_Coll
+        cars.DBWork = cn
+        cars.LoadAll()
+        Dim back As New BFOInHouseRoom05.DATA_FOTransactRooms_Pickup_Cls
+        back.DBWork = cn
+        back.ID = pick.ID
+        Assert.IsTrue(back.Load())
+        Test_024.Khi("DMUC_CHCarPickup_Frm", Sub(f) Test_024.Go(f, "txtStatus", "1", "cmdOk"))
+        Test_024.Khi("DATA_FOTransactRooms_Pickup_Frm", Sub(f) Test_024.Go(f, "cmdEdit", "cmdOk"))
+        Assert.IsTrue(BFOInHouseRoom05.DATA_FOTransactRooms_Pickup_Ctr.Show(back, cars, "Pickup", Start.Program.UserLogin))
+        Assert.IsTrue(back.Save())
+        Assert.AreEqual(105.804817, Scalar("SELECT Longtitude FROM DATA_FOTransactRooms_Pickup WHERE ID = " & pick.ID))
+        Assert.AreEqual(21.028511, Scalar("SELECT Latitude FROM DATA_FOTransactRooms_Pickup WHERE ID = " & pick.ID))
+        Assert.AreEqual(1, Scalar("SELECT Status FROM DMUC_CHCarPickup WHERE BienSo = N'30F-31031'"))
+    End Sub
+
 End Class
