@@ -273,7 +273,7 @@ Public Class ZENNOLIX_DATA_KhachSan_Cls
             Dim myReader As SqlClient.SqlDataReader = sqlCmd.ExecuteReader
             ' GetObject closes the reader. Without that, this connection cannot run another
             ' command while the reader is open, unless MARS is enabled.
-            Call GetObject(myReader)
+            If Not GetObject(myReader) Then Return False
             myReader = Nothing
             sqlCmd = Nothing
             Return True
@@ -295,7 +295,7 @@ Public Class ZENNOLIX_DATA_KhachSan_Cls
             sqlCmd.Parameters.AddWithValue("@mvarID", mvarID)
             sqlCmd.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDb.OleDbDataReader = sqlCmd.ExecuteReader
-            Call GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Return False
             myReader = Nothing
             sqlCmd = Nothing
             Return True
@@ -316,7 +316,7 @@ Public Class ZENNOLIX_DATA_KhachSan_Cls
             sqlCmd.Connection = DBWork
             sqlCmd.Parameters.AddWithValue("@mvarMa", mvarMa)
             sqlCmd.CommandType = CommandType.StoredProcedure
-            Call GetObject(sqlCmd.ExecuteReader)
+            If Not GetObject(sqlCmd.ExecuteReader) Then Return False
             sqlCmd = Nothing
             Return True
         Catch ex As Exception
@@ -335,7 +335,7 @@ Public Class ZENNOLIX_DATA_KhachSan_Cls
             ' the single parameter still reaches the procedure.
             sqlCmd.Parameters.AddWithValue("@mvar", mvarMa)
             sqlCmd.CommandType = CommandType.StoredProcedure
-            Call GetObject(sqlCmd.ExecuteReader, True)
+            If Not GetObject(sqlCmd.ExecuteReader, True) Then Return False
             sqlCmd = Nothing
             Return True
         Catch ex As Exception
