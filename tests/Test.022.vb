@@ -383,4 +383,22 @@ Public Class Test_022
         Assert.AreEqual(1, Scalar("SELECT COUNT(*) FROM DATA_FOExtraCharge WHERE InHouse = " & nCopy))
         Assert.AreNotEqual(s.GUID, Scalar("SELECT GUID FROM DATA_FOTransactRooms WHERE ID = " & nCopy))
     End Sub
+
+    <Test()> _
+    Public Sub RateCodeEditedInTheDialogKeepsItsCreationTime()
+        Dim nID As Integer = Scalar("INSERT INTO DMUC_FORateCode (Ma, Ten, NguoiDung, NguoiDung2, TGTN2) VALUES (N'RC31', N'Weekly', 1, 1, '2025-01-02 09:00'); SELECT SCOPE_IDENTITY()")
+        Dim markets As New BLData60.BLColMaTenParent("DMUC_FOReservationMarket")
+        markets.DBWork = cn
+        markets.LoadAll()
+        Dim r As New BFOInHouseRoom05.BFORateCode
+        r.DBWork = cn
+        r.ID = nID
+        Assert.IsTrue(r.Load())
+        Test_024.Khi("frmRateCode", Sub(f) Test_024.Go(f, "txtTen", "Weekly stay", "cmdOk"))
+        Assert.IsTrue(BFOInHouseRoom05.BFORateCode_Ctrl.Show(r, markets, "Rate code", Start.Program.UserLogin))
+        Assert.IsTrue(r.Save())
+        Assert.AreEqual("Weekly stay", Scalar("SELECT Ten FROM DMUC_FORateCode WHERE ID = " & nID))
+        Assert.AreEqual(#1/2/2025 9:00:00 AM#, Scalar("SELECT TGTN2 FROM DMUC_FORateCode WHERE ID = " & nID))
+    End Sub
+
 End Class
