@@ -73,4 +73,27 @@ Public Class Test_022_2
         StringAssert.Contains("Room H712: " & BLFOPhong05.BFOPhongMini.TypePhongSachBan.Sach.ToString, Run(AddressOf Start.Jobs.J022_12, "H712", "0"))
     End Sub
 
+    ''' <summary>The house-status counters of the facade's room plan: actual arrivals, stay-overs, vacant clean, vacant dirty.</summary>
+    Private Shared Function Plan(ByVal api As BFOInHouseRoom05.TelviBexWebAPI) As Integer()
+        Dim dRev As Double, nStay, nAct, nLTSG, nEA, nED, nEAED, nVC, nVD, nCOMP, nHSU, nOOO As Integer
+        Assert.IsNotNull(api.GetAllRoomsAndGetStatus(dRev, nStay, nAct, nLTSG, nEA, nED, nEAED, nVC, nVD, nCOMP, nHSU, nOOO))
+        Return New Integer() {nAct, nStay, nVC, nVD}
+    End Function
+
+    <Test()> _
+    Public Sub HouseStatusCountsTodaysAfternoonArrivalAsArrivedAndAnInspectedRoomAsVacantClean()
+        Dim nAudit As Integer = Scalar("INSERT INTO DATA_FONightAuditor (NgayThang, Status) VALUES ('2033-04-09', 0); SELECT SCOPE_IDENTITY()")
+        Try
+            Dim api As New BFOInHouseRoom05.TelviBexWebAPI
+            Assert.IsTrue(api.Init(StandIn.ConnectionString))
+            Dim n() As Integer = Plan(api)
+            Dim nRoom As Integer = Scalar("INSERT INTO DMUC_FOPhong (So, Floor) VALUES (N'T901', N'9'); SELECT SCOPE_IDENTITY()")
+            Scalar("INSERT INTO DATA_FOTransactRooms (Room, ArrivalDate, DepartureDate, Status, Rate) VALUES (" & nRoom & ", '2033-04-10 14:30', '2033-04-12 12:00', 1, 90)")
+            Scalar("INSERT INTO DMUC_FOPhong (So, Floor, Inspected) VALUES (N'T902', N'9', 1)")
+            Assert.AreEqual(New Integer() {n(0) + 1, n(1), n(2) + 1, n(3)}, Plan(api))
+        Finally
+            Scalar("DELETE FROM DATA_FONightAuditor WHERE ID = " & nAudit)
+        End Try
+    End Sub
+
 End Class
