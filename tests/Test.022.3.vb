@@ -208,4 +208,14 @@ Public Class Test_022_3
         Assert.AreEqual(1, Scalar("SELECT Status FROM DMUC_CHCarPickup WHERE BienSo = N'30F-31031'"))
     End Sub
 
+    <Test()> _
+    Public Sub EventRevenueIsPaxTimesTheGroupedPriceBeyondTheIntegerRange()
+        Dim nNhaHang As Integer = Scalar("INSERT INTO DMUC_NHNhaHang (Ten) VALUES (N'Orchid'); SELECT SCOPE_IDENTITY()")
+        Scalar("INSERT INTO DMUC_FOEventLocation (Parent, Ma, Ten) VALUES (" & nNhaHang & ", N'HALL31', N'Orchid Hall')")
+        Scalar("INSERT INTO DMUC_FOEventType (Ma, Ten) VALUES (N'GAL', N'Gala')")
+        Test_024.Khi("frmFOEvents", Sub(f) Test_024.Go(f, "cboLocation", "Orchid Hall", "cboType", "Gala", "txtTitle", "Year end", "txtNumberRef", "HD31",
+                                                       "txtPax", "500", "txtPrice", "5,000,000", "cmdOk", "cmdCancel"))
+        StringAssert.Contains("2026/12/05 Year end at Orchid Hall, Gala, 500 pax x 5000000 = 2500000000,", Run(AddressOf Start.Jobs.J022_14, "2026/12/05", "HALL31", "25000"))
+    End Sub
+
 End Class
