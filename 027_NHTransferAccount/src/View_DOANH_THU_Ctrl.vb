@@ -217,8 +217,9 @@ Public Class View_DOANH_THU_CTRL
                 .Dispose()
             End With
             frm = Nothing
-            Return True
+            Return ShowCollection
         Catch ex As System.Exception
+            If Not frm Is Nothing Then frm.Dispose()
 
             System.Windows.Forms.MessageBox.Show(ex.Message.ToString, "View_DOANH_THU_Cls", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
             Return False
