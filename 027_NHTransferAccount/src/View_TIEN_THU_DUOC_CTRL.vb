@@ -265,9 +265,8 @@ Public Class View_TIEN_THU_DUOC_CTRL
                 .Dispose()
             End With
             mFrm = Nothing
-            ' This returns True whenever the dialog ran without an exception, including a cancel.
-            ShowCollection = True
         Catch ex As Exception
+            If Not mFrm Is Nothing Then mFrm.Dispose()
             MessageBox.Show(ex.Message.ToString, "View_TIEN_THU_DUOC_Cls", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ShowCollection = False
         End Try
