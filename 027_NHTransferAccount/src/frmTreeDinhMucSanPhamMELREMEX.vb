@@ -221,7 +221,7 @@ Thoat:
                 If TypeOf mTag Is String Then
                     If sender Is mnuEditObject Then Return
                     Dim mColAdd As BLColDinhMucSanPhamMELREMEX = Me.CreateInputDinhMuc(mVTParent)
-                    If mColAdd IsNot Nothing And mColAdd.Count > 0 Then
+                    If mColAdd IsNot Nothing AndAlso mColAdd.Count > 0 Then
                         For Each mObj As BLDinhMucSanPhamMELREMEX In mColAdd
                             mObj.ShowToListView(lvListview)
                         Next
@@ -291,7 +291,7 @@ Thoat:
             If TypeOf tvTree.SelectedNode.Tag Is BLVatTu1 Then
                 Dim mVTparent As BLVatTu1 = tvTree.SelectedNode.Tag
                 Dim mColAdd As BLColDinhMucSanPhamMELREMEX = Me.CreateInputDinhMuc(mVTparent)
-                If mColAdd IsNot Nothing And mColAdd.Count > 0 Then
+                If mColAdd IsNot Nothing AndAlso mColAdd.Count > 0 Then
                     For Each mObj As BLDinhMucSanPhamMELREMEX In mColAdd
                         mObj.ShowToListView(lvListview)
                     Next
