@@ -256,7 +256,7 @@ Public Class frmTreeDinhMucSanPhamMELREMEX_Dialog
 
                     Dim mColInput As BLColDinhMucSanPhamMELREMEX = CreateInputDinhMuc(mObjPar)
                     Dim mObjAdd As BLDinhMucSanPhamMELREMEX
-                    If Not mColInput Is Nothing And mColInput.Count > 0 Then
+                    If Not mColInput Is Nothing AndAlso mColInput.Count > 0 Then
                         For Each mObjAdd In mColInput
                             mObjAdd.ShowToListView(lvListview)
                         Next
@@ -336,7 +336,7 @@ Public Class frmTreeDinhMucSanPhamMELREMEX_Dialog
 
                 Dim mObjPar As BLVatTu1 = CType(tvTree.SelectedNode.Tag, BLVatTu1)
                 Dim mColInput As BLColDinhMucSanPhamMELREMEX = CreateInputDinhMuc(mObjPar)
-                If Not mColInput Is Nothing And mColInput.Count > 0 Then
+                If Not mColInput Is Nothing AndAlso mColInput.Count > 0 Then
                     For Each mObjAdd As BLDinhMucSanPhamMELREMEX In mColInput
                         mObjAdd.ShowToListView(lvListview)
                     Next
