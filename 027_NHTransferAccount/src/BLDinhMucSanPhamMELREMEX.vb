@@ -232,6 +232,7 @@ Public Class BLDinhMucSanPhamMELREMEX
             End With
             frm.Dispose()
         Catch ex As Exception
+            frm.Dispose()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
@@ -389,6 +390,7 @@ Public Class BLColDinhMucSanPhamMELREMEX
             End With
             frm.Dispose()
         Catch ex As Exception
+            frm.Dispose()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
