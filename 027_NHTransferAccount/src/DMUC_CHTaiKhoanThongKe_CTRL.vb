@@ -37,6 +37,7 @@ Public Class DMUC_CHTaiKhoanThongKe_CTRL
                 .Dispose()
             End With
         Catch ex As Exception
+            frm.Dispose()
             MessageBox.Show(ex.Message.ToString, "DMUC_CHTaiKhoanThongKe_Cls", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
