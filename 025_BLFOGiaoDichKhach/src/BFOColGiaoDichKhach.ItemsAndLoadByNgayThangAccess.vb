@@ -7,7 +7,7 @@ Partial Public Class BFOColGiaoDichKhach
 
     Public Overloads Function LoadByNgayThang(ByRef NgayDau As Date, ByRef NgayCuoi As Date, ByRef IsAccess As Boolean) As Boolean
         Dim cmd As New OleDb.OleDbCommand   'Command
-        Dim rdr As OleDb.OleDbDataReader    'Reader
+        Dim rdr As OleDb.OleDbDataReader = Nothing   'Reader
         Dim strSQL As String                'Chuỗi SQL
 
         Dim Info As BFOGiaoDichKhach
@@ -53,11 +53,11 @@ Partial Public Class BFOColGiaoDichKhach
                     .DataIOMethod = Me.DataIOMethod
                     If ReportFileName IsNot Nothing Then .ReportFileName = ReportFileName
                     ' Columns are read by position 0 to 16, so the procedure's select list must
-                    ' keep this order. A DBNull value becomes 0, or "" for text fields.
+                    ' keep this order. A DBNull value becomes 0, "" for text fields or Date.MinValue.
                     .ID = IIf((Not IsDBNull(Record(0))), Record(0), 0)
                     .Parent = IIf((Not IsDBNull(Record(1))), Record(1), 0)
                     .Ma = IIf((Not IsDBNull(Record(2))), Record(2), "")
-                    .NgayThang = IIf((Not IsDBNull(Record(3))), Record(3), 0)
+                    .NgayThang = IIf((Not IsDBNull(Record(3))), Record(3), Date.MinValue)
                     ' KhachHang.ID and NguoiDung.ID are set here, before their Load calls further
                     ' down read them.
                     .KhachHang.ID = IIf((Not IsDBNull(Record(4))), Record(4), 0)
@@ -72,7 +72,7 @@ Partial Public Class BFOColGiaoDichKhach
                     .FlagType = IIf((Not IsDBNull(Record(13))), Record(13), 0)
                     .NguoiDung.ID = IIf((Not IsDBNull(Record(14))), Record(14), 0)
                     .CapDo = IIf((Not IsDBNull(Record(15))), Record(15), 0)
-                    .TGTN = IIf((Not IsDBNull(Record(16))), Record(16), 0)
+                    .TGTN = IIf((Not IsDBNull(Record(16))), Record(16), Date.MinValue)
 
                     'Đưa thông tin khách hàng
                     .KhachHang.ACCWork = Me.ACCWork
@@ -130,6 +130,7 @@ Partial Public Class BFOColGiaoDichKhach
             ' before the failure stay in the collection.
             LoadByNgayThang = True
         Catch ex As Exception
+            If rdr IsNot Nothing AndAlso Not rdr.IsClosed Then rdr.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -194,7 +195,7 @@ Partial Public Class BFOColGiaoDichKhach
     Default Public Overloads ReadOnly Property Item(ByVal nPos As Integer) As BFOGiaoDichKhach
         Get
             Try
-                Item = mCol.Item(nPos)
+                Item = mCol.GetByIndex(nPos)
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try
@@ -278,6 +279,7 @@ Partial Public Class BFOColGiaoDichKhach
             frm = Nothing
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If frm IsNot Nothing Then frm.Dispose()
             Return False
         End Try
     End Function
