@@ -18,9 +18,9 @@ Partial Public Class BFOColGiaoDichKhach
         End Try
     End Function
     Public Function LoadByFlagType(ByRef Flag As BFOGiaoDichKhach.TypeFlag) As Boolean
+        Dim dr As SqlClient.SqlDataReader = Nothing
         Try
             Dim cmd As New SqlClient.SqlCommand
-            Dim dr As SqlClient.SqlDataReader
 
             ' For a TableName of X, the stored procedure called is X_Load_ByFlagType.
             cmd.CommandText = Me.TableName & "_Load_ByFlagType"
@@ -125,6 +125,7 @@ Partial Public Class BFOColGiaoDichKhach
             Next
             Return True
         Catch ex As Exception
+            If Not dr Is Nothing AndAlso Not dr.IsClosed Then dr.Close()
             System.Windows.Forms.MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
