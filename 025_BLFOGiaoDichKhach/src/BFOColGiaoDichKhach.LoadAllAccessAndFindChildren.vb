@@ -19,6 +19,7 @@ Partial Public Class BFOColGiaoDichKhach
 
     Public Function LoadAll(ByRef IsAccess As Boolean) As Boolean
         Dim command As New OleDbCommand
+        Dim dataread As OleDbDataReader = Nothing
         Try
 
             'LoadAll method for table GiaoDichKhach
@@ -38,7 +39,7 @@ Partial Public Class BFOColGiaoDichKhach
             ' Every row is copied into memory and the reader is closed before any related
             ' record loads, because those loads reuse the ACCWork connection and an OleDb
             ' connection allows only one open data reader at a time.
-            Dim dataread As OleDbDataReader = command.ExecuteReader
+            dataread = command.ExecuteReader
             Dim ob As Object
             Dim arr As New ArrayList
             While dataread.Read()
@@ -132,6 +133,7 @@ Partial Public Class BFOColGiaoDichKhach
 
             Return True
         Catch ex As Exception
+            If Not dataread Is Nothing AndAlso Not dataread.IsClosed Then dataread.Close()
 
             ' The error is shown and the function returns False. Transactions already added
             ' before the failure stay in the collection.
