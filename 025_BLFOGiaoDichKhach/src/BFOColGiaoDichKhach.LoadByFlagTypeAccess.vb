@@ -17,9 +17,9 @@ Partial Public Class BFOColGiaoDichKhach
     'Doc cac ban ghi theo loai
     Public Function LoadByFlagType(ByRef Flag As BFOGiaoDichKhach.TypeFlag, ByRef IsAccess As Boolean) As Boolean
         Dim CMD As New OleDbCommand
+        Dim DR As OleDbDataReader = Nothing
         Try
 
-            Dim DR As OleDbDataReader
             CMD.CommandText = TableName & "_Load_ByFlagType"
             CMD.Connection = ACCWork
             CMD.Parameters.Add("@mvarFlagType", Flag)
@@ -105,6 +105,7 @@ Partial Public Class BFOColGiaoDichKhach
             ' True is also returned when no rows match the flag.
             Return True
         Catch ex As Exception
+            If Not DR Is Nothing AndAlso Not DR.IsClosed Then DR.Close()
             ' The function then ends without a Return and yields False. Transactions added before
             ' the failure stay in the collection.
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
