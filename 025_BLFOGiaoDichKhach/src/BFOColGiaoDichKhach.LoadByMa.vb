@@ -15,7 +15,7 @@ Partial Public Class BFOColGiaoDichKhach
 
     Public Function LoadByMa(ByRef Ma As String) As Boolean
         Dim SqlCmdTmp As New SqlCommand
-        Dim dbReader As SqlDataReader
+        Dim dbReader As SqlDataReader = Nothing
         Dim sTableName As String
         Dim TempObject As Object
         Dim alValue As ArrayList
@@ -119,6 +119,7 @@ Partial Public Class BFOColGiaoDichKhach
             Next
             Return True
         Catch objException As Exception
+            If Not dbReader Is Nothing AndAlso Not dbReader.IsClosed Then dbReader.Close()
             MessageBox.Show(objException.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
