@@ -18,7 +18,7 @@ Partial Public Class BFOColGiaoDichKhach
         Dim oBFOGiaoDichKhach As BFOGiaoDichKhach
         Dim sqlCom As SqlCommand
 
-        Dim sqlItem As SqlDataReader
+        Dim sqlItem As SqlDataReader = Nothing
         Dim ArrItem As ArrayList
         Dim strCommandText As String
         Dim objItem As Object
@@ -136,6 +136,7 @@ Partial Public Class BFOColGiaoDichKhach
             Results = True
 
         Catch objErr
+            If Not sqlItem Is Nothing AndAlso Not sqlItem.IsClosed Then sqlItem.Close()
             ' On any failure the message is shown and False is returned. Items already added
             ' stay in the collection.
             System.Windows.Forms.MessageBox.Show(objErr.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Stop)
