@@ -395,6 +395,7 @@ Public Class BFOGiaoDichKhach
                frm.Dispose()
                frm = Nothing
            Catch e As Exception
+               If Not frm Is Nothing Then frm.Dispose()
                MessageBox.Show(e.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                Show = False
            End Try
@@ -434,6 +435,7 @@ Public Class BFOGiaoDichKhach
                frm.Dispose()
                frm = Nothing
            Catch e As Exception
+               If Not frm Is Nothing Then frm.Dispose()
                MessageBox.Show(e.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                EndSession = False
            End Try
@@ -648,7 +650,7 @@ Public Class BFOGiaoDichKhach
            ' Loads the header by ID from TableName_Load, then the customer, the user and the four
            ' detail collections by this ID.
            Dim adoCommand As SqlCommand
-           Dim rsData As SqlDataReader
+           Dim rsData As SqlDataReader = Nothing
            Dim strSQL As String
 
            adoCommand = New SqlCommand
@@ -669,7 +671,7 @@ Public Class BFOGiaoDichKhach
                    mvarID = CInt(IIf(rsData.IsDBNull(0), 0, rsData.GetValue(0)))
                    mvarParent = CInt(IIf(rsData.IsDBNull(1), 0, rsData.GetValue(1)))
                    mvarMa = CStr(IIf(rsData.IsDBNull(2), "", rsData.GetValue(2)))
-                   mvarNgayThang = CDate(IIf(rsData.IsDBNull(3), 0, rsData.GetValue(3)))
+                   mvarNgayThang = CDate(IIf(rsData.IsDBNull(3), Date.MinValue, rsData.GetValue(3)))
                    ' Only the customer ID is set here. Name and other fields arrive through
                    ' mvarKhachHang.Load below.
                    mvarKhachHang.ID = CInt(IIf(rsData.IsDBNull(4), 0, rsData.GetValue(4)))
@@ -686,7 +688,7 @@ Public Class BFOGiaoDichKhach
                    mvarFlagType = CInt(IIf(rsData.IsDBNull(13), 0, rsData.GetValue(13)))
                    mvarNguoiDung.ID = CInt(IIf(rsData.IsDBNull(14), 0, rsData.GetValue(14)))
                    mvarCapDo = CInt(IIf(rsData.IsDBNull(15), 0, rsData.GetValue(15)))
-                   mvarTGTN = CDate(IIf(rsData.IsDBNull(16), 0, rsData.GetValue(16)))
+                   mvarTGTN = CDate(IIf(rsData.IsDBNull(16), Date.MinValue, rsData.GetValue(16)))
                End If
 
                ' The reader is closed before the child loads run. A .NET Framework 1.1 connection
@@ -731,6 +733,7 @@ Public Class BFOGiaoDichKhach
                adoCommand = Nothing
                Load = True
            Catch e As Exception
+               If Not rsData Is Nothing AndAlso Not rsData.IsClosed Then rsData.Close()
                Load = False
                MessageBox.Show(e.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
            End Try
@@ -739,7 +742,7 @@ Public Class BFOGiaoDichKhach
        ' Load data from a row to object
        Public Overloads Overrides Function Load(ByRef IsAccess As Boolean) As Boolean
            Dim adoCommand As OleDbCommand
-           Dim rsData As OleDbDataReader
+           Dim rsData As OleDbDataReader = Nothing
            Dim strSQL As String
 
            adoCommand = New OleDbCommand
@@ -757,7 +760,7 @@ Public Class BFOGiaoDichKhach
                    mvarID = CInt(IIf(rsData.IsDBNull(0), 0, rsData.GetValue(0)))
                    mvarParent = CInt(IIf(rsData.IsDBNull(1), 0, rsData.GetValue(1)))
                    mvarMa = CStr(IIf(rsData.IsDBNull(2), "", rsData.GetValue(2)))
-                   mvarNgayThang = CDate(IIf(rsData.IsDBNull(3), 0, rsData.GetValue(3)))
+                   mvarNgayThang = CDate(IIf(rsData.IsDBNull(3), Date.MinValue, rsData.GetValue(3)))
                    mvarKhachHang.ID = CInt(IIf(rsData.IsDBNull(4), 0, rsData.GetValue(4)))
                    mvarTSTienPhong = CDbl(IIf(rsData.IsDBNull(5), 0, rsData.GetValue(5)))
                    mvarTSTienNhaHang = CDbl(IIf(rsData.IsDBNull(6), 0, rsData.GetValue(6)))
@@ -770,7 +773,7 @@ Public Class BFOGiaoDichKhach
                    mvarFlagType = CInt(IIf(rsData.IsDBNull(13), 0, rsData.GetValue(13)))
                    mvarNguoiDung.ID = CInt(IIf(rsData.IsDBNull(14), 0, rsData.GetValue(14)))
                    mvarCapDo = CInt(IIf(rsData.IsDBNull(15), 0, rsData.GetValue(15)))
-                   mvarTGTN = CDate(IIf(rsData.IsDBNull(16), 0, rsData.GetValue(16)))
+                   mvarTGTN = CDate(IIf(rsData.IsDBNull(16), Date.MinValue, rsData.GetValue(16)))
                End If
 
                rsData.Close()
@@ -813,6 +816,7 @@ Public Class BFOGiaoDichKhach
                adoCommand = Nothing
                Load = True
            Catch e As Exception
+               If Not rsData Is Nothing AndAlso Not rsData.IsClosed Then rsData.Close()
                Load = False
                MessageBox.Show(e.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
            End Try
@@ -823,7 +827,7 @@ Public Class BFOGiaoDichKhach
            ' Loads by mvarMa through TableName_Load_ByMa, then loads the children by the ID just
            ' read.
            Dim adoCommand As SqlCommand
-           Dim rsData As SqlDataReader
+           Dim rsData As SqlDataReader = Nothing
            Dim strSQL As String
 
            adoCommand = New SqlCommand
@@ -841,7 +845,7 @@ Public Class BFOGiaoDichKhach
                    mvarID = CInt(IIf(rsData.IsDBNull(0), 0, rsData.GetValue(0)))
                    mvarParent = CInt(IIf(rsData.IsDBNull(1), 0, rsData.GetValue(1)))
                    mvarMa = CStr(IIf(rsData.IsDBNull(2), "", rsData.GetValue(2)))
-                   mvarNgayThang = CDate(IIf(rsData.IsDBNull(3), 0, rsData.GetValue(3)))
+                   mvarNgayThang = CDate(IIf(rsData.IsDBNull(3), Date.MinValue, rsData.GetValue(3)))
                    mvarKhachHang.ID = CInt(IIf(rsData.IsDBNull(4), 0, rsData.GetValue(4)))
                    mvarTSTienPhong = CDbl(IIf(rsData.IsDBNull(5), 0, rsData.GetValue(5)))
                    mvarTSTienNhaHang = CDbl(IIf(rsData.IsDBNull(6), 0, rsData.GetValue(6)))
@@ -854,7 +858,7 @@ Public Class BFOGiaoDichKhach
                    mvarFlagType = CInt(IIf(rsData.IsDBNull(13), 0, rsData.GetValue(13)))
                    mvarNguoiDung.ID = CInt(IIf(rsData.IsDBNull(14), 0, rsData.GetValue(14)))
                    mvarCapDo = CInt(IIf(rsData.IsDBNull(15), 0, rsData.GetValue(15)))
-                   mvarTGTN = CDate(IIf(rsData.IsDBNull(16), 0, rsData.GetValue(16)))
+                   mvarTGTN = CDate(IIf(rsData.IsDBNull(16), Date.MinValue, rsData.GetValue(16)))
                End If
 
                rsData.Close()
@@ -894,6 +898,7 @@ Public Class BFOGiaoDichKhach
                adoCommand = Nothing
                LoadByMa = True
            Catch e As Exception
+               If Not rsData Is Nothing AndAlso Not rsData.IsClosed Then rsData.Close()
                ' A failure is silent here, unlike Load, and only the False result reports it.
                ' Fields already read before the failure keep their new values.
                LoadByMa = False
@@ -904,7 +909,7 @@ Public Class BFOGiaoDichKhach
        ' Load data  from a row to object,by using mcode's value, instead ID
        Public Overloads Function LoadByMa(ByRef IsAccess As Boolean) As Boolean
            Dim adoCommand As OleDbCommand
-           Dim rsData As OleDbDataReader
+           Dim rsData As OleDbDataReader = Nothing
            Dim strSQL As String
 
            adoCommand = New OleDbCommand
@@ -922,7 +927,7 @@ Public Class BFOGiaoDichKhach
                    mvarID = CInt(IIf(rsData.IsDBNull(0), 0, rsData.GetValue(0)))
                    mvarParent = CInt(IIf(rsData.IsDBNull(1), 0, rsData.GetValue(1)))
                    mvarMa = CStr(IIf(rsData.IsDBNull(2), "", rsData.GetValue(2)))
-                   mvarNgayThang = CDate(IIf(rsData.IsDBNull(3), 0, rsData.GetValue(3)))
+                   mvarNgayThang = CDate(IIf(rsData.IsDBNull(3), Date.MinValue, rsData.GetValue(3)))
                    mvarKhachHang.ID = CInt(IIf(rsData.IsDBNull(4), 0, rsData.GetValue(4)))
                    mvarTSTienPhong = CDbl(IIf(rsData.IsDBNull(5), 0, rsData.GetValue(5)))
                    mvarTSTienNhaHang = CDbl(IIf(rsData.IsDBNull(6), 0, rsData.GetValue(6)))
@@ -935,7 +940,7 @@ Public Class BFOGiaoDichKhach
                    mvarFlagType = CInt(IIf(rsData.IsDBNull(13), 0, rsData.GetValue(13)))
                    mvarNguoiDung.ID = CInt(IIf(rsData.IsDBNull(14), 0, rsData.GetValue(14)))
                    mvarCapDo = CInt(IIf(rsData.IsDBNull(15), 0, rsData.GetValue(15)))
-                   mvarTGTN = CDate(IIf(rsData.IsDBNull(16), 0, rsData.GetValue(16)))
+                   mvarTGTN = CDate(IIf(rsData.IsDBNull(16), Date.MinValue, rsData.GetValue(16)))
                End If
 
                rsData.Close()
@@ -973,6 +978,7 @@ Public Class BFOGiaoDichKhach
                adoCommand = Nothing
                LoadByMa = True
            Catch e As Exception
+               If Not rsData Is Nothing AndAlso Not rsData.IsClosed Then rsData.Close()
                LoadByMa = False
                '   Loi khi du lieu bi null thi bo qua, khong thong bao loi
            End Try
