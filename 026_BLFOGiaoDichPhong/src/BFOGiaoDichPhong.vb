@@ -335,6 +335,7 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
             frm.Dispose()
             frm = Nothing
         Catch ex As Exception
+            If Not frm Is Nothing Then frm.Dispose()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
@@ -587,10 +588,10 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
                 ' exactly this order.
                 mvarID = IIf(oDa.IsDBNull(0), 0, oDa.GetValue(0))
                 mvarParent = IIf(oDa.IsDBNull(1), 0, oDa.GetValue(1))
-                mvarNgayThang = IIf(oDa.IsDBNull(2), 0, oDa.GetValue(2))
+                mvarNgayThang = IIf(oDa.IsDBNull(2), Date.MinValue, oDa.GetValue(2))
                 mvarPhong.ID = IIf(oDa.IsDBNull(3), 0, oDa.GetValue(3))
-                mvarNgayDat = IIf(oDa.IsDBNull(4), 0, oDa.GetValue(4))
-                mvarNgayTra = IIf(oDa.IsDBNull(5), 0, oDa.GetValue(5))
+                mvarNgayDat = IIf(oDa.IsDBNull(4), Date.MinValue, oDa.GetValue(4))
+                mvarNgayTra = IIf(oDa.IsDBNull(5), Date.MinValue, oDa.GetValue(5))
                 mvarDonGia = IIf(oDa.IsDBNull(6), 0, oDa.GetValue(6))
                 mvarThanhTien = IIf(oDa.IsDBNull(7), 0, oDa.GetValue(7))
                 mvarTyLeGiamTru = IIf(oDa.IsDBNull(8), 0, oDa.GetValue(8))
@@ -599,7 +600,7 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
                 mvarGhiChu = IIf(oDa.IsDBNull(11), "", oDa.GetValue(11))
                 mvarNguoiDung.ID = IIf(oDa.IsDBNull(12), 0, oDa.GetValue(12))
                 mvarCapDo = IIf(oDa.IsDBNull(13), 0, oDa.GetValue(13))
-                mvarTGTN = IIf(oDa.IsDBNull(14), 0, oDa.GetValue(14))
+                mvarTGTN = IIf(oDa.IsDBNull(14), Date.MinValue, oDa.GetValue(14))
             End If
             ' The reader is closed before the room, user and charge lists load, because they reuse
             ' DBWork and a SqlConnection keeps only one open reader unless MARS is enabled.
@@ -666,10 +667,10 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
             If oDa.Read() Then
                 mvarID = IIf(oDa.IsDBNull(0), 0, oDa.GetValue(0))
                 mvarParent = IIf(oDa.IsDBNull(1), 0, oDa.GetValue(1))
-                mvarNgayThang = IIf(oDa.IsDBNull(2), 0, oDa.GetValue(2))
+                mvarNgayThang = IIf(oDa.IsDBNull(2), Date.MinValue, oDa.GetValue(2))
                 mvarPhong.ID = IIf(oDa.IsDBNull(3), 0, oDa.GetValue(3))
-                mvarNgayDat = IIf(oDa.IsDBNull(4), 0, oDa.GetValue(4))
-                mvarNgayTra = IIf(oDa.IsDBNull(5), 0, oDa.GetValue(5))
+                mvarNgayDat = IIf(oDa.IsDBNull(4), Date.MinValue, oDa.GetValue(4))
+                mvarNgayTra = IIf(oDa.IsDBNull(5), Date.MinValue, oDa.GetValue(5))
                 mvarDonGia = IIf(oDa.IsDBNull(6), 0, oDa.GetValue(6))
                 mvarThanhTien = IIf(oDa.IsDBNull(7), 0, oDa.GetValue(7))
                 mvarTyLeGiamTru = IIf(oDa.IsDBNull(8), 0, oDa.GetValue(8))
@@ -678,7 +679,7 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
                 mvarGhiChu = IIf(oDa.IsDBNull(11), "", oDa.GetValue(11))
                 mvarNguoiDung.ID = IIf(oDa.IsDBNull(12), 0, oDa.GetValue(12))
                 mvarCapDo = IIf(oDa.IsDBNull(13), 0, oDa.GetValue(13))
-                mvarTGTN = IIf(oDa.IsDBNull(14), 0, oDa.GetValue(14))
+                mvarTGTN = IIf(oDa.IsDBNull(14), Date.MinValue, oDa.GetValue(14))
             End If
             ' Closed before the nested loads that reuse ACCWork, as in the SQL Server path.
             oDa.Close()
