@@ -196,6 +196,7 @@ Public Class BFOColGiaoDichPhong
             Frm.Dispose()
             Frm = Nothing
         Catch ex As Exception
+            If Not Frm Is Nothing Then Frm.Dispose()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             InputData = False
         End Try
