@@ -605,9 +605,7 @@ Public Class BFOColMiniBar
     Default Public ReadOnly Property Item(ByVal nPos As Integer) As BFOMiniBar
         Get
             Try
-                ' SortedList looks this up by key, not by position. It only acts as an index for
-                ' entries keyed by count. A missing key gives Nothing, not an error.
-                Item = CType(mCol(nPos), BFOMiniBar)
+                Item = CType(mCol.GetByIndex(nPos), BFOMiniBar)
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try
@@ -703,6 +701,7 @@ Public Class BFOColMiniBar
             Frm.Dispose()
             Frm = Nothing
         Catch ex As Exception
+            If Not Frm Is Nothing Then Frm.Dispose()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             InputData = False
         End Try
