@@ -172,6 +172,7 @@ Public Class BFOMiniBar
             mForm.Dispose()
             mForm = Nothing
         Catch ex As Exception
+            If Not mForm Is Nothing Then mForm.Dispose()
             ' Title comes from the base class and is used as the caption of every error box in
             ' this class.
             MessageBox.Show(ex.Message.ToString(), Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
