@@ -51,4 +51,20 @@ Public Class Test_026
         CollectionAssert.AreEqual(New String() {"Bia x 3"}, mObj.CacGiaoDichMiniBar.Cast(Of BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1)().Select(Function(d) d.HangHoa.Ten & " x " & d.SoLuong))
     End Sub
 
+    <Test()> _
+    Public Sub J026_2_SuaGiaoDichGiuPhongCuaMinhVaTruTienGiamGo()
+        Test_024.Chay("INSERT INTO DMUC_FOPhong (So, TrangThai) VALUES (N'203', 1)")
+        Start.Jobs.J026_1(New String() {"78", "add", "203", "2026-12-10 14:00", "2026-12-12 12:00", "400000"})
+        Dim nID As Integer = Test_024.Chay("SELECT ID FROM DATA_FOGiaoDichPhong WHERE Parent = 78")
+        ' The stay's own room, taken by the stay, is left as it is; a discount amount is typed in.
+        Test_024.Khi("frmGiaoDichPhong", Sub(f)
+                                             Test_024.SuKien(Test_024.O(f, "txtSoPhong"), "OnLeave")
+                                             Test_024.Go(f, "txtNgayDat", "2026-12-10", "txtNgayTra", "2026-12-13", "txtDonGia", "500000", "txtSoTienGiam", "100000", "cmdOk")
+                                         End Sub)
+        Start.Jobs.J026_2(New String() {nID.ToString()})
+        Dim mObj As New BLFOGiaoDichPhong.BFOGiaoDichPhong With {.DBWork = Start.Program.DBWork, .ID = nID}
+        mObj.Load()
+        Assert.AreEqual(New Double() {1500000, 100000, 1400000}, New Double() {mObj.ThanhTien, mObj.SoTienGiam, mObj.TongSoTien})
+    End Sub
+
 End Class
