@@ -127,10 +127,10 @@ Public Class BFOColGiaoDichQAGL
             End If
 
             ' Column positions 0 to 18 are fixed. Every *_Load_* procedure for TableName must
-            ' return its columns in exactly this order. A DBNull becomes 0, "" or False.
+            ' return its columns in exactly this order. A DBNull becomes 0, "", False or 1/1/1900.
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(2)), mRow(2), #1/1/1900#)
             mObj.So = IIf(Not IsDBNull(mRow(3)), mRow(3), "")
 
             mObj.ThanhTien = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
@@ -142,7 +142,7 @@ Public Class BFOColGiaoDichQAGL
 
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
             mObj.CapDo = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), 0)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), #1/1/1900#)
             mObj.Guest.ID = IIf(Not IsDBNull(mRow(12)), mRow(12), 0)
 
             mObj.FreeCharge = IIf(Not IsDBNull(mRow(13)), mRow(13), False)
@@ -192,7 +192,7 @@ Public Class BFOColGiaoDichQAGL
 
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(2)), mRow(2), #1/1/1900#)
             mObj.So = IIf(Not IsDBNull(mRow(3)), mRow(3), "")
 
             mObj.ThanhTien = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
@@ -204,7 +204,7 @@ Public Class BFOColGiaoDichQAGL
 
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
             mObj.CapDo = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), 0)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), #1/1/1900#)
             mObj.Guest.ID = IIf(Not IsDBNull(mRow(12)), mRow(12), 0)
 
             mObj.FreeCharge = IIf(Not IsDBNull(mRow(13)), mRow(13), False)
@@ -243,6 +243,7 @@ Public Class BFOColGiaoDichQAGL
         Dim SQLCm As New SqlCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As SqlDataReader
         Try
             mSQL = TableName & "_Load_All"
             SQLCm.CommandText = mSQL
@@ -253,7 +254,7 @@ Public Class BFOColGiaoDichQAGL
             ' runs further commands on the same connection (user, guest and detail loads). A
             ' connection cannot run a second command while a reader is still open on it unless
             ' multiple active result sets are enabled.
-            Dim rowReturn As SqlDataReader = SQLCm.ExecuteReader
+            rowReturn = SQLCm.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -269,12 +270,13 @@ Public Class BFOColGiaoDichQAGL
             ' The collection is not cleared first. Calling a loader twice adds the same records
             ' again under new keys.
             For Each mRow In mRows
-                GetObject(objInstance, mRow)
+                If Not GetObject(objInstance, mRow) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadAll = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -286,13 +288,14 @@ Public Class BFOColGiaoDichQAGL
         Dim cmdSelect As New OleDbCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As OleDbDataReader
         Try
             mSQL = TableName & "_Load_All"
             cmdSelect.CommandText = mSQL
             cmdSelect.Connection = ACCWork
             cmdSelect.CommandType = CommandType.StoredProcedure
 
-            Dim rowReturn As OleDbDataReader = cmdSelect.ExecuteReader
+            rowReturn = cmdSelect.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -304,12 +307,13 @@ Public Class BFOColGiaoDichQAGL
             rowReturn.Close()
 
             For Each mRow In mRows
-                GetObject(objInstance, mRow, True)
+                If Not GetObject(objInstance, mRow, True) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadAll = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -338,6 +342,7 @@ Public Class BFOColGiaoDichQAGL
         Dim SQLCm As New SqlCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As SqlDataReader
 
         Try
             mSQL = TableName & "_Load_ByParent"
@@ -346,7 +351,7 @@ Public Class BFOColGiaoDichQAGL
             SQLCm.Parameters.Add("@mvarParent", Parent)
             SQLCm.CommandType = CommandType.StoredProcedure
 
-            Dim rowReturn As SqlDataReader = SQLCm.ExecuteReader
+            rowReturn = SQLCm.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -358,12 +363,13 @@ Public Class BFOColGiaoDichQAGL
             rowReturn.Close()
 
             For Each mRow In mRows
-                GetObject(objInstance, mRow)
+                If Not GetObject(objInstance, mRow) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadByParent = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -376,6 +382,7 @@ Public Class BFOColGiaoDichQAGL
         Dim SQLCm As New SqlCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As SqlDataReader
 
         Try
             mSQL = TableName & "_Load_ByParentTypeCharge"
@@ -385,7 +392,7 @@ Public Class BFOColGiaoDichQAGL
             SQLCm.Parameters.Add("@mvarTypeCharge", TypeCharge)
             SQLCm.CommandType = CommandType.StoredProcedure
 
-            Dim rowReturn As SqlDataReader = SQLCm.ExecuteReader
+            rowReturn = SQLCm.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -397,12 +404,13 @@ Public Class BFOColGiaoDichQAGL
             rowReturn.Close()
 
             For Each mRow In mRows
-                GetObject(objInstance, mRow)
+                If Not GetObject(objInstance, mRow) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadByParentTypeCharge = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -414,6 +422,7 @@ Public Class BFOColGiaoDichQAGL
         Dim SQLCm As New SqlCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As SqlDataReader
 
         Try
             mSQL = TableName & "_Load_ByParentAndDate"
@@ -424,7 +433,7 @@ Public Class BFOColGiaoDichQAGL
             SQLCm.Parameters.Add("@mvarNgayCuoi", NgayCuoi)
             SQLCm.CommandType = CommandType.StoredProcedure
 
-            Dim rowReturn As SqlDataReader = SQLCm.ExecuteReader
+            rowReturn = SQLCm.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -436,12 +445,13 @@ Public Class BFOColGiaoDichQAGL
             rowReturn.Close()
 
             For Each mRow In mRows
-                GetObject(objInstance, mRow)
+                If Not GetObject(objInstance, mRow) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadByParentAndDate = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -450,6 +460,7 @@ Public Class BFOColGiaoDichQAGL
         Dim SQLCm As New OleDbCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As OleDbDataReader
 
         Try
             mSQL = TableName & "_Load_ByParent"
@@ -460,7 +471,7 @@ Public Class BFOColGiaoDichQAGL
             SQLCm.Parameters.Add("@mvarParent", Parent)
             SQLCm.CommandType = CommandType.StoredProcedure
 
-            Dim rowReturn As OleDbDataReader = SQLCm.ExecuteReader
+            rowReturn = SQLCm.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -472,12 +483,13 @@ Public Class BFOColGiaoDichQAGL
             rowReturn.Close()
 
             For Each mRow In mRows
-                GetObject(objInstance, mRow, True)
+                If Not GetObject(objInstance, mRow, True) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadByParent = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -489,6 +501,7 @@ Public Class BFOColGiaoDichQAGL
         Dim SQLCm As New SqlCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As SqlDataReader
 
         Try
             mSQL = TableName & "_Load_BySo"
@@ -497,7 +510,7 @@ Public Class BFOColGiaoDichQAGL
             SQLCm.Parameters.Add("@mvarSo", So)
             SQLCm.CommandType = CommandType.StoredProcedure
 
-            Dim rowReturn As SqlDataReader = SQLCm.ExecuteReader
+            rowReturn = SQLCm.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -509,12 +522,13 @@ Public Class BFOColGiaoDichQAGL
             rowReturn.Close()
 
             For Each mRow In mRows
-                GetObject(objInstance, mRow)
+                If Not GetObject(objInstance, mRow) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadBySo = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -523,6 +537,7 @@ Public Class BFOColGiaoDichQAGL
         Dim SQLCm As New OleDbCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As OleDbDataReader
 
         Try
             mSQL = TableName & "_Load_BySo"
@@ -531,7 +546,7 @@ Public Class BFOColGiaoDichQAGL
             SQLCm.Parameters.Add("@mvarSo", So)
             SQLCm.CommandType = CommandType.StoredProcedure
 
-            Dim rowReturn As OleDbDataReader = SQLCm.ExecuteReader
+            rowReturn = SQLCm.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -543,12 +558,13 @@ Public Class BFOColGiaoDichQAGL
             rowReturn.Close()
 
             For Each mRow In mRows
-                GetObject(objInstance, mRow, True)
+                If Not GetObject(objInstance, mRow, True) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadBySo = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -560,6 +576,7 @@ Public Class BFOColGiaoDichQAGL
         Dim SQLCm As New SqlCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As SqlDataReader
 
         Try
             mSQL = TableName & "_Load_LikeSo"
@@ -568,7 +585,7 @@ Public Class BFOColGiaoDichQAGL
             SQLCm.Parameters.Add("@mvarSo", So)
             SQLCm.CommandType = CommandType.StoredProcedure
 
-            Dim rowReturn As SqlDataReader = SQLCm.ExecuteReader
+            rowReturn = SQLCm.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -580,12 +597,13 @@ Public Class BFOColGiaoDichQAGL
             rowReturn.Close()
 
             For Each mRow In mRows
-                GetObject(objInstance, mRow)
+                If Not GetObject(objInstance, mRow) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadLikeSo = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -594,6 +612,7 @@ Public Class BFOColGiaoDichQAGL
         Dim SQLCm As New OleDbCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As OleDbDataReader
 
         Try
             mSQL = TableName & "_Load_LikeSo"
@@ -602,7 +621,7 @@ Public Class BFOColGiaoDichQAGL
             SQLCm.Parameters.Add("@mvarSo", So)
             SQLCm.CommandType = CommandType.StoredProcedure
 
-            Dim rowReturn As OleDbDataReader = SQLCm.ExecuteReader
+            rowReturn = SQLCm.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -614,12 +633,13 @@ Public Class BFOColGiaoDichQAGL
             rowReturn.Close()
 
             For Each mRow In mRows
-                GetObject(objInstance, mRow, True)
+                If Not GetObject(objInstance, mRow, True) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadLikeSo = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -628,6 +648,7 @@ Public Class BFOColGiaoDichQAGL
         Dim SQLCm As New SqlCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As SqlDataReader
 
         Try
             mSQL = TableName & "_Load_ByNgayThang"
@@ -637,7 +658,7 @@ Public Class BFOColGiaoDichQAGL
             SQLCm.Parameters.Add("@mvarNgayCuoi", NgayCuoi)
             SQLCm.CommandType = CommandType.StoredProcedure
 
-            Dim rowReturn As SqlDataReader = SQLCm.ExecuteReader
+            rowReturn = SQLCm.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -649,12 +670,13 @@ Public Class BFOColGiaoDichQAGL
             rowReturn.Close()
 
             For Each mRow In mRows
-                GetObject(objInstance, mRow)
+                If Not GetObject(objInstance, mRow) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadByNgayThang = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -663,6 +685,7 @@ Public Class BFOColGiaoDichQAGL
         Dim SQLCm As New SqlCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As SqlDataReader
 
         Try
             ' The procedure name has no "AND", unlike the method name.
@@ -673,7 +696,7 @@ Public Class BFOColGiaoDichQAGL
             SQLCm.Parameters.Add("@mvarNgayCuoi", NgayCuoi)
             SQLCm.CommandType = CommandType.StoredProcedure
 
-            Dim rowReturn As SqlDataReader = SQLCm.ExecuteReader
+            rowReturn = SQLCm.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -685,12 +708,13 @@ Public Class BFOColGiaoDichQAGL
             rowReturn.Close()
 
             For Each mRow In mRows
-                GetObject(objInstance, mRow)
+                If Not GetObject(objInstance, mRow) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadByNgayThangANDFreeCharge = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -700,6 +724,7 @@ Public Class BFOColGiaoDichQAGL
         Dim SQLCm As New SqlCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As SqlDataReader
 
         Try
             ' The procedure name has no "AND", unlike the method name.
@@ -710,7 +735,7 @@ Public Class BFOColGiaoDichQAGL
             SQLCm.Parameters.Add("@mvarNgayCuoi", NgayCuoi)
             SQLCm.CommandType = CommandType.StoredProcedure
 
-            Dim rowReturn As SqlDataReader = SQLCm.ExecuteReader
+            rowReturn = SQLCm.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -722,12 +747,13 @@ Public Class BFOColGiaoDichQAGL
             rowReturn.Close()
 
             For Each mRow In mRows
-                GetObject(objInstance, mRow)
+                If Not GetObject(objInstance, mRow) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadByNgayThangANDCharge = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -736,6 +762,7 @@ Public Class BFOColGiaoDichQAGL
         Dim SQLCm As New OleDbCommand
         Dim mSQL As String
         Dim objInstance As BFOGiaoDichQAGL
+        Dim rowReturn As OleDbDataReader
 
         Try
             mSQL = TableName & "_Load_ByNgayThang"
@@ -746,7 +773,7 @@ Public Class BFOColGiaoDichQAGL
             SQLCm.Parameters.Add("@mvarNgayCuoi", NgayCuoi)
             SQLCm.CommandType = CommandType.StoredProcedure
 
-            Dim rowReturn As OleDbDataReader = SQLCm.ExecuteReader
+            rowReturn = SQLCm.ExecuteReader
             Dim mRows As New ArrayList
             Dim mRow As Object
             Dim mValues() As Object
@@ -758,12 +785,13 @@ Public Class BFOColGiaoDichQAGL
             rowReturn.Close()
 
             For Each mRow In mRows
-                GetObject(objInstance, mRow, True)
+                If Not GetObject(objInstance, mRow, True) Then Return False
                 Add(objInstance)
                 objInstance = Nothing
             Next
             LoadByNgayThang = True
         Catch ex As Exception
+            If Not rowReturn Is Nothing AndAlso Not rowReturn.IsClosed Then rowReturn.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
