@@ -139,19 +139,19 @@ Public Class BHSKColBlockRooms
             ' ReportFileName is copied only when the collection has one, so otherwise the object
             ' keeps its own value.
             If Not ReportFileName Is Nothing Then mObj.ReportFileName = ReportFileName
-            ' DBNull becomes 0 for IDs and numbers, "" for Remark, Block for Status and False for
-            ' OnlyReservation.
+            ' DBNull becomes 0 for IDs and numbers, 1/1/1900 for dates, "" for Remark, Block for
+            ' Status and False for OnlyReservation.
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
             mObj.Room.ID = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
-            mObj.DateFrom = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
-            mObj.DateTo = IIf(Not IsDBNull(mRow(5)), mRow(5), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), #1/1/1900#)
+            mObj.DateFrom = IIf(Not IsDBNull(mRow(4)), mRow(4), #1/1/1900#)
+            mObj.DateTo = IIf(Not IsDBNull(mRow(5)), mRow(5), #1/1/1900#)
             mObj.TinhTrang.ID = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
             mObj.Remark = IIf(Not IsDBNull(mRow(7)), mRow(7), "")
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(8)), mRow(8), 0)
             mObj.CapDo = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(10)), mRow(10), #1/1/1900#)
             mObj.FlagType = IIf(Not IsDBNull(mRow(11)), mRow(11), 0)
             mObj.Status = IIf(Not IsDBNull(mRow(12)), mRow(12), BHSKBlockRooms.TypeStatus.Block)
             mObj.OnlyReservation = IIf(Not IsDBNull(mRow(13)), mRow(13), False)
@@ -194,14 +194,14 @@ Public Class BHSKColBlockRooms
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
             mObj.Room.ID = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
-            mObj.DateFrom = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
-            mObj.DateTo = IIf(Not IsDBNull(mRow(5)), mRow(5), 0)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(3)), mRow(3), #1/1/1900#)
+            mObj.DateFrom = IIf(Not IsDBNull(mRow(4)), mRow(4), #1/1/1900#)
+            mObj.DateTo = IIf(Not IsDBNull(mRow(5)), mRow(5), #1/1/1900#)
             mObj.TinhTrang.ID = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
             mObj.Remark = IIf(Not IsDBNull(mRow(7)), mRow(7), "")
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(8)), mRow(8), 0)
             mObj.CapDo = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(10)), mRow(10), #1/1/1900#)
             mObj.FlagType = IIf(Not IsDBNull(mRow(11)), mRow(11), 0)
             mObj.Status = IIf(Not IsDBNull(mRow(12)), mRow(12), BHSKBlockRooms.TypeStatus.Block)
             mObj.OnlyReservation = IIf(Not IsDBNull(mRow(13)), mRow(13), False)
@@ -234,6 +234,7 @@ Public Class BHSKColBlockRooms
     Public Overloads Function LoadAll(Optional ByRef prg As Object = Nothing) As Boolean
         Dim SQLString As String
         Dim Cmd As New SqlCommand
+        Dim mReader As SqlDataReader
 
         Try
             SQLString = TableName & "_Load_All"
@@ -244,7 +245,7 @@ Public Class BHSKColBlockRooms
             Cmd.CommandType = CommandType.StoredProcedure
             '.....................................................
             'Tao tap tin
-            Dim mReader As SqlDataReader = Cmd.ExecuteReader
+            mReader = Cmd.ExecuteReader
             ' Rows are copied into memory and the reader closed before any object is built,
             ' because GetObject loads the room, condition and user records over the same
             ' connection. A SqlConnection cannot run another command while a data reader is still
@@ -270,7 +271,7 @@ Public Class BHSKColBlockRooms
             Dim nObj As BHSKBlockRooms
 
             For Each objTempt In TempArr
-                GetObject(nObj, objTempt)
+                If Not GetObject(nObj, objTempt) Then Return False
                 Add(nObj)
                 If Not prg Is Nothing Then
                     prg.Value += 1
@@ -280,6 +281,7 @@ Public Class BHSKColBlockRooms
             If Not prg Is Nothing Then prg.Value = 0
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -290,6 +292,7 @@ Public Class BHSKColBlockRooms
     Public Overloads Function LoadAll(ByRef IsAccess As Boolean) As Boolean
         Dim SQLString As String
         Dim Cmd As New OleDb.OleDbCommand
+        Dim mReader As OleDb.OleDbDataReader
 
         Try
             SQLString = TableName & "_Load_All"
@@ -300,7 +303,7 @@ Public Class BHSKColBlockRooms
             Cmd.CommandType = CommandType.StoredProcedure
             '.....................................................
             'Tao tap tin
-            Dim mReader As OleDb.OleDbDataReader = Cmd.ExecuteReader
+            mReader = Cmd.ExecuteReader
             Dim TempArr As New ArrayList
             Dim objTempt As Object
             Dim TempObjArr() As Object
@@ -314,12 +317,13 @@ Public Class BHSKColBlockRooms
             Dim nObj As BHSKBlockRooms
 
             For Each objTempt In TempArr
-                GetObject(nObj, objTempt, True)
+                If Not GetObject(nObj, objTempt, True) Then Return False
                 Add(nObj)
                 nObj = Nothing
             Next
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -342,6 +346,7 @@ Public Class BHSKColBlockRooms
     Public Overloads Function LoadByParent(ByRef Parent As Integer, Optional ByRef prg As Object = Nothing) As Boolean
         Dim SQLString As String
         Dim Cmd As New SqlCommand
+        Dim mReader As SqlDataReader
 
         Try
             SQLString = TableName & "_Load_ByParent"
@@ -354,7 +359,7 @@ Public Class BHSKColBlockRooms
             Cmd.CommandType = CommandType.StoredProcedure
             '.....................................................
             'Tao tap tin
-            Dim mReader As SqlDataReader = Cmd.ExecuteReader
+            mReader = Cmd.ExecuteReader
             Dim TempArr As New ArrayList
             Dim objTempt As Object
             Dim TempObjArr() As Object
@@ -372,7 +377,7 @@ Public Class BHSKColBlockRooms
             Dim nObj As BHSKBlockRooms
 
             For Each objTempt In TempArr
-                GetObject(nObj, objTempt)
+                If Not GetObject(nObj, objTempt) Then Return False
                 Add(nObj)
                 If Not prg Is Nothing Then
                     prg.Value += 1
@@ -382,6 +387,7 @@ Public Class BHSKColBlockRooms
             If Not prg Is Nothing Then prg.Value = 0
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -389,6 +395,7 @@ Public Class BHSKColBlockRooms
     Public Overloads Function LoadByParent(ByRef Parent As Integer, ByRef IsAccess As Boolean) As Boolean
         Dim SQLString As String
         Dim Cmd As New OleDb.OleDbCommand
+        Dim mReader As OleDb.OleDbDataReader
 
         Try
             SQLString = TableName & "_Load_ByParent"
@@ -400,7 +407,7 @@ Public Class BHSKColBlockRooms
             Cmd.CommandType = CommandType.StoredProcedure
             '.....................................................
             'Tao tap tin
-            Dim mReader As OleDb.OleDbDataReader = Cmd.ExecuteReader
+            mReader = Cmd.ExecuteReader
             Dim TempArr As New ArrayList
             Dim objTempt As Object
             Dim TempObjArr() As Object
@@ -414,12 +421,13 @@ Public Class BHSKColBlockRooms
             Dim nObj As BHSKBlockRooms
 
             For Each objTempt In TempArr
-                GetObject(nObj, objTempt, True)
+                If Not GetObject(nObj, objTempt, True) Then Return False
                 Add(nObj)
                 nObj = Nothing
             Next
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -431,6 +439,7 @@ Public Class BHSKColBlockRooms
     Public Overloads Function LoadByNgayThang(ByRef dNgayThang As Date, ByVal nStatus As BHSKBlockRooms.TypeStatus) As Boolean
         Dim SQLString As String
         Dim Cmd As New SqlCommand
+        Dim mReader As SqlDataReader
 
         Try
             SQLString = "DATA_HSKBlockRooms_Load_ByNgayThangANDStatus"
@@ -443,7 +452,7 @@ Public Class BHSKColBlockRooms
             Cmd.CommandType = CommandType.StoredProcedure
             '.....................................................
             'Tao tap tin
-            Dim mReader As SqlDataReader = Cmd.ExecuteReader
+            mReader = Cmd.ExecuteReader
             Dim TempArr As New ArrayList
             Dim objTempt As Object
             Dim TempObjArr() As Object
@@ -457,12 +466,13 @@ Public Class BHSKColBlockRooms
             Dim nObj As BHSKBlockRooms
 
             For Each objTempt In TempArr
-                GetObject(nObj, objTempt)
+                If Not GetObject(nObj, objTempt) Then Return False
                 Add(nObj)
                 nObj = Nothing
             Next
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -473,6 +483,7 @@ Public Class BHSKColBlockRooms
     Public Overloads Function LoadByNgayThang(ByRef NgayDau As Date, ByRef NgayCuoi As Date, Optional ByRef prg As Object = Nothing) As Boolean
         Dim SQLString As String
         Dim Cmd As New SqlCommand
+        Dim mReader As SqlDataReader
 
         Try
             SQLString = TableName & "_Load_ByNgayThang"
@@ -485,7 +496,7 @@ Public Class BHSKColBlockRooms
             Cmd.CommandType = CommandType.StoredProcedure
             '.....................................................
             'Tao tap tin
-            Dim mReader As SqlDataReader = Cmd.ExecuteReader
+            mReader = Cmd.ExecuteReader
             Dim TempArr As New ArrayList
             Dim objTempt As Object
             Dim TempObjArr() As Object
@@ -503,7 +514,7 @@ Public Class BHSKColBlockRooms
             Dim nObj As BHSKBlockRooms
 
             For Each objTempt In TempArr
-                GetObject(nObj, objTempt)
+                If Not GetObject(nObj, objTempt) Then Return False
                 Add(nObj)
                 If Not prg Is Nothing Then
                     prg.Value += 1
@@ -513,6 +524,7 @@ Public Class BHSKColBlockRooms
             If Not prg Is Nothing Then prg.Value = 0
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -523,7 +535,7 @@ Public Class BHSKColBlockRooms
             Dim ColTemp As New BHSKColBlockRooms
             ColTemp.DBWork = DBW
             'Tim cac phong dang bi block
-            ColTemp.LoadByDateToAndStatus(dNgayThang, BHSKBlockRooms.TypeStatus.Block, Nothing)
+            If Not ColTemp.LoadByDateToAndStatus(dNgayThang, BHSKBlockRooms.TypeStatus.Block, Nothing) Then Return False
             ' Each room is released with separate calls and no transaction. If one call fails, the
             ' rooms before it stay released, the rest stay blocked, and the function returns
             ' False.
@@ -577,7 +589,7 @@ Public Class BHSKColBlockRooms
             Dim nObj As BHSKBlockRooms
 
             For Each objTempt In TempArr
-                GetObject(nObj, objTempt)
+                If Not GetObject(nObj, objTempt) Then Return False
                 Add(nObj)
                 If Not prg Is Nothing Then
                     prg.Value += 1
@@ -599,6 +611,7 @@ Public Class BHSKColBlockRooms
     Public Overloads Function LoadByDateFrom(ByRef NgayDau As Date, ByRef NgayCuoi As Date, Optional ByRef prg As Object = Nothing) As Boolean
         Dim SQLString As String
         Dim Cmd As New SqlCommand
+        Dim mReader As SqlDataReader
 
         Try
             SQLString = TableName & "_Load_ByDateFrom"
@@ -611,7 +624,7 @@ Public Class BHSKColBlockRooms
             Cmd.CommandType = CommandType.StoredProcedure
             '.....................................................
             'Tao tap tin
-            Dim mReader As SqlDataReader = Cmd.ExecuteReader
+            mReader = Cmd.ExecuteReader
             Dim TempArr As New ArrayList
             Dim objTempt As Object
             Dim TempObjArr() As Object
@@ -629,7 +642,7 @@ Public Class BHSKColBlockRooms
             Dim nObj As BHSKBlockRooms
 
             For Each objTempt In TempArr
-                GetObject(nObj, objTempt)
+                If Not GetObject(nObj, objTempt) Then Return False
                 Add(nObj)
                 If Not prg Is Nothing Then
                     prg.Value += 1
@@ -639,6 +652,7 @@ Public Class BHSKColBlockRooms
             If Not prg Is Nothing Then prg.Value = 0
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -648,6 +662,7 @@ Public Class BHSKColBlockRooms
     Public Overloads Function LoadByDateTo(ByRef NgayDau As Date, ByRef NgayCuoi As Date, Optional ByRef prg As Object = Nothing) As Boolean
         Dim SQLString As String
         Dim Cmd As New SqlCommand
+        Dim mReader As SqlDataReader
 
         Try
             SQLString = TableName & "_Load_ByDateTo"
@@ -660,7 +675,7 @@ Public Class BHSKColBlockRooms
             Cmd.CommandType = CommandType.StoredProcedure
             '.....................................................
             'Tao tap tin
-            Dim mReader As SqlDataReader = Cmd.ExecuteReader
+            mReader = Cmd.ExecuteReader
             Dim TempArr As New ArrayList
             Dim objTempt As Object
             Dim TempObjArr() As Object
@@ -678,7 +693,7 @@ Public Class BHSKColBlockRooms
             Dim nObj As BHSKBlockRooms
 
             For Each objTempt In TempArr
-                GetObject(nObj, objTempt)
+                If Not GetObject(nObj, objTempt) Then Return False
                 Add(nObj)
                 If Not prg Is Nothing Then
                     prg.Value += 1
@@ -689,12 +704,14 @@ Public Class BHSKColBlockRooms
             If Not prg Is Nothing Then prg.Value = 0
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
     Public Overloads Function LoadByTinhTrang(ByRef TinhTrang As Integer, Optional ByRef prg As Object = Nothing) As Boolean
         Dim SQLString As String
         Dim Cmd As New SqlCommand
+        Dim mReader As SqlDataReader
 
         Try
             SQLString = TableName & "_Load_ByTinhTrang"
@@ -706,7 +723,7 @@ Public Class BHSKColBlockRooms
             Cmd.CommandType = CommandType.StoredProcedure
             '.....................................................
             'Tao tap tin
-            Dim mReader As SqlDataReader = Cmd.ExecuteReader
+            mReader = Cmd.ExecuteReader
             Dim TempArr As New ArrayList
             Dim objTempt As Object
             Dim TempObjArr() As Object
@@ -724,7 +741,7 @@ Public Class BHSKColBlockRooms
             Dim nObj As BHSKBlockRooms
 
             For Each objTempt In TempArr
-                GetObject(nObj, objTempt)
+                If Not GetObject(nObj, objTempt) Then Return False
                 Add(nObj)
                 If Not prg Is Nothing Then
                     prg.Value += 1
@@ -734,12 +751,14 @@ Public Class BHSKColBlockRooms
             If Not prg Is Nothing Then prg.Value = 0
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
     Public Overloads Function LoadByStatus(ByRef Status As BHSKBlockRooms.TypeStatus, Optional ByRef prg As Object = Nothing) As Boolean
         Dim SQLString As String
         Dim Cmd As New SqlCommand
+        Dim mReader As SqlDataReader
 
         Try
             SQLString = TableName & "_Load_ByStatus"
@@ -751,7 +770,7 @@ Public Class BHSKColBlockRooms
             Cmd.CommandType = CommandType.StoredProcedure
             '.....................................................
             'Tao tap tin
-            Dim mReader As SqlDataReader = Cmd.ExecuteReader
+            mReader = Cmd.ExecuteReader
             Dim TempArr As New ArrayList
             Dim objTempt As Object
             Dim TempObjArr() As Object
@@ -769,7 +788,7 @@ Public Class BHSKColBlockRooms
             Dim nObj As BHSKBlockRooms
 
             For Each objTempt In TempArr
-                GetObject(nObj, objTempt)
+                If Not GetObject(nObj, objTempt) Then Return False
                 Add(nObj)
                 If Not prg Is Nothing Then
                     prg.Value += 1
@@ -779,6 +798,7 @@ Public Class BHSKColBlockRooms
             If Not prg Is Nothing Then prg.Value = 0
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -788,6 +808,7 @@ Public Class BHSKColBlockRooms
     Public Overloads Function LoadByRoom(ByRef sSoPhong As String, Optional ByRef Status As BHSKBlockRooms.TypeStatus = -1, Optional ByRef prg As Object = Nothing) As Boolean
         Dim SQLString As String
         Dim Cmd As New SqlCommand
+        Dim mReader As SqlDataReader
 
         Try
             SQLString = "DATA_HSKBlockRooms_LoadBySoPhong"
@@ -800,7 +821,7 @@ Public Class BHSKColBlockRooms
             Cmd.CommandType = CommandType.StoredProcedure
             '.....................................................
             'Tao tap tin
-            Dim mReader As SqlDataReader = Cmd.ExecuteReader
+            mReader = Cmd.ExecuteReader
             Dim TempArr As New ArrayList
             Dim objTempt As Object
             Dim TempObjArr() As Object
@@ -818,7 +839,7 @@ Public Class BHSKColBlockRooms
             Dim nObj As BHSKBlockRooms
 
             For Each objTempt In TempArr
-                GetObject(nObj, objTempt)
+                If Not GetObject(nObj, objTempt) Then Return False
                 Add(nObj)
                 If Not prg Is Nothing Then
                     prg.Value += 1
@@ -828,6 +849,7 @@ Public Class BHSKColBlockRooms
             If Not prg Is Nothing Then prg.Value = 0
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -838,6 +860,7 @@ Public Class BHSKColBlockRooms
     Public Overloads Function LoadByNgayThang(ByRef NgayDau As Date, ByRef NgayCuoi As Date, ByRef IsAccess As Boolean) As Boolean
         Dim SQLString As String
         Dim Cmd As New OleDb.OleDbCommand
+        Dim mReader As OleDb.OleDbDataReader
 
         Try
             SQLString = TableName & "_Load_ByNgayThang"
@@ -850,7 +873,7 @@ Public Class BHSKColBlockRooms
             Cmd.CommandType = CommandType.StoredProcedure
             '.....................................................
             'Tao tap tin
-            Dim mReader As OleDb.OleDbDataReader = Cmd.ExecuteReader
+            mReader = Cmd.ExecuteReader
             Dim TempArr As New ArrayList
             Dim objTempt As Object
             Dim TempObjArr() As Object
@@ -864,12 +887,13 @@ Public Class BHSKColBlockRooms
             Dim nObj As BHSKBlockRooms
 
             For Each objTempt In TempArr
-                GetObject(nObj, objTempt, True)
+                If Not GetObject(nObj, objTempt, True) Then Return False
                 Add(nObj)
                 nObj = Nothing
             Next
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
