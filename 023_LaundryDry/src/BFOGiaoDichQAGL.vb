@@ -657,13 +657,13 @@ Public Class BFOGiaoDichQAGL
     Private Function GetObject(ByRef myReader As System.Data.OleDb.OleDbDataReader, ByRef IsAccess As Boolean) As Boolean
         Try
             ' Column positions 0 to 18 must match the column order returned by the _Load
-            ' procedure. A null column becomes 0, an empty string or False. If no row comes back,
-            ' every field keeps its earlier value and the child loads still run with the current
-            ' IDs.
+            ' procedure. A null column becomes 0, an empty string, False or 1/1/1900. If no row
+            ' comes back, every field keeps its earlier value and the child loads still run with
+            ' the current IDs.
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
                 mvarSo = IIf(myReader.IsDBNull(3), "", myReader.GetValue(3))
 
                 mvarThanhTien = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
@@ -679,7 +679,7 @@ Public Class BFOGiaoDichQAGL
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
                 mvarCapDo = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
 
-                mvarTGTN = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
+                mvarTGTN = IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11))
                 mvarGuest.ID = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
                 mvarFreeCharge = IIf(myReader.IsDBNull(13), False, myReader.GetValue(13))
                 mvarStatus = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
@@ -710,6 +710,7 @@ Public Class BFOGiaoDichQAGL
 
             GetObject = True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -717,13 +718,13 @@ Public Class BFOGiaoDichQAGL
     Private Function GetObject(ByRef myReader As System.Data.SqlClient.SqlDataReader) As Boolean
         Try
             ' Column positions 0 to 18 must match the column order returned by the _Load
-            ' procedure. A null column becomes 0, an empty string or False. If no row comes back,
-            ' every field keeps its earlier value and the child loads still run with the current
-            ' IDs.
+            ' procedure. A null column becomes 0, an empty string, False or 1/1/1900. If no row
+            ' comes back, every field keeps its earlier value and the child loads still run with
+            ' the current IDs.
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
                 mvarSo = IIf(myReader.IsDBNull(3), "", myReader.GetValue(3))
 
                 mvarThanhTien = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
@@ -739,7 +740,7 @@ Public Class BFOGiaoDichQAGL
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
                 mvarCapDo = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
 
-                mvarTGTN = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
+                mvarTGTN = IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11))
                 mvarGuest.ID = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
                 mvarFreeCharge = IIf(myReader.IsDBNull(13), False, myReader.GetValue(13))
                 mvarStatus = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
@@ -768,6 +769,7 @@ Public Class BFOGiaoDichQAGL
 
             GetObject = True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -1374,9 +1376,9 @@ Public Class BFOGiaoDichQAGL
 
     Public Function DeleteByParent() As Boolean
         Dim mCommand As New SqlCommand
-        ' Nothing is sent while this object's own ID is 0. Otherwise every row whose parent equals
+        ' Nothing is sent while mvarParent is 0. Otherwise every row whose parent equals
         ' mvarParent is deleted, not only this one.
-        If mvarID = 0 Then DeleteByParent = True : Exit Function 'neu chua luu vao sql thi khong lam gi
+        If mvarParent = 0 Then DeleteByParent = True : Exit Function
         mCommand = New SqlCommand
         mCommand.CommandText = TableName & "_Delete_ByParent"
         mCommand.Connection = DBWork
@@ -1397,9 +1399,9 @@ Public Class BFOGiaoDichQAGL
     ''' </summary>
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim mCommand As New OleDbCommand
-        ' Nothing is sent while this object's own ID is 0. Otherwise every row whose parent equals
+        ' Nothing is sent while mvarParent is 0. Otherwise every row whose parent equals
         ' mvarParent is deleted, not only this one.
-        If mvarID = 0 Then DeleteByParent = True : Exit Function 'neu chua luu vao sql thi khong lam gi
+        If mvarParent = 0 Then DeleteByParent = True : Exit Function
         mCommand = New OleDbCommand
         mCommand.CommandText = TableName & "_Delete_ByParent"
         mCommand.Connection = ACCWork
@@ -1436,7 +1438,7 @@ Public Class BFOGiaoDichQAGL
             RoutingFromFO = True
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Rounting Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            RoutingFromFO = True
+            RoutingFromFO = False
         End Try
     End Function
 End Class
