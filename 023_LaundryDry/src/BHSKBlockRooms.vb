@@ -330,14 +330,14 @@ Public Class BHSKBlockRooms
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
                 mvarRoom.ID = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
-                mvarNgayThang = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
-                mvarDateFrom = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
-                mvarDateTo = IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5))
+                mvarNgayThang = IIf(myReader.IsDBNull(3), #1/1/1900#, myReader.GetValue(3))
+                mvarDateFrom = IIf(myReader.IsDBNull(4), #1/1/1900#, myReader.GetValue(4))
+                mvarDateTo = IIf(myReader.IsDBNull(5), #1/1/1900#, myReader.GetValue(5))
                 mvarTinhTrang.ID = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarRemark = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
                 mvarCapDo = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                mvarTGTN = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
+                mvarTGTN = IIf(myReader.IsDBNull(10), #1/1/1900#, myReader.GetValue(10))
                 mvarFlagType = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
                 mvarStatus = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
                 mvarOnlyReservation = IIf(myReader.IsDBNull(13), False, myReader.GetValue(13))
@@ -362,6 +362,7 @@ Public Class BHSKBlockRooms
 
             Return True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
@@ -793,13 +794,12 @@ Public Class BHSKBlockRooms
         myCommand = Nothing
     End Function
     ''' <summary>
-    ''' Rows are chosen by Parent, but the guard checks ID. An object with ID 0 therefore returns
-    ''' True without deleting anything.
+    ''' Rows are chosen by Parent. An object with Parent 0 returns True without deleting anything.
     ''' </summary>
     Public Function DeleteByParent() As Boolean
         Dim mySQL As SqlCommand = New SqlCommand()
         Dim myCommand As SqlCommand
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         myCommand = New SqlCommand
         myCommand.CommandText = TableName & "_Delete_ByParent"
         myCommand.Connection = DBWork
@@ -819,7 +819,7 @@ Public Class BHSKBlockRooms
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim mySQL As OleDbCommand = New OleDbCommand()
         Dim myCommand As OleDbCommand
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         myCommand = New OleDbCommand
         myCommand.CommandText = TableName & "_Delete_ByParent"
         myCommand.Connection = ACCWork
