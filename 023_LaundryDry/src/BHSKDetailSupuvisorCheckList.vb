@@ -514,8 +514,7 @@ Public Class BHSKDetailSupuvisorCheckList
 
     ''' <summary>
     ''' The Access path reads only columns 0 to 12. The AM/PM in-house IDs and guest names keep
-    ''' whatever values they had before, and a null TGTN becomes 0 here rather than the 1900-01-01
-    ''' marker.
+    ''' whatever values they had before, and a null TGTN becomes the 1900-01-01 marker.
     ''' </summary>
     Private Function GetObject(ByRef myReader As OleDb.OleDbDataReader, ByRef IsAccess As Boolean) As Boolean
         Try
@@ -533,7 +532,7 @@ Public Class BHSKDetailSupuvisorCheckList
                 mvarPMRemark = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
                 mvarCapDo = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
-                mvarTGTN = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
+                mvarTGTN = IIf(myReader.IsDBNull(11), New Date(1900, 1, 1), myReader.GetValue(11))
                 mvarStatus = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
             End If
             ' The reader is closed before Room and NguoiDung load, so their own commands can run
@@ -551,6 +550,7 @@ Public Class BHSKDetailSupuvisorCheckList
             End With
             Return True
         Catch exp As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(exp.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -592,6 +592,7 @@ Public Class BHSKDetailSupuvisorCheckList
             End With
             Return True
         Catch exp As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(exp.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -779,9 +780,8 @@ Public Class BHSKDetailSupuvisorCheckList
     End Function
 
     ''' <summary>
-    ''' Copy returns this same instance, not a new object, because the constructed one is replaced
-    ''' straight away by Me. Its ID is reset to 0, so a save here inserts a new row and this object
-    ''' then carries that row's ID.
+    ''' Copy returns a separate object with its own count. Its ID is reset to 0, so a save here
+    ''' inserts a new row and the copy carries that row's ID; this object keeps its own.
     ''' </summary>
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BHSKDetailSupuvisorCheckList
         Try
@@ -857,9 +857,9 @@ Public Class BHSKDetailSupuvisorCheckList
 
     Public Function DeleteByParent() As Boolean
         Dim mmCmd As New SqlClient.SqlCommand
-        ' The guard tests this object's own ID, but the delete itself removes every row that
-        ' shares mvarParent, not just this one.
-        If mvarID = 0 Then Return True
+        ' The guard tests mvarParent, and the delete itself removes every row that shares
+        ' mvarParent, not just this one.
+        If mvarParent = 0 Then Return True
         mmCmd = New SqlClient.SqlCommand
         mmCmd.CommandText = TableName & "_Delete_ByParent"
         'Chuan bi gtao cac tham so can thiet
@@ -882,9 +882,9 @@ Public Class BHSKDetailSupuvisorCheckList
 
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim mmCmd As New OleDb.OleDbCommand
-        ' The same rule as the SQL Server DeleteByParent applies: ID 0 skips the call, and
+        ' The same rule as the SQL Server DeleteByParent applies: Parent 0 skips the call, and
         ' otherwise all rows with mvarParent are removed.
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         mmCmd = New OleDb.OleDbCommand
         mmCmd.CommandText = TableName & "_Delete_ByParent"
         'Chuan bi gtao cac tham so can thiet
