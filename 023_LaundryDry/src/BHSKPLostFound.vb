@@ -313,7 +313,7 @@ Public Class BHSKPLostFound
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
                 mvarInRoom = IIf(myReader.IsDBNull(3), False, myReader.GetValue(3))
                 mvarLocation = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
                 mvarCode = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
@@ -321,7 +321,7 @@ Public Class BHSKPLostFound
                 mvarFounderName = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarFounderPos = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarFounderDept = IIf(myReader.IsDBNull(9), "", myReader.GetValue(9))
-                mvarReturnedDate = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
+                mvarReturnedDate = IIf(myReader.IsDBNull(10), #1/1/1900#, myReader.GetValue(10))
                 mvarClaimantIDCard = IIf(myReader.IsDBNull(11), "", myReader.GetValue(11))
                 mvarWitnessedFO = IIf(myReader.IsDBNull(12), "", myReader.GetValue(12))
                 mvarWitnessesHSK = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
@@ -333,9 +333,9 @@ Public Class BHSKPLostFound
                 mvarFlagType = IIf(myReader.IsDBNull(17), 0, myReader.GetValue(17))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
                 mvarCapDo = IIf(myReader.IsDBNull(19), 0, myReader.GetValue(19))
-                mvarTGTN = IIf(myReader.IsDBNull(20), 0, myReader.GetValue(20))
+                mvarTGTN = IIf(myReader.IsDBNull(20), #1/1/1900#, myReader.GetValue(20))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(21), 0, myReader.GetValue(21))
-                mvarTGTN2 = IIf(myReader.IsDBNull(22), 0, myReader.GetValue(22))
+                mvarTGTN2 = IIf(myReader.IsDBNull(22), #1/1/1900#, myReader.GetValue(22))
             End If
             ' The reader is closed before the related objects load, because each of them runs its
             ' own command on the same connection.
@@ -348,6 +348,7 @@ Public Class BHSKPLostFound
             mvarNguoiDung2.Load(True)
             GetObject = True
         Catch e As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(e.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -359,7 +360,7 @@ Public Class BHSKPLostFound
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
                 mvarInRoom = IIf(myReader.IsDBNull(3), False, myReader.GetValue(3))
                 mvarLocation = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
                 mvarCode = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
@@ -367,7 +368,7 @@ Public Class BHSKPLostFound
                 mvarFounderName = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarFounderPos = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarFounderDept = IIf(myReader.IsDBNull(9), "", myReader.GetValue(9))
-                mvarReturnedDate = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
+                mvarReturnedDate = IIf(myReader.IsDBNull(10), #1/1/1900#, myReader.GetValue(10))
                 mvarClaimantIDCard = IIf(myReader.IsDBNull(11), "", myReader.GetValue(11))
                 mvarWitnessedFO = IIf(myReader.IsDBNull(12), "", myReader.GetValue(12))
                 mvarWitnessesHSK = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
@@ -378,9 +379,9 @@ Public Class BHSKPLostFound
                 mvarFlagType = IIf(myReader.IsDBNull(17), 0, myReader.GetValue(17))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
                 mvarCapDo = IIf(myReader.IsDBNull(19), 0, myReader.GetValue(19))
-                mvarTGTN = IIf(myReader.IsDBNull(20), 0, myReader.GetValue(20))
+                mvarTGTN = IIf(myReader.IsDBNull(20), #1/1/1900#, myReader.GetValue(20))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(21), 0, myReader.GetValue(21))
-                mvarTGTN2 = IIf(myReader.IsDBNull(22), 0, myReader.GetValue(22))
+                mvarTGTN2 = IIf(myReader.IsDBNull(22), #1/1/1900#, myReader.GetValue(22))
                 mvarClaimantName = IIf(myReader.IsDBNull(23), "", myReader.GetValue(23))
 
             End If
@@ -393,6 +394,7 @@ Public Class BHSKPLostFound
             mvarNguoiDung2.Load()
             GetObject = True
         Catch e As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(e.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -895,9 +897,9 @@ Public Class BHSKPLostFound
     Public Function DeleteByParent() As Boolean
         Dim strSQL As String
         Dim myCommand As New SqlCommand
-        ' The check is on ID, but the procedure is keyed on Parent, so every row with this Parent
-        ' is removed.
-        If mvarID = 0 Then DeleteByParent = True : Exit Function
+        ' The check is on Parent, and the procedure is keyed on Parent, so every row with this
+        ' Parent is removed.
+        If mvarParent = 0 Then DeleteByParent = True : Exit Function
         myCommand = New SqlCommand
         myCommand.CommandText = TableName + "_Delete_ByParent"
         myCommand.Connection = DBWork
@@ -921,9 +923,9 @@ Public Class BHSKPLostFound
     '***************************************
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim myCommand As New OleDbCommand
-        ' Same rule as the SQL Server DeleteByParent: an ID of 0 returns True without calling the
-        ' procedure.
-        If mvarID = 0 Then DeleteByParent = True : Exit Function
+        ' Same rule as the SQL Server DeleteByParent: a Parent of 0 returns True without calling
+        ' the procedure.
+        If mvarParent = 0 Then DeleteByParent = True : Exit Function
         myCommand = New OleDbCommand
         myCommand.CommandText = TableName + "_Delete_ByParent"
         myCommand.Connection = ACCWork
