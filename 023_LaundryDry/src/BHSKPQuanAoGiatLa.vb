@@ -356,6 +356,7 @@ Public Class BHSKPQuanAoGiatLa
             myReader.Close()
             Return True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -386,6 +387,7 @@ Public Class BHSKPQuanAoGiatLa
             myReader.Close()
             Return True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -711,8 +713,8 @@ Public Class BHSKPQuanAoGiatLa
                         .SubItems(4).Text = mvarDryCleaningUSD
                         .SubItems(5).Text = mvarDryCleaningVND
 
-                        .SubItems(6).Text = mvarPressingOnlyVND
-                        .SubItems(7).Text = mvarPressingOnlyUSD
+                        .SubItems(6).Text = mvarPressingOnlyUSD
+                        .SubItems(7).Text = mvarPressingOnlyVND
 
                 End Select
             End With
@@ -774,8 +776,8 @@ Public Class BHSKPQuanAoGiatLa
                         .SubItems(4).Text = mvarDryCleaningUSD
                         .SubItems(5).Text = mvarDryCleaningVND
 
-                        .SubItems(6).Text = mvarPressingOnlyVND
-                        .SubItems(7).Text = mvarPressingOnlyUSD
+                        .SubItems(6).Text = mvarPressingOnlyUSD
+                        .SubItems(7).Text = mvarPressingOnlyVND
 
                 End Select
             End With
@@ -843,7 +845,7 @@ Public Class BHSKPQuanAoGiatLa
 
     Public Function DeleteByParent() As Boolean
         Dim mycommand As New SqlCommand
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         mycommand = New SqlCommand
         mycommand.CommandText = TableName & "_Delete_ByParent"
         mycommand.Connection = DBWork
@@ -859,7 +861,7 @@ Public Class BHSKPQuanAoGiatLa
     End Function
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim mycommand As New OleDbCommand
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         mycommand = New OleDbCommand
         mycommand.CommandText = TableName & "_Delete_ByParent"
         mycommand.Connection = ACCWork
