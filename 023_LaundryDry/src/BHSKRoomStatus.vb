@@ -275,7 +275,7 @@ Private Shared mintCount As Integer
                 ' DBNull there, and the True branch discards it.
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
                 mvarRoom.ID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarSO = IIf(myReader.IsDBNull(4), False, myReader.GetValue(4))
                 mvarLB = IIf(myReader.IsDBNull(5), False, myReader.GetValue(5))
@@ -285,7 +285,7 @@ Private Shared mintCount As Integer
                 mvarGhiChu = IIf(myReader.IsDBNull(9), "", myReader.GetValue(9))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
                 mvarCapDo = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
-                mvarTGTN = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
+                mvarTGTN = IIf(myReader.IsDBNull(12), #1/1/1900#, myReader.GetValue(12))
                 mvarRoomNo = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
                 mvarOOO = IIf(myReader.IsDBNull(14), False, myReader.GetValue(14))
                 mvarOOS = IIf(myReader.IsDBNull(15), False, myReader.GetValue(15))
@@ -307,6 +307,7 @@ Private Shared mintCount As Integer
             mvarNguoiDung.Load(True)
             Return True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString(), Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -319,7 +320,7 @@ Private Shared mintCount As Integer
             If myReader.Read() Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
                 mvarRoom.ID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarSO = IIf(myReader.IsDBNull(4), False, myReader.GetValue(4))
                 mvarLB = IIf(myReader.IsDBNull(5), False, myReader.GetValue(5))
@@ -329,7 +330,7 @@ Private Shared mintCount As Integer
                 mvarGhiChu = IIf(myReader.IsDBNull(9), "", myReader.GetValue(9))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
                 mvarCapDo = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
-                mvarTGTN = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
+                mvarTGTN = IIf(myReader.IsDBNull(12), #1/1/1900#, myReader.GetValue(12))
                 mvarRoomNo = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
                 mvarOOO = IIf(myReader.IsDBNull(14), False, myReader.GetValue(14))
                 mvarOOS = IIf(myReader.IsDBNull(15), False, myReader.GetValue(15))
@@ -352,6 +353,7 @@ Private Shared mintCount As Integer
             mvarNguoiDung.Load()
             Return True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString(), Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -529,7 +531,7 @@ Private Shared mintCount As Integer
             mSQL = TableName & "_Load_BySo"
             mComm.CommandText = mSQL
             mComm.Connection = DBWork
-            mComm.Parameters.Add("@mvarSo", mvarSO)
+            mComm.Parameters.Add("@mvarSo", mvarRoomNo)
             mComm.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = mComm.ExecuteReader
@@ -548,7 +550,7 @@ Private Shared mintCount As Integer
             mSQL = TableName & "_Load_BySo"
             mComm.CommandText = mSQL
             mComm.Connection = ACCWork
-            mComm.Parameters.Add("@mvarSo", mvarSO)
+            mComm.Parameters.Add("@mvarSo", mvarRoomNo)
             mComm.CommandType = CommandType.StoredProcedure
             Dim myReader As System.Data.OleDb.OleDbDataReader
             myReader = mComm.ExecuteReader
@@ -817,6 +819,7 @@ Private Shared mintCount As Integer
                 Next
             Else
                 itmX = Lv
+                mLV = itmX.ListView
             End If
             With itmX
                 .Tag = Me
@@ -846,6 +849,7 @@ Private Shared mintCount As Integer
                 itmX = mLV.Items.Item(nPos)
             Else
                 itmX = Lv
+                mLV = itmX.ListView
             End If
             With itmX
                 .Tag = Me
@@ -931,9 +935,9 @@ Private Shared mintCount As Integer
     'Delete One Command (Access and SQLServer) Standard Case.
     Public Function DeleteByParent() As Boolean
         ' Removes every row sharing this object's Parent, not only this one. It is skipped when
-        ' this object's own ID is 0.
+        ' this object's Parent is 0.
         Dim mComm As New SqlCommand
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             DeleteByParent = True
         Else
             mComm = New SqlCommand
@@ -955,7 +959,7 @@ Private Shared mintCount As Integer
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
 
         Dim mComm As New System.Data.OleDb.OleDbCommand
-        If mvarID = 0 Then
+        If mvarParent = 0 Then
             DeleteByParent = True
         Else
             mComm = New System.Data.OleDb.OleDbCommand
