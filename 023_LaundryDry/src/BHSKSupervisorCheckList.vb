@@ -417,7 +417,7 @@ Public Class BHSKSupervisorCheckList
                 '0-ID, 1-Parent, 2-NgayThang, 3-Floor, 4-AMSupervisor, 5-RASectionA, 6-RASectionB, 7-RASectionC, 8-VIP, 9-LSGP, 10-ExtraBed, 11-BabyCot, 12-BLANKET, 13-PILLOW, 14-BALTHROBE, 15-IRONRBOARD, 16-RAROR, 17-HAIRDRYER, 18-TRANSFOMER, 19-ADAPTER, 20-OILHEATER, 21-VASE, 22-FLOWERPOT, 23-Status, 24-NguoiDung, 25-CapDo, 26-TGTN ,27- PMSupervisor , 28- Remark
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
                 mvarFloor = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarAMSupervisor = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
                 mvarRASectionA = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
@@ -460,6 +460,7 @@ Public Class BHSKSupervisorCheckList
 
             GetObject = True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Function
         End Try
@@ -476,7 +477,7 @@ Public Class BHSKSupervisorCheckList
                 '0-ID, 1-Parent, 2-NgayThang, 3-Floor, 4-AMSupervisor, 5-RASectionA, 6-RASectionB, 7-RASectionC, 8-VIP, 9-LSGP, 10-ExtraBed, 11-BabyCot, 12-BLANKET, 13-PILLOW, 14-BALTHROBE, 15-IRONRBOARD, 16-RAROR, 17-HAIRDRYER, 18-TRANSFOMER, 19-ADAPTER, 20-OILHEATER, 21-VASE, 22-FLOWERPOT, 23-Status, 24-NguoiDung, 25-CapDo, 26-TGTN ,27- PMSupervisor ,28-Remark
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
                 mvarFloor = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarAMSupervisor = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
                 mvarRASectionA = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
@@ -513,6 +514,7 @@ Public Class BHSKSupervisorCheckList
             mvarNguoiDung.Load()
             GetObject = True
         Catch ex As Exception
+            If Not myReader.IsClosed Then myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Function
         End Try
@@ -922,7 +924,12 @@ Public Class BHSKSupervisorCheckList
         Dim myNew As BHSKSupervisorCheckList
         Try
             myNew = New BHSKSupervisorCheckList
-            myNew = Me
+            myNew = CType(Me.MemberwiseClone(), BHSKSupervisorCheckList)
+            myNew.mvarCountMe = mvarCount
+            myNew.ColChiTiet = New BHSKColDetailSupuvisorCheckList
+            For Each mChiTiet As BHSKDetailSupuvisorCheckList In mvarColChiTiet
+                myNew.ColChiTiet.Add(mChiTiet.Copy())
+            Next
             myNew.ID = 0
             '*******************************************************************************
             '       save all data into database if it is needed.
@@ -1026,9 +1033,9 @@ Public Class BHSKSupervisorCheckList
     Public Function DeleteByParent() As Boolean
         Dim myCommand As New SqlClient.SqlCommand
 
-        ' The ID check only guards against unsaved objects. The rows removed are those whose
+        ' The Parent check skips an object with no parent. The rows removed are those whose
         ' Parent equals mvarParent.
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         '******************************************************************************
         '       set connection and command type to Store procedure
         '******************************************************************************
@@ -1059,9 +1066,9 @@ Public Class BHSKSupervisorCheckList
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim myCommand As New System.Data.OleDb.OleDbCommand
 
-        ' The ID check only guards against unsaved objects. The rows removed are those whose
+        ' The Parent check skips an object with no parent. The rows removed are those whose
         ' Parent equals mvarParent.
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         '******************************************************************************
         '       set connection and command type to Store procedure
         '******************************************************************************
