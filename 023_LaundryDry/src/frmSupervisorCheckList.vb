@@ -167,10 +167,12 @@ Invalid:
             Exit Sub
         End Try
         ' A sheet dated before the latest night charge becomes read-only, so CheckValid below
-        ' rejects the save. If the date box is blank, d keeps its default of 1/1/0001, and any
-        ' night charge date makes the sheet read-only.
+        ' rejects the save; a later date clears it again. If the date box is blank, d keeps its
+        ' default of 1/1/0001, and any night charge date makes the sheet read-only.
         If mDateLastestNightCharge.Date > d.Date Then
             mvarObjCurrent.IsReadOnly = True
+        Else
+            mvarObjCurrent.IsReadOnly = False
         End If
         If Not CheckValid() Then Exit Sub
 
@@ -771,6 +773,12 @@ Invalid:
             mvarObjCurrent.ColChiTiet.LoadByParent(mvarObjCurrent.ID, Nothing)
             If mvarObjCurrent.ID <> 0 Then
                 ShowObject()
+            Else
+                Dim sNgayThang As String = txtNgayThang.Text
+                Dim sFloor As String = txtFloor.Text
+                ShowObject()
+                txtNgayThang.Text = sNgayThang
+                txtFloor.Text = sFloor
             End If
             Call BSHotelSercurity.BSHSubFunctions.GetServeDate(mServeDate, mvarObjCurrent.DBWork)
             ' A sheet with no detail rows is built fresh from the room list. A sheet that already
@@ -831,6 +839,7 @@ Invalid:
 
             cmdOk.Enabled = True
             cmdRefresh.Enabled = True
+            cmdCancel.Enabled = True
             cmdDelete.Enabled = False
             cmdDelete.Visible = False
         Catch ex As Exception
@@ -912,10 +921,11 @@ Invalid:
                 Case "VD"
                     mvarTrangThai = BLFOPhong05.BFOPhongMini.TypeTrangThaiCoKhongKhach.KhongCoKhach
                     mvarNhom = BLFOPhong05.BFOPhongMini.TypePhongSachBan.SachBan
-                ' ED leaves the room record unchanged and never reaches the database.
+                ' ED, like any status but OCC, VC and VD, leaves the room record unchanged.
                 Case "ED"
                     Exit Function
                 Case Else
+                    Exit Function
             End Select
             mcmd.Parameters.Add("@mvarTrangThai", mvarTrangThai)
             mcmd.Parameters.Add("@mvarNhom", mvarNhom)
