@@ -42,11 +42,12 @@ Public Class BHSKPColQuanAoGiatLa
     ''' </summary>
     Public Function LoadAll() As Boolean
         Dim Cmd As New SqlCommand
+        Dim mReader As SqlDataReader
         Try
             Cmd.CommandText = TableName & "_Load_All"
             Cmd.Connection = DBWork
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim mReader As SqlDataReader = Cmd.ExecuteReader
+            mReader = Cmd.ExecuteReader
             Dim arrID As New ArrayList
             Do While mReader.Read()
                 arrID.Add(mReader.GetValue(0))
@@ -58,11 +59,12 @@ Public Class BHSKPColQuanAoGiatLa
                 nObj.DataIOMethod = DataIOMethod
                 nObj.Title = Title
                 nObj.ID = nID
-                nObj.Load()
+                If Not nObj.Load() Then Return False
                 Add(nObj)
             Next
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
