@@ -49,10 +49,11 @@ Public Class BHSKColDetailSupuvisorCheckList
     ''' </summary>
     Public Function LoadByParent(ByVal Parent As Integer, Optional ByRef prg As Object = Nothing) As Boolean
         Dim mCommand As New SqlCommand(TableName & "_Load_ByParent", DBWork)
+        Dim mReader As SqlDataReader
         Try
             mCommand.CommandType = CommandType.StoredProcedure
             mCommand.Parameters.Add("@mvarParent", Parent)
-            Dim mReader As SqlDataReader = mCommand.ExecuteReader
+            mReader = mCommand.ExecuteReader
             Dim arrID As New ArrayList
             Do While mReader.Read()
                 arrID.Add(mReader.GetValue(0))
@@ -64,12 +65,13 @@ Public Class BHSKColDetailSupuvisorCheckList
                 nObj.DBWork = DBWork
                 nObj.DataIOMethod = DataIOMethod
                 nObj.ID = nID
-                nObj.Load()
+                If Not nObj.Load() Then Return False
                 Add(nObj)
                 If Not prg Is Nothing Then prg.Value += 1
             Next
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
