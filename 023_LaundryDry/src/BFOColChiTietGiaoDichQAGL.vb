@@ -53,10 +53,11 @@ Public Class BFOColChiTietGiaoDichQAGL
     ''' </summary>
     Public Function LoadByParent(ByVal Parent As Integer) As Boolean
         Dim mCommand As New SqlCommand(TableName & "_Load_ByParent", DBWork)
+        Dim mReader As SqlDataReader
         Try
             mCommand.CommandType = CommandType.StoredProcedure
             mCommand.Parameters.Add("@mvarParent", Parent)
-            Dim mReader As SqlDataReader = mCommand.ExecuteReader
+            mReader = mCommand.ExecuteReader
             Dim TempArr As New ArrayList
             Do While mReader.Read()
                 Dim arr(mReader.FieldCount - 1) As Object
@@ -76,6 +77,7 @@ Public Class BFOColChiTietGiaoDichQAGL
             Next
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
