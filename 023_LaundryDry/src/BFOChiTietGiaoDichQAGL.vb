@@ -114,10 +114,11 @@ Public Class BFOChiTietGiaoDichQAGL
 
     Public Overrides Function Load() As Boolean
         Dim mCommand As New SqlCommand(TableName & "_Load", DBWork)
+        Dim mReader As SqlDataReader
         Try
             mCommand.CommandType = CommandType.StoredProcedure
             mCommand.Parameters.Add("@mvarID", mvarID)
-            Dim mReader As SqlDataReader = mCommand.ExecuteReader
+            mReader = mCommand.ExecuteReader
             Dim arr() As Object = Nothing
             If mReader.Read Then
                 ReDim arr(mReader.FieldCount - 1)
@@ -130,6 +131,7 @@ Public Class BFOChiTietGiaoDichQAGL
             mvarHangHoa.Load()
             Return True
         Catch ex As Exception
+            If Not mReader Is Nothing AndAlso Not mReader.IsClosed Then mReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
