@@ -96,6 +96,19 @@ Public Class Test_023
     End Sub
 
     <Test()> _
+    Public Sub J023_5_SavedBlockOpenedAgainAndConfirmed()
+        Test_024.Chay("INSERT INTO DMUC_FOPhong (So, Floor) VALUES (N'R239', N'23')")
+        Dim nID As Integer = Test_024.Chay("INSERT INTO DATA_HSKBlockRooms (Room, DateFrom, DateTo, TinhTrang, Status) SELECT ID, '2031-06-01', '2031-06-03', 3, 0 FROM DMUC_FOPhong WHERE So = N'R239'; SELECT SCOPE_IDENTITY()")
+        ' The block's own record is no clash: OK closes the dialog and the room goes out of order.
+        Test_024.Khi("frmBlockRooms", Sub(f)
+                                          Test_024.Go(f, "txtRemark", "Leak", "cmdOk")
+                                          If f.DialogResult = DialogResult.None Then f.Close()
+                                      End Sub)
+        Start.Jobs.J023_5(New String() {nID})
+        Assert.AreEqual(3, Test_024.Chay("SELECT TinhTrang FROM DMUC_FOPhong WHERE So = N'R239'"))
+    End Sub
+
+    <Test()> _
     Public Sub J023_6_RoomStatusSheetComputedAndSaved()
         Khach("R236")
         Den("R236A")
