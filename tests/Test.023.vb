@@ -133,6 +133,28 @@ Public Class Test_023
     End Sub
 
     <Test()> _
+    Public Sub J023_7_OtherStatusesLeaveTheRoomAndAnotherDayStartsBlank()
+        Khach("R240")
+        Test_024.Chay("UPDATE DMUC_FOPhong SET TrangThai = 1 WHERE So = N'R240'")
+        Dim sAM As String = Nothing, bHuy As Boolean
+        Test_024.Khi("frmSupervisorCheckList", Sub(f)
+                                                   Test_024.Go(f, "txtNgayThang", "2031-05-09", "txtFloor", "23", "cmdShow")
+                                                   Dim g As Xceed.Grid.GridControl = Test_024.O(f, "Grid"), v As DataGridView = g.View
+                                                   v.CurrentCell = v.Rows(Enumerable.Range(0, g.DataRows.Count).First(Function(i) g.DataRows(i).Tag IsNot Nothing AndAlso g.DataRows(i).Tag.Room.So = "R240")).Cells("AM Status")
+                                                   v.CurrentCell.Value = "OOO"
+                                                   Test_024.Go(f, "txtAMSupervisor", "Mai", "cmdOk", "txtNgayThang", "2031-05-09", "txtFloor", "23", "cmdShow", "txtNgayThang", "2031-05-10", "cmdShow")
+                                                   sAM = Test_024.O(f, "txtAMSupervisor").Text
+                                                   bHuy = Test_024.O(f, "cmdCancel").Enabled
+                                                   f.Close()
+                                               End Sub)
+        Start.Jobs.J023_7(New String() {})
+        ' OOO is not a status the sheet writes to the room; a day with no sheet starts blank.
+        Assert.AreEqual(1, Test_024.Chay("SELECT TrangThai FROM DMUC_FOPhong WHERE So = N'R240'"))
+        Assert.AreEqual("", sAM)
+        Assert.IsTrue(bHuy)
+    End Sub
+
+    <Test()> _
     Public Sub J023_8_LostItemRecordedReturnedAndDeleted()
         Dim s As String = Xuat(Sub() Start.Jobs.J023_8(New String() {"them", "LF238", "Black umbrella", "Lobby", "Lan"}))
         StringAssert.Contains("| LF238 | Black umbrella | Lobby |", s)
