@@ -727,6 +727,26 @@ Public Class DATA_FOExtraCharge_Cls
     End Function
 
     ''' <summary>
+    ''' The audit entry of a save of this charge: an edit (4) or a new charge (1), stamped with the
+    ''' server time.
+    ''' </summary>
+    Private Function NewActionTrace(ByVal bFlagUpdate As Boolean) As BSHotelSercurity.BSTheoDoiHanhDong
+        Dim myActionTrace As New BSHotelSercurity.BSTheoDoiHanhDong
+        myActionTrace.DBWork = DBWork
+        myActionTrace.DataIOMethod = DataIOMethod
+        myActionTrace.Parent = mvarNguoiDung
+        myActionTrace.ObjectID = mvarID
+        If bFlagUpdate Then
+            myActionTrace.ActionID = 4
+        Else
+            myActionTrace.ActionID = 1
+        End If
+        myActionTrace.TableID = 114
+        BSHotelSercurity.BSHSubFunctions.GetServeDate(myActionTrace.NgayThang, DBWork)
+        Return myActionTrace
+    End Function
+
+    ''' <summary>
     ''' Three modes. With an external transaction, the save joins it and the caller commits. With no
     ''' ambient Transaction.Current, a local transaction is started and committed or rolled back
     ''' here. With an ambient transaction, no local one is started and nothing is committed or
@@ -804,19 +824,7 @@ Public Class DATA_FOExtraCharge_Cls
             End If
 
             If mvarIsSpyAction Then
-                Dim myActionTrace As New BSHotelSercurity.BSTheoDoiHanhDong
-                myActionTrace.DBWork = DBWork
-                myActionTrace.DataIOMethod = DataIOMethod
-                myActionTrace.Parent = mvarNguoiDung
-                myActionTrace.ObjectID = mvarID
-                If bFlagUpdate Then
-                    myActionTrace.ActionID = 4
-                Else
-                    myActionTrace.ActionID = 1
-                End If
-                myActionTrace.TableID = 114
-                BSHotelSercurity.BSHSubFunctions.GetServeDate(myActionTrace.NgayThang, DBWork)
-                myActionTrace.SaveWithTrans(trans)
+                NewActionTrace(bFlagUpdate).SaveWithTrans(trans)
             End If
 
             Dim errorMsg As String = ""
@@ -907,20 +915,7 @@ Public Class DATA_FOExtraCharge_Cls
                 mvarID = myUpdateCMD.Parameters("@mvarID").Value
             End If
             If mvarIsSpyAction Then
-                Dim myActionTrace As New BSHotelSercurity.BSTheoDoiHanhDong
-                myActionTrace.DBWork = DBWork
-
-                myActionTrace.DataIOMethod = DataIOMethod
-                myActionTrace.Parent = mvarNguoiDung
-                myActionTrace.ObjectID = mvarID
-                If bFlagUpdate Then
-                    myActionTrace.ActionID = 4
-                Else
-                    myActionTrace.ActionID = 1
-                End If
-                myActionTrace.TableID = 114
-                BSHotelSercurity.BSHSubFunctions.GetServeDate(myActionTrace.NgayThang, DBWork)
-                myActionTrace.Save()
+                NewActionTrace(bFlagUpdate).Save()
             End If
             myUpdateCMD = Nothing
 
