@@ -184,39 +184,7 @@ Public Class BLColVatTu1
             Dim mObj As BLVatTu1
             For Each vntData In colAllVals
                 'create class object and add to collection
-                mObj = New BLVatTu1
-                mObj.TableName = Me.TableName
-                mObj.DBWork = Me.DBWork
-                mObj.ACCWork = Me.ACCWork
-                mObj.DataIOMethod = Me.DataIOMethod
-                mObj.Title = Me.Title
-
-                ' The Access loaders map only columns 0 to 11. PhanLoai, DonGia, the GUIDs and the
-                ' other later fields keep the defaults of a new BLVatTu1. Text columns go through
-                ' ToString, which turns DBNull into "". Columns 0, 1 and 11 are assigned without a
-                ' DBNull check, unlike GetObject.
-                mObj.ID = vntData(0)
-                mObj.Parent = vntData(1)
-                mObj.Ma = vntData(2).ToString.Trim
-                mObj.Ten = vntData(3).ToString.Trim
-                mObj.TenNN = vntData(4).ToString.Trim
-                mObj.QuyCach = vntData(5).ToString.Trim
-                mObj.QuyCachNN = vntData(6).ToString.Trim
-                mObj.DonViTinh = vntData(7).ToString.Trim
-                mObj.DonViTinh2 = vntData(8).ToString.Trim
-                mObj.GhiChu1 = vntData(9).ToString.Trim
-                mObj.GhiChu2 = vntData(10).ToString.Trim
-                mObj.NhomHang.ID = vntData(11)
-                mObj.DBWork = Me.DBWork
-                mObj.TableName = Me.TableName
-                mObj.DataIOMethod = Me.DataIOMethod
-
-                mObj.NhomHang.DBWork = Me.DBWork
-                mObj.NhomHang.DataIOMethod = Me.DataIOMethod
-
-                ' Runs once per item while the reader is already closed, so it costs one extra
-                ' round trip per row.
-                mObj.NhomHang.Load(1)
+                GetObjectAccess(mObj, vntData)
 
                 Add(mObj)
                 mObj = Nothing
@@ -908,6 +876,10 @@ Public Class BLColVatTu1
     End Function
     ''' <summary>
     ''' The Access loaders' row mapper: columns 0 to 11 of vntData, then the item's group is loaded.
+    ''' PhanLoai, DonGia, the GUIDs and the other later fields keep the defaults of a new BLVatTu1.
+    ''' Text columns go through ToString, which turns DBNull into "". Columns 0, 1 and 11 are
+    ''' assigned without a DBNull check, unlike GetObject. The group load runs once per item while
+    ''' the reader is already closed, so it costs one extra round trip per row.
     ''' </summary>
     Private Sub GetObjectAccess(ByRef mObj As BLVatTu1, ByVal vntData As Object)
         mObj = New BLVatTu1
