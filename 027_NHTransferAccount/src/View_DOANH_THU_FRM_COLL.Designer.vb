@@ -309,14 +309,14 @@ Partial Class View_DOANH_THU_FRM_COLL
         'lblGhiChu
         '
         Me.lblGhiChu.AutoSize = True
-        Me.lblGhiChu.Location = New System.Drawing.Point(37, 42)
+        Me.lblGhiChu.Location = New System.Drawing.Point(37, 72)
         Me.lblGhiChu.Name = "lblGhiChu"
         Me.lblGhiChu.Size = New System.Drawing.Size(87, 19)
         Me.lblGhiChu.Text = "Ghichu"
         '
         'txtGhiChu
         '
-        Me.txtGhiChu.Location = New System.Drawing.Point(147, 40)
+        Me.txtGhiChu.Location = New System.Drawing.Point(147, 70)
         Me.txtGhiChu.MaxLength = 100
         Me.txtGhiChu.Name = "txtGhiChu"
         Me.txtGhiChu.Size = New System.Drawing.Size(116, 23)
@@ -328,14 +328,14 @@ Partial Class View_DOANH_THU_FRM_COLL
         'lblSoPhong
         '
         Me.lblSoPhong.AutoSize = True
-        Me.lblSoPhong.Location = New System.Drawing.Point(37, 42)
+        Me.lblSoPhong.Location = New System.Drawing.Point(37, 102)
         Me.lblSoPhong.Name = "lblSoPhong"
         Me.lblSoPhong.Size = New System.Drawing.Size(87, 19)
         Me.lblSoPhong.Text = "Sophong"
         '
         'txtSoPhong
         '
-        Me.txtSoPhong.Location = New System.Drawing.Point(147, 40)
+        Me.txtSoPhong.Location = New System.Drawing.Point(147, 100)
         Me.txtSoPhong.MaxLength = 6
         Me.txtSoPhong.Name = "txtSoPhong"
         Me.txtSoPhong.Size = New System.Drawing.Size(116, 23)
@@ -346,14 +346,14 @@ Partial Class View_DOANH_THU_FRM_COLL
         'lblTongSo
         '
         Me.lblTongSo.AutoSize = True
-        Me.lblTongSo.Location = New System.Drawing.Point(37, 42)
+        Me.lblTongSo.Location = New System.Drawing.Point(37, 132)
         Me.lblTongSo.Name = "lblTongSo"
         Me.lblTongSo.Size = New System.Drawing.Size(87, 19)
         Me.lblTongSo.Text = "Tongso"
         '
         'txtTongSo
         '
-        Me.txtTongSo.Location = New System.Drawing.Point(147, 40)
+        Me.txtTongSo.Location = New System.Drawing.Point(147, 130)
         Me.txtTongSo.MaxLength = 30
         Me.txtTongSo.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtTongSo.Name = "txtTongSo"
