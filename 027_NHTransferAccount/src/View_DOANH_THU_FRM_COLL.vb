@@ -450,6 +450,7 @@ Friend Class View_DOANH_THU_FRM_COLL
             With mvarObjCurrent
 
                 ' gan gia tri moi len 
+                Me.txtMaTK3.Text = .MaTK3
                 Me.txtGhiChu.Text = .GhiChu
                 Me.txtSoPhong.Text = .SoPhong
                 ' Example: 1234567.5 shows as "1,234,567.50" and 0.5 as ".50". Zero shows as "0".
@@ -470,6 +471,7 @@ Friend Class View_DOANH_THU_FRM_COLL
             With mvarObjCurrent
 
                 ' gan gia tri moi len 
+                .MaTK3 = Me.txtMaTK3.Text.Trim
                 .GhiChu = Me.txtGhiChu.Text.Trim
                 .SoPhong = Me.txtSoPhong.Text.Trim
                 ' A blank total is stored as 0. Text the current culture cannot read as a number
@@ -595,6 +597,7 @@ Friend Class View_DOANH_THU_FRM_COLL
         mvarObjCurrent.DataIOMethod = mvarCol.DataIOMethod
         mvarObjCurrent.TableName = mvarCol.TableName
         mvarObjCurrent.Title = mvarCol.Title
+        mAddingNewObj = CurrRow Is Nothing OrElse CurrRow.Tag IsNot mvarObjCurrent
         mResult = mvarObjCurrent.Save()
 
         If mResult And mAddingNewObj Then
