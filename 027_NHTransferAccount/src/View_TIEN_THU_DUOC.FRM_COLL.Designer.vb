@@ -313,14 +313,14 @@ Partial Class View_TIEN_THU_DUOC_FRM_COLL
         'lblFullName
         '
         Me.lblFullName.AutoSize = True
-        Me.lblFullName.Location = New System.Drawing.Point(37, 42)
+        Me.lblFullName.Location = New System.Drawing.Point(37, 68)
         Me.lblFullName.Name = "lblFullName"
         Me.lblFullName.Size = New System.Drawing.Size(87, 19)
         Me.lblFullName.Text = "Fullname"
         '
         'txtFullName
         '
-        Me.txtFullName.Location = New System.Drawing.Point(147, 40)
+        Me.txtFullName.Location = New System.Drawing.Point(147, 66)
         Me.txtFullName.MaxLength = 50
         Me.txtFullName.Name = "txtFullName"
         Me.txtFullName.Size = New System.Drawing.Size(116, 23)
@@ -331,14 +331,14 @@ Partial Class View_TIEN_THU_DUOC_FRM_COLL
         'lblMaTK3
         '
         Me.lblMaTK3.AutoSize = True
-        Me.lblMaTK3.Location = New System.Drawing.Point(37, 42)
+        Me.lblMaTK3.Location = New System.Drawing.Point(37, 94)
         Me.lblMaTK3.Name = "lblMaTK3"
         Me.lblMaTK3.Size = New System.Drawing.Size(87, 19)
         Me.lblMaTK3.Text = "Matk3"
         '
         'txtMaTK3
         '
-        Me.txtMaTK3.Location = New System.Drawing.Point(147, 40)
+        Me.txtMaTK3.Location = New System.Drawing.Point(147, 92)
         Me.txtMaTK3.MaxLength = 10
         Me.txtMaTK3.Name = "txtMaTK3"
         Me.txtMaTK3.Size = New System.Drawing.Size(116, 23)
@@ -349,14 +349,14 @@ Partial Class View_TIEN_THU_DUOC_FRM_COLL
         'lblGhiChu
         '
         Me.lblGhiChu.AutoSize = True
-        Me.lblGhiChu.Location = New System.Drawing.Point(37, 42)
+        Me.lblGhiChu.Location = New System.Drawing.Point(37, 120)
         Me.lblGhiChu.Name = "lblGhiChu"
         Me.lblGhiChu.Size = New System.Drawing.Size(87, 19)
         Me.lblGhiChu.Text = "Ghichu"
         '
         'txtGhiChu
         '
-        Me.txtGhiChu.Location = New System.Drawing.Point(147, 40)
+        Me.txtGhiChu.Location = New System.Drawing.Point(147, 118)
         Me.txtGhiChu.MaxLength = 100
         Me.txtGhiChu.Name = "txtGhiChu"
         Me.txtGhiChu.Size = New System.Drawing.Size(116, 23)
@@ -368,14 +368,14 @@ Partial Class View_TIEN_THU_DUOC_FRM_COLL
         'lblTongSo
         '
         Me.lblTongSo.AutoSize = True
-        Me.lblTongSo.Location = New System.Drawing.Point(37, 42)
+        Me.lblTongSo.Location = New System.Drawing.Point(37, 146)
         Me.lblTongSo.Name = "lblTongSo"
         Me.lblTongSo.Size = New System.Drawing.Size(87, 19)
         Me.lblTongSo.Text = "Tongso"
         '
         'txtTongSo
         '
-        Me.txtTongSo.Location = New System.Drawing.Point(147, 40)
+        Me.txtTongSo.Location = New System.Drawing.Point(147, 144)
         Me.txtTongSo.MaxLength = 30
         Me.txtTongSo.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtTongSo.Name = "txtTongSo"
@@ -387,14 +387,14 @@ Partial Class View_TIEN_THU_DUOC_FRM_COLL
         'lblUserName
         '
         Me.lblUserName.AutoSize = True
-        Me.lblUserName.Location = New System.Drawing.Point(37, 42)
+        Me.lblUserName.Location = New System.Drawing.Point(37, 172)
         Me.lblUserName.Name = "lblUserName"
         Me.lblUserName.Size = New System.Drawing.Size(87, 19)
         Me.lblUserName.Text = "Username"
         '
         'txtUserName
         '
-        Me.txtUserName.Location = New System.Drawing.Point(147, 40)
+        Me.txtUserName.Location = New System.Drawing.Point(147, 170)
         Me.txtUserName.MaxLength = 30
         Me.txtUserName.Name = "txtUserName"
         Me.txtUserName.Size = New System.Drawing.Size(116, 23)
