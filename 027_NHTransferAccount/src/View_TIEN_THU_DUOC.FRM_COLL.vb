@@ -386,6 +386,7 @@ ExitImmediately:
         End If
         Try
             With mvarObjCurrent
+                txtSoPhong.Text = .SoPhong
                 txtFullName.Text = .FullName
                 txtMaTK3.Text = .MaTK3
                 txtGhiChu.Text = .GhiChu
@@ -403,6 +404,7 @@ ExitImmediately:
 
     Friend Function TakeObject() As Boolean
         Try
+            mvarObjCurrent.SoPhong = txtSoPhong.Text.Trim
             mvarObjCurrent.FullName = txtFullName.Text.Trim
             mvarObjCurrent.MaTK3 = txtMaTK3.Text.Trim
             mvarObjCurrent.GhiChu = txtGhiChu.Text.Trim
