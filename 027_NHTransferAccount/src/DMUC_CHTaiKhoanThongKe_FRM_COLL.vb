@@ -303,6 +303,7 @@ Friend Class DMUC_CHTaiKhoanThongKe_FRM_COLL
                 rNew.Font = New Font(rNew.Font, rNew.Font.Style Or FontStyle.Bold)
                 rNew.Cells(0).Value = "<Add New...>"
                 rNew.Tag = "BNH_ADDNEW"
+                rNew.EndEdit()
             End If
 
             Dim mObj As DMUC_CHTaiKhoanThongKe_Cls

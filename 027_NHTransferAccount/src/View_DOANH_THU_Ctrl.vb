@@ -132,6 +132,7 @@ Public Class View_DOANH_THU_CTRL
                 dtrowNew.Font = New Font(dtrowNew.Font, dtrowNew.Font.Style Or FontStyle.Bold)
                 dtrowNew.Cells(0).Value = "<Add New...>"
                 dtrowNew.Tag = "BNH_ADDNEW"
+                dtrowNew.EndEdit()
             End If
             For Each Temp As View_DOANH_THU_Cls In mCol
                 ShowToXceedGrid(Temp, Grid)

@@ -311,6 +311,7 @@ Friend Class View_DOANH_THU_FRM_COLL
                 mRow.Cells(0).Value = "<Add New...>"
                 ' The add-new row carries a marker string in Tag, not a data object.
                 mRow.Tag = "BNH_ADDNEW"
+                mRow.EndEdit()
             End If
 
             'Show phan con lai

@@ -293,6 +293,7 @@ ExitImmediately:
                 mRow.Font = New Drawing.Font(mRow.Font, mRow.Font.Style Or FontStyle.Bold)
                 mRow.Cells(0).Value = "<Add New...>"
                 mRow.Tag = "ZENLETEC_ADDNEW"
+                mRow.EndEdit()
             End If
             For Each mObj As View_TIEN_THU_DUOC_Cls In mCol
                 ShowToXceedGrid(mObj)

@@ -163,6 +163,7 @@ Public Class View_TIEN_THU_DUOC_CTRL
                 mRow.Font = New Font(mRow.Font, mRow.Font.Style Or FontStyle.Bold)
                 mRow.Cells(0).Value = "<Add New...>"
                 mRow.Tag = "BNH_ADDNEW"
+                mRow.EndEdit()
             End If
 
             For Each mObj In mCol
