@@ -169,7 +169,7 @@ Public Class frmTreeDinhMucSanPhamMELREMEX
     End Sub
     ''' <summary>
     ''' Asks once, then deletes each line. A successful delete removes the line from mColEffect,
-    ''' writes a log entry with the user, time, table and object ID, and removes a row from lvShow.
+    ''' writes a log entry with the user, time, table and object ID, and removes its row from lvShow.
     ''' A failed delete is neither logged nor removed. Returns False on cancel or on error.
     ''' </summary>
     Public Function DeleteDinhMucSanPham(ByRef mColDel As BLColDinhMucSanPhamMELREMEX, Optional ByRef mColEffect As BLColDinhMucSanPhamMELREMEX = Nothing, Optional ByRef lvShow As System.Windows.Forms.ListView = Nothing) As Boolean
@@ -193,9 +193,15 @@ Public Class frmTreeDinhMucSanPhamMELREMEX
                     mLog.TableID = mTableID
                     mLog.ObjectID = mDel.ID
                     mLog.Save()
-                    ' This removes whichever row is first in the current selection. It matches the
-                    ' deleted line only while the rows are deleted in selection order.
-                    If lvShow IsNot Nothing Then lvShow.Items.RemoveAt(lvShow.SelectedItems(0).Index)
+                    ' This removes the row whose Tag is the deleted line.
+                    If lvShow IsNot Nothing Then
+                        For Each mItem As ListViewItem In lvShow.Items
+                            If mItem.Tag Is mDel Then
+                                lvShow.Items.Remove(mItem)
+                                Exit For
+                            End If
+                        Next
+                    End If
                 End If
             Next
             ' The caller's collection is emptied whether or not each delete succeeded.
@@ -331,52 +337,55 @@ Thoat:
                         xlApp = New Excel.Application
                     End If
                     Dim xlBook As Excel.Workbook = xlApp.Workbooks.Open(fileName)
-                    Dim xlWorksheet As Excel.Worksheet = xlBook.Worksheets(1)
-                    xlWorksheet.Activate()
-                    Dim row As Integer = 1
-                    Dim mStrMa_ As String = ""
-                    For r = 3 To 30
-                        mStrMa_ = ""
-                        mStrMa_ = xlWorksheet.Cells(r, 1).Value
-                        If mStrMa_ IsNot Nothing AndAlso mStrMa_.Trim <> "" Then
-                            Dim mObj As New MELREMEX_VIEW_DM_NVL
-                            mObj = mConts.mColAllNguyenLieu.FindByMa_vt(mStrMa_)
-                            If mObj IsNot Nothing Then
-                                Dim mObjDetail As New BLDinhMucSanPhamMELREMEX
-                                mObjDetail.DBWork = SQLOpen
-                                mObjDetail.MaVT = mStrMa_
-                                mObjDetail.HangHoa = mObj
-                                mObjDetail.HangHoa.ID = mObj.ID
-                                mObjDetail.HangHoa.GUID = mObj.GUID
-                                Try
-                                    ' If either cell cannot be converted, the line is still saved,
-                                    ' keeping whatever price and quantity it already had.
-                                    mObjDetail.DonGia = xlWorksheet.Cells(r, 4).Value
-                                    mObjDetail.SoLuong = xlWorksheet.Cells(r, 5).Value
-                                Catch ex As Exception
+                    Try
+                        Dim xlWorksheet As Excel.Worksheet = xlBook.Worksheets(1)
+                        xlWorksheet.Activate()
+                        Dim row As Integer = 1
+                        Dim mStrMa_ As String = ""
+                        For r = 3 To 30
+                            mStrMa_ = ""
+                            mStrMa_ = xlWorksheet.Cells(r, 1).Value
+                            If mStrMa_ IsNot Nothing AndAlso mStrMa_.Trim <> "" Then
+                                Dim mObj As New MELREMEX_VIEW_DM_NVL
+                                mObj = mConts.mColAllNguyenLieu.FindByMa_vt(mStrMa_)
+                                If mObj IsNot Nothing Then
+                                    Dim mObjDetail As New BLDinhMucSanPhamMELREMEX
+                                    mObjDetail.DBWork = SQLOpen
+                                    mObjDetail.MaVT = mStrMa_
+                                    mObjDetail.HangHoa = mObj
+                                    mObjDetail.HangHoa.ID = mObj.ID
+                                    mObjDetail.HangHoa.GUID = mObj.GUID
+                                    Try
+                                        ' If either cell cannot be converted, the line is still saved,
+                                        ' keeping whatever price and quantity it already had.
+                                        mObjDetail.DonGia = xlWorksheet.Cells(r, 4).Value
+                                        mObjDetail.SoLuong = xlWorksheet.Cells(r, 5).Value
+                                    Catch ex As Exception
 
-                                End Try
+                                    End Try
 
-                                ' For example, a unit price of 12000 and a quantity of 0.5 give
-                                ' 6000.
-                                mObjDetail.ThanhTien = mObjDetail.DonGia * mObjDetail.SoLuong
-                                mObjDetail.GhiChu = xlWorksheet.Cells(r, 6).Value
+                                    ' For example, a unit price of 12000 and a quantity of 0.5 give
+                                    ' 6000.
+                                    mObjDetail.ThanhTien = mObjDetail.DonGia * mObjDetail.SoLuong
+                                    mObjDetail.GhiChu = xlWorksheet.Cells(r, 6).Value
 
-                                ' NguoiDung2 is set only while ID is 0. NguoiDung is set on every
-                                ' import.
-                                If mObjDetail.ID = 0 Then mObjDetail.NguoiDung2 = mObjUserLogin
-                                mObjDetail.NguoiDung = mObjUserLogin
-                                mObjDetail.Parent = mVTparent.ID
-                                mObjDetail.ParentGUID = mVTparent.GUID
-                                mObjDetail.DonViTinh = mObj.dvt
-                                mObjDetail.Save()
-                                mColAdd.Add(mObjDetail)
+                                    ' NguoiDung2 is set only while ID is 0. NguoiDung is set on every
+                                    ' import.
+                                    If mObjDetail.ID = 0 Then mObjDetail.NguoiDung2 = mObjUserLogin
+                                    mObjDetail.NguoiDung = mObjUserLogin
+                                    mObjDetail.Parent = mVTparent.ID
+                                    mObjDetail.ParentGUID = mVTparent.GUID
+                                    mObjDetail.DonViTinh = mObj.dvt
+                                    mObjDetail.Save()
+                                    mColAdd.Add(mObjDetail)
+                                End If
+                            Else
+                                Exit For
                             End If
-                        Else
-                            Exit For
-                        End If
-                    Next
-                    xlBook.Close()
+                        Next
+                    Finally
+                        xlBook.Close()
+                    End Try
                     If mColAdd IsNot Nothing And mColAdd.Count > 0 Then
                         For Each mObj As BLDinhMucSanPhamMELREMEX In mColAdd
                             mObj.ShowToListView(lvListview)
