@@ -207,24 +207,26 @@ Public Class frmTreeDinhMucSanPhamMELREMEX_Dialog
                     If Not mColEffect Is Nothing Then
                         mColEffect.Remove(obj)
                     End If
-                End If
 
-                ' This writes an action record against the logged-in user with the row's ID and
-                ' the current time.
-                Dim mObjType As New BSTheoDoiHanhDong
-                mObjType.DBWork = Me.SQLOpen
-                mObjType.DataIOMethod = BNHEnumData.BNHDatabeseIOMethod.NH_DelData
-                mObjType.ActionID = BSNHEnumConstantClientApp.ActivityID.NH_HOTEL_DELETE
-                mObjType.Parent = mObjUserLogin
-                mObjType.NgayThang = Now
-                mObjType.TableID = tableid
-                mObjType.ObjectID = obj.ID
-                mObjType.Save()
+                    ' This writes an action record against the logged-in user with the row's ID and
+                    ' the current time.
+                    Dim mObjType As New BSTheoDoiHanhDong
+                    mObjType.DBWork = Me.SQLOpen
+                    mObjType.DataIOMethod = BNHEnumData.BNHDatabeseIOMethod.NH_DelData
+                    mObjType.ActionID = BSNHEnumConstantClientApp.ActivityID.NH_HOTEL_DELETE
+                    mObjType.Parent = mObjUserLogin
+                    mObjType.NgayThang = Now
+                    mObjType.TableID = tableid
+                    mObjType.ObjectID = obj.ID
+                    mObjType.Save()
 
-                If Not lvShow Is Nothing Then
-                    ' Each pass removes the first still-selected row. The rows therefore disappear
-                    ' in the same order in which mColDel was filled.
-                    lvShow.Items.RemoveAt(lvShow.SelectedItems(0).Index)
+                    If Not lvShow Is Nothing Then
+                        ' Each pass removes the first still-selected row, and a failed delete unselects
+                        ' its row instead, so each pass meets its own row in the order mColDel was filled.
+                        lvShow.Items.RemoveAt(lvShow.SelectedItems(0).Index)
+                    End If
+                ElseIf Not lvShow Is Nothing Then
+                    lvShow.SelectedItems(0).Selected = False
                 End If
                 obj = Nothing
             Next
