@@ -292,6 +292,29 @@ Public Class Test_027
     End Sub
 
     <Test()> _
+    Public Sub J027_7_BothListsShowTheSelectedRowsRoomAndAccountInBoxesThatStandApart()
+        Using cn As SqlConnection = StandIn.Open()
+            Start.Program.DBWork = cn
+            Sql(cn, "INSERT INTO View_DOANH_THU (SoPhong, MaTK3, GhiChu, TongSo) VALUES ('719', '1311', N'Phòng', 7)")
+            Sql(cn, "INSERT INTO View_TIEN_THU_DUOC (SoPhong, FullName, MaTK3, TongSo) VALUES ('719', N'Trần Bình', '1311', 7)")
+            For Each sList As String In New String() {"revenue", "collected"}
+                Dim aSeen As New List(Of String)
+                UI.WhenShown(Of Form)(Sub(f)
+                                          Dim g As Xceed.Grid.GridControl = Ctl(f, "Grid")
+                                          Dim i As Integer = g.DataRows.ToList.FindIndex(Function(r) r.Tag.SoPhong = "719")
+                                          g.View.CurrentCell = g.View.Rows(i).Cells(1)
+                                          Dim aBox As List(Of TextBox) = f.Controls.OfType(Of TextBox)().Where(Function(x) x.Name <> "txtFind").ToList
+                                          aSeen.AddRange(aBox.Where(Function(a) aBox.Any(Function(b) b IsNot a AndAlso b.Bounds.IntersectsWith(a.Bounds))).Select(Function(a) a.Name))
+                                          aSeen.Add(Ctl(f, "txtSoPhong").Text & " " & Ctl(f, "txtMaTK3").Text)
+                                          CType(Ctl(f, "cmdClose"), Button).PerformClick()
+                                      End Sub)
+                Start.Jobs.J027_7(New String() {sList})
+                Assert.AreEqual(New String() {"719 1311"}, aSeen.ToArray, sList)
+            Next
+        End Using
+    End Sub
+
+    <Test()> _
     Public Sub J027_8_RowFetchedByIdDirectAndThroughTheProcedure()
         Using cn As SqlConnection = StandIn.Open()
             Start.Program.DBWork = cn
