@@ -522,18 +522,18 @@ Public Class BFOGiaoDichKhach
                ' The "#" format rounds to a whole number with no separators and yields an empty
                ' string for 0. The IIf shows 0 instead. For example, 1234567.6 displays as
                ' 1234568.
-               txtTSTienPhong.Text = CStr(IIf(mvarTSTienPhong <> 0, mvarTSTienPhong.ToString("##################"), 0))
-               txtTSTienNhaHang.Text = CStr(IIf(mvarTSTienNhaHang <> 0, mvarTSTienNhaHang.ToString("##################"), 0))
-               txtTSTienKhac.Text = CStr(IIf(mvarTSTienKhac <> 0, mvarTSTienKhac.ToString("##################"), 0))
-               txtTSTienDienThoai.Text = CStr(IIf(mvarTSTienDienThoai <> 0, mvarTSTienDienThoai.ToString("##################"), 0))
-               txtTyLeGiam.Text = CStr(IIf(mvarTyLeGiam <> 0, mvarTyLeGiam.ToString("##################"), 0))
-               txtSoTienGiam.Text = CStr(IIf(mvarSoTienGiam <> 0, mvarSoTienGiam.ToString("##################"), 0))
-               txtTongSoTien.Text = CStr(IIf(mvarTongSoTien <> 0, mvarTongSoTien.ToString("##################"), 0))
+               txtTSTienPhong.Text = CStr(IIf(mvarTSTienPhong <> 0, mvarTSTienPhong.ToString(FORMAT_NUMBER), 0))
+               txtTSTienNhaHang.Text = CStr(IIf(mvarTSTienNhaHang <> 0, mvarTSTienNhaHang.ToString(FORMAT_NUMBER), 0))
+               txtTSTienKhac.Text = CStr(IIf(mvarTSTienKhac <> 0, mvarTSTienKhac.ToString(FORMAT_NUMBER), 0))
+               txtTSTienDienThoai.Text = CStr(IIf(mvarTSTienDienThoai <> 0, mvarTSTienDienThoai.ToString(FORMAT_NUMBER), 0))
+               txtTyLeGiam.Text = CStr(IIf(mvarTyLeGiam <> 0, mvarTyLeGiam.ToString(FORMAT_NUMBER), 0))
+               txtSoTienGiam.Text = CStr(IIf(mvarSoTienGiam <> 0, mvarSoTienGiam.ToString(FORMAT_NUMBER), 0))
+               txtTongSoTien.Text = CStr(IIf(mvarTongSoTien <> 0, mvarTongSoTien.ToString(FORMAT_NUMBER), 0))
                txtGhiChu.Text = mvarGhiChu
                ' FindStringExact returns -1 when the user name is not in the list, which leaves
                ' the combo with no selection.
                cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact(mvarNguoiDung.UserName)
-               txtCapDo.Text = CStr(IIf(mvarCapDo <> 0, mvarCapDo.ToString("##################"), 0))
+               txtCapDo.Text = CStr(IIf(mvarCapDo <> 0, mvarCapDo.ToString(FORMAT_NUMBER), 0))
                txtTGTN.Text = CStr(IIf(mvarTGTN <> Nothing, mvarTGTN, Date.Today))
 
                '=================
