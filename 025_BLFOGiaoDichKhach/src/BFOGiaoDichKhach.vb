@@ -623,17 +623,17 @@ Public Class BFOGiaoDichKhach
                ' and TakeObject returns False. Fields assigned on earlier lines keep their new
                ' values.
                mvarNgayThang = CDate(txtNgayThang.Text.Trim)
-               mvarTSTienPhong = CDbl(If(txtTSTienPhong.Text.Trim <> "", CDbl(txtTSTienPhong.Text.Trim), 0))
-               mvarTSTienNhaHang = CDbl(If(txtTSTienNhaHang.Text.Trim <> "", CDbl(txtTSTienNhaHang.Text.Trim), 0))
-               mvarTSTienKhac = CDbl(If(txtTSTienKhac.Text.Trim <> "", CDbl(txtTSTienKhac.Text.Trim), 0))
-               mvarTSTienDienThoai = CDbl(If(txtTSTienDienThoai.Text.Trim <> "", CDbl(txtTSTienDienThoai.Text.Trim), 0))
-               mvarTyLeGiam = CInt(If(txtTyLeGiam.Text.Trim <> "", CInt(txtTyLeGiam.Text.Trim), 0))
-               mvarSoTienGiam = CDbl(If(txtSoTienGiam.Text.Trim <> "", CDbl(txtSoTienGiam.Text.Trim), 0))
+               mvarTSTienPhong = If(txtTSTienPhong.Text.Trim <> "", CDbl(txtTSTienPhong.Text.Trim), 0)
+               mvarTSTienNhaHang = If(txtTSTienNhaHang.Text.Trim <> "", CDbl(txtTSTienNhaHang.Text.Trim), 0)
+               mvarTSTienKhac = If(txtTSTienKhac.Text.Trim <> "", CDbl(txtTSTienKhac.Text.Trim), 0)
+               mvarTSTienDienThoai = If(txtTSTienDienThoai.Text.Trim <> "", CDbl(txtTSTienDienThoai.Text.Trim), 0)
+               mvarTyLeGiam = If(txtTyLeGiam.Text.Trim <> "", CInt(txtTyLeGiam.Text.Trim), 0)
+               mvarSoTienGiam = If(txtSoTienGiam.Text.Trim <> "", CDbl(txtSoTienGiam.Text.Trim), 0)
                ' The total is taken as typed in the box, not recomputed. Reading the TongSoTien
                ' property later overwrites it with the sum of the details.
-               mvarTongSoTien = CDbl(If(txtTongSoTien.Text.Trim <> "", CDbl(txtTongSoTien.Text.Trim), 0))
+               mvarTongSoTien = If(txtTongSoTien.Text.Trim <> "", CDbl(txtTongSoTien.Text.Trim), 0)
                mvarGhiChu = txtGhiChu.Text.Trim
-               mvarCapDo = CInt(If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0))
+               mvarCapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
                ' The stored time is always the moment of taking the data, not the txtTGTN box.
                ' Customer, user and FlagType are not read from the controls here.
                mvarTGTN = Now()
