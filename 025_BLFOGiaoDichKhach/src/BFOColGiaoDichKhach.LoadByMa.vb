@@ -16,15 +16,15 @@ Partial Public Class BFOColGiaoDichKhach
     Public Function LoadByMa(ByRef Ma As String) As Boolean
         Dim SqlCmdTmp As New SqlCommand
         Dim dbReader As SqlDataReader = Nothing
-        Dim sTableName As String
+        Dim strProcName As String
         Dim TempObject As Object
         Dim alValue As ArrayList
         Dim arrValue() As Object
         Try
             ' The stored procedure name comes from the table name, e.g. TableName "A" calls
             ' "A_Load_ByMa".
-            sTableName = TableName + "_Load_ByMa"
-            SqlCmdTmp.CommandText = sTableName
+            strProcName = TableName + "_Load_ByMa"
+            SqlCmdTmp.CommandText = strProcName
             SqlCmdTmp.Connection = DBWork
             SqlCmdTmp.Parameters.Add("@mvarMa", Ma)
             SqlCmdTmp.CommandType = CommandType.StoredProcedure
