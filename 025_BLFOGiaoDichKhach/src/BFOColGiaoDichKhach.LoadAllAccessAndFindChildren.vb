@@ -29,9 +29,9 @@ Partial Public Class BFOColGiaoDichKhach
 
             'End khai bao bien
 
-            Dim StoreProcedureCommand As String = TableName & "_Load_All"
+            Dim strProcName As String = TableName & "_Load_All"
 
-            command.CommandText = StoreProcedureCommand
+            command.CommandText = strProcName
 
             command.Connection = ACCWork
             command.CommandType = CommandType.StoredProcedure
