@@ -410,19 +410,19 @@ Invalid:
                             Me.txtTSTienKhac.Text = mvarObjCurrent.ChiTietGiaoDichKhac.TinhTongSoTien.ToString
                         End If
                     Case sender Is Me.lvChiTietNhaHang
-                        Dim oNewNa As GiaoDichNhaHang.BFOGiaoDichNhaHang = Me.CreateNewGiaoDichNhaHang(mvarObjCurrent.ChiTietNhaHang)
+                        Dim oNewNhaHang As GiaoDichNhaHang.BFOGiaoDichNhaHang = Me.CreateNewGiaoDichNhaHang(mvarObjCurrent.ChiTietNhaHang)
                         ' CreateNewGiaoDichNhaHang returns the object even when its dialog was
                         ' cancelled. ID > 0 is what marks it as saved.
-                        If Not oNewNa Is Nothing AndAlso oNewNa.ID > 0 Then
-                            oNewNa.ShowToListView(sender)
+                        If Not oNewNhaHang Is Nothing AndAlso oNewNhaHang.ID > 0 Then
+                            oNewNhaHang.ShowToListView(sender)
                             Me.txtTSTienNhaHang.Text = mvarObjCurrent.ChiTietNhaHang.TinhTongSoTien
                         End If
                 End Select
             Else
                 Dim oGt As ThongTinGiayTo.BLThongTinGiayTo
-                Dim oNewPhong As BLFOGiaoDichPhong.BFOGiaoDichPhong
-                Dim oNewDichVu As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
-                Dim oNewAn As GiaoDichNhaHang.BFOGiaoDichNhaHang
+                Dim oPhong As BLFOGiaoDichPhong.BFOGiaoDichPhong
+                Dim oDichVu As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
+                Dim oNhaHang As GiaoDichNhaHang.BFOGiaoDichNhaHang
                 Select Case True
                     Case sender Is Me.lvChiTietGiayTo
                         oGt = sender.SelectedItems(0).Tag
@@ -432,27 +432,27 @@ Invalid:
                             End If
                         End If
                     Case sender Is Me.lvChiTietPhong
-                        oNewPhong = sender.SelectedItems(0).Tag
-                        If oNewPhong.Show(mvarColPhong, mvarColHangHoa, mvarColDichVu, Nothing, "Cập nhật") Then
-                            If oNewPhong.Save Then
-                                oNewPhong.ShowToListView(sender, sender.SelectedItems(0).Index)
+                        oPhong = sender.SelectedItems(0).Tag
+                        If oPhong.Show(mvarColPhong, mvarColHangHoa, mvarColDichVu, Nothing, "Cập nhật") Then
+                            If oPhong.Save Then
+                                oPhong.ShowToListView(sender, sender.SelectedItems(0).Index)
                             End If
                         End If
                         ' The subtotal is recomputed even if the edit dialog was cancelled.
                         Me.txtTSTienPhong.Text = mvarObjCurrent.ChiTietPhong.TinhTienPhong.ToString
                     Case sender Is Me.lvChiTietGiaoDichKhac
-                        oNewDichVu = sender.SelectedItems(0).Tag
-                        If oNewDichVu.Show(mvarColDichVu, "Cập nhật") Then
-                            If oNewDichVu.Save Then
-                                oNewDichVu.ShowToListView(sender, sender.SelectedItems(0).Index)
+                        oDichVu = sender.SelectedItems(0).Tag
+                        If oDichVu.Show(mvarColDichVu, "Cập nhật") Then
+                            If oDichVu.Save Then
+                                oDichVu.ShowToListView(sender, sender.SelectedItems(0).Index)
                             End If
                         End If
                         Me.txtTSTienKhac.Text = mvarObjCurrent.ChiTietGiaoDichKhac.TinhTongSoTien.ToString
                     Case sender Is Me.lvChiTietNhaHang
-                        oNewAn = sender.SelectedItems(0).Tag
-                        If oNewAn.Show(mvarColNhaHang, "Cập nhật") Then
-                            If oNewAn.Save Then
-                                oNewAn.ShowToListView(sender, sender.SelectedItems(0).Index)
+                        oNhaHang = sender.SelectedItems(0).Tag
+                        If oNhaHang.Show(mvarColNhaHang, "Cập nhật") Then
+                            If oNhaHang.Save Then
+                                oNhaHang.ShowToListView(sender, sender.SelectedItems(0).Index)
                             End If
                         End If
                         Me.txtTSTienNhaHang.Text = mvarObjCurrent.ChiTietNhaHang.TinhTongSoTien
