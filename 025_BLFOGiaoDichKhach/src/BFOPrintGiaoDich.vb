@@ -44,7 +44,7 @@ Friend Class BFOPrintGiaoDich
             Call CreateTables()
             'load bang tblHoaDon_Details'**********************************************************************************************
             Dim vPhong As BLFOGiaoDichPhong.BFOGiaoDichPhong
-            Dim vttint As Byte
+            Dim i As Byte
             ' This is a numeric running sum of ThanhTien over all three lists, e.g. 300000 +
             ' 150000 = 450000. It stays 0 when every list is empty.
             Dim dTongSoTien As Double = 0
@@ -63,8 +63,8 @@ Friend Class BFOPrintGiaoDich
             Next
             ' Clears every slot before the restaurant rows, which set no unit or quantity; without
             ' this they would repeat the last room's "Phòng" and day count.
-            For vttint = 0 To 5
-                arrObj(vttint) = Nothing
+            For i = 0 To 5
+                arrObj(i) = Nothing
             Next
             Dim vddh As GiaoDichNhaHang.BFOGiaoDichNhaHang
             For Each vddh In ObjectPrint.ChiTietNhaHang
@@ -75,8 +75,8 @@ Friend Class BFOPrintGiaoDich
                 tblHoaDon_Details.Rows.Add(arrObj)
                 tblHoaDon_Details.AcceptChanges()
             Next
-            For vttint = 0 To 5
-                arrObj(vttint) = Nothing
+            For i = 0 To 5
+                arrObj(i) = Nothing
             Next
             Dim vddvkhac As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1
             For Each vddvkhac In ObjectPrint.ChiTietGiaoDichKhac
@@ -89,8 +89,8 @@ Friend Class BFOPrintGiaoDich
                 tblHoaDon_Details.Rows.Add(arrObj)
                 tblHoaDon_Details.AcceptChanges()
             Next
-            For vttint = 0 To 5
-                arrObj(vttint) = Nothing
+            For i = 0 To 5
+                arrObj(i) = Nothing
             Next
             dsChungTu.Tables.Add(tblHoaDon_Details)
             'load tblHoaDon'*********************************************************************************************************
