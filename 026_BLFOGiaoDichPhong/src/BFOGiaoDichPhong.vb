@@ -945,28 +945,28 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
     Public Function ShowToListView(ByRef Lv As Object) As Boolean
 
         Try
-            Dim colLv As ListView
-            Dim litvi As ListViewItem
+            Dim Lvs As ListView
+            Dim ItemLv As ListViewItem
             Dim i As Integer
 
             ' A ListView gets a new row appended. Anything else is taken as an existing
             ' ListViewItem and refreshed in place.
             If TypeOf Lv Is ListView Then
-                colLv = Lv
-                litvi = colLv.Items.Add("")
-                For i = 1 To colLv.Columns.Count
-                    litvi.SubItems.Add("")
+                Lvs = Lv
+                ItemLv = Lvs.Items.Add("")
+                For i = 1 To Lvs.Columns.Count
+                    ItemLv.SubItems.Add("")
                 Next
             Else
-                litvi = Lv
-                colLv = litvi.ListView
+                ItemLv = Lv
+                Lvs = ItemLv.ListView
             End If
-            With litvi
+            With ItemLv
                 ' Tag holds this object so a selected row leads back to its stay.
                 .Tag = Me
                 ' The column count decides how many fields are written. A list with no
                 ' columns gets no text.
-                Select Case colLv.Columns.Count
+                Select Case Lvs.Columns.Count
                     Case 1
                         .Text = mvarPhong.So
 
@@ -997,21 +997,21 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
     Public Function ShowToListView(ByRef Lv As Object, ByVal nPos As Integer) As Boolean
 
         Try
-            Dim colLv As ListView
-            Dim litvi As ListViewItem
+            Dim Lvs As ListView
+            Dim ItemLv As ListViewItem
 
             If TypeOf Lv Is ListView Then
-                colLv = Lv
+                Lvs = Lv
                 ' nPos indexes an existing row. An index out of range throws and is reported as a
                 ' message.
-                litvi = colLv.Items(nPos)
+                ItemLv = Lvs.Items(nPos)
             Else
-                litvi = Lv
-                colLv = litvi.ListView
+                ItemLv = Lv
+                Lvs = ItemLv.ListView
             End If
-            With litvi
+            With ItemLv
                 .Tag = Me
-                Select Case colLv.Columns.Count
+                Select Case Lvs.Columns.Count
                     Case 1
                         .Text = mvarPhong.So
                     Case 2
