@@ -468,11 +468,11 @@ DataErr:
         ' On Error Resume Next makes a failed conversion skip only that statement, so the variable
         ' keeps its default. Unparsable dates give a zero TimeSpan and a rent of 0, and an
         ' unparsable rate gives 0. The handler never throws while the user is typing.
-        Dim singaythue As TimeSpan = CType(txtNgayTra.Text, Date).Subtract(CType(txtNgayDat.Text, Date))
+        Dim tsLuuTru As TimeSpan = CType(txtNgayTra.Text, Date).Subtract(CType(txtNgayDat.Text, Date))
         Dim dongia As Double = CType(txtDonGia.Text.Trim, Double)
         ' Only whole days count, because TimeSpan.Days drops the part-day. For example, 3 days 20
         ' hours at 500000 a night gives 3 * 500000 = 1500000.
-        Dim thanhtien As Double = singaythue.Days * dongia
+        Dim thanhtien As Double = tsLuuTru.Days * dongia
         ' txtThanhTien is one of the handled boxes, so writing a changed value here runs this
         ' handler again with txtThanhTien as sender.
         txtThanhTien.Text = CType(thanhtien, String)
