@@ -86,13 +86,13 @@ Public Class BFOColGiaoDichPhong
         Try
             cmd.CommandType = CommandType.StoredProcedure
             Dim myReader As IDataReader = cmd.ExecuteReader()
-            Dim dt As New ArrayList
+            Dim arrIds As New ArrayList
             While myReader.Read
-                dt.Add(myReader.GetValue(0))
+                arrIds.Add(myReader.GetValue(0))
             End While
             myReader.Close()
             Dim mObj As BFOGiaoDichPhong
-            For Each nID As Object In dt
+            For Each nID As Object In arrIds
                 mObj = New BFOGiaoDichPhong
                 With mObj
                     .DBWork = DBWork
