@@ -401,7 +401,7 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
                 Dim RecIDBaverage As Double = RndID()
 
 
-                Dim soghichuThucAn As String = "Xuất kho (Đồ ăn) cho " & mOBjTKTK.Ten & " ngày: " & dNgayNight.Day & "/" & dNgayNight.Month & "/" & dNgayNight.Year
+                Dim sDienGiaiFood As String = "Xuất kho (Đồ ăn) cho " & mOBjTKTK.Ten & " ngày: " & dNgayNight.Day & "/" & dNgayNight.Month & "/" & dNgayNight.Year
                 Dim sDienGiaiBaverage As String = "Xuất kho (Đồ uống) cho " & mOBjTKTK.Ten & " ngày: " & dNgayNight.Day & "/" & dNgayNight.Month & "/" & dNgayNight.Year
                 Dim sDienGiaiOthers As String = "Xuất kho (Đồ khác) cho " & mOBjTKTK.Ten & " ngày: " & dNgayNight.Day & "/" & dNgayNight.Month & "/" & dNgayNight.Year
                 Dim sDienGiai As String = "Xuất kho cho " & mOBjTKTK.Ten & " ngày: " & dNgayNight.Day & "/" & dNgayNight.Month & "/" & dNgayNight.Year
@@ -484,7 +484,7 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
                 If bIsTK Then
                     ' All three split headers share the single voucher number sSoCT_N2 and differ
                     ' only by RecID. Detail rows attach to their header through that RecID.
-                    PhieuNhap_XuatInsertHeader(arrQueryFood, PRIRELOR_MELREMEX_ma_ct.PhieuXuatKho, RecIDFood, sSoCT_N2, To_ShortDate(dCurdateRef2), sMaBoPhan, soghichuThucAn, sMaDVCS, "", "", Nothing, "VND", 0, "", "", Nothing, "", sUserLogin)
+                    PhieuNhap_XuatInsertHeader(arrQueryFood, PRIRELOR_MELREMEX_ma_ct.PhieuXuatKho, RecIDFood, sSoCT_N2, To_ShortDate(dCurdateRef2), sMaBoPhan, sDienGiaiFood, sMaDVCS, "", "", Nothing, "VND", 0, "", "", Nothing, "", sUserLogin)
                     PhieuNhap_XuatInsertHeader(arrQueryBaverage, PRIRELOR_MELREMEX_ma_ct.PhieuXuatKho, RecIDBaverage, sSoCT_N2, To_ShortDate(dCurdateRef2), sMaBoPhan, sDienGiaiBaverage, sMaDVCS, "", "", Nothing, "VND", 0, "", "", Nothing, "", sUserLogin)
                     PhieuNhap_XuatInsertHeader(arrQueryOthers, PRIRELOR_MELREMEX_ma_ct.PhieuXuatKho, RecIDOthers, sSoCT_N2, To_ShortDate(dCurdateRef2), sMaBoPhan, sDienGiaiOthers, sMaDVCS, "", "", Nothing, "VND", 0, "", "", Nothing, "", sUserLogin)
                 Else
@@ -688,10 +688,10 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
                 Dim RecID2 As Double = RndID()
                 Dim arrQuery2 As New List(Of String)
 
-                Dim soghichuThucAn As String = "Xuất kho cho " & mOBjTKTK.Ten & " ngày: " & dNgayNight.Day & "/" & dNgayNight.Month & "/" & dNgayNight.Year
+                Dim sDienGiai As String = "Xuất kho cho " & mOBjTKTK.Ten & " ngày: " & dNgayNight.Day & "/" & dNgayNight.Month & "/" & dNgayNight.Year
                 Dim sSoCT_N2 As String = "PXK"
                 dCurdateRef2 = New Date(dNgayNight.Year, dNgayNight.Month, dNgayNight.Day)
-                PhieuNhap_XuatInsertHeader(arrQuery2, PRIRELOR_MELREMEX_ma_ct.PhieuXuatKho, RecID2, sSoCT_N2, To_ShortDate(dCurdateRef2), sMaBoPhan, soghichuThucAn, sMaDVCS, "", "", Nothing, "VND", 0, "", "", Nothing, "", sUserLogin)
+                PhieuNhap_XuatInsertHeader(arrQuery2, PRIRELOR_MELREMEX_ma_ct.PhieuXuatKho, RecID2, sSoCT_N2, To_ShortDate(dCurdateRef2), sMaBoPhan, sDienGiai, sMaDVCS, "", "", Nothing, "VND", 0, "", "", Nothing, "", sUserLogin)
                 Dim sTaiKhoan As String = mOBjTKTK.MaTK7.Trim
                 Dim sTaiKhoanMatHang As String = mOBjTKTK.MaTK8.Trim
 
@@ -835,12 +835,12 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
                     Dim RecID2 As Double = RndID()
                     Dim arrQuery2 As New List(Of String)
 
-                    Dim soghichuThucAn As String = "Xuất kho cho hóa đơn số " & sSoHoaDonPOS & " ngày " & dNgayNight.Day & "/" & dNgayNight.Month & "/" & dNgayNight.Year
+                    Dim sDienGiai As String = "Xuất kho cho hóa đơn số " & sSoHoaDonPOS & " ngày " & dNgayNight.Day & "/" & dNgayNight.Month & "/" & dNgayNight.Year
                     ' The voucher number is the literal "PXK", not one produced by
                     ' GetVoucherID_MELREMEX.
                     Dim sSoCT_N2 As String = "PXK"
                     dCurdateRef2 = New Date(dNgayNight.Year, dNgayNight.Month, dNgayNight.Day)
-                    PhieuNhap_XuatInsertHeader(arrQuery2, PRIRELOR_MELREMEX_ma_ct.PhieuXuatKho, RecID2, sSoCT_N2, To_ShortDate(dCurdateRef2), sMaBoPhan, soghichuThucAn, sMaDVCS, "", "", Nothing, "VND", 0, "", "", Nothing, "", sUserLogin)
+                    PhieuNhap_XuatInsertHeader(arrQuery2, PRIRELOR_MELREMEX_ma_ct.PhieuXuatKho, RecID2, sSoCT_N2, To_ShortDate(dCurdateRef2), sMaBoPhan, sDienGiai, sMaDVCS, "", "", Nothing, "VND", 0, "", "", Nothing, "", sUserLogin)
                     Dim sTaiKhoan As String = mOBjTKTK.MaTK7.Trim
                     Dim sTaiKhoanMatHang As String = mOBjTKTK.MaTK8.Trim
 
@@ -985,16 +985,16 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
                 Dim RecID2 As Double = RndID()
                 Dim arrQuery2 As New List(Of String)
 
-                Dim soghichuThucAn As String = "Xuất kho cho hoá đơn số " & mObjGiaoDichNhaHang.So
+                Dim sDienGiai As String = "Xuất kho cho hoá đơn số " & mObjGiaoDichNhaHang.So
                 Dim sSoCT_N2 As String = "PXK"
-                PhieuNhap_XuatInsertHeader(arrQuery2, PRIRELOR_MELREMEX_ma_ct.PhieuXuatKho, RecID2, sSoCT_N2, To_ShortDate(dCurdateRef2), sMaBoPhan, soghichuThucAn, sMaDVCS, "", "", Nothing, "VND", 0, "", "", Nothing, "", sUserLogin)
+                PhieuNhap_XuatInsertHeader(arrQuery2, PRIRELOR_MELREMEX_ma_ct.PhieuXuatKho, RecID2, sSoCT_N2, To_ShortDate(dCurdateRef2), sMaBoPhan, sDienGiai, sMaDVCS, "", "", Nothing, "VND", 0, "", "", Nothing, "", sUserLogin)
                 Dim objCol As New BFOColChiTietGiaoDichNhaHang
                 objCol.DBWork = DBW
                 Call objCol.LoadByParent(mObjGiaoDichNhaHang.ID)
                 For Each objCT As BFOChiTietGiaoDichNhaHang In objCol
                     ' Seri supplies the material code and Pos the dish code. Accounts come
                     ' straight from MaTK9, MaTK7 and MaTK8, untrimmed and without the MELREMEX lookup.
-                    PhieuNhap_XuatInsertDetail(arrQuery2, RecID2, objCT.Seri, mOBjTKTK.MaTK9, objCT.SoLuong, soghichuThucAn, mOBjTKTK.MaTK7, mOBjTKTK.MaTK8, , , , , "", "", "", objCT.Pos)
+                    PhieuNhap_XuatInsertDetail(arrQuery2, RecID2, objCT.Seri, mOBjTKTK.MaTK9, objCT.SoLuong, sDienGiai, mOBjTKTK.MaTK7, mOBjTKTK.MaTK8, , , , , "", "", "", objCT.Pos)
                 Next
                 sqlClientQuery(arrQuery2, True, False, True)
                 ' The stock voucher goes in the second RecID slot with -1 in the first.
