@@ -729,12 +729,12 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
                             ' If no child exists and the lookup yields Nothing, the next line
                             ' throws. The Catch then shows a message, and nothing for this range
                             ' is sent or flagged.
-                            Dim sMaTaiKhoan_Con As BFOTaiKhoanThongKe = mColAll_TKTT.FilterByMa(sMaTaiKhoan_Chuyen_Doi)
-                            sTK_GVHB = sMaTaiKhoan_Con.MaTK9.Trim
+                            Dim objTaiKhoanCon As BFOTaiKhoanThongKe = mColAll_TKTT.FilterByMa(sMaTaiKhoan_Chuyen_Doi)
+                            sTK_GVHB = objTaiKhoanCon.MaTK9.Trim
                             ' The child's MaTK7 and MaTK8 replace the outlet's accounts for this
                             ' row and remain in place for the rows that follow.
-                            sTaiKhoan = sMaTaiKhoan_Con.MaTK7.Trim
-                            sTaiKhoanMatHang = sMaTaiKhoan_Con.MaTK8.Trim
+                            sTaiKhoan = objTaiKhoanCon.MaTK7.Trim
+                            sTaiKhoanMatHang = objTaiKhoanCon.MaTK8.Trim
                         Else
                             sTK_GVHB = mOBjTKTK.MaTK9.Trim
                         End If
