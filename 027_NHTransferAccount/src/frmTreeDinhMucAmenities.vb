@@ -216,7 +216,7 @@ Public Class frmTreeDinhMucAmenities
         Dim str As String = "Xoá định mức tiêu hao này?" _
          & vbCr & vbCr & "Nếu xoá sẽ không có cách nào khôi phục lại được!"
         Dim bChoose As Windows.Forms.DialogResult
-        Dim trans As BSTheoDoiHanhDong
+        Dim mLog As BSTheoDoiHanhDong
         Try
             bChoose = MessageBox.Show(str, "Xoá đối tượng", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             If bChoose = Windows.Forms.DialogResult.Cancel Then Exit Function
@@ -228,17 +228,17 @@ Public Class frmTreeDinhMucAmenities
                         mColEffect.Remove(Item)
                     End If
                 End If
-                trans = New BSTheoDoiHanhDong
-                trans.DBWork = Me.DBW
-                trans.DataIOMethod = BNHEnumData.BNHDatabeseIOMethod.ExecCommand
+                mLog = New BSTheoDoiHanhDong
+                mLog.DBWork = Me.DBW
+                mLog.DataIOMethod = BNHEnumData.BNHDatabeseIOMethod.ExecCommand
                 ' Each deletion is logged with action 5, the current user, the time, the table and
                 ' the item ID.
-                trans.ActionID = 5
-                trans.Parent = Me.UserLogin
-                trans.NgayThang = Now
-                trans.TableID = SystemTableID.DMUC_CHiDoTieuHaoTheoPhong
-                trans.ObjectID = Item.ID
-                trans.Save()
+                mLog.ActionID = 5
+                mLog.Parent = Me.UserLogin
+                mLog.NgayThang = Now
+                mLog.TableID = SystemTableID.DMUC_CHiDoTieuHaoTheoPhong
+                mLog.ObjectID = Item.ID
+                mLog.Save()
                 If Not lvShow Is Nothing Then
                     ' Removing a selected row moves the next selected row to SelectedItems(0), so
                     ' each pass removes the row for the current item.
