@@ -210,15 +210,15 @@ Public Class frmTreeDinhMucSanPhamMELREMEX_Dialog
 
                     ' This writes an action record against the logged-in user with the row's ID and
                     ' the current time.
-                    Dim mObjType As New BSTheoDoiHanhDong
-                    mObjType.DBWork = Me.SQLOpen
-                    mObjType.DataIOMethod = BNHEnumData.BNHDatabeseIOMethod.NH_DelData
-                    mObjType.ActionID = BSNHEnumConstantClientApp.ActivityID.NH_HOTEL_DELETE
-                    mObjType.Parent = mObjUserLogin
-                    mObjType.NgayThang = Now
-                    mObjType.TableID = tableid
-                    mObjType.ObjectID = obj.ID
-                    mObjType.Save()
+                    Dim mLog As New BSTheoDoiHanhDong
+                    mLog.DBWork = Me.SQLOpen
+                    mLog.DataIOMethod = BNHEnumData.BNHDatabeseIOMethod.NH_DelData
+                    mLog.ActionID = BSNHEnumConstantClientApp.ActivityID.NH_HOTEL_DELETE
+                    mLog.Parent = mObjUserLogin
+                    mLog.NgayThang = Now
+                    mLog.TableID = tableid
+                    mLog.ObjectID = obj.ID
+                    mLog.Save()
 
                     If Not lvShow Is Nothing Then
                         ' Each pass removes the first still-selected row, and a failed delete unselects
