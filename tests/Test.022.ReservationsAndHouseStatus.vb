@@ -1,6 +1,6 @@
 ''' <summary>
-''' 022_BFOInHouseRoom05, second part: group summary cache and the house-status facade, run through
-''' their Start commands against the stand-in.
+''' 022_BFOInHouseRoom05: reservations, the group summary cache, the booking engine and the house-status
+''' facade, run through their Start commands against the stand-in.
 ''' </summary>
 <TestFixture()> _
 Public Class Test_022_2
