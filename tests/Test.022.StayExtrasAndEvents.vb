@@ -1,5 +1,6 @@
 ''' <summary>
-''' 022_BFOInHouseRoom05, second set of stay commands of Start: what they print and the rows they leave.
+''' 022_BFOInHouseRoom05, the stay's extras (charges, queue, flights, occupancy, pickup) and the events, through
+''' the stay commands of Start: what they print and the rows they leave.
 ''' </summary>
 <TestFixture()> _
 Public Class Test_022_3
