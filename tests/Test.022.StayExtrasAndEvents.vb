@@ -99,10 +99,6 @@ Public Class Test_022_3
         Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOOccupied WHERE TSRoomID = 99"))
     End Sub
 
-    ''' <summary>
-    ''' The event's contract print as frmFOEvents.cmdPrint runs it: the template is looked up under its
-    ''' encrypted title (none stored: the one shipped in reports\), loaded, and the preview shows the event.
-    ''' </summary>
     <Test()> _
     Public Sub J022_22_PickingAGroupInTheTreeListsItsGoods()
         Dim nNhom As Integer = Scalar("INSERT INTO DMUC_CHNhomHang (Ma, Ten) VALUES (N'BQ22', N'Banquet drinks'); SELECT SCOPE_IDENTITY()")
