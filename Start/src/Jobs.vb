@@ -1,5 +1,5 @@
 ''' <summary>
-''' The start's commands: one Sub a job of JOBS.md, each part's in its own file Jobs.NNN.vb.
+''' The start's commands: one Sub a job of the suite, each part's in its own file Jobs.NNN.vb.
 ''' </summary>
 Partial Public Module Jobs
     ''' <summary>

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The program's start: opens the database of its settings, loads the user it works as,
-''' then runs one job of JOBS.md by its ID (Start J019.6). No arguments: lists the commands.
+''' then runs one job of the suite by its ID (Start J019.6). No arguments: lists the commands.
 ''' </summary>
 Public Module Program
 
@@ -45,7 +45,7 @@ Public Module Program
 End Module
 
 ''' <summary>
-''' Marks a command of the start: the job ID of JOBS.md and its help text.
+''' Marks a command of the start: its job ID and its help text.
 ''' </summary>
 <AttributeUsage(AttributeTargets.Method)> _
 Public Class JobAttribute
