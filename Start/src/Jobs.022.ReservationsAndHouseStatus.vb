@@ -69,10 +69,10 @@ Partial Public Module Jobs
     Public Sub J022_12(ByVal args() As String)
         Dim api As New BFOInHouseRoom05.TelviBexWebAPI
         Console.WriteLine("Init: {0}", api.Init(ConnectionString))
-        Dim nNight As New BFOInHouseRoom05.BFOCheckNightAuditor_WebAPI
-        nNight.DBWork = DBWork
-        nNight.LoadLastNightRun()
-        Console.WriteLine("Last night audit: {0:yyyy/MM/dd}", nNight.NgayThang)
+        Dim lastAudit As New BFOInHouseRoom05.BFOCheckNightAuditor_WebAPI
+        lastAudit.DBWork = DBWork
+        lastAudit.LoadLastNightRun()
+        Console.WriteLine("Last night audit: {0:yyyy/MM/dd}", lastAudit.NgayThang)
         Console.WriteLine("Set: {0}", api.SetTrangThaiPhong_SachBan(args(0), CType(CInt(args(1)), BLFOPhong05.BFOPhong.TypePhongSachBan)))
         Console.WriteLine("Room {0}: {1}", args(0), api.GetTrangThaiPhong_SachBan(args(0)))
     End Sub
