@@ -3,8 +3,7 @@ Partial Public Module Jobs
     <Job("J003.1", "Stay change trace: J003.1 <stay ID> <action code> [old text] [new text] records the change, then lists the trace of that stay")> _
     Public Sub J003_1(ByVal args() As String)
         Dim nStay As Integer = CInt(args(0))
-        Dim mUser As BNH_SECURYTY05.BSNguoiDung = UserLogin
-        Console.WriteLine("Recorded: " & BSHotelSercurity.BSTraceInHouse.CreateNewTrace(DBWork, nStay, CInt(args(1)), mUser.UserName, _
+        Console.WriteLine("Recorded: " & BSHotelSercurity.BSTraceInHouse.CreateNewTrace(DBWork, nStay, CInt(args(1)), UserLogin.UserName, _
             If(args.Length > 2, args(2), ""), If(args.Length > 3, args(3), "")))
         Dim cmd As New SqlCommand("SELECT ID FROM DATA_FOTraceInHouse WHERE ObjectID = @ObjectID ORDER BY ID", DBWork)
         cmd.Parameters.AddWithValue("@ObjectID", nStay)
@@ -45,8 +44,7 @@ Partial Public Module Jobs
         BSHotelSercurity.BSHSubFunctions.GetServeDate(d, DBWork)
         Console.WriteLine("Server date: " & d.ToString("yyyy-MM-dd HH:mm:ss"))
         If args.Length > 0 Then
-            Dim mUser As BNH_SECURYTY05.BSNguoiDung = UserLogin
-            Console.WriteLine("Done: " & BSHotelSercurity.BSTraceInHouse.DoSQL(DBWork, String.Join(" ", args), mUser))
+            Console.WriteLine("Done: " & BSHotelSercurity.BSTraceInHouse.DoSQL(DBWork, String.Join(" ", args), UserLogin))
         End If
     End Sub
 
