@@ -21,8 +21,8 @@ Public Module Program
             Next
             Return If(args.Length = 0, 0, 2)
         End If
-        Dim a2 As JobAttribute = mJob.GetCustomAttributes(GetType(JobAttribute), False)(0)
-        If a2.NeedsDatabase Then
+        Dim attr As JobAttribute = mJob.GetCustomAttributes(GetType(JobAttribute), False)(0)
+        If attr.NeedsDatabase Then
             DBWork = New SqlConnection(ConnectionString)
             DBWork.Open()
             UserLogin = LoadUser(DBWork, My.Settings.UserID)
