@@ -91,7 +91,7 @@ Public Class Test_020
         Next
         ' A correction: the description is changed and the confirmation answered.
         Khi("frmFolio", Sub(f)
-                            Khi("MessageBoxForm", Sub(m) CType(m, Form).Controls.OfType(Of Button)().First(Function(b) b.Text.Contains("OK")).PerformClick())
+                            Khi("MessageBoxForm", Sub(m) m.Controls.OfType(Of Button)().First(Function(b) b.Text.Contains("OK")).PerformClick())
                             Go(f, "txtDienGiai", "Sai phong", "cmdCorrect")
                         End Sub)
         mCanh.Stop()
