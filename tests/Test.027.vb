@@ -319,9 +319,9 @@ Public Class Test_027
         Using cn As SqlConnection = StandIn.Open()
             Start.Program.DBWork = cn
             Sql(cn, "INSERT INTO View_TIEN_THU_DUOC (SoPhong, FullName, TongSo) VALUES ('808', N'Nguyễn An', 42)")
-            Dim nID As String = Sql(cn, "SELECT MAX(ID) FROM View_TIEN_THU_DUOC")
-            StringAssert.Contains("FullName = Nguyễn An", Output(Sub() Start.Jobs.J027_8(New String() {"View_TIEN_THU_DUOC", nID})))
-            StringAssert.Contains("SoPhong = 808", Output(Sub() Start.Jobs.J027_8(New String() {"View_TIEN_THU_DUOC", nID, "sp"})))
+            Dim sID As String = Sql(cn, "SELECT MAX(ID) FROM View_TIEN_THU_DUOC")
+            StringAssert.Contains("FullName = Nguyễn An", Output(Sub() Start.Jobs.J027_8(New String() {"View_TIEN_THU_DUOC", sID})))
+            StringAssert.Contains("SoPhong = 808", Output(Sub() Start.Jobs.J027_8(New String() {"View_TIEN_THU_DUOC", sID, "sp"})))
             StringAssert.Contains("Not found", Output(Sub() Start.Jobs.J027_8(New String() {"View_TIEN_THU_DUOC", "999999"})))
             Assert.Throws(Of ArgumentException)(Sub() NHTransferAccount.DatabaseHelper.GetRowById(cn, "dbo.View_TIEN_THU_DUOC", 1))
         End Using
