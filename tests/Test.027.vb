@@ -82,12 +82,12 @@ Public Class Test_027
             Dim nBill As Integer = Bill(cn, "B001", "NH02", "MON1")
             Sql(cn, "INSERT INTO DATA_FOChiTietDinhMucNhaHang (Parent, MaVT, SoLuong, MaMonAn) VALUES (" & nBill & ", 'VT09', 2, 'MON1')")
             Start.Jobs.J027_2(New String() {"NH02", "2026-01-05", "2026-01-05"})
-            Dim r As String = CDbl(Sql(cn, "SELECT RecID_PH15 FROM DATA_FOGiaoDichNhaHang WHERE ID = " & nBill)).ToString(Globalization.CultureInfo.InvariantCulture)
-            Assert.AreEqual("PXKTP", Acc("SELECT ma_ct FROM ph1500 WHERE RecID = " & r))
+            Dim sRec As String = CDbl(Sql(cn, "SELECT RecID_PH15 FROM DATA_FOGiaoDichNhaHang WHERE ID = " & nBill)).ToString(Globalization.CultureInfo.InvariantCulture)
+            Assert.AreEqual("PXKTP", Acc("SELECT ma_ct FROM ph1500 WHERE RecID = " & sRec))
             ' The material's own account, else the outlet's MaTK8; debit MaTK7, warehouse MaTK9.
-            Assert.AreEqual("1522", Acc("SELECT tk_co FROM ph1501 WHERE RecID = " & r & " AND ma_vt = 'VT01'"))
-            Assert.AreEqual("1521", Acc("SELECT tk_co FROM ph1501 WHERE RecID = " & r & " AND ma_vt = 'VT09'"))
-            Assert.AreEqual(2, Acc("SELECT COUNT(*) FROM ph1501 WHERE RecID = " & r & " AND tk_no = '6211' AND ma_kho = 'K1'"))
+            Assert.AreEqual("1522", Acc("SELECT tk_co FROM ph1501 WHERE RecID = " & sRec & " AND ma_vt = 'VT01'"))
+            Assert.AreEqual("1521", Acc("SELECT tk_co FROM ph1501 WHERE RecID = " & sRec & " AND ma_vt = 'VT09'"))
+            Assert.AreEqual(2, Acc("SELECT COUNT(*) FROM ph1501 WHERE RecID = " & sRec & " AND tk_no = '6211' AND ma_kho = 'K1'"))
             Assert.AreEqual(0, Sql(cn, "SELECT COUNT(*) FROM DATA_FOChiTietDinhMucNhaHang WHERE DaDinhLuong = 0 AND Parent = " & nBill))
             Assert.IsTrue(CInt(Sql(cn, "SELECT COUNT(*) FROM DATA_FOLogNight WHERE Ten LIKE '%Outlet NH02%'")) >= 2)
             ' A bill's voucher numbered "PXK" in between: the next day's voucher follows the highest number.
@@ -95,8 +95,8 @@ Public Class Test_027
             Start.Jobs.J027_2(New String() {"NH02", "2026-01-05", "2026-01-05", "bill"})
             Dim nBill2 As Integer = Bill(cn, "B022", "NH02", "MON1")
             Start.Jobs.J027_2(New String() {"NH02", "2026-01-05", "2026-01-05"})
-            Dim r2 As String = CDbl(Sql(cn, "SELECT RecID_PH15 FROM DATA_FOGiaoDichNhaHang WHERE ID = " & nBill2)).ToString(Globalization.CultureInfo.InvariantCulture)
-            Assert.AreEqual((CInt(Acc("SELECT so_ct FROM ph1500 WHERE RecID = " & r)) + 1).ToString("0000"), Acc("SELECT so_ct FROM ph1500 WHERE RecID = " & r2))
+            Dim sRec2 As String = CDbl(Sql(cn, "SELECT RecID_PH15 FROM DATA_FOGiaoDichNhaHang WHERE ID = " & nBill2)).ToString(Globalization.CultureInfo.InvariantCulture)
+            Assert.AreEqual((CInt(Acc("SELECT so_ct FROM ph1500 WHERE RecID = " & sRec)) + 1).ToString("0000"), Acc("SELECT so_ct FROM ph1500 WHERE RecID = " & sRec2))
             Assert.AreEqual("Unknown outlet account code: NH99", Output(Sub() Start.Jobs.J027_2(New String() {"NH99", "2026-01-05", "2026-01-05"})).Trim)
         End Using
     End Sub
