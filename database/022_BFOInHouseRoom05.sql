@@ -1,5 +1,5 @@
 -- 022_BFOInHouseRoom05: stays (DATA_FOTransactRooms), their nightly rates and extra charges, the look-ups a stay loads,
--- and the procedures of the jobs brought up (stay record, light and full stay lists, occupied rooms, field updaters).
+-- and the procedures of the stay record, the light and full stay lists, the occupied rooms and the field updaters.
 -- Column order of each reader is the order the loaders read (see BFOInHouseRoom.GetObject.vb GetObject, BFOColInHouseMini.GetObject.vb).
 CREATE TABLE [dbo].[DATA_FOTransactRooms] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
@@ -955,7 +955,7 @@ GO
 CREATE PROCEDURE [dbo].[DMUC_CHCarPickup_Delete_ByParent] @mvarParent int AS
     DELETE FROM [dbo].[DMUC_CHCarPickup] WHERE Parent = @mvarParent
 GO
--- J022.10 Group summary cache: one row for a reservation group (stays whose Parent is the group).
+-- Group summary cache: one row for a reservation group (stays whose Parent is the group).
 -- Rooms are the main stays (ParentMe = 0), guests all adults and children, room revenue rate by nights,
 -- fixed charges the group's extra charges; the master is the stay marked GroupMaster, else the first.
 CREATE FUNCTION [dbo].[GetSummaryOfGroup] (@GroupID int)
@@ -971,7 +971,7 @@ RETURNS TABLE AS RETURN (
     LEFT JOIN [dbo].[DMUC_FOPhong] AS P ON P.ID = M.Room
 )
 GO
--- J022.12 Night-audit runs (BFOCheckNightAuditor_WebAPI): 0 ID, 1 Parent, 2 NguoiDung, 3 NgayThang, 4 BatDau, 5 KetThuc,
+-- Night-audit runs (BFOCheckNightAuditor_WebAPI): 0 ID, 1 Parent, 2 NguoiDung, 3 NgayThang, 4 BatDau, 5 KetThuc,
 -- 6 ServerName, 7 Rermark, 8 Status, 9 FlagType, 10 TuNgay, 11 DenNgay. Status 0 is a finished run; the last run is the latest date.
 CREATE TABLE [dbo].[DATA_FONightAuditor] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
@@ -997,7 +997,7 @@ CREATE PROCEDURE [dbo].[DATA_FONightAuditor_Load_ByNgayThangStatus] @mvarNgayTha
         AND NgayThang < DATEADD(day, 1, CAST(CONVERT(nvarchar(10), @mvarNgayThang, 120) AS datetime))
     ORDER BY ID
 GO
--- J022.16 Extra charges of a stay (DATA_FOExtraCharge_Cls: _Load/_Insert/_Update/_Delete/_Delete_ByParent) and extra-bed
+-- Extra charges of a stay (DATA_FOExtraCharge_Cls: _Load/_Insert/_Update/_Delete/_Delete_ByParent) and extra-bed
 -- statistics: an extra bed is an extra charge posted to the account code the hotel option ExtraBed names.
 -- TuNgay/DenNgay are whole day numbers in the class; the datetime columns hold them as days from 1900-01-01.
 CREATE PROCEDURE [dbo].[DATA_FOExtraCharge_Load] @mvarID int AS
@@ -1086,7 +1086,7 @@ CREATE PROCEDURE [dbo].[ExtraBed_Count_MaxIn_D1D2] @mvarNgayDau datetime, @mvarN
         AND MaTK = (SELECT TOP 1 GiaTri FROM [dbo].[DMUC_CHHotelOptions] WHERE Ten = N'ExtraBed')
     GROUP BY NgayThang ORDER BY SUM(SoLuong) DESC, NgayThang
 GO
--- J022.9 Reservation header and group booking (BFOReservation): load, insert, update, delete, status and code look-ups.
+-- Reservation header and group booking (BFOReservation): load, insert, update, delete, status and code look-ups.
 CREATE PROCEDURE [dbo].[DATA_FOReservation_Load] @mvarID int AS
     SELECT ID, Parent, ReservationDate, GroupsMaster, ReservCode, Guest, ArrivalDate, DepartureDate, Nighs, Audults, Childs, Market, ReservationType, ResevationSource, BookedBy, Discounts, DiscountReason, DiscountAuthorrity, ApproximateCode, Amounts, PaymentMethod, CCNo, CCExpDate, CCMadeBy, Packages, Special, Conf, Comments, Status, FlagType, NguoiDung, CapDo, TGTN, Confirmed, Flight, ArrivalTime, DepartureTime, StatusRecord, BookByPhone, BookByFax, BookByEmail, GUID, HotelID, HotelGUID, ConfirmNum, GroupName FROM [dbo].[DATA_FOReservation] WHERE ID = @mvarID
 GO
@@ -1119,7 +1119,7 @@ GO
 CREATE PROCEDURE [dbo].[DATA_FOReservation_GetMaxID] AS
     SELECT ISNULL(MAX(ID), 0) FROM [dbo].[DATA_FOReservation]
 GO
--- J022.18 Room queue: rooms waiting for assignment (DATA_FOQueueRooms_Cls, 20 columns).
+-- Room queue: rooms waiting for assignment (DATA_FOQueueRooms_Cls, 20 columns).
 CREATE TABLE [dbo].[DATA_FOQueueRooms] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [Parent] int NOT NULL DEFAULT 0, [GUID] uniqueidentifier NOT NULL DEFAULT NEWID(),
@@ -1164,7 +1164,7 @@ GO
 CREATE PROCEDURE [dbo].[DATA_FOQueueRooms_Delete_ByParent] @mvarParent int AS
     DELETE FROM [dbo].[DATA_FOQueueRooms] WHERE Parent = @mvarParent
 GO
--- J022.21 Hotels of a licensee customer (ZENNOLIX_DATA_KhachSan_Cls/_Coll, table DATA_KhachSan, 18 columns).
+-- Hotels of a licensee customer (ZENNOLIX_DATA_KhachSan_Cls/_Coll, table DATA_KhachSan, 18 columns).
 CREATE TABLE [dbo].[DATA_KhachSan] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [GUID] uniqueidentifier NOT NULL DEFAULT NEWID(), [Parent] int NOT NULL DEFAULT 0,
@@ -1207,7 +1207,7 @@ GO
 CREATE PROCEDURE [dbo].[DATA_KhachSan_Delete] @mvarID int AS
     DELETE FROM [dbo].[DATA_KhachSan] WHERE ID = @mvarID
 GO
--- J022.15 Flight information of a stay (BFOFlyInformation, 7 columns).
+-- Flight information of a stay (BFOFlyInformation, 7 columns).
 CREATE TABLE [dbo].[DATA_FOFlyInformation] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [Parent] int NOT NULL DEFAULT 0, [FlyArrival] nvarchar(50) NOT NULL DEFAULT N'', [Arrival] datetime NOT NULL DEFAULT '1900-01-01',
@@ -1233,7 +1233,7 @@ GO
 CREATE PROCEDURE [dbo].[DATA_FOFlyInformation_Delete] @mvarID int AS
     DELETE FROM [dbo].[DATA_FOFlyInformation] WHERE ID = @mvarID
 GO
--- J022.11 One-call booking engine (BookingEngine.CreateNewBooking_Advanced): the header, its guests (TVP_Guests), one stay line a
+-- One-call booking engine (BookingEngine.CreateNewBooking_Advanced): the header, its guests (TVP_Guests), one stay line a
 -- guest (TVP_Rooms, linked to its guest by GuestGUID; extra guests share the stay of the room's first guest) and fixed charges
 -- (TVP_Booking_FixCharges, on the stay line of TargetTSRoomGUID), in one call; the new reservation ID comes back in @ReservationID.
 CREATE TYPE [dbo].[TVP_Guests] AS TABLE (
@@ -1418,7 +1418,7 @@ BEGIN
         FROM @FixCharges AS F INNER JOIN [dbo].[DATA_FOTransactRooms] AS TS ON TS.GUID = F.TargetTSRoomGUID AND TS.Parent = @ReservationID
 END
 GO
--- J022.17 Occupancy statistics rows: room-type count and rate of a transaction room on a day (DATA_FOOccupied_Cls, 16 columns).
+-- Occupancy statistics rows: room-type count and rate of a transaction room on a day (DATA_FOOccupied_Cls, 16 columns).
 CREATE TABLE [dbo].[DATA_FOOccupied] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [GUID] uniqueidentifier NOT NULL DEFAULT NEWID(), [HotelId] uniqueidentifier NOT NULL DEFAULT '00000000-0000-0000-0000-000000000000',
@@ -1455,7 +1455,7 @@ GO
 CREATE PROCEDURE [dbo].[DATA_FOOccupied_Delete] @mvarID int AS
     DELETE FROM [dbo].[DATA_FOOccupied] WHERE ID = @mvarID
 GO
--- J022.14 Banquet events (BFOEvents/BFOColEvents, 48 columns in the order the readers read them): the event is saved
+-- Banquet events (BFOEvents/BFOColEvents, 48 columns in the order the readers read them): the event is saved
 -- through _Insert/_Update and listed by its day; the day's range runs from @mvarNgayDau to the end of @mvarNgayCuoi.
 CREATE TABLE [dbo].[DATA_FOEvents] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
@@ -1538,7 +1538,7 @@ GO
 CREATE PROCEDURE [dbo].[DMUC_CHHangHoaDichVu_Update_GUID] @mvarID int, @mvarEventGUID uniqueidentifier AS
     UPDATE [dbo].[DMUC_CHHangHoaDichVu] SET EventGUID = @mvarEventGUID WHERE ID = @mvarID
 GO
--- J022.14 Set menu of a banquet event: the goods (IDChild) under the event's SET item (Parent) (DATA_FOSetMenu_Cls/_Coll, 5 columns).
+-- Set menu of a banquet event: the goods (IDChild) under the event's SET item (Parent) (DATA_FOSetMenu_Cls/_Coll, 5 columns).
 CREATE TABLE [dbo].[DATA_FOSetMenu] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [Parent] int NOT NULL DEFAULT 0, [ParentGUID] uniqueidentifier NULL, [IDChild] int NOT NULL DEFAULT 0, [GUIDChild] uniqueidentifier NULL
@@ -1557,13 +1557,13 @@ GO
 CREATE PROCEDURE [dbo].[DATA_FOSetMenu_Delete] @mvarID int AS
     DELETE FROM [dbo].[DATA_FOSetMenu] WHERE ID = @mvarID
 GO
--- J022.14 Report templates of the event prints, looked up by their encrypted Title (frmFOEvents.GetFileNameReports).
+-- Report templates of the event prints, looked up by their encrypted Title (frmFOEvents.GetFileNameReports).
 CREATE TABLE [dbo].[DATA_FOFile] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [Title] nvarchar(255) NOT NULL DEFAULT N'', [Image] varbinary(max) NULL
 )
 GO
--- J022.14 Deposits of a banquet event (DATA_FOEventDeposite_Cls/_Coll, 16 columns).
+-- Deposits of a banquet event (DATA_FOEventDeposite_Cls/_Coll, 16 columns).
 CREATE TABLE [dbo].[DATA_FOEventDeposite] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [Parent] int NOT NULL DEFAULT 0, [GUID] uniqueidentifier NOT NULL DEFAULT NEWID(),
