@@ -231,8 +231,7 @@ Public Class BFOGiaoDichDienThoai
                 .PrepareControls()
                 ShowObject()
                 .ShowDialog()
-                ' 1 is DialogResult.OK.
-                If .DialogResult = 1 Then
+                If .DialogResult = DialogResult.OK Then
                     TakeObject()
                     Show = True
                 Else
