@@ -355,22 +355,22 @@ Public Class BFOGiaoDichDienThoai
         Try
             ' CInt on text with a fraction rounds to the nearest even number: "2.5" gives 2 and
             ' "3.5" gives 4.
-            mvarPhong = CInt(If(txtPhong.Text.Trim <> "", CInt(txtPhong.Text.Trim), 0))
+            mvarPhong = If(txtPhong.Text.Trim <> "", CInt(txtPhong.Text.Trim), 0)
             mvarMayLe1 = txtMayLe1.Text.Trim
             mvarMayLe2 = txtMayLe2.Text.Trim
-            mvarTrungKe = CInt(If(txtTrungKe.Text.Trim <> "", CInt(txtTrungKe.Text.Trim), 0))
+            mvarTrungKe = If(txtTrungKe.Text.Trim <> "", CInt(txtTrungKe.Text.Trim), 0)
             mvarSoDuocGoi = txtSoDuocGoi.Text.Trim
             ' CDate on empty or unparseable text throws, so a blank start or end date stops the
             ' read here.
             mvarBatDau = CDate(txtBatDau.Text.Trim)
             mvarKetThuc = CDate(txtKetThuc.Text.Trim)
-            mvarDuration = CDbl(If(txtDuration.Text.Trim <> "", CDbl(txtDuration.Text.Trim), 0))
-            mvarMaDonGia = CInt(If(txtMaDonGia.Text.Trim <> "", CInt(txtMaDonGia.Text.Trim), 0))
-            mvarDonGia = CDbl(If(txtDonGia.Text.Trim <> "", CDbl(txtDonGia.Text.Trim), 0))
-            mvarThanhTien = CDbl(If(txtThanhTien.Text.Trim <> "", CDbl(txtThanhTien.Text.Trim), 0))
-            mvarTyleGiamTru = CInt(If(txtTyleGiamTru.Text.Trim <> "", CInt(txtTyleGiamTru.Text.Trim), 0))
-            mvarSoTienGiamTru = CInt(If(txtSoTienGiamTru.Text.Trim <> "", CInt(txtSoTienGiamTru.Text.Trim), 0))
-            mvarTongSoTien = CDbl(If(txtTongSoTien.Text.Trim <> "", CDbl(txtTongSoTien.Text.Trim), 0))
+            mvarDuration = If(txtDuration.Text.Trim <> "", CDbl(txtDuration.Text.Trim), 0)
+            mvarMaDonGia = If(txtMaDonGia.Text.Trim <> "", CInt(txtMaDonGia.Text.Trim), 0)
+            mvarDonGia = If(txtDonGia.Text.Trim <> "", CDbl(txtDonGia.Text.Trim), 0)
+            mvarThanhTien = If(txtThanhTien.Text.Trim <> "", CDbl(txtThanhTien.Text.Trim), 0)
+            mvarTyleGiamTru = If(txtTyleGiamTru.Text.Trim <> "", CInt(txtTyleGiamTru.Text.Trim), 0)
+            mvarSoTienGiamTru = If(txtSoTienGiamTru.Text.Trim <> "", CInt(txtSoTienGiamTru.Text.Trim), 0)
+            mvarTongSoTien = If(txtTongSoTien.Text.Trim <> "", CDbl(txtTongSoTien.Text.Trim), 0)
 
             Return True
 
