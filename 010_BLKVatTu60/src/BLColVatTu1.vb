@@ -435,8 +435,6 @@ Public Class BLColVatTu1
         ' sorter re-sorts on every insert.
         If Not Lv Is Nothing Then Lv.ListViewItemSorter = Nothing
 
-        Dim sRet As Boolean
-
         If AddItem Then
             Dim Lvi As New System.Windows.Forms.ListViewItem
             Dim Culture As System.Globalization.CultureInfo
@@ -467,8 +465,7 @@ Public Class BLColVatTu1
         For Each mObj In mCol.Values
             mObj.ShowToListView(Lv)
         Next
-        sRet = True
-        Return sRet
+        Return True
     End Function
     Public Function ChoiseItemFromList(Optional ByRef frmCaption As String = "") As BLVatTu1
         Try
