@@ -903,7 +903,7 @@ Public Class BLColVatTu1
         mObj.NhomHang.DBWork = Me.DBWork
         mObj.NhomHang.DataIOMethod = Me.DataIOMethod
 
-        mObj.NhomHang.Load(1)
+        mObj.NhomHang.Load(True)
     End Sub
     Private Function GetObject(ByRef mObj As BLVatTu1, ByRef mRow As Object) As Boolean
         Try
