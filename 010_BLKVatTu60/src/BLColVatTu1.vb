@@ -664,7 +664,6 @@ Public Class BLColVatTu1
         Return sRet
     End Function
     Public Function Find(ByVal sMaNhom As String) As BLVatTu1
-        Dim mCol As New BLColVatTu1
         Dim EN As IEnumerator
         Dim mObj As BLVatTu1
         Try
