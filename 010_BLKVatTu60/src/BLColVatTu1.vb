@@ -663,7 +663,7 @@ Public Class BLColVatTu1
         End Try
         Return sRet
     End Function
-    Public Function Find(ByVal sMaNhom As String) As BLVatTu1
+    Public Function Find(ByVal sMa As String) As BLVatTu1
         Dim EN As IEnumerator
         Dim mObj As BLVatTu1
         Try
@@ -674,7 +674,7 @@ Public Class BLColVatTu1
                 ' upper-casing, so " ab1 " matches "AB1". The first match in key order is
                 ' returned. No match returns Nothing. A Nothing argument throws, shows a message
                 ' box and also returns Nothing.
-                If mObj.Ma.Trim.ToUpper = sMaNhom.Trim.ToUpper Then
+                If mObj.Ma.Trim.ToUpper = sMa.Trim.ToUpper Then
                     Return mObj
                 End If
             Loop
