@@ -264,8 +264,8 @@ Public Class BARColDetails
         Dim mSQLCommand As New SqlCommand
         Dim mSQLData As SqlDataReader
         Dim mStringSql As String
-        Dim mConvertFromRowToObject As BARDetails
-        Dim mvarRow As Object
+        Dim mObj As BARDetails
+        Dim mRow As Object
         Dim ValueCol() As Object, mList As ArrayList
         Try
             ' The procedure name follows TableName, so a collection built with another table calls
@@ -299,13 +299,13 @@ Public Class BARColDetails
 
             ' Rows are appended to whatever the collection already holds and keyed by each entry's
             ' Count. Call RemoveAll before reloading, or duplicate keys will be refused.
-            For Each mvarRow In mList
-                GetObject(mConvertFromRowToObject, mvarRow)
-                Me.Add(mConvertFromRowToObject)
+            For Each mRow In mList
+                GetObject(mObj, mRow)
+                Me.Add(mObj)
                 If Not prg Is Nothing Then
                     prg.Value = prg.Value + 1
                 End If
-                mConvertFromRowToObject = Nothing
+                mObj = Nothing
             Next
             If Not prg Is Nothing Then
                 prg.Value = 0
@@ -325,8 +325,8 @@ Public Class BARColDetails
         Dim mSQLCommand As New SqlCommand
         Dim mSQLData As SqlDataReader
         Dim mStringSql As String
-        Dim mConvertFromRowToObject As BARDetails
-        Dim mvarRow As Object
+        Dim mObj As BARDetails
+        Dim mRow As Object
         Dim ValueCol() As Object, mList As ArrayList
         Try
             mStringSql = "AR_Details_ImportFromFO"
@@ -350,13 +350,13 @@ Public Class BARColDetails
                 prg.Value = 0
             End If
 
-            For Each mvarRow In mList
-                GetObjectImport(mConvertFromRowToObject, mvarRow)
-                Me.Add(mConvertFromRowToObject)
+            For Each mRow In mList
+                GetObjectImport(mObj, mRow)
+                Me.Add(mObj)
                 If Not prg Is Nothing Then
                     prg.Value = prg.Value + 1
                 End If
-                mConvertFromRowToObject = Nothing
+                mObj = Nothing
             Next
             If Not prg Is Nothing Then
                 prg.Value = 0
@@ -393,8 +393,8 @@ Public Class BARColDetails
         Dim mSQLCommand As New SqlCommand
         Dim mSQLData As SqlDataReader
         Dim mStringSql As String
-        Dim mConvertFromRowToObject As BARDetails
-        Dim mvarRow As Object
+        Dim mObj As BARDetails
+        Dim mRow As Object
         Dim ValueCol() As Object, mList As ArrayList
         Try
             ' This procedure name is fixed and does not follow TableName.
@@ -418,13 +418,13 @@ Public Class BARColDetails
                 prg.Value = 0
             End If
 
-            For Each mvarRow In mList
-                GetObject(mConvertFromRowToObject, mvarRow)
-                Me.Add(mConvertFromRowToObject)
+            For Each mRow In mList
+                GetObject(mObj, mRow)
+                Me.Add(mObj)
                 If Not prg Is Nothing Then
                     prg.Value = prg.Value + 1
                 End If
-                mConvertFromRowToObject = Nothing
+                mObj = Nothing
             Next
             If Not prg Is Nothing Then
                 prg.Value = 0
@@ -442,8 +442,8 @@ Public Class BARColDetails
         Dim mSQLCommand As New SqlCommand
         Dim mSQLData As SqlDataReader
         Dim mStringSql As String
-        Dim mConvertFromRowToObject As BARDetails
-        Dim mvarRow As Object
+        Dim mObj As BARDetails
+        Dim mRow As Object
         Dim ValueCol() As Object, mList As ArrayList
         Try
             mStringSql = Me.TableName & "_Load_ByParent"
@@ -466,13 +466,13 @@ Public Class BARColDetails
                 prg.Value = 0
             End If
 
-            For Each mvarRow In mList
-                GetObject(mConvertFromRowToObject, mvarRow)
-                Me.Add(mConvertFromRowToObject)
+            For Each mRow In mList
+                GetObject(mObj, mRow)
+                Me.Add(mObj)
                 If Not prg Is Nothing Then
                     prg.Value = prg.Value + 1
                 End If
-                mConvertFromRowToObject = Nothing
+                mObj = Nothing
             Next
             If Not prg Is Nothing Then
                 prg.Value = 0
@@ -490,8 +490,8 @@ Public Class BARColDetails
         Dim mSQLCommand As New SqlCommand
         Dim mSQLData As SqlDataReader
         Dim mStringSql As String
-        Dim mConvertFromRowToObject As BARDetails
-        Dim mvarRow As Object
+        Dim mObj As BARDetails
+        Dim mRow As Object
         Dim ValueCol() As Object, mList As ArrayList
         Try
             ' This procedure name is fixed and does not follow TableName, unlike the overload
@@ -518,13 +518,13 @@ Public Class BARColDetails
                 prg.Value = 0
             End If
 
-            For Each mvarRow In mList
-                GetObject(mConvertFromRowToObject, mvarRow)
-                Me.Add(mConvertFromRowToObject)
+            For Each mRow In mList
+                GetObject(mObj, mRow)
+                Me.Add(mObj)
                 If Not prg Is Nothing Then
                     prg.Value = prg.Value + 1
                 End If
-                mConvertFromRowToObject = Nothing
+                mObj = Nothing
             Next
             If Not prg Is Nothing Then
                 prg.Value = 0
@@ -540,8 +540,8 @@ Public Class BARColDetails
         Dim mSQLCommand As New SqlCommand
         Dim mSQLData As SqlDataReader
         Dim mStringSql As String
-        Dim mConvertFromRowToObject As BARDetails
-        Dim mvarRow As Object
+        Dim mObj As BARDetails
+        Dim mRow As Object
         Dim ValueCol() As Object, mList As ArrayList
         Try
             mStringSql = Me.TableName & "_Load_ByNgayThang"
@@ -565,13 +565,13 @@ Public Class BARColDetails
                 prg.Value = 0
             End If
 
-            For Each mvarRow In mList
-                GetObject(mConvertFromRowToObject, mvarRow)
-                Me.Add(mConvertFromRowToObject)
+            For Each mRow In mList
+                GetObject(mObj, mRow)
+                Me.Add(mObj)
                 If Not prg Is Nothing Then
                     prg.Value = prg.Value + 1
                 End If
-                mConvertFromRowToObject = Nothing
+                mObj = Nothing
             Next
             If Not prg Is Nothing Then
                 prg.Value = 0
