@@ -47,8 +47,8 @@ Friend Class frmThongTinGiayTo
         Dim strError As String
 
         Try
-            Dim aDateState As DateTime
-            aDateState = CDate(txtNgayThang.Text.Trim)
+            Dim dNgayThang As DateTime
+            dNgayThang = CDate(txtNgayThang.Text.Trim)
         Catch ex As Exception
             strError = "NgayThang sai"
             GoTo CatchError
