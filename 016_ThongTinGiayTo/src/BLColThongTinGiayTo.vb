@@ -186,12 +186,12 @@ Public Class BLColThongTinGiayTo
 			' The result is a new collection with the default table name and no connection or
 			' Title copied. It holds the same item objects, keyed again as 0, 1, 2. After an
 			' error it returns Nothing.
-			Dim mCol As New BLColThongTinGiayTo
+			Dim mColChildren As New BLColThongTinGiayTo
 			Dim mObj As BLThongTinGiayTo
-			For Each mObj In Me.mCol.Values
-				If mObj.Parent = ParentID Then mCol.Add(mObj)
+			For Each mObj In mCol.Values
+				If mObj.Parent = ParentID Then mColChildren.Add(mObj)
 			Next
-			Return mCol
+			Return mColChildren
 		Catch ex As Exception
 			MessageBox.Show(ex.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
 		End Try
