@@ -36,7 +36,6 @@ Friend Class frmVatTu1
     End Sub
 
     Private Function CheckValid() As Boolean
-        Dim sMsg As String
         Return True
     End Function
     Public Property Col() As BLColVatTu1
