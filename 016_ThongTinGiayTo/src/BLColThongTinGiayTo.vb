@@ -777,19 +777,19 @@ Public Class BLColThongTinGiayTo
 		' Clearing the sorter keeps a comparer from reordering rows while they are added.
 		If Not Lv Is Nothing Then Lv.ListViewItemSorter = Nothing
 		If AddItem = True Then
-			Dim ListViewItem As New ListViewItem
-			ListViewItem.Text = "<Thêm mới...>"
+			Dim LvItem As New ListViewItem
+			LvItem.Text = "<Thêm mới...>"
 			' The add-new row goes in before the records and carries this tag instead of an
 			' item.
-			ListViewItem.Tag = "BNH_ADDNEW"
-			Lv.Items.Add(ListViewItem)
+			LvItem.Tag = "BNH_ADDNEW"
+			Lv.Items.Add(LvItem)
 			Dim i As Integer
 			' The item already owns one subitem for its Text, so with 3 columns it ends up
 			' with 4 subitems.
 			For i = 1 To Lv.Columns.Count
-				ListViewItem.SubItems.Add("")
+				LvItem.SubItems.Add("")
 			Next
-			ListViewItem.Font = New Font(ListViewItem.Font, ListViewItem.Font.Style Or FontStyle.Bold)
+			LvItem.Font = New Font(LvItem.Font, LvItem.Font.Style Or FontStyle.Bold)
 		End If
 		Dim mObj As BLThongTinGiayTo
 		For Each mObj In mCol.Values
