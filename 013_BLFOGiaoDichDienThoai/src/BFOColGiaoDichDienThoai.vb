@@ -120,15 +120,15 @@ Public Class BFOColGiaoDichDienThoai
     Public Function ShowToListView(ByVal Lv As ListView, Optional ByVal AddItem As Boolean = False) As Boolean
         If Not Lv Is Nothing Then Lv.ListViewItemSorter = Nothing
         If AddItem = True Then
-            Dim ListViewItem As New ListViewItem
-            ListViewItem.Text = "<Thêm mới...>"
-            ListViewItem.Tag = "BNH_ADDNEW"
-            Lv.Items.Add(ListViewItem)
+            Dim lvi As New ListViewItem
+            lvi.Text = "<Thêm mới...>"
+            lvi.Tag = "BNH_ADDNEW"
+            Lv.Items.Add(lvi)
             Dim i As Integer
             For i = 1 To Lv.Columns.Count
-                ListViewItem.SubItems.Add("")
+                lvi.SubItems.Add("")
             Next
-            ListViewItem.Font = New Font(ListViewItem.Font, ListViewItem.Font.Style Or FontStyle.Bold)
+            lvi.Font = New Font(lvi.Font, lvi.Font.Style Or FontStyle.Bold)
         End If
         Dim mObj As BFOGiaoDichDienThoai
         For Each mObj In mCol.Values
