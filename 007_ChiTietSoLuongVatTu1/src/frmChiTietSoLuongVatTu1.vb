@@ -146,8 +146,7 @@ InvalidInput:
 
 	Public Sub Combo_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboHangHoa.SelectedIndexChanged
 		Try
-			Dim Ok As Boolean = True
-			Select Case Ok
+			Select Case True
 				Case sender Is cboHangHoa
 					mvarObjCurrent.HangHoa = CType(cboHangHoa.SelectedItem, BLVatTu1)
 					' Writing the code raises txtMa_TextChanged, which skips its lookup here
