@@ -7,25 +7,25 @@ Public Class BFORoomType_Ctrl
     ''' </summary>
     Public Shared Function ShowToListView(ByRef mObj As BFORoomType, ByRef Lv As Object) As Boolean
         Try
-            Dim lv1 As ListViewItem
-            Dim Lv2 As ListView
+            Dim myLvi As ListViewItem
+            Dim myLv As ListView
             If TypeOf Lv Is ListView Then
-                Lv2 = CType(Lv, ListView)
-                lv1 = Lv2.Items.Add("")
+                myLv = CType(Lv, ListView)
+                myLvi = myLv.Items.Add("")
                 ' Adds one sub-item per column so the indexed writes below exist. The row text is
                 ' sub-item 0, which leaves one spare.
-                For j As Integer = 1 To Lv2.Columns.Count
-                    lv1.SubItems.Add("")
+                For j As Integer = 1 To myLv.Columns.Count
+                    myLvi.SubItems.Add("")
                 Next
             Else
-                lv1 = CType(Lv, ListViewItem)
-                Lv2 = lv1.ListView
+                myLvi = CType(Lv, ListViewItem)
+                myLv = myLvi.ListView
             End If
             'Ten Hien thi
-            With lv1
+            With myLvi
                 ' Tag keeps the BFORoomType so a selected row maps back to its object.
                 .Tag = mObj
-                Select Case Lv2.Columns.Count
+                Select Case myLv.Columns.Count
                     Case Is = 1
                         .Text = mObj.Ma
                     Case Is = 2
@@ -38,8 +38,8 @@ Public Class BFORoomType_Ctrl
                 End Select
 
             End With
-            lv1 = Nothing
-            Lv2 = Nothing
+            myLvi = Nothing
+            myLv = Nothing
             Return True
 
         Catch ex As Exception
@@ -51,19 +51,19 @@ Public Class BFORoomType_Ctrl
     ''' </summary>
     Public Shared Function ShowToListView(ByRef mObj As BFORoomType, ByRef Lv As Object, ByVal nPos As Integer) As Boolean
         Try
-            Dim lv1 As ListViewItem
-            Dim Lv2 As ListView
+            Dim myLvi As ListViewItem
+            Dim myLv As ListView
             If TypeOf Lv Is ListView Then
-                Lv2 = CType(Lv, ListView)
-                lv1 = Lv2.Items(nPos)
+                myLv = CType(Lv, ListView)
+                myLvi = myLv.Items(nPos)
             Else
-                lv1 = CType(Lv, ListViewItem)
-                Lv2 = lv1.ListView
+                myLvi = CType(Lv, ListViewItem)
+                myLv = myLvi.ListView
             End If
             'Ten Hien thi
-            With lv1
+            With myLvi
                 .Tag = mObj
-                Select Case Lv2.Columns.Count
+                Select Case myLv.Columns.Count
                     Case Is = 1
                         .Text = mObj.Ma
                     Case Is = 2
@@ -75,8 +75,8 @@ Public Class BFORoomType_Ctrl
                         .SubItems.Item(2).Text = mObj.DonGia
                 End Select
             End With
-            lv1 = Nothing
-            Lv2 = Nothing
+            myLvi = Nothing
+            myLv = Nothing
             Return True
 
         Catch ex As Exception
@@ -90,19 +90,19 @@ Public Class BFORoomType_Ctrl
         End If
 
         Dim mObj As BFORoomType
-        Dim lv1 As ListViewItem
+        Dim myLvi As ListViewItem
 
         If AddItem = True Then
-            lv1 = New ListViewItem
-            lv1.Text = "Add New..."
+            myLvi = New ListViewItem
+            myLvi.Text = "Add New..."
             ' This row's Tag is a string, not a BFORoomType, so code reading Tag must check the
             ' type before casting.
-            lv1.Tag = ADD_NEW_ITEM
-            Lv.Items.Add(lv1)
+            myLvi.Tag = ADD_NEW_ITEM
+            Lv.Items.Add(myLvi)
             For j As Integer = 1 To Lv.Columns.Count
-                lv1.SubItems.Add("")
+                myLvi.SubItems.Add("")
             Next
-            lv1.Font = New Font(lv1.Font, lv1.Font.Style Or FontStyle.Bold)
+            myLvi.Font = New Font(myLvi.Font, myLvi.Font.Style Or FontStyle.Bold)
         End If
 
         For Each mObj In mCol
