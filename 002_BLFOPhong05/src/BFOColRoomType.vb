@@ -10,7 +10,7 @@ Public Class BFOColRoomType
 
     Public Sub New()
         MyBase.New()
-        TableName = "DMUC_FOLoaiPhong"
+        TableName = TABLE_LoaiPhong
     End Sub
     Public Sub Add(ByRef mObj As BFORoomType)
         Try

@@ -43,7 +43,7 @@ Public Class BFOPhong
     Private mvarSo As String = ""
     Private mvarLoai As New BFORoomType
     Private mvarLoaiGuid As Guid
-    Private mvarDonViTienTe As New BLIndex("DMUC_CHDonViTienTe")
+    Private mvarDonViTienTe As New BLIndex(TABLE_DonViTienTe)
     Private mvarFloor As String = ""
     Private mvarGUID As Guid
     Private mvarParent As Integer

@@ -43,7 +43,7 @@ Public Class BFOPhongMini
     Private mvarLoai As Integer
     Private mvarFloor As String = ""
     Private mvarParent As Integer
-    Private mvarTinhTrang As New BLIndex("DMUC_CHTinhTrang")
+    Private mvarTinhTrang As New BLIndex(TABLE_TinhTrang)
     Private mvarTrangThai As TypeTrangThaiCoKhongKhach
     Private mvarSachBan As TypePhongSachBan
     Private mvarInspected As TypeInspected

@@ -13,7 +13,7 @@ Public Class BFORoomType
 
     Public Sub New()
         MyBase.New()
-        TableName = "DMUC_FOLoaiPhong"
+        TableName = TABLE_LoaiPhong
     End Sub
     Public Sub New(ByVal Table As String)
         MyBase.New()
