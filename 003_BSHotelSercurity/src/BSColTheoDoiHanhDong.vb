@@ -78,6 +78,6 @@ Public Class BSColTheoDoiHanhDong
 
     Public Sub New()
         MyBase.New()
-        TableName = "BS_DATA_TheoDoiHoatDong"
+        TableName = TABLE_TheoDoiHoatDong
     End Sub
 End Class

@@ -200,7 +200,7 @@ Public Class BSTheoDoiHanhDong
 
     Public Sub New()
         MyBase.New()
-        TableName = "BS_DATA_TheoDoiHoatDong"
+        TableName = TABLE_TheoDoiHoatDong
     End Sub
 
     Public Sub New(ByVal Table As String)
