@@ -497,7 +497,7 @@ Public Class BSTraceInHouse
     ''' 1900-01-01 is the "no date" value for this class. CreateNewTrace and Save_ByConnectString
     ''' compare against it, so a different default here would change what they treat as unset.
     ''' </summary>
-    Private mvarOldDate As DateTime = New DateTime(1900, 1, 1)
+    Private mvarOldDate As DateTime = ZENLETEC_MIN_DATE
     Public Property OldDate() As DateTime
         Get
             OldDate = Me.mvarOldDate
@@ -508,7 +508,7 @@ Public Class BSTraceInHouse
     End Property
 
 
-    Private mvarNewDate As DateTime = New DateTime(1900, 1, 1)
+    Private mvarNewDate As DateTime = ZENLETEC_MIN_DATE
     Public Property NewDate() As DateTime
         Get
             NewDate = Me.mvarNewDate
@@ -555,7 +555,7 @@ Public Class BSTraceInHouse
     ''' This holds the time of the change. Every save passes it to GetServeDate right before binding
     ''' it, so whatever that call leaves here is what gets stored.
     ''' </summary>
-    Private mvarTGTN As DateTime = New DateTime(1900, 1, 1)
+    Private mvarTGTN As DateTime = ZENLETEC_MIN_DATE
     Public Property TGTN() As DateTime
         Get
             TGTN = Me.mvarTGTN
