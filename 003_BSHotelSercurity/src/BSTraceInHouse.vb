@@ -728,8 +728,6 @@ Public Class BSTraceInHouse
         myCommand.CommandType = CommandType.StoredProcedure
         If externalTrans IsNot Nothing Then
             myCommand.Transaction = externalTrans
-        Else
-            Dim activeTrans As Transactions.Transaction = Transactions.Transaction.Current
         End If
 
         ' SqlClient binds stored-procedure parameters by name, so the order of these lines does
