@@ -63,7 +63,6 @@ Public Class PRIRELORDefineBaseFunction
     Public Shared Function GetHotelGUID(ByRef DBW As SqlClient.SqlConnection) As Guid
         Try
             Try
-                Dim mGuid As Guid
                 Dim comm As New SqlClient.SqlCommand
                 ' The connection must already be open. No row, a NULL value or any error all
                 ' return Guid.Empty. That includes a column that is not uniqueidentifier, which
@@ -75,8 +74,7 @@ Public Class PRIRELORDefineBaseFunction
 
                 Dim objectValue As Object = comm.ExecuteScalar()
                 If Not IsDBNull(objectValue) AndAlso objectValue IsNot Nothing Then
-                    mGuid = DirectCast(objectValue, Guid)
-                    Return mGuid
+                    Return DirectCast(objectValue, Guid)
                 Else
                     Return Guid.Empty ' Hoặc bạn có thể trả về giá trị mặc định cho kiểu dữ liệu trong cơ sở dữ liệu của bạn
                 End If
