@@ -387,20 +387,20 @@ Public Class BFOPayment
         End Try
     End Function
     Public Overrides Function Load() As Boolean
-        Dim myConnect As New SqlClient.SqlCommand
+        Dim CMD As New SqlClient.SqlCommand
 
 
         Try
             Dim myCom As String
             myCom = TableName + "_Load"
-            myConnect.CommandText = myCom
-            myConnect.Connection = DBWork
-            myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarID", mvarID))
-            myConnect.CommandType = CommandType.StoredProcedure
+            CMD.CommandText = myCom
+            CMD.Connection = DBWork
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarID", mvarID))
+            CMD.CommandType = CommandType.StoredProcedure
 
             Dim myReader As SqlClient.SqlDataReader
 
-            myReader = myConnect.ExecuteReader
+            myReader = CMD.ExecuteReader
 
             ' GetObject returns True even when no row matched, and so does Load.
             ' Callers should test ID.
@@ -408,7 +408,7 @@ Public Class BFOPayment
 
             myReader = Nothing
 
-            myConnect = Nothing
+            CMD = Nothing
             Load = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -416,7 +416,7 @@ Public Class BFOPayment
 
     End Function
     Public Function LoadByParentAndLocation() As Boolean
-        Dim myConnect As New SqlClient.SqlCommand
+        Dim CMD As New SqlClient.SqlCommand
 
 
         Try
@@ -424,73 +424,73 @@ Public Class BFOPayment
             ' The procedure name is fixed here, not built from TableName, so a table passed to New
             ' has no effect on this load.
             myCom = "DATA_FOGroupFolioPayment_Load_ByParentAndLocation"
-            myConnect.CommandText = myCom
-            myConnect.Connection = DBWork
-            myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarParent", mvarParent))
-            myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarLocation", mvarLocation))
-            myConnect.CommandType = CommandType.StoredProcedure
+            CMD.CommandText = myCom
+            CMD.Connection = DBWork
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarParent", mvarParent))
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarLocation", mvarLocation))
+            CMD.CommandType = CommandType.StoredProcedure
 
             Dim myReader As SqlClient.SqlDataReader
 
-            myReader = myConnect.ExecuteReader
+            myReader = CMD.ExecuteReader
 
             If Not GetObject(myReader) Then Return False
 
             myReader = Nothing
 
-            myConnect = Nothing
+            CMD = Nothing
             LoadByParentAndLocation = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
     Public Function LoadByParentRootAndLocation() As Boolean
-        Dim myConnect As New SqlClient.SqlCommand
+        Dim CMD As New SqlClient.SqlCommand
 
 
         Try
             Dim myCom As String
             myCom = "DATA_FOGroupFolioPayment_Load_ByParentRootAndLocation"
-            myConnect.CommandText = myCom
-            myConnect.Connection = DBWork
-            myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarParentRoot", mvarParentRoot))
-            myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarLocation", mvarLocation))
-            myConnect.CommandType = CommandType.StoredProcedure
+            CMD.CommandText = myCom
+            CMD.Connection = DBWork
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarParentRoot", mvarParentRoot))
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarLocation", mvarLocation))
+            CMD.CommandType = CommandType.StoredProcedure
 
             Dim myReader As SqlClient.SqlDataReader
 
-            myReader = myConnect.ExecuteReader
+            myReader = CMD.ExecuteReader
 
             If Not GetObject(myReader) Then Return False
 
             myReader = Nothing
 
-            myConnect = Nothing
+            CMD = Nothing
             LoadByParentRootAndLocation = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
     Public Overloads Overrides Function Load(ByRef IsAccess As Boolean) As Boolean
-        Dim myConnect As New OleDb.OleDbCommand
+        Dim CMD As New OleDb.OleDbCommand
 
         Try
             Dim myCom As String
             myCom = TableName + "_Load"
-            myConnect.CommandText = myCom
-            myConnect.Connection = ACCWork
-            myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarID", mvarID))
-            myConnect.CommandType = CommandType.StoredProcedure
+            CMD.CommandText = myCom
+            CMD.Connection = ACCWork
+            CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarID", mvarID))
+            CMD.CommandType = CommandType.StoredProcedure
 
             Dim myReader As OleDb.OleDbDataReader
 
-            myReader = myConnect.ExecuteReader
+            myReader = CMD.ExecuteReader
 
             If Not GetObject(myReader, True) Then Return False
 
             myReader = Nothing
 
-            myConnect = Nothing
+            CMD = Nothing
             Load = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -498,95 +498,95 @@ Public Class BFOPayment
 
     End Function
     Public Overrides Function Save() As Boolean
-        Dim myConnect As New SqlClient.SqlCommand
+        Dim CMD As New SqlClient.SqlCommand
         If mvarID = 0 Then
-            myConnect.CommandText = TableName + "_Insert"
+            CMD.CommandText = TableName + "_Insert"
             ' On insert the key goes in as 0 and comes back through the output parameter, which is
             ' read into mvarID after the call. On update mvarID is left as it was.
-            myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarID", mvarID))
-            myConnect.Parameters("@mvarID").Direction = ParameterDirection.Output
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarID", mvarID))
+            CMD.Parameters("@mvarID").Direction = ParameterDirection.Output
         Else
-            myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarID", mvarID))
-            myConnect.CommandText = TableName + "_Update"
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarID", mvarID))
+            CMD.CommandText = TableName + "_Update"
         End If
-        myConnect.Connection = DBWork
-        myConnect.CommandType = CommandType.StoredProcedure
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarParent", mvarParent))
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarPaymentBy", mvarPaymentBy.ID))
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarSoTien", mvarSoTien))
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarFlagType", mvarFlagType))
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarStatus", mvarStatus))
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarCCMadeBy", mvarCCMadeBy.ID))
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarExchangeRate", mvarExchangeRate))
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarNgayThang", mvarNgayThang))
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarDonViTienTe", mvarDonViTienTe.ID))
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarSoPhong", mvarSoPhong))
+        CMD.Connection = DBWork
+        CMD.CommandType = CommandType.StoredProcedure
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarParent", mvarParent))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarPaymentBy", mvarPaymentBy.ID))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarSoTien", mvarSoTien))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarFlagType", mvarFlagType))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarStatus", mvarStatus))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarCCMadeBy", mvarCCMadeBy.ID))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarExchangeRate", mvarExchangeRate))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarNgayThang", mvarNgayThang))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarDonViTienTe", mvarDonViTienTe.ID))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarSoPhong", mvarSoPhong))
         ' TGTN is restamped with the server date on every save, which overwrites any value the
         ' caller set.
         GetServeDate(mvarTGTN, DBWork)
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarTGTN", mvarTGTN))
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarNguoiDung", mvarNguoiDung.ID))
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarCapDo", mvarCapDo))
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarLocation", mvarLocation))
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarParentRoot", mvarParentRoot))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarTGTN", mvarTGTN))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarNguoiDung", mvarNguoiDung.ID))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarCapDo", mvarCapDo))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarLocation", mvarLocation))
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarParentRoot", mvarParentRoot))
         Try
-            myConnect.ExecuteNonQuery()
-            If (mvarID = 0) Then mvarID = CInt(myConnect.Parameters("@mvarID").Value)
+            CMD.ExecuteNonQuery()
+            If (mvarID = 0) Then mvarID = CInt(CMD.Parameters("@mvarID").Value)
             Save = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try
-        myConnect = Nothing
+        CMD = Nothing
         Return Save
     End Function
     Public Overloads Overrides Function Save(ByRef IsAccess As Boolean) As Boolean
-        Dim myConnect As New OleDb.OleDbCommand
+        Dim CMD As New OleDb.OleDbCommand
         If mvarID = 0 Then
-            myConnect.CommandText = TableName + "_Insert"
+            CMD.CommandText = TableName + "_Insert"
 
         Else
             ' On update the key is the first positional parameter, ahead of Parent.
-            myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarID", mvarID))
-            myConnect.CommandText = TableName + "_Update"
+            CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarID", mvarID))
+            CMD.CommandText = TableName + "_Update"
         End If
-        myConnect.Connection = ACCWork
-        myConnect.CommandType = CommandType.StoredProcedure
+        CMD.Connection = ACCWork
+        CMD.CommandType = CommandType.StoredProcedure
         ' OLE DB matches stored-procedure parameters by position, not by name, so these Add calls
         ' must stay in the procedure's parameter order. On insert no key is sent, so Parent comes
         ' first.
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarParent", mvarParent))
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarPaymentBy", mvarPaymentBy.ID))
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarSoTien", mvarSoTien))
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarFlagType", mvarFlagType))
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarStatus", mvarStatus))
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarCCMadeBy", mvarCCMadeBy.ID))
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarExchangeRate", mvarExchangeRate))
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarNgayThang", mvarNgayThang))
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarDonViTienTe", mvarDonViTienTe.ID))
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarSoPhong", mvarSoPhong))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarParent", mvarParent))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarPaymentBy", mvarPaymentBy.ID))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarSoTien", mvarSoTien))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarFlagType", mvarFlagType))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarStatus", mvarStatus))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarCCMadeBy", mvarCCMadeBy.ID))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarExchangeRate", mvarExchangeRate))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarNgayThang", mvarNgayThang))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarDonViTienTe", mvarDonViTienTe.ID))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarSoPhong", mvarSoPhong))
         ' The Access path stamps the local clock, not the server date.
         mvarTGTN = Now()
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarTGTN", mvarTGTN))
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarNguoiDung", mvarNguoiDung.ID))
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarCapDo", mvarCapDo))
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarLocation", mvarLocation))
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarParentRoot", mvarParentRoot))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarTGTN", mvarTGTN))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarNguoiDung", mvarNguoiDung.ID))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarCapDo", mvarCapDo))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarLocation", mvarLocation))
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarParentRoot", mvarParentRoot))
         Try
-            myConnect.ExecuteNonQuery()
+            CMD.ExecuteNonQuery()
 
             If (mvarID = 0) Then ' them moi, can lay khoa chinh 
-                Dim myConnectR As New System.Data.OleDb.OleDbCommand
-                myConnectR.Connection = ACCWork
+                Dim CMDID As New System.Data.OleDb.OleDbCommand
+                CMDID.Connection = ACCWork
                 ' @@IDENTITY is kept per connection, so this must run on the same ACCWork
                 ' connection straight after the insert, before any other insert on it.
-                myConnectR.CommandText = "SELECT @@IDENTITY "
+                CMDID.CommandText = "SELECT @@IDENTITY "
 
                 Try
-                    mvarID = myConnectR.ExecuteScalar()
-                    myConnectR = Nothing
+                    mvarID = CMDID.ExecuteScalar()
+                    CMDID = Nothing
                 Catch ex As Exception
-                    myConnectR = Nothing
+                    CMDID = Nothing
                     ' If the key cannot be read here, mvarID stays 0 and Save returns False.
                     MessageBox.Show(ex.Message.ToString + "Can't get object's ID after inserted to database", Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Return False
@@ -597,7 +597,7 @@ Public Class BFOPayment
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Save = False
         End Try
-        myConnect = Nothing
+        CMD = Nothing
         Return Save
     End Function
 
@@ -741,37 +741,37 @@ Public Class BFOPayment
         End Try
     End Function
     Public Overrides Function Delete() As Boolean
-        Dim myConnect As New SqlClient.SqlCommand
+        Dim CMD As New SqlClient.SqlCommand
         ' An unsaved object (ID 0) counts as deleted, and no database call is made.
         If mvarID = 0 Then Return True
-        myConnect = New SqlClient.SqlCommand
-        myConnect.CommandText = TableName + "_Delete"
-        myConnect.Connection = DBWork
-        myConnect.CommandType = CommandType.StoredProcedure
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarID", mvarID))
+        CMD = New SqlClient.SqlCommand
+        CMD.CommandText = TableName + "_Delete"
+        CMD.Connection = DBWork
+        CMD.CommandType = CommandType.StoredProcedure
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarID", mvarID))
 
         Try
-            myConnect.ExecuteNonQuery()
+            CMD.ExecuteNonQuery()
             Delete = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             GoTo GiaiPhong
         End Try
 GiaiPhong:
-        myConnect = Nothing
+        CMD = Nothing
         Return Delete
     End Function
     Public Overloads Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
-        Dim myConnect As New System.Data.OleDb.OleDbCommand
+        Dim CMD As New System.Data.OleDb.OleDbCommand
         If mvarID = 0 Then Return True
-        myConnect = New System.Data.OleDb.OleDbCommand
-        myConnect.CommandText = TableName + "_Delete"
-        myConnect.Connection = ACCWork
-        myConnect.CommandType = CommandType.StoredProcedure
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarID", mvarID))
+        CMD = New System.Data.OleDb.OleDbCommand
+        CMD.CommandText = TableName + "_Delete"
+        CMD.Connection = ACCWork
+        CMD.CommandType = CommandType.StoredProcedure
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarID", mvarID))
 
         Try
-            myConnect.ExecuteNonQuery()
+            CMD.ExecuteNonQuery()
             Delete = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -779,7 +779,7 @@ GiaiPhong:
             GoTo GiaiPhong
         End Try
 GiaiPhong:
-        myConnect = Nothing
+        CMD = Nothing
         Return Delete
     End Function
     ''' <summary>
@@ -787,36 +787,36 @@ GiaiPhong:
     ''' returns True without deleting anything. On failure it returns False.
     ''' </summary>
     Public Overloads Function DeleteByParent() As Boolean
-        Dim myConnect As New SqlClient.SqlCommand
+        Dim CMD As New SqlClient.SqlCommand
         If mvarID = 0 Then Return True
-        myConnect = New SqlClient.SqlCommand
-        myConnect.CommandText = TableName + "_Delete_ByParent"
-        myConnect.Connection = DBWork
-        myConnect.CommandType = CommandType.StoredProcedure
-        myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarParent", mvarParent))
+        CMD = New SqlClient.SqlCommand
+        CMD.CommandText = TableName + "_Delete_ByParent"
+        CMD.Connection = DBWork
+        CMD.CommandType = CommandType.StoredProcedure
+        CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarParent", mvarParent))
 
         Try
-            myConnect.ExecuteNonQuery()
+            CMD.ExecuteNonQuery()
             DeleteByParent = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             GoTo GiaiPhong
         End Try
 GiaiPhong:
-        myConnect = Nothing
+        CMD = Nothing
         Return DeleteByParent
     End Function
     Public Overloads Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
-        Dim myConnect As New System.Data.OleDb.OleDbCommand
+        Dim CMD As New System.Data.OleDb.OleDbCommand
         If mvarID = 0 Then Return True
-        myConnect = New System.Data.OleDb.OleDbCommand
-        myConnect.CommandText = TableName + "_Delete_ByParent"
-        myConnect.Connection = ACCWork
-        myConnect.CommandType = CommandType.StoredProcedure
-        myConnect.Parameters.Add(New OleDb.OleDbParameter("@mvarParent", mvarParent))
+        CMD = New System.Data.OleDb.OleDbCommand
+        CMD.CommandText = TableName + "_Delete_ByParent"
+        CMD.Connection = ACCWork
+        CMD.CommandType = CommandType.StoredProcedure
+        CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarParent", mvarParent))
 
         Try
-            myConnect.ExecuteNonQuery()
+            CMD.ExecuteNonQuery()
             DeleteByParent = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -824,7 +824,7 @@ GiaiPhong:
             GoTo GiaiPhong
         End Try
 GiaiPhong:
-        myConnect = Nothing
+        CMD = Nothing
         Return DeleteByParent
     End Function
     ''' <summary>
@@ -987,21 +987,21 @@ GiaiPhong:
     ''' saved.
     ''' </summary>
     Public Function UpdateParent() As Boolean
-        Dim myConnect As New SqlClient.SqlCommand
+        Dim CMD As New SqlClient.SqlCommand
         Try
-            myConnect.Connection = DBWork
-            myConnect.CommandText = "DATA_FOGroupFolioPayment_UpdateParent"
-            myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarID", mvarID))
-            myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarParent", mvarParent))
-            myConnect.CommandType = CommandType.StoredProcedure
-            myConnect.ExecuteNonQuery()
+            CMD.Connection = DBWork
+            CMD.CommandText = "DATA_FOGroupFolioPayment_UpdateParent"
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarID", mvarID))
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarParent", mvarParent))
+            CMD.CommandType = CommandType.StoredProcedure
+            CMD.ExecuteNonQuery()
             UpdateParent = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             GoTo GiaiPhong
         End Try
 GiaiPhong:
-        myConnect = Nothing
+        CMD = Nothing
         Return UpdateParent
 
     End Function
@@ -1011,14 +1011,14 @@ GiaiPhong:
     ''' </summary>
     Public Shared Function UpdateStatus(ByRef DBW As SqlClient.SqlConnection, ByVal nID As Integer, ByVal nStatus As TypeStatus, Optional ByVal nIDNguoiDung As Integer = Nothing) As Boolean
         Try
-            Dim myConnect As New SqlClient.SqlCommand
-            myConnect.Connection = DBW
-            myConnect.CommandText = "DATA_FOGroupFolioPayment_UpdateStatus"
-            myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarID", nID))
-            myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarStatus", nStatus))
-            myConnect.Parameters.Add(New SqlClient.SqlParameter("@mvarNguoiDung", nIDNguoiDung))
-            myConnect.CommandType = CommandType.StoredProcedure
-            myConnect.ExecuteNonQuery()
+            Dim CMD As New SqlClient.SqlCommand
+            CMD.Connection = DBW
+            CMD.CommandText = "DATA_FOGroupFolioPayment_UpdateStatus"
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarID", nID))
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarStatus", nStatus))
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarNguoiDung", nIDNguoiDung))
+            CMD.CommandType = CommandType.StoredProcedure
+            CMD.ExecuteNonQuery()
             UpdateStatus = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Update Status Payment", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1028,13 +1028,13 @@ GiaiPhong:
     End Function
     Public Shared Function DeleteByParentRootAndLocation(ByRef DBW As SqlClient.SqlConnection, ByVal nParentRoot As Integer, ByVal nLocation As Integer) As Boolean
         Try
-            Dim myConn As New SqlClient.SqlCommand
-            myConn.Connection = DBW
-            myConn.CommandText = "DATA_FOGroupFolioPayment_Delete_ByParentRootAndLocation"
-            myConn.Parameters.Add(New SqlClient.SqlParameter("@mvarParentRoot", nParentRoot))
-            myConn.Parameters.Add(New SqlClient.SqlParameter("@mvarLocation", nLocation))
-            myConn.CommandType = CommandType.StoredProcedure
-            myConn.ExecuteNonQuery()
+            Dim CMD As New SqlClient.SqlCommand
+            CMD.Connection = DBW
+            CMD.CommandText = "DATA_FOGroupFolioPayment_Delete_ByParentRootAndLocation"
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarParentRoot", nParentRoot))
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarLocation", nLocation))
+            CMD.CommandType = CommandType.StoredProcedure
+            CMD.ExecuteNonQuery()
             DeleteByParentRootAndLocation = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Update Status Payment", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1044,12 +1044,12 @@ GiaiPhong:
     End Function
     Public Shared Function DeleteByID(ByRef DBW As SqlClient.SqlConnection, ByVal nID As Integer) As Boolean
         Try
-            Dim myConn As New SqlClient.SqlCommand
-            myConn.Connection = DBW
-            myConn.CommandText = "DATA_FOGroupFolioPayment_Delete_ByID"
-            myConn.Parameters.Add(New SqlClient.SqlParameter("@mvarID", nID))
-            myConn.CommandType = CommandType.StoredProcedure
-            myConn.ExecuteNonQuery()
+            Dim CMD As New SqlClient.SqlCommand
+            CMD.Connection = DBW
+            CMD.CommandText = "DATA_FOGroupFolioPayment_Delete_ByID"
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarID", nID))
+            CMD.CommandType = CommandType.StoredProcedure
+            CMD.ExecuteNonQuery()
             DeleteByID = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Update Status Payment", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1063,13 +1063,13 @@ GiaiPhong:
     ''' </summary>
     Public Shared Function GetIDByParentRootAndLocation(ByRef DBW As SqlClient.SqlConnection, ByVal nParentRoot As Integer, ByVal nLocation As Integer) As Integer
         Try
-            Dim myConn As New SqlClient.SqlCommand
-            myConn.Connection = DBW
-            myConn.CommandText = "DATA_FOGroupFolioPayment_GetID_ByParentRootAndLocation"
-            myConn.Parameters.Add(New SqlClient.SqlParameter("@mvarParentRoot", nParentRoot))
-            myConn.Parameters.Add(New SqlClient.SqlParameter("@mvarLocation", nLocation))
-            myConn.CommandType = CommandType.StoredProcedure
-            Dim nID As Object = myConn.ExecuteScalar()
+            Dim CMD As New SqlClient.SqlCommand
+            CMD.Connection = DBW
+            CMD.CommandText = "DATA_FOGroupFolioPayment_GetID_ByParentRootAndLocation"
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarParentRoot", nParentRoot))
+            CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarLocation", nLocation))
+            CMD.CommandType = CommandType.StoredProcedure
+            Dim nID As Object = CMD.ExecuteScalar()
             If Not IsDBNull(nID) Then
                 Return CInt(nID)
             Else
