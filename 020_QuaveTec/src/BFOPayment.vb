@@ -391,9 +391,9 @@ Public Class BFOPayment
 
 
         Try
-            Dim myCom As String
-            myCom = TableName + "_Load"
-            CMD.CommandText = myCom
+            Dim SQLString As String
+            SQLString = TableName + "_Load"
+            CMD.CommandText = SQLString
             CMD.Connection = DBWork
             CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarID", mvarID))
             CMD.CommandType = CommandType.StoredProcedure
@@ -420,11 +420,11 @@ Public Class BFOPayment
 
 
         Try
-            Dim myCom As String
+            Dim SQLString As String
             ' The procedure name is fixed here, not built from TableName, so a table passed to New
             ' has no effect on this load.
-            myCom = "DATA_FOGroupFolioPayment_Load_ByParentAndLocation"
-            CMD.CommandText = myCom
+            SQLString = "DATA_FOGroupFolioPayment_Load_ByParentAndLocation"
+            CMD.CommandText = SQLString
             CMD.Connection = DBWork
             CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarParent", mvarParent))
             CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarLocation", mvarLocation))
@@ -449,9 +449,9 @@ Public Class BFOPayment
 
 
         Try
-            Dim myCom As String
-            myCom = "DATA_FOGroupFolioPayment_Load_ByParentRootAndLocation"
-            CMD.CommandText = myCom
+            Dim SQLString As String
+            SQLString = "DATA_FOGroupFolioPayment_Load_ByParentRootAndLocation"
+            CMD.CommandText = SQLString
             CMD.Connection = DBWork
             CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarParentRoot", mvarParentRoot))
             CMD.Parameters.Add(New SqlClient.SqlParameter("@mvarLocation", mvarLocation))
@@ -475,9 +475,9 @@ Public Class BFOPayment
         Dim CMD As New OleDb.OleDbCommand
 
         Try
-            Dim myCom As String
-            myCom = TableName + "_Load"
-            CMD.CommandText = myCom
+            Dim SQLString As String
+            SQLString = TableName + "_Load"
+            CMD.CommandText = SQLString
             CMD.Connection = ACCWork
             CMD.Parameters.Add(New OleDb.OleDbParameter("@mvarID", mvarID))
             CMD.CommandType = CommandType.StoredProcedure
