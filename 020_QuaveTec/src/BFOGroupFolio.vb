@@ -1269,16 +1269,16 @@ Public Class BFOGroupFolio : Inherits BLData60.BNHBaseDataClass
             For Each F As BFOFolio In mvarColFolios
                 ' Zeroed IDs send each copied line and payment down the insert path on the next
                 ' save, which then sets Parent to the new bill's ID.
-                Dim C As BFOFolio = F.Copy()
-                C.ID = 0
-                C.Parent = 0
-                Copy.ColFolios.Add(C)
+                Dim objCopy As BFOFolio = F.Copy()
+                objCopy.ID = 0
+                objCopy.Parent = 0
+                Copy.ColFolios.Add(objCopy)
             Next
             'Copy ColPayments
-            For Each F As BFOPayment In mvarColPayments
-                Dim C As BFOPayment = F.Copy()
-                C.Parent = 0
-                Copy.ColPayments.Add(C)
+            For Each P As BFOPayment In mvarColPayments
+                Dim objCopy As BFOPayment = P.Copy()
+                objCopy.Parent = 0
+                Copy.ColPayments.Add(objCopy)
             Next
             'Save it 
             If IsSave = True Then
