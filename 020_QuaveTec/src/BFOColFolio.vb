@@ -1059,7 +1059,7 @@ Public Class BFOColFolio
         Dim mObj As BFOFolio
         Dim tmpCredit As Double    'TIEN DA THANH TOAN (CREDIT = 0)
         Dim tmpDebit As Double
-        Dim tmpDeposit As Double
+        Dim tmpRebate As Double
         Try
             ' Owed equals charges minus payments minus rebates. Rebate is a deduction here, while
             ' TongChiPhi adds it to charges. Example: charges 500, payments 300 and rebates 50
@@ -1067,7 +1067,7 @@ Public Class BFOColFolio
             TongSoChuaThanhToan = 0
             tmpCredit = 0
             tmpDebit = 0
-            tmpDeposit = 0
+            tmpRebate = 0
             For Each mObj In Me
                 If mObj.FlagParent = IxdaLio.BHMDefineTypeObject.TypeFlagParent.Laundry Or _
                         mObj.FlagParent = IxdaLio.BHMDefineTypeObject.TypeFlagParent.eMiniBar Or _
@@ -1081,10 +1081,10 @@ Public Class BFOColFolio
                     tmpCredit += mObj.ThanhTien
                 End If
                 If mObj.FlagParent = IxdaLio.BHMDefineTypeObject.TypeFlagParent.Rebate Then
-                    tmpDeposit += mObj.ThanhTien
+                    tmpRebate += mObj.ThanhTien
                 End If
             Next
-            TongSoChuaThanhToan = tmpDebit - tmpCredit - tmpDeposit
+            TongSoChuaThanhToan = tmpDebit - tmpCredit - tmpRebate
             TongSoChuaThanhToan = Math.Round(TongSoChuaThanhToan, 2)
         Catch ex As Exception
             MessageBox.Show(ex.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1226,21 +1226,21 @@ Public Class BFOColFolio
     End Function
     Public Function ReIndex() As BFOColFolio
         Dim mObj As BFOFolio
-        Dim fOFolio As BFOColFolio
+        Dim newColFolio As BFOColFolio
         Try
             ' Lines are re-added keyed 0, 1, 2 in the current key order, which closes gaps left by
             ' Remove. Example: keys 0, 2 and 5 become 0, 1 and 2. TableName is not copied, so the
             ' result uses the DATA_FOFolio default. Title and TableNameNguoiDung are not copied
             ' either.
-            fOFolio = New BFOColFolio
-            fOFolio.DBWork = Me.DBWork
-            fOFolio.DataIOMethod = Me.DataIOMethod
-            fOFolio.ReportFileNameDraft = Me.ReportFileNameDraft
-            fOFolio.ReportFileNameFolio = Me.ReportFileNameFolio
+            newColFolio = New BFOColFolio
+            newColFolio.DBWork = Me.DBWork
+            newColFolio.DataIOMethod = Me.DataIOMethod
+            newColFolio.ReportFileNameDraft = Me.ReportFileNameDraft
+            newColFolio.ReportFileNameFolio = Me.ReportFileNameFolio
             For Each mObj In Me
-                fOFolio.Add(mObj)
+                newColFolio.Add(mObj)
             Next
-            ReIndex = fOFolio
+            ReIndex = newColFolio
         Catch ex As Exception
             MessageBox.Show(ex.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Function
