@@ -287,7 +287,7 @@ Public Class BFOChiTietGiaoDichQAGL
     End Function
 
     Public Sub New()
-        MyBase.TableName = "DATA_FOChiTietGiaoDichLaundry"
+        MyBase.TableName = TABLE_ChiTietGiaoDichGiatLa
     End Sub
     Public Sub New(ByVal Table As String)
         MyBase.TableName = Table

@@ -130,6 +130,6 @@ Public Class BFOColChiTietGiaoDichQAGL
     End Function
 
     Public Sub New()
-        MyBase.TableName = "DATA_FOChiTietGiaoDichLaundry"
+        MyBase.TableName = TABLE_ChiTietGiaoDichGiatLa
     End Sub
 End Class

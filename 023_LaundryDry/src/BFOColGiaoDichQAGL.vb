@@ -915,8 +915,8 @@ Public Class BFOColGiaoDichQAGL
     ''' </summary>
     Public Sub New()
         mCol = New SortedList
-        MyBase.TableName = "DATA_GiaoDichQuanAoGiatLa"
-        TableNameColChiTiet = "DATA_FOChiTietGiaoDichLaundry"
+        MyBase.TableName = TABLE_GiaoDichGiatLa
+        TableNameColChiTiet = TABLE_ChiTietGiaoDichGiatLa
     End Sub
 
     ''' <summary>
@@ -925,7 +925,7 @@ Public Class BFOColGiaoDichQAGL
     ''' </summary>
     Public Sub New(ByVal Table As String)
         mCol = New SortedList
-        MyBase.TableName = "DATA_FOGiaoDichHangHoaMiniBar"
+        MyBase.TableName = TABLE_GiaoDichMiniBar
         MyBase.TableName = Table
     End Sub
 

@@ -1129,7 +1129,7 @@ Public Class BFOGiaoDichQAGL
         mvarColChiTiet = New BFOColChiTietGiaoDichQAGL
         mvarGuest = New BFOGuest05.BFOGuest
         'Khoi tao lai 1 so bien
-        TableName = "DATA_GiaoDichQuanAoGiatLa"
+        TableName = TABLE_GiaoDichGiatLa
     End Sub
 
     ''' <summary>

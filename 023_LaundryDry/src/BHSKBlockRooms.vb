@@ -59,7 +59,7 @@ Public Class BHSKBlockRooms
     Private mvarNgayThang As Date = #1/1/1900#
     Private mvarDateFrom As Date = #1/1/1900#
     Private mvarDateTo As Date = #1/1/1900#
-    Private mvarTinhTrang As New BLIndex("DMUC_CHTinhTrang")
+    Private mvarTinhTrang As New BLIndex(TABLE_TinhTrang)
     Private mvarRemark As String = ""
     Private mvarNguoiDung As New BSNguoiDung
     Private mvarCapDo As Integer 'local copy

@@ -925,14 +925,14 @@ Public Class BHSKColRoomStatus
     End Sub
     Public Sub New()
         MyBase.new()
-        Me.TableName = "DATA_HSKRoomStatus"
+        Me.TableName = TABLE_HSKRoomStatus
     End Sub
     ''' <summary>
     ''' The second assignment overrides the default, so TableName ends up as Table.
     ''' </summary>
     Public Sub New(ByVal Table As String)
         MyBase.new()
-        Me.TableName = "DATA_HSKRoomStatus"
+        Me.TableName = TABLE_HSKRoomStatus
         Me.TableName = Table
     End Sub
 

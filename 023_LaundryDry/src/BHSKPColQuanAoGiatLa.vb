@@ -120,7 +120,7 @@ Public Class BHSKPColQuanAoGiatLa
     End Function
 
     Public Sub New()
-        MyBase.TableName = "DMUC_HSKPQuanAoGiatLa"
+        MyBase.TableName = TABLE_HSKPQuanAoGiatLa
     End Sub
     Public Sub New(ByVal Table As String)
         MyBase.TableName = Table

@@ -631,13 +631,13 @@ Public Class BHSKPQuanAoGiatLa
         MyBase.New()
         mvarCount = mvarCount + 1
         mvarCountMe = mvarCount
-        TableName = "DMUC_HSKPQuanAoGiatLa"
+        TableName = TABLE_HSKPQuanAoGiatLa
     End Sub
     Public Sub New(ByVal Table As String)
         MyBase.New()
         mvarCount = mvarCount + 1
         mvarCountMe = mvarCount
-        TableName = "DMUC_HSKPQuanAoGiatLa"
+        TableName = TABLE_HSKPQuanAoGiatLa
         ' The given table name replaces the default, so every procedure name becomes Table
         ' followed by _Load, _Insert, _Delete and so on.
         TableName = Table

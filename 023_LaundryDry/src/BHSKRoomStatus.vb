@@ -690,13 +690,13 @@ Private Shared mintCount As Integer
         mvarCountMe = mintCount
         ' Prefix for every procedure name this class builds, for example DATA_HSKRoomStatus_Load,
         ' _Insert, _Update and _Delete.
-        TableName = "DATA_HSKRoomStatus"
+        TableName = TABLE_HSKRoomStatus
     End Sub
     Public Sub New(ByVal Table As String)
         MyBase.New()
         mintCount = mintCount + 1
         mvarCountMe = mintCount
-        TableName = "DATA_HSKRoomStatus"
+        TableName = TABLE_HSKRoomStatus
         ' The default is overwritten. Table becomes the prefix for every procedure built from
         ' TableName.
         TableName = Table

@@ -399,7 +399,7 @@ ErrHandler:
                 'Nếu có tạo số phiếu tự động thì
                 If IsRequireVoucherNo = False And mvarObjCurrent.So.Trim = "" Then
                     Dim idLast As Integer = 0
-                    idLast = GetMaxID("DATA_GiaoDichQuanAoGiatLa", mvarObjCurrent.DBWork)
+                    idLast = GetMaxID(TABLE_GiaoDichGiatLa, mvarObjCurrent.DBWork)
                     mvarObjCurrent.So = (idLast + 1)
                 End If
 
@@ -488,7 +488,7 @@ ErrHandler:
             If mvarIsSaveInput Then
                 If mvarObjCurrent.So.Trim = "" Then
                     Dim idLast As Integer = 0
-                    idLast = GetMaxID("DATA_GiaoDichQuanAoGiatLa", mvarObjCurrent.DBWork)
+                    idLast = GetMaxID(TABLE_GiaoDichGiatLa, mvarObjCurrent.DBWork)
                     mvarObjCurrent.So = (idLast + 1)
                 End If
                 mvarObjCurrent.Save()
