@@ -1012,7 +1012,7 @@ Public Class BFOColGiaoDichQAGL
             mItem = New ListViewItem
             mItem.Text = "Add New..."
             ' Callers recognise the "Add New..." row by this tag instead of by a charge object.
-            mItem.Tag = "ZENLETEC_ADDNEW"
+            mItem.Tag = ADD_NEW_ITEM
             Lv.Items.Add(mItem)
 
             ' The item already has one subitem for its text, so it ends with Columns.Count + 1
