@@ -609,26 +609,26 @@ Public Class BHSKColRoomStatus
                 If Phong.TrangThai = BFOPhongMini.TypeTrangThaiCoKhongKhach.Co Then
                     'Tim tieu khoan cua Phong chi Phong hien tai tra- Chu y neu co nhieu Bill tren 1 phong thi phai bo qua phong nay va nhung trang thai ke tiep
                     'Neu tim thay thi lay noi dung tieu khoan thay the
-                    Dim frmI As New BFOInHouseRoom05.BFOInHouseMini
+                    Dim mInHouse As New BFOInHouseRoom05.BFOInHouseMini
                     ' The occupied room's note is replaced by the specials of its checked-in stay.
-                    frmI.DBWork = DBWork
-                    frmI.Room = cls.RoomNo
-                    frmI.LoadByRoom(cls.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn)
-                    cls.GhiChu = BFOInHouseRoom.GetSpecials(DBWork, frmI.ID)
+                    mInHouse.DBWork = DBWork
+                    mInHouse.Room = cls.RoomNo
+                    mInHouse.LoadByRoom(cls.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn)
+                    cls.GhiChu = BFOInHouseRoom.GetSpecials(DBWork, mInHouse.ID)
                     ' When the departure date is the given day, the room counts as an expected
                     ' departure instead of occupied. It is then checked for an arrival assigned to
                     ' that same day.
-                    If frmI.DepartureDate.Date = dNgayThang.Date Then
+                    If mInHouse.DepartureDate.Date = dNgayThang.Date Then
                         cls.ED = True
                         cls.OCC = False
                         cls.VD = False
                         cls.VC = False
                         'Moi check tiep
-                        Dim frmEA As New BFOInHouseRoom05.BFOInHouseMini
-                        frmEA.DBWork = DBWork
-                        frmEA.Room = cls.RoomNo
-                        frmEA.LoadByRoomAssigned(cls.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.WaitCheckIn, dNgayThang)
-                        If frmEA.ID <> 0 Then
+                        Dim mArrival As New BFOInHouseRoom05.BFOInHouseMini
+                        mArrival.DBWork = DBWork
+                        mArrival.Room = cls.RoomNo
+                        mArrival.LoadByRoomAssigned(cls.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.WaitCheckIn, dNgayThang)
+                        If mArrival.ID <> 0 Then
                             cls.EA = True
                         Else
                             cls.EA = False
@@ -654,14 +654,14 @@ Public Class BHSKColRoomStatus
                         cls.VC = True
                         cls.ED = False
                         'Kiem tra phong do co lam thu tuc bao thuc hay khong
-                        Dim frmES As New BFOInHouseRoom05.BFOInHouseMini
-                        frmES.DBWork = DBWork
-                        frmES.Room = cls.RoomNo
+                        Dim mArrival As New BFOInHouseRoom05.BFOInHouseMini
+                        mArrival.DBWork = DBWork
+                        mArrival.Room = cls.RoomNo
                         ' A clean room with an arrival assigned for the day becomes EA instead of
                         ' VC, and takes that reservation's specials as its note.
-                        frmES.LoadByRoomAssigned(cls.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.WaitCheckIn, dNgayThang)
-                        If frmES.ID <> 0 Then
-                            cls.GhiChu = BFOInHouseRoom05.BFOInHouseRoom.GetSpecials(DBWork, frmES.ID)
+                        mArrival.LoadByRoomAssigned(cls.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.WaitCheckIn, dNgayThang)
+                        If mArrival.ID <> 0 Then
+                            cls.GhiChu = BFOInHouseRoom05.BFOInHouseRoom.GetSpecials(DBWork, mArrival.ID)
                             cls.EA = True
                             cls.VC = False
                         Else

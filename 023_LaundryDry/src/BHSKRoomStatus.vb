@@ -732,12 +732,12 @@ Private Shared mintCount As Integer
                     oHSK.OCC = False
                     oHSK.VD = False
                     oHSK.VC = False
-                    Dim oRooR As BFOInHouseRoom05.BFOInHouseMini
-                    oRooR = New BFOInHouseRoom05.BFOInHouseMini
-                    oRooR.DBWork = DBWork
-                    oRooR.Room = oHSK.RoomNo
-                    oRooR.LoadByRoomAssigned(oHSK.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.ROOMASSIGNED, dNgayThang)
-                    If oRooR.ID <> 0 Then
+                    Dim oArrival As BFOInHouseRoom05.BFOInHouseMini
+                    oArrival = New BFOInHouseRoom05.BFOInHouseMini
+                    oArrival.DBWork = DBWork
+                    oArrival.Room = oHSK.RoomNo
+                    oArrival.LoadByRoomAssigned(oHSK.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.ROOMASSIGNED, dNgayThang)
+                    If oArrival.ID <> 0 Then
                         oHSK.EA = True
                     Else
                         oHSK.EA = False
@@ -755,15 +755,15 @@ Private Shared mintCount As Integer
                     oHSK.VD = False
                     oHSK.VC = True
                     oHSK.ED = False
-                    Dim oRooR As BFOInHouseRoom05.BFOInHouseMini
-                    oRooR = New BFOInHouseRoom05.BFOInHouseMini
-                    oRooR.DBWork = DBWork
-                    oRooR.Room = oHSK.RoomNo
+                    Dim oArrival As BFOInHouseRoom05.BFOInHouseMini
+                    oArrival = New BFOInHouseRoom05.BFOInHouseMini
+                    oArrival.DBWork = DBWork
+                    oArrival.Room = oHSK.RoomNo
                     ' A vacant clean room with an assigned arrival becomes EA instead of VC. Its
                     ' remark comes from the arriving reservation, not from a departing stay.
-                    oRooR.LoadByRoomAssigned(oHSK.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.ROOMASSIGNED, dNgayThang)
-                    If oRooR.ID <> 0 Then
-                        oHSK.GhiChu = BFOInHouseRoom05.BFOInHouseRoom.GetSpecials(DBWork, oRooR.ID)
+                    oArrival.LoadByRoomAssigned(oHSK.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.ROOMASSIGNED, dNgayThang)
+                    If oArrival.ID <> 0 Then
+                        oHSK.GhiChu = BFOInHouseRoom05.BFOInHouseRoom.GetSpecials(DBWork, oArrival.ID)
                         oHSK.EA = True
                         oHSK.VC = False
                     Else

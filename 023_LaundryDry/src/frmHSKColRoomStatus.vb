@@ -345,11 +345,11 @@ Public Class frmHSKColRoomStatus
                     ' When mLib1.nIDKhachHang is 2 the reservation lookup is skipped and EA keeps
                     ' its current value.
                     If mLib1.nIDKhachHang <> 2 Then
-                        Dim mI As New BFOInHouseRoom05.BFOInHouseMini
-                        mI.DBWork = mCol.DBWork
-                        mI.Room = mObj.RoomNo
-                        mI.LoadByRoomAssigned(mObj.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation, dServer)
-                        If mI.ID <> 0 Then
+                        Dim mArrival As New BFOInHouseRoom05.BFOInHouseMini
+                        mArrival.DBWork = mCol.DBWork
+                        mArrival.Room = mObj.RoomNo
+                        mArrival.LoadByRoomAssigned(mObj.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation, dServer)
+                        If mArrival.ID <> 0 Then
                             mObj.EA = True
                         Else
                             mObj.EA = False
@@ -372,14 +372,14 @@ Public Class frmHSKColRoomStatus
                     mObj.ED = False
                     If mLib1.nIDKhachHang <> 2 Then
 
-                        Dim mI As New BFOInHouseRoom05.BFOInHouseMini
-                        mI.DBWork = mCol.DBWork
-                        mI.Room = mObj.RoomNo
-                        mI.LoadByRoomAssigned(mObj.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation, dServer)
+                        Dim mArrival As New BFOInHouseRoom05.BFOInHouseMini
+                        mArrival.DBWork = mCol.DBWork
+                        mArrival.Room = mObj.RoomNo
+                        mArrival.LoadByRoomAssigned(mObj.Room.So, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation, dServer)
                         ' A clean vacant room with a reservation assigned for the day shows as EA
                         ' instead of VC. Its remark comes from that reservation's specials.
-                        If mI.ID <> 0 Then
-                            mObj.GhiChu = BFOInHouseRoom05.BFOInHouseRoom.GetSpecials(mCol.DBWork, mI.ID)
+                        If mArrival.ID <> 0 Then
+                            mObj.GhiChu = BFOInHouseRoom05.BFOInHouseRoom.GetSpecials(mCol.DBWork, mArrival.ID)
                             mObj.EA = True
                             mObj.VC = False
                         Else
