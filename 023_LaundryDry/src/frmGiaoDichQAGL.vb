@@ -302,17 +302,17 @@ ErrHandler:
         Dim Total As Double
         Try
             Dim objHangHoa As BHSKPQuanAoGiatLa
-            Dim doVND, dnVND, peVND As Double
+            Dim dLaundryVND, dDryVND, dPressingVND As Double
             For Each objRow As Xceed.Grid.DataRow In Grid.DataRows
                 objHangHoa = CType(objRow.Tag, BHSKPQuanAoGiatLa)
                 Total += Math.Round(CType(objRow, Xceed.Grid.CellRow).Cells("Total D").Value, 2)
                 Total += Math.Round(CType(objRow, Xceed.Grid.CellRow).Cells("Total L").Value, 2)
                 Total += Math.Round(CType(objRow, Xceed.Grid.CellRow).Cells("Total P").Value, 2)
-                doVND += Math.Round((CType(objRow, Xceed.Grid.CellRow).Cells("Laundry").Value * objHangHoa.LaundryVND), 2)
-                dnVND += Math.Round((CType(objRow, Xceed.Grid.CellRow).Cells("Dry").Value * objHangHoa.DryCleaningVND), 2)
-                peVND += Math.Round((CType(objRow, Xceed.Grid.CellRow).Cells("Pressing").Value * objHangHoa.PressingOnlyVND), 2)
+                dLaundryVND += Math.Round((CType(objRow, Xceed.Grid.CellRow).Cells("Laundry").Value * objHangHoa.LaundryVND), 2)
+                dDryVND += Math.Round((CType(objRow, Xceed.Grid.CellRow).Cells("Dry").Value * objHangHoa.DryCleaningVND), 2)
+                dPressingVND += Math.Round((CType(objRow, Xceed.Grid.CellRow).Cells("Pressing").Value * objHangHoa.PressingOnlyVND), 2)
             Next
-            TotalVND = doVND + dnVND + peVND
+            TotalVND = dLaundryVND + dDryVND + dPressingVND
         Catch ex As Exception
         End Try
         Return Total
