@@ -544,19 +544,19 @@ Public Class BFOGiaoDichQAGL
             End If
             ' Non-zero amounts are shown with thousands separators and two decimals, for example
             ' 1234567.5 as "1,234,567.50". Zero is shown as a bare "0".
-            txtThanhTien.Text = IIf(mvarThanhTien <> 0, mvarThanhTien.ToString("###,###,###,##0.00"), 0)
-            txtTyLeGiamTru.Text = IIf(mvarTyLeGiamTru <> 0, mvarTyLeGiamTru.ToString("###,###,###,##0.00"), 0)
-            txtSoTienGiamTru.Text = IIf(mvarSoTienGiamTru <> 0, mvarSoTienGiamTru.ToString("###,###,###,##0.00"), 0)
-            txtTongSoTien.Text = IIf(mvarTongSoTien <> 0, mvarTongSoTien.ToString("###,###,###,##0.00"), 0)
-            txtTongVND.Text = IIf(mvarTongVND <> 0, mvarTongVND.ToString("###,###,###,##0.00"), 0)
+            txtThanhTien.Text = IIf(mvarThanhTien <> 0, mvarThanhTien.ToString(FORMAT_NUMBER), 0)
+            txtTyLeGiamTru.Text = IIf(mvarTyLeGiamTru <> 0, mvarTyLeGiamTru.ToString(FORMAT_NUMBER), 0)
+            txtSoTienGiamTru.Text = IIf(mvarSoTienGiamTru <> 0, mvarSoTienGiamTru.ToString(FORMAT_NUMBER), 0)
+            txtTongSoTien.Text = IIf(mvarTongSoTien <> 0, mvarTongSoTien.ToString(FORMAT_NUMBER), 0)
+            txtTongVND.Text = IIf(mvarTongVND <> 0, mvarTongVND.ToString(FORMAT_NUMBER), 0)
             txtGhiChu.Text = mvarGhiChu
             ' The level is an integer but is shown with two decimals, for example 3 as "3.00".
             ' TakeObject reads it back with CInt.
-            txtCapDo.Text = IIf(mvarCapDo <> 0, mvarCapDo.ToString("###,###,###,##0.00"), 0)
+            txtCapDo.Text = IIf(mvarCapDo <> 0, mvarCapDo.ToString(FORMAT_NUMBER), 0)
             ' A set entry time is shown as MM/dd/yyyy only, so its time of day is not on the form.
             txtTGTN.Text = IIf(mvarTGTN <> #12/30/1899#, mvarTGTN.ToString("MM/dd/yyyy"), Today)
-            txtServicesCharge.Text = IIf(mvarServicesCharge <> 0, mvarServicesCharge.ToString("###,###,###,##0.00"), 0)
-            txtVATCharge.Text = IIf(mvarVATCharge <> 0, mvarVATCharge.ToString("###,###,###,##0.00"), 0)
+            txtServicesCharge.Text = IIf(mvarServicesCharge <> 0, mvarServicesCharge.ToString(FORMAT_NUMBER), 0)
+            txtVATCharge.Text = IIf(mvarVATCharge <> 0, mvarVATCharge.ToString(FORMAT_NUMBER), 0)
             chkFreeCharge.Checked = mvarFreeCharge
             ShowColChiTiet()
             ' An unsaved charge (ID 0) has no stored record, so printing is turned off until it is
@@ -1209,7 +1209,7 @@ Public Class BFOGiaoDichQAGL
                         ' row.
                         .SubItems(2).Text = BFOInHouseRoom05.BFOInHouseRoom.GetRoomNumber(DBWork, mvarParent)
                         .SubItems(3).Text = mvarGuest.FullName
-                        .SubItems(4).Text = mvarTongSoTien.ToString("###,###,###,##0.00")
+                        .SubItems(4).Text = mvarTongSoTien.ToString(FORMAT_NUMBER)
                         .SubItems(5).Text = mvarNguoiDung.UserName.Trim()
                 End Select
             End With
@@ -1258,7 +1258,7 @@ Public Class BFOGiaoDichQAGL
                         .SubItems(1).Text = mvarSo
                         .SubItems(2).Text = BFOInHouseRoom05.BFOInHouseRoom.GetRoomNumber(DBWork, mvarParent)
                         .SubItems(3).Text = mvarGuest.FullName
-                        .SubItems(4).Text = mvarTongSoTien.ToString("###,###,###,##0.00")
+                        .SubItems(4).Text = mvarTongSoTien.ToString(FORMAT_NUMBER)
                         .SubItems(5).Text = mvarNguoiDung.UserName.Trim()
 
                 End Select

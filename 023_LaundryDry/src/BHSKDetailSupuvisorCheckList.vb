@@ -474,9 +474,9 @@ Public Class BHSKDetailSupuvisorCheckList
             cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact(mvarNguoiDung.UserName.Trim)
             ' Non-zero values are shown with grouping and two decimals, so 1234 appears as
             ' "1,234.00". Zero is shown as a plain "0".
-            txtCapDo.Text = IIf(mvarCapDo <> 0, mvarCapDo.ToString("###,###,###,##0.00"), 0)
+            txtCapDo.Text = IIf(mvarCapDo <> 0, mvarCapDo.ToString(FORMAT_NUMBER), 0)
             txtTGTN.Text = IIf(mvarTGTN <> New Date(1900, 1, 1), mvarTGTN, Now)
-            txtStatus.Text = IIf(mvarStatus <> 0, mvarStatus.ToString("###,###,###,##0.00"), 0)
+            txtStatus.Text = IIf(mvarStatus <> 0, mvarStatus.ToString(FORMAT_NUMBER), 0)
             ' Print stays off for a record that has not been saved yet. Nothing here turns it back
             ' on.
             If ID = 0 Then

@@ -280,17 +280,17 @@ Public Class BHSKPQuanAoGiatLa
             ' VND prices are shown with group separators and two decimals, for example 150000
             ' shows as 150,000.00 under a comma-grouping culture. USD prices are converted without
             ' a format.
-            txtLaundryVND.Text = IIf(mvarLaundryVND <> 0, mvarLaundryVND.ToString("###,###,###,##0.00"), 0)
+            txtLaundryVND.Text = IIf(mvarLaundryVND <> 0, mvarLaundryVND.ToString(FORMAT_NUMBER), 0)
             txtLaundryUSD.Text = IIf(mvarLaundryUSD <> 0, mvarLaundryUSD, 0)
-            txtDryCleaningVND.Text = IIf(mvarDryCleaningVND <> 0, mvarDryCleaningVND.ToString("###,###,###,##0.00"), 0)
+            txtDryCleaningVND.Text = IIf(mvarDryCleaningVND <> 0, mvarDryCleaningVND.ToString(FORMAT_NUMBER), 0)
             txtDryCleaningUSD.Text = IIf(mvarDryCleaningUSD <> 0, mvarDryCleaningUSD, 0)
-            txtPressingOnlyVND.Text = IIf(mvarPressingOnlyVND <> 0, mvarPressingOnlyVND.ToString("###,###,###,##0.00"), 0)
+            txtPressingOnlyVND.Text = IIf(mvarPressingOnlyVND <> 0, mvarPressingOnlyVND.ToString(FORMAT_NUMBER), 0)
             txtPressingOnlyUSD.Text = IIf(mvarPressingOnlyUSD <> 0, mvarPressingOnlyUSD, 0)
             txtGhiChu.Text = mvarGhiChu
             ' FlagType and Status get the same two-decimal format, so 3 shows as 3.00. TakeObject
             ' reads them back through CInt.
-            txtFlagType.Text = IIf(mvarFlagType <> 0, mvarFlagType.ToString("###,###,###,##0.00"), 0)
-            txtStatus.Text = IIf(mvarStatus <> 0, mvarStatus.ToString("###,###,###,##0.00"), 0)
+            txtFlagType.Text = IIf(mvarFlagType <> 0, mvarFlagType.ToString(FORMAT_NUMBER), 0)
+            txtStatus.Text = IIf(mvarStatus <> 0, mvarStatus.ToString(FORMAT_NUMBER), 0)
             ' A never-saved object (ID 0) cannot be printed.
             If ID = 0 Then cmdPrint.Enabled = False
             Return True

@@ -431,8 +431,8 @@ Err_Renamed:
             txtRemark.Text = mvarObjCurrent.Remark
             Me.cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact(mvarObjCurrent.NguoiDung.UserName.Trim)
             ' A value of 1234 is shown as "1,234.00". Zero is shown as 0.
-            txtCapDo.Text = IIf(mvarObjCurrent.CapDo <> 0, mvarObjCurrent.CapDo.ToString("###,###,###,##0.00"), 0)
-            txtFlagType.Text = IIf(mvarObjCurrent.FlagType <> 0, mvarObjCurrent.FlagType.ToString("###,###,###,##0.00"), 0)
+            txtCapDo.Text = IIf(mvarObjCurrent.CapDo <> 0, mvarObjCurrent.CapDo.ToString(FORMAT_NUMBER), 0)
+            txtFlagType.Text = IIf(mvarObjCurrent.FlagType <> 0, mvarObjCurrent.FlagType.ToString(FORMAT_NUMBER), 0)
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, mvarObjCurrent.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)

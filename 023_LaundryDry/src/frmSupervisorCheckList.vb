@@ -999,7 +999,7 @@ Invalid:
             txtNgayThang.Text = IIf(mvarObjCurrent.NgayThang <> #1/1/1900#, mvarObjCurrent.NgayThang.Date, Today)
             ' Numbers are shown with two decimals, for example Floor 3 becomes "3.00". CInt reads
             ' that text back as 3 in TakeObject and cmdShow.
-            txtFloor.Text = IIf(mvarObjCurrent.Floor <> 0, mvarObjCurrent.Floor.ToString("###,###,###,##0.00"), 0)
+            txtFloor.Text = IIf(mvarObjCurrent.Floor <> 0, mvarObjCurrent.Floor.ToString(FORMAT_NUMBER), 0)
             txtAMSupervisor.Text = mvarObjCurrent.AMSupervisor
             txtPMSupervisor.Text = mvarObjCurrent.PMSupervisor
             txtRASectionA.Text = mvarObjCurrent.RASectionA
@@ -1020,11 +1020,11 @@ Invalid:
             txtOILHEATER.Text = mvarObjCurrent.OILHEATER
             txtVASE.Text = mvarObjCurrent.VASE
             txtFLOWERPOT.Text = mvarObjCurrent.FLOWERPOT
-            txtStatus.Text = IIf(mvarObjCurrent.Status <> 0, mvarObjCurrent.Status.ToString("###,###,###,##0.00"), 0)
+            txtStatus.Text = IIf(mvarObjCurrent.Status <> 0, mvarObjCurrent.Status.ToString(FORMAT_NUMBER), 0)
             ' FindStringExact returns -1 when the user is not listed, which clears the selection.
             ' When the index does change, Combo_SelectedIndexChanged fires and enables OK.
             cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact((mvarObjCurrent.NguoiDung.UserName.Trim))
-            txtCapDo.Text = IIf(mvarObjCurrent.CapDo <> 0, mvarObjCurrent.CapDo.ToString("###,###,###,##0.00"), 0)
+            txtCapDo.Text = IIf(mvarObjCurrent.CapDo <> 0, mvarObjCurrent.CapDo.ToString(FORMAT_NUMBER), 0)
             txtRemark.Text = mvarObjCurrent.Remark
             ' An unsaved sheet cannot be printed. Nothing in this form re-enables Print.
             If mvarObjCurrent.ID = 0 Then
