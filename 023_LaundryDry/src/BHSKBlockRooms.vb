@@ -753,7 +753,6 @@ Public Class BHSKBlockRooms
     ''' An unsaved record, ID 0, has nothing to delete and returns True.
     ''' </summary>
     Public Overrides Function Delete() As Boolean
-        Dim mySQL As SqlCommand = New SqlCommand()
         Dim myCommand As SqlCommand
         If mvarID = 0 Then Return True
         myCommand = New SqlCommand
@@ -773,7 +772,6 @@ Public Class BHSKBlockRooms
         myCommand = Nothing
     End Function
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
-        Dim mySQL As OleDbCommand = New OleDbCommand()
         Dim myCommand As OleDbCommand
         If mvarID = 0 Then Return True
         myCommand = New OleDbCommand
@@ -797,7 +795,6 @@ Public Class BHSKBlockRooms
     ''' Rows are chosen by Parent. An object with Parent 0 returns True without deleting anything.
     ''' </summary>
     Public Function DeleteByParent() As Boolean
-        Dim mySQL As SqlCommand = New SqlCommand()
         Dim myCommand As SqlCommand
         If mvarParent = 0 Then Return True
         myCommand = New SqlCommand
@@ -817,7 +814,6 @@ Public Class BHSKBlockRooms
         myCommand = Nothing
     End Function
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
-        Dim mySQL As OleDbCommand = New OleDbCommand()
         Dim myCommand As OleDbCommand
         If mvarParent = 0 Then Return True
         myCommand = New OleDbCommand
@@ -843,7 +839,6 @@ Public Class BHSKBlockRooms
     ''' writes no log entry.
     ''' </summary>
     Public Shared Function UpdateStatus(ByRef DBW As SqlConnection, ByVal nID As Integer, ByVal nStatus As TypeStatus, ByVal nIDNguoiDung As Integer) As Boolean
-        Dim mySQL As SqlCommand = New SqlCommand()
         Dim myCommand As SqlCommand
         myCommand = New SqlCommand
         myCommand.CommandText = "DATA_HSKBlockRooms_UpdateStatus"
@@ -869,7 +864,6 @@ Public Class BHSKBlockRooms
     ''' message is shown and 0 is returned, which looks the same as a count of zero.
     ''' </summary>
     Public Shared Function GetOOOs(ByRef DBW As SqlConnection, ByRef dNgayThang As Date, Optional ByVal nRoomType As Integer = 0) As Integer
-        Dim mySQL As SqlCommand = New SqlCommand()
         Dim myCommand As SqlCommand
         myCommand = New SqlCommand
         myCommand.CommandText = "DATA_HSKBlockRooms_GetOOOs"
@@ -894,7 +888,6 @@ Public Class BHSKBlockRooms
     ''' Same contract as GetOOOs, using the OOS procedure.
     ''' </summary>
     Public Shared Function GetOOSs(ByRef DBW As SqlConnection, ByRef dNgayThang As Date, Optional ByVal nRoomType As Integer = 0) As Integer
-        Dim mySQL As SqlCommand = New SqlCommand()
         Dim myCommand As SqlCommand
         myCommand = New SqlCommand
         myCommand.CommandText = "DATA_HSKBlockRooms_GetOOSs"
@@ -919,7 +912,6 @@ Public Class BHSKBlockRooms
     ''' Same contract as GetOOOs, with both kinds counted by one procedure.
     ''' </summary>
     Public Shared Function GetOOOsOOSs(ByRef DBW As SqlConnection, ByRef dNgayThang As Date, Optional ByVal nRoomType As Integer = 0) As Integer
-        Dim mySQL As SqlCommand = New SqlCommand()
         Dim myCommand As SqlCommand
         myCommand = New SqlCommand
         myCommand.CommandText = "DATA_HSKBlockRooms_GetOOOs_OOSs"
@@ -978,7 +970,6 @@ Public Class BHSKBlockRooms
     ''' itself otherwise. For example, 0 gives 1, a null gives 1 and 3 gives 3.
     ''' </summary>
     Public Shared Function GetOOOsOOSs(ByRef DBW As SqlConnection, ByRef dNgayThang As Date, ByRef sSoShong As String) As Integer
-        Dim mySQL As SqlCommand = New SqlCommand()
         Dim myCommand As SqlCommand
         myCommand = New SqlCommand
         myCommand.CommandText = "DATA_HSKBlockRooms_GetOOOAndOOSBySoPhong"

@@ -475,7 +475,6 @@ Public Class BHSKPQuanAoGiatLa
 
     Public Overrides Function Save() As Boolean
         Dim mycommand As New SqlCommand
-        Dim myParameter As SqlParameter
         Dim IsEdit As Boolean
         ' An ID of 0 marks an object that was never saved. It selects the insert procedure, whose
         ' @mvarID output parameter returns the new key.
@@ -546,7 +545,6 @@ Public Class BHSKPQuanAoGiatLa
     End Function
     Public Overrides Function Save(ByRef IsAccess As Boolean) As Boolean
         Dim mycommand As New OleDbCommand
-        Dim myParameter As OleDbParameter
         If mvarID = 0 Then
             mycommand.CommandText = TableName & "_Insert"
         Else

@@ -702,7 +702,6 @@ Public Class frmHSKColRoomStatus
     End Sub
     Private Sub CurrCell_ValueChanging(ByVal sender As Object, ByVal e As Xceed.Grid.ValueChangingEventArgs) Handles CurrCell.ValueChanging
         Try
-            Dim bShowCheckFirst As Boolean = False
 
             If Is_PreparingGrid Then Exit Sub
 
@@ -712,7 +711,6 @@ Public Class frmHSKColRoomStatus
     End Sub
     Private Sub Grid_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Grid.Validating
         Try
-            Dim bShowCheckFirst As Boolean = False
 
             If Is_PreparingGrid Then Exit Sub
 
