@@ -97,8 +97,8 @@ Friend Class frmSupervisorCheckList
         End Set
     End Property
     Private Function CheckValid() As Boolean
-        Dim s As String
-        Dim d As Date
+        Dim sError As String
+        Dim dNgayThang As Date
 
         Try
             ' A sheet marked read-only, for example by the night-audit check in cmdOk_Click, can
@@ -116,17 +116,17 @@ Friend Class frmSupervisorCheckList
         
         Try
             If txtNgayThang.Text.Trim <> "" Then
-                d = CDate(txtNgayThang.Text.Trim)
+                dNgayThang = CDate(txtNgayThang.Text.Trim)
             End If
         Catch ex As Exception
-            s = "NgayThang sai"
+            sError = "NgayThang sai"
             GoTo Invalid
         End Try
 
         CheckValid = True
         Exit Function
 Invalid:
-        MessageBox.Show(s, Col.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessageBox.Show(sError, Col.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         CheckValid = False
 
     End Function
@@ -149,7 +149,7 @@ Invalid:
 
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
         Dim mDateLastestNightCharge As Date
-        Dim d As Date
+        Dim dNgayThang As Date
         ' The night-audit date must be known before the sheet date can be judged. If the server
         ' cannot supply it, nothing is validated or saved.
         If mvarObjCurrent.LastestNightCharge(mDateLastestNightCharge, mvarObjCurrent.DBWork) = False Then
@@ -158,7 +158,7 @@ Invalid:
         End If
         Try
             If txtNgayThang.Text.Trim <> "" Then
-                d = CDate(txtNgayThang.Text.Trim)
+                dNgayThang = CDate(txtNgayThang.Text.Trim)
             End If
         Catch ex As Exception
             MessageBox.Show("Invalid Date!", "Supervisor Check List", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -167,9 +167,9 @@ Invalid:
             Exit Sub
         End Try
         ' A sheet dated before the latest night charge becomes read-only, so CheckValid below
-        ' rejects the save; a later date clears it again. If the date box is blank, d keeps its
-        ' default of 1/1/0001, and any night charge date makes the sheet read-only.
-        If mDateLastestNightCharge.Date > d.Date Then
+        ' rejects the save; a later date clears it again. If the date box is blank, dNgayThang
+        ' keeps its default of 1/1/0001, and any night charge date makes the sheet read-only.
+        If mDateLastestNightCharge.Date > dNgayThang.Date Then
             mvarObjCurrent.IsReadOnly = True
         Else
             mvarObjCurrent.IsReadOnly = False
@@ -320,7 +320,7 @@ Invalid:
         Try
             'init grid
             Grid.ReadOnly = False
-            Dim n As Integer = Grid.Width
+            Dim nWidth As Integer = Grid.Width
             ' The header row is 2.7 times the default height so the wrapped two-word titles fit.
             ' AutoHeightMode may still grow it.
             mColumnManagerRow.Height *= 2.7
@@ -335,36 +335,36 @@ Invalid:
             ' Widths are fractions of an eighth of the grid width and add up to 8.8 eighths. For
             ' example, a grid 800 wide gives 60 + 6 x 90 + 2 x 140 = 880, so the columns overflow
             ' by a tenth and a horizontal scroll is expected.
-            Grid.Columns("R.No").Width = 0.6 * n / 8
+            Grid.Columns("R.No").Width = 0.6 * nWidth / 8
             Grid.Columns("R.No").Title = "R.No"
             Grid.Columns("R.No").ReadOnly = True
             Grid.Columns.Add(New Xceed.Grid.Column("AM Name", GetType(String)))
-            Grid.Columns("AM Name").Width = 0.9 * n / 8
+            Grid.Columns("AM Name").Width = 0.9 * nWidth / 8
             Grid.Columns("AM Name").Title = "AM Name"
             Grid.Columns("AM Name").ReadOnly = True
             Grid.Columns.Add(New Xceed.Grid.Column("AM Status", GetType(String)))
-            Grid.Columns("AM Status").Width = 0.9 * n / 8
+            Grid.Columns("AM Status").Width = 0.9 * nWidth / 8
             Grid.Columns("AM Status").Title = "AM Status"
             Grid.Columns("AM Status").ReadOnly = True
             Grid.Columns.Add(New Xceed.Grid.Column("AM Check", GetType(String)))
-            Grid.Columns("AM Check").Width = 0.9 * n / 8
+            Grid.Columns("AM Check").Width = 0.9 * nWidth / 8
             Grid.Columns("AM Check").Title = "AM Check"
             Grid.Columns.Add(New Xceed.Grid.Column("AM Remark", GetType(String)))
-            Grid.Columns("AM Remark").Width = 1.4 * n / 8
+            Grid.Columns("AM Remark").Width = 1.4 * nWidth / 8
             Grid.Columns("AM Remark").Title = "AM Remark"
             Grid.Columns.Add(New Xceed.Grid.Column("PM Name", GetType(String)))
-            Grid.Columns("PM Name").Width = 0.9 * n / 8
+            Grid.Columns("PM Name").Width = 0.9 * nWidth / 8
             Grid.Columns("PM Name").Title = "PM Name"
             Grid.Columns("PM Name").ReadOnly = True
             Grid.Columns.Add(New Xceed.Grid.Column("PM Status", GetType(String)))
-            Grid.Columns("PM Status").Width = 0.9 * n / 8
+            Grid.Columns("PM Status").Width = 0.9 * nWidth / 8
             Grid.Columns("PM Status").Title = "PM Status"
             Grid.Columns("PM Status").ReadOnly = True
             Grid.Columns.Add(New Xceed.Grid.Column("PM Check", GetType(String)))
-            Grid.Columns("PM Check").Width = 0.9 * n / 8
+            Grid.Columns("PM Check").Width = 0.9 * nWidth / 8
             Grid.Columns("PM Check").Title = "PM Check"
             Grid.Columns.Add(New Xceed.Grid.Column("PM Remark", GetType(String)))
-            Grid.Columns("PM Remark").Width = 1.4 * n / 8
+            Grid.Columns("PM Remark").Width = 1.4 * nWidth / 8
             Grid.Columns("PM Remark").Title = "PM Remark"
 
             ' This replaces the designer's MultiSimple selection, so only one row can be selected
@@ -380,15 +380,15 @@ Invalid:
     End Function
     Friend Function PrepareTimeChange() As Boolean
         Try
-            Dim mvarHour, mvarMinute As Integer
+            Dim nHour, nMinute As Integer
             ' Option item 21 must hold a time laid out as "HH?MM". Characters 0-1 are the hour and
             ' 3-4 the minutes, and character 2 is never read. For example, "14:30" gives 14 h 30
             ' min. A value shorter than 5 characters throws, shows a message and returns False.
-            Dim s1 As String = mvarColSystemOption.Item(21).GiaTri
-            s1 = s1.Trim
-            mvarHour = CInt(s1.Substring(0, 2))
-            mvarMinute = CInt(s1.Substring(3, 2))
-            mvarTimeChange = New TimeSpan(mvarHour, mvarMinute, 0)
+            Dim sTime As String = mvarColSystemOption.Item(21).GiaTri
+            sTime = sTime.Trim
+            nHour = CInt(sTime.Substring(0, 2))
+            nMinute = CInt(sTime.Substring(3, 2))
+            mvarTimeChange = New TimeSpan(nHour, nMinute, 0)
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
