@@ -115,16 +115,16 @@ Module mLib
         dataSet.Tables.Add(dataTable)
         Dim newDataRow As DataRow
         Dim fieldCount As Integer
-        Dim iii As Integer
+        Dim nCol As Integer
 
         While reader.Read()
 
             newDataRow = dataTable.NewRow()
             fieldCount = reader.FieldCount - 1
-            iii = 0
-            While iii <= fieldCount
-                newDataRow(iii) = reader.GetValue(iii)
-                iii = iii + 1
+            nCol = 0
+            While nCol <= fieldCount
+                newDataRow(nCol) = reader.GetValue(nCol)
+                nCol = nCol + 1
             End While
             dataTable.Rows.Add(newDataRow)
 
@@ -132,10 +132,10 @@ Module mLib
                 Dim dataRow2 As DataRow = dataTable.NewRow()
                 fieldCount = reader.FieldCount - 1
 
-                iii = 0
-                While iii <= fieldCount
-                    dataRow2(iii) = reader.GetValue(iii)
-                    iii = iii + 1
+                nCol = 0
+                While nCol <= fieldCount
+                    dataRow2(nCol) = reader.GetValue(nCol)
+                    nCol = nCol + 1
                 End While
 
                 dataTable.Rows.Add(dataRow2)
