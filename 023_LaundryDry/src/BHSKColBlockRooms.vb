@@ -905,10 +905,10 @@ Public Class BHSKColBlockRooms
     Public Overrides Function Delete() As Boolean
         Try
             Dim nObj As BHSKBlockRooms
-            Dim itmX As System.Collections.IDictionaryEnumerator
-            itmX = mCol.GetEnumerator
-            Do While itmX.MoveNext
-                nObj = itmX.Value
+            Dim mEnum As System.Collections.IDictionaryEnumerator
+            mEnum = mCol.GetEnumerator
+            Do While mEnum.MoveNext
+                nObj = mEnum.Value
                 If nObj.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.ADODataBase Then
                     nObj.Delete(True)
                 ElseIf nObj.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.SQLDatabase Then
@@ -930,10 +930,10 @@ Public Class BHSKColBlockRooms
     Public Overrides Function Save() As Boolean
         Try
             Dim nObj As BHSKBlockRooms
-            Dim itmX As System.Collections.IDictionaryEnumerator
-            itmX = mCol.GetEnumerator
-            Do While itmX.MoveNext
-                nObj = itmX.Value
+            Dim mEnum As System.Collections.IDictionaryEnumerator
+            mEnum = mCol.GetEnumerator
+            Do While mEnum.MoveNext
+                nObj = mEnum.Value
                 If nObj.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.ADODataBase Then
                     nObj.Save(True)
                 ElseIf nObj.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.SQLDatabase Then
