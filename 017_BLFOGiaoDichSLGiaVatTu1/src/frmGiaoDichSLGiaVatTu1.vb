@@ -139,10 +139,9 @@ ExitLine:
 	End Function
 
 	Public Sub Combo_SelectedIndexChanged(ByVal sender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboHangHoa.SelectedIndexChanged
-		Dim Key As Boolean = True
 		Try
 			' Select Case True runs the first Case whose test is True.
-			Select Case Key
+			Select Case True
 				Case sender Is cboHangHoa
 					mvarObjCurrent.HangHoa = cboHangHoa.SelectedItem
 					' Writing the code raises txtMa_TextChanged, which skips its lookup here
