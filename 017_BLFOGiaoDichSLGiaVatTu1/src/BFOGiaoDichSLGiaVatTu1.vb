@@ -482,8 +482,7 @@ Public Class BFOGiaoDichSLGiaVatTu1
         Dim cmd As New SqlCommand
         Dim dr As SqlDataReader = Nothing
         Try
-            Dim strSPName As String = TableName & "_Load"
-            cmd.CommandText = strSPName
+            cmd.CommandText = TableName & "_Load"
             cmd.Connection = DBWork
             cmd.Parameters.Add("@mvarID", mvarID)
             cmd.CommandType = CommandType.StoredProcedure
@@ -525,10 +524,8 @@ Public Class BFOGiaoDichSLGiaVatTu1
         ' Access overloads of Save, Delete and DeleteByParent.
         Dim cmd As New OleDbCommand
         Dim dr As OleDbDataReader = Nothing
-        Dim strSPName As String
         Try
-            strSPName = TableName & "_Load"
-            cmd.CommandText = strSPName
+            cmd.CommandText = TableName & "_Load"
             cmd.Connection = ACCWork
             ' OleDb binds parameters by position, not by name, so the order of the Add calls must
             ' match the parameter order of the Access query.
@@ -676,7 +673,6 @@ Public Class BFOGiaoDichSLGiaVatTu1
     ' Delete Object where ID = mvarID
     Public Overrides Function Delete() As Boolean
         Dim cmd As New SqlCommand
-        Dim strSPName As String
         ' Only delete object is saved in database. ID >0 
         If mvarID = 0 Then Return True
 
@@ -698,7 +694,6 @@ Public Class BFOGiaoDichSLGiaVatTu1
     ' Delete Object where ID = mvarID
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Dim cmd As New OleDbCommand
-        Dim strSPName As String
 
         ' Only delete object is saved in database. ID >0 
         If mvarID = 0 Then Return True
@@ -722,7 +717,6 @@ Public Class BFOGiaoDichSLGiaVatTu1
     ' Delete Object theo Parent
     Public Overloads Function DeleteByParent() As Boolean
         Dim cmd As New SqlCommand
-        Dim strSPName As String
         ' Only delete object is saved in database. ID >0 
         If mvarID = 0 Then Return True
 
@@ -746,7 +740,6 @@ Public Class BFOGiaoDichSLGiaVatTu1
     ' Delete Object theo Parent
     Public Overloads Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim cmd As New OleDbCommand
-        Dim strSPName As String
 
         ' Only delete object is saved in database. ID >0 
         If mvarID = 0 Then Return True
