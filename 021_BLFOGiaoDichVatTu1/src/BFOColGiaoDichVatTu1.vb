@@ -232,7 +232,6 @@ Public Class BFOColGiaoDichVatTu1
 
         Dim cm As New SqlClient.SqlCommand
         Dim r As SqlClient.SqlDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
@@ -240,8 +239,7 @@ Public Class BFOColGiaoDichVatTu1
         Try
             ' The stored procedure name is TableName plus a fixed suffix. Every procedure used
             ' here must exist for whatever TableName is set.
-            mSQL = TableName & "_Load_All"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_All"
             cm.Connection = DBWork
             cm.CommandType = CommandType.StoredProcedure
             ' All rows are copied out and the reader is closed before any object is built, because
@@ -277,14 +275,12 @@ Public Class BFOColGiaoDichVatTu1
     Public Function LoadAll(ByRef IsAccess As Boolean) As Boolean
         Dim cm As New OleDb.OleDbCommand
         Dim r As OleDb.OleDbDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
 
         Try
-            mSQL = TableName & "_Load_All"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_All"
             cm.Connection = ACCWork
             cm.CommandType = CommandType.StoredProcedure
             r = cm.ExecuteReader
@@ -335,14 +331,12 @@ Public Class BFOColGiaoDichVatTu1
 
         Dim cm As New SqlClient.SqlCommand
         Dim r As SqlClient.SqlDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
 
         Try
-            mSQL = TableName & "_Load_ByParent"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_ByParent"
             cm.Connection = DBWork
             cm.Parameters.AddWithValue("@mvarParent", Parent)
             cm.CommandType = CommandType.StoredProcedure
@@ -371,14 +365,12 @@ Public Class BFOColGiaoDichVatTu1
 
         Dim cm As New SqlClient.SqlCommand
         Dim r As SqlClient.SqlDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
 
         Try
-            mSQL = TableName & "_Load_ByParentTypeCharge"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_ByParentTypeCharge"
             cm.Connection = DBWork
             cm.Parameters.AddWithValue("@mvarParent", Parent)
             ' The enum value is sent as its underlying integer.
@@ -409,14 +401,12 @@ Public Class BFOColGiaoDichVatTu1
 
         Dim cm As New SqlClient.SqlCommand
         Dim r As SqlClient.SqlDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
 
         Try
-            mSQL = TableName & "_Load_ByParentAndDate"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_ByParentAndDate"
             cm.Connection = DBWork
             cm.Parameters.AddWithValue("@mvarParent", Parent)
             cm.Parameters.AddWithValue("@mvarNgayDau", NgayDau)
@@ -446,14 +436,12 @@ Public Class BFOColGiaoDichVatTu1
     Public Function LoadByParent(ByRef Parent As Integer, ByRef IsAccess As Boolean) As Boolean
         Dim cm As New OleDb.OleDbCommand
         Dim r As OleDb.OleDbDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
 
         Try
-            mSQL = TableName & "_Load_ByParent"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_ByParent"
             cm.Connection = ACCWork
             cm.Parameters.AddWithValue("@mvarParent", Parent)
             cm.CommandType = CommandType.StoredProcedure
@@ -482,14 +470,12 @@ Public Class BFOColGiaoDichVatTu1
 
         Dim cm As New SqlClient.SqlCommand
         Dim r As SqlClient.SqlDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
 
         Try
-            mSQL = TableName & "_Load_BySo"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_BySo"
             cm.Connection = DBWork
             cm.Parameters.AddWithValue("@mvarSo", So)
             cm.CommandType = CommandType.StoredProcedure
@@ -517,14 +503,12 @@ Public Class BFOColGiaoDichVatTu1
     Public Function LoadBySo(ByRef So As String, ByRef IsAccess As Boolean) As Boolean
         Dim cm As New OleDb.OleDbCommand
         Dim r As OleDb.OleDbDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
 
         Try
-            mSQL = TableName & "_Load_BySo"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_BySo"
             cm.Connection = ACCWork
             cm.Parameters.AddWithValue("@mvarSo", So)
             cm.CommandType = CommandType.StoredProcedure
@@ -553,14 +537,12 @@ Public Class BFOColGiaoDichVatTu1
 
         Dim cm As New SqlClient.SqlCommand
         Dim r As SqlClient.SqlDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
 
         Try
-            mSQL = TableName & "_Load_LikeSo"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_LikeSo"
             cm.Connection = DBWork
             cm.Parameters.AddWithValue("@mvarSo", So)
             cm.CommandType = CommandType.StoredProcedure
@@ -588,14 +570,12 @@ Public Class BFOColGiaoDichVatTu1
     Public Function LoadLikeSo(ByRef So As String, ByRef IsAccess As Boolean) As Boolean
         Dim cm As New OleDb.OleDbCommand
         Dim r As OleDb.OleDbDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
 
         Try
-            mSQL = TableName & "_Load_LikeSo"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_LikeSo"
             cm.Connection = ACCWork
             cm.Parameters.AddWithValue("@mvarSo", So)
             cm.CommandType = CommandType.StoredProcedure
@@ -623,14 +603,12 @@ Public Class BFOColGiaoDichVatTu1
 
         Dim cm As New SqlClient.SqlCommand
         Dim r As SqlClient.SqlDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
 
         Try
-            mSQL = TableName & "_Load_ByNgayThangFreeCharge"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_ByNgayThangFreeCharge"
             cm.Connection = DBWork
 
             cm.Parameters.AddWithValue("@mvarNgayDau", NgayDau)
@@ -660,14 +638,12 @@ Public Class BFOColGiaoDichVatTu1
 
         Dim cm As New SqlClient.SqlCommand
         Dim r As SqlClient.SqlDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
 
         Try
-            mSQL = TableName & "_Load_ByNgayThangCharge"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_ByNgayThangCharge"
             cm.Connection = DBWork
 
             cm.Parameters.AddWithValue("@mvarNgayDau", NgayDau)
@@ -698,14 +674,12 @@ Public Class BFOColGiaoDichVatTu1
 
         Dim cm As New SqlClient.SqlCommand
         Dim r As SqlClient.SqlDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
 
         Try
-            mSQL = TableName & "_Load_ByNgayThang"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_ByNgayThang"
             cm.Connection = DBWork
 
             cm.Parameters.AddWithValue("@mvarNgayDau", NgayDau)
@@ -735,14 +709,12 @@ Public Class BFOColGiaoDichVatTu1
     Public Function LoadByNgayThang(ByRef NgayDau As Date, ByRef NgayCuoi As Date, ByRef IsAccess As Boolean) As Boolean
         Dim cm As New OleDb.OleDbCommand
         Dim r As OleDb.OleDbDataReader
-        Dim mSQL As String
         Dim mRow()
         Dim mArr As ArrayList
         Dim mObj As BFOGiaoDichVatTu1
 
         Try
-            mSQL = TableName & "_Load_ByNgayThang"
-            cm.CommandText = mSQL
+            cm.CommandText = TableName & "_Load_ByNgayThang"
             cm.Connection = ACCWork
 
             cm.Parameters.AddWithValue("@mvarNgayDau", NgayDau)
