@@ -222,15 +222,15 @@ InvalidInput:
     End Sub
 
     Private Sub txtMa_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMa.TextChanged
-        Dim mObject As BLKVatTu60.BLVatTu1
+        Dim objHangHoa As BLKVatTu60.BLVatTu1
         Try
-            For Each mObject In mvarColHangHoa
+            For Each objHangHoa In mvarColHangHoa
                 ' The first item whose code starts with the typed text, ignoring case, is
                 ' selected, so collection order decides ties. Characters such as * ? # [ in the
                 ' input act as Like wildcards.
-                If mObject.Ma.ToUpper Like sender.Text.ToUpper & "*" Then
-                    Me.cboHangHoa.Text = mObject.Ten
-                    Me.cboHangHoa.SelectedIndex = Me.cboHangHoa.FindStringExact(mObject.Ten.Trim)
+                If objHangHoa.Ma.ToUpper Like sender.Text.ToUpper & "*" Then
+                    Me.cboHangHoa.Text = objHangHoa.Ten
+                    Me.cboHangHoa.SelectedIndex = Me.cboHangHoa.FindStringExact(objHangHoa.Ten.Trim)
                     Exit Sub
                 End If
             Next
@@ -287,7 +287,7 @@ InvalidInput:
     ''' previous results in the list.
     ''' </summary>
     Private Sub txtTen_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTen.Leave
-        Dim mObject As BLKVatTu60.BLVatTu1
+        Dim objHangHoa As BLKVatTu60.BLVatTu1
         Dim mNhomHang As Integer
         Try
 
@@ -295,27 +295,27 @@ InvalidInput:
             Me.lvChiTiet.Items.Clear()
             mNhomHang = 0
             If Me.lvNhom.SelectedItems.Count > 0 AndAlso Not IsNothing(Me.lvNhom.SelectedItems(0).Tag) Then mNhomHang = Me.lvNhom.SelectedItems(0).Tag.ID
-            For Each mObject In mvarColHangHoa
+            For Each objHangHoa In mvarColHangHoa
                 ' Checked means the name only has to contain the text; unchecked means it must
                 ' start with it.
                 If Me.chkLike.Checked Then
                     If mNhomHang Then
-                        If mObject.NhomHang.ID = mNhomHang And mObject.Ten.Trim.ToUpper Like "*" & sender.Text.trim.ToUpper & "*" Then
-                            mObject.ShowToListView(Me.lvChiTiet)
+                        If objHangHoa.NhomHang.ID = mNhomHang And objHangHoa.Ten.Trim.ToUpper Like "*" & sender.Text.trim.ToUpper & "*" Then
+                            objHangHoa.ShowToListView(Me.lvChiTiet)
                         End If
                     Else
-                        If mObject.Ten.Trim.ToUpper Like "*" & sender.Text.trim.ToUpper & "*" Then
-                            mObject.ShowToListView(Me.lvChiTiet)
+                        If objHangHoa.Ten.Trim.ToUpper Like "*" & sender.Text.trim.ToUpper & "*" Then
+                            objHangHoa.ShowToListView(Me.lvChiTiet)
                         End If
                     End If
                 Else
                     If mNhomHang Then
-                        If mObject.NhomHang.ID = mNhomHang And mObject.Ten.Trim.ToUpper Like sender.Text.trim.ToUpper & "*" Then
-                            mObject.ShowToListView(Me.lvChiTiet)
+                        If objHangHoa.NhomHang.ID = mNhomHang And objHangHoa.Ten.Trim.ToUpper Like sender.Text.trim.ToUpper & "*" Then
+                            objHangHoa.ShowToListView(Me.lvChiTiet)
                         End If
                     Else
-                        If mObject.Ten.Trim.ToUpper Like sender.Text.trim.ToUpper & "*" Then
-                            mObject.ShowToListView(Me.lvChiTiet)
+                        If objHangHoa.Ten.Trim.ToUpper Like sender.Text.trim.ToUpper & "*" Then
+                            objHangHoa.ShowToListView(Me.lvChiTiet)
                         End If
                     End If
 
@@ -339,15 +339,15 @@ InvalidInput:
             If lvChiTiet.SelectedItems Is Nothing Then Exit Sub
             If lvChiTiet.SelectedItems.Count = 0 Then Exit Sub
             If lvChiTiet.SelectedItems(0) Is Nothing Then Exit Sub
-            Dim mObject As BLKVatTu60.BLVatTu1 = lvChiTiet.SelectedItems(0).Tag
+            Dim objHangHoa As BLKVatTu60.BLVatTu1 = lvChiTiet.SelectedItems(0).Tag
             ' Setting the combo selection raises Combo_SelectedIndexChanged, which copies the
             ' item's price into the price box.
-            Me.cboHangHoa.SelectedItem = mObject
+            Me.cboHangHoa.SelectedItem = objHangHoa
 
             ' Items in groups OF, OB and OM are open-price and always allow price entry. Other
             ' items follow the change-price right.
-            If mObject.NhomHang.Ma.ToUpper = "OF" Or _
-               mObject.NhomHang.Ma.ToUpper = "OB" Or mObject.NhomHang.Ma.ToUpper = "OM" Then
+            If objHangHoa.NhomHang.Ma.ToUpper = "OF" Or _
+               objHangHoa.NhomHang.Ma.ToUpper = "OB" Or objHangHoa.NhomHang.Ma.ToUpper = "OM" Then
                 Me.txtDonGia.Enabled = True
             Else
                 If mvarChangePrice Then
@@ -391,37 +391,37 @@ InvalidInput:
             End If
             If MessageBox.Show("Do you want to create OPEN MISCELLANEOUS?", "Open Miscellaneous", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Cancel Then Exit Sub
 
-            Dim mObject As New BLKVatTu60.BLVatTu1("DMUC_CHHangHoaDichVu")
+            Dim objHangHoa As New BLKVatTu60.BLVatTu1("DMUC_CHHangHoaDichVu")
             ' The database connection comes from Col in entry mode, otherwise from the current
             ' line.
             If Me.mvarInputData Then
-                mObject.DBWork = Me.mvarCol.DBWork
+                objHangHoa.DBWork = Me.mvarCol.DBWork
             Else
-                mObject.DBWork = Me.mvarObjCurrent.DBWork
+                objHangHoa.DBWork = Me.mvarObjCurrent.DBWork
             End If
-            mObject.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.enumADO
+            objHangHoa.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.enumADO
 
 
             Dim mNhomHang As New BLKVatTu60.DMUC_CHNhomHang_Cls("DMUC_CHNhomHang")
-            mNhomHang.DBWork = mObject.DBWork
+            mNhomHang.DBWork = objHangHoa.DBWork
             mNhomHang.Ma = "OM"
             mNhomHang.LoadByMa()
             ' The OM group must exist in the database; without it nothing is created.
             If mNhomHang.ID Then
-                mObject.NhomHang = mNhomHang
+                objHangHoa.NhomHang = mNhomHang
             Else
                 MessageBox.Show("Group OPEN MISCELLANEOUS not Found!", "Open Miscellaneous", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
 
-            mObject.Ma = "OM"
-            mObject.Ten = mvarObjCurrent.HangHoa.Ten
+            objHangHoa.Ma = "OM"
+            objHangHoa.Ten = mvarObjCurrent.HangHoa.Ten
 
-            If mObject.Show(mNhomHang, "New Open Miscellaneous", "", "") Then
-                If mObject.Save() Then
-                    mvarColHangHoa.Add(mObject)
-                    Me.cboHangHoa.Items.Add(mObject)
-                    mObject.ShowToListView(Me.lvChiTiet)
+            If objHangHoa.Show(mNhomHang, "New Open Miscellaneous", "", "") Then
+                If objHangHoa.Save() Then
+                    mvarColHangHoa.Add(objHangHoa)
+                    Me.cboHangHoa.Items.Add(objHangHoa)
+                    objHangHoa.ShowToListView(Me.lvChiTiet)
                     Me.lvChiTiet.Items(lvChiTiet.Items.Count - 1).EnsureVisible()
                     Me.lvChiTiet.Items(lvChiTiet.Items.Count - 1).Selected = True
                     Me.txtSoLuong.Select()
@@ -429,14 +429,14 @@ InvalidInput:
                     ' The creation is logged with the server's date, and only after the new item
                     ' saved successfully.
                     Dim mAction As New BSHotelSercurity.BSTheoDoiHanhDong
-                    mAction.DBWork = mObject.DBWork
-                    mAction.DataIOMethod = mObject.DataIOMethod
+                    mAction.DBWork = objHangHoa.DBWork
+                    mAction.DataIOMethod = objHangHoa.DataIOMethod
                     mAction.Parent = mvarUserLogin
-                    mAction.ObjectID = mObject.ID
+                    mAction.ObjectID = objHangHoa.ID
                     mAction.ActionID = BSHotelSercurity.BSHSubFunctions.bnhActionEnumVatTu.enumCreate
                     mAction.TableID = BSHotelSercurity.BSHSubFunctions.bnhReferenceCRUD.enumDMuc_CHHangHoaDichVu
                     With mAction
-                        BSHotelSercurity.BSHSubFunctions.GetServeDate(.NgayThang, mObject.DBWork)
+                        BSHotelSercurity.BSHSubFunctions.GetServeDate(.NgayThang, objHangHoa.DBWork)
                         .Save()
                     End With
                 End If
