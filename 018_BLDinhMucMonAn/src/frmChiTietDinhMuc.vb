@@ -261,21 +261,21 @@ InvalidInput:
 
     Friend Function CreateHeaderListview() As Boolean
         Try
-            Dim mDblWidth As Single
+            Dim nWidth As Single
             Me.lvChiTiet.Columns.Clear()
-            mDblWidth = Me.lvChiTiet.Width
+            nWidth = Me.lvChiTiet.Width
             ' Widths are fractions of the list width. At 416 px: 1.3×416/8 ≈ 68, 4×416/8 = 208,
             ' and 416/10 ≈ 42 for each of the last three, about 402 px in all.
-            Me.lvChiTiet.Columns.Add("Mã", CInt(1.3 * mDblWidth / 8), HorizontalAlignment.Left)
-            Me.lvChiTiet.Columns.Add("Tên", CInt(4 * mDblWidth / 8), HorizontalAlignment.Left)
-            Me.lvChiTiet.Columns.Add("S.L.", CInt(mDblWidth / 10), HorizontalAlignment.Left)
-            Me.lvChiTiet.Columns.Add("Đ.V", CInt(mDblWidth / 10), HorizontalAlignment.Right)
-            Me.lvChiTiet.Columns.Add("Đ.G", CInt(mDblWidth / 10), HorizontalAlignment.Right)
+            Me.lvChiTiet.Columns.Add("Mã", CInt(1.3 * nWidth / 8), HorizontalAlignment.Left)
+            Me.lvChiTiet.Columns.Add("Tên", CInt(4 * nWidth / 8), HorizontalAlignment.Left)
+            Me.lvChiTiet.Columns.Add("S.L.", CInt(nWidth / 10), HorizontalAlignment.Left)
+            Me.lvChiTiet.Columns.Add("Đ.V", CInt(nWidth / 10), HorizontalAlignment.Right)
+            Me.lvChiTiet.Columns.Add("Đ.G", CInt(nWidth / 10), HorizontalAlignment.Right)
 
             Me.lvNhom.Columns.Clear()
-            mDblWidth = Me.lvNhom.Width
+            nWidth = Me.lvNhom.Width
             ' At 110 px the single group column is 90 px, leaving room for a scrollbar.
-            Me.lvNhom.Columns.Add("Nhóm", CInt(mDblWidth - 20), HorizontalAlignment.Left)
+            Me.lvNhom.Columns.Add("Nhóm", CInt(nWidth - 20), HorizontalAlignment.Left)
 
             CreateHeaderListview = True
         Catch ex As Exception
