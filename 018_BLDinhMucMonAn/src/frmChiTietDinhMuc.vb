@@ -452,9 +452,9 @@ InvalidInput:
                 ' A blank box counts as 0. Text that is not numeric raises an error, and the
                 ' function then returns False after a message. The stored total is whatever
                 ' txtThanhTien shows; it is not recomputed here.
-                .SoLuong = CDbl(If(Me.txtSoLuong.Text.Trim <> "", CDbl(Me.txtSoLuong.Text.Trim), 0))
-                .DonGia = CDbl(If(Me.txtDonGia.Text.Trim <> "", CDbl(Me.txtDonGia.Text.Trim), 0))
-                .ThanhTien = CDbl(If(Me.txtThanhTien.Text.Trim <> "", CDbl(Me.txtThanhTien.Text.Trim), 0))
+                .SoLuong = If(Me.txtSoLuong.Text.Trim <> "", CDbl(Me.txtSoLuong.Text.Trim), 0)
+                .DonGia = If(Me.txtDonGia.Text.Trim <> "", CDbl(Me.txtDonGia.Text.Trim), 0)
+                .ThanhTien = If(Me.txtThanhTien.Text.Trim <> "", CDbl(Me.txtThanhTien.Text.Trim), 0)
                 .GhiChu = Me.txtGhiChu.Text
             End With
             TakeObject = True

@@ -262,16 +262,16 @@ RaiseError:
         Try
             ' Fields are assigned one by one. If a later conversion fails, the earlier fields keep
             ' their new values on the object.
-            mvarObjCurrent.SoLuong = If(txtSoLuong.Text.Trim <> "", CDbl(txtSoLuong.Text.Trim), CDbl(0))
-            mvarObjCurrent.DonGia = If(txtDonGia.Text.Trim <> "", CDbl(txtDonGia.Text.Trim), CDbl(0))
-            mvarObjCurrent.ThanhTien = If(txtThanhTien.Text.Trim <> "", CDbl(txtThanhTien.Text.Trim), CDbl(0))
-            mvarObjCurrent.Status = If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), CInt(0))
-            mvarObjCurrent.FlagType = If(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), CInt(0))
+            mvarObjCurrent.SoLuong = If(txtSoLuong.Text.Trim <> "", CDbl(txtSoLuong.Text.Trim), 0)
+            mvarObjCurrent.DonGia = If(txtDonGia.Text.Trim <> "", CDbl(txtDonGia.Text.Trim), 0)
+            mvarObjCurrent.ThanhTien = If(txtThanhTien.Text.Trim <> "", CDbl(txtThanhTien.Text.Trim), 0)
+            mvarObjCurrent.Status = If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
+            mvarObjCurrent.FlagType = If(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
             ' The TGTN and TGTN2 boxes are ignored here; TGTN takes the current time on every
             ' accept, TGTN2 (the creation stamp, like NguoiDung2) only on a new line.
             mvarObjCurrent.TGTN = System.DateTime.Now
             If mvarObjCurrent.ID = 0 Then mvarObjCurrent.TGTN2 = System.DateTime.Now
-            mvarObjCurrent.CapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), CInt(0))
+            mvarObjCurrent.CapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
             mvarObjCurrent.GhiChu = (txtGhiChu.Text.Trim)
 
             Return True
