@@ -159,12 +159,9 @@ RaiseError:
 
     '---------------------------------------------------------------------
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
-        Dim bOK As Boolean
         ' CheckValid runs before TakeObject, so a read-only object is never written.
-        bOK = CheckValid()
-        If bOK = False Then Exit Sub
-        bOK = TakeObject()
-        If bOK = False Then Exit Sub
+        If CheckValid() = False Then Exit Sub
+        If TakeObject() = False Then Exit Sub
 
         If mvarInputData Then
             mvarObjCurrent.DBWork = mvarCol.DBWork
