@@ -265,30 +265,30 @@ Canh_Bao:
                     mvarObjCurrent.NgayThang = dBusinessDate
                 End If
                 If mvarObjCurrent.Save Then
-                    Dim nSecurity As New BSHotelSercurity.BSTheoDoiHanhDong
-                    nSecurity.DBWork = mvarObjCurrent.DBWork
-                    nSecurity.DataIOMethod = mvarObjCurrent.DataIOMethod
-                    nSecurity.Parent = mvarObjCurrent.NguoiDung
-                    nSecurity.ObjectID = mvarObjCurrent.ID
+                    Dim objTheoDoi As New BSHotelSercurity.BSTheoDoiHanhDong
+                    objTheoDoi.DBWork = mvarObjCurrent.DBWork
+                    objTheoDoi.DataIOMethod = mvarObjCurrent.DataIOMethod
+                    objTheoDoi.Parent = mvarObjCurrent.NguoiDung
+                    objTheoDoi.ObjectID = mvarObjCurrent.ID
 
                     ' Only the two charge types set ActionID and TableID. Any other flag type
                     ' saves the log entry with those left unset.
                     Select Case mvarFlagType
                         Case BFOGiaoDichVatTu1.TypeFlagParent.MiniBarCharge
                             If bLaInsert Then
-                                nSecurity.ActionID = 30
-                            Else : nSecurity.ActionID = 28
+                                objTheoDoi.ActionID = 30
+                            Else : objTheoDoi.ActionID = 28
                             End If
-                            nSecurity.TableID = 65
+                            objTheoDoi.TableID = 65
                         Case BFOGiaoDichVatTu1.TypeFlagParent.OtherCharge
                             If bLaInsert Then
-                                nSecurity.ActionID = 42
-                            Else : nSecurity.ActionID = 40
+                                objTheoDoi.ActionID = 42
+                            Else : objTheoDoi.ActionID = 40
                             End If
-                            nSecurity.TableID = 66
+                            objTheoDoi.TableID = 66
                     End Select
-                    BSHotelSercurity.BSHSubFunctions.GetServeDate(nSecurity.NgayThang, mvarObjCurrent.DBWork)
-                    nSecurity.Save()
+                    BSHotelSercurity.BSHSubFunctions.GetServeDate(objTheoDoi.NgayThang, mvarObjCurrent.DBWork)
+                    objTheoDoi.Save()
 
                     ' A free charge never reaches the guest's bill. For a chargeable one,
                     ' ParentRoot plus FlagParent find the existing folio. If one is found it is
