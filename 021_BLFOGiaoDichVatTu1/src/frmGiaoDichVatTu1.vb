@@ -294,13 +294,13 @@ Canh_Bao:
                     ' ParentRoot plus FlagParent find the existing folio. If one is found it is
                     ' updated in place, so the charge is not posted twice.
                     If Not mvarObjCurrent.FreeCharge And mvarCol.IsCreateFolio Then
-                        Dim nObjFolio As New QuaveTec.BFOFolio
-                        nObjFolio.ParentRoot = mvarObjCurrent.ID
-                        nObjFolio.FlagParent = mvarFlagType
-                        nObjFolio.DBWork = mvarObjCurrent.DBWork
+                        Dim objFolio As New QuaveTec.BFOFolio
+                        objFolio.ParentRoot = mvarObjCurrent.ID
+                        objFolio.FlagParent = mvarFlagType
+                        objFolio.DBWork = mvarObjCurrent.DBWork
 
-                        nObjFolio.LoadByParentRootAndFlagParent()
-                        If nObjFolio.ID = 0 Then
+                        objFolio.LoadByParentRootAndFlagParent()
+                        If objFolio.ID = 0 Then
                             Dim mObjFolio As New QuaveTec.BFOFolio
                             mObjFolio.DBWork = mvarObjCurrent.DBWork
                             mObjFolio.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.SQLServer
@@ -393,13 +393,13 @@ Canh_Bao:
         Else
             ' In edit mode Save is not called here. An existing folio is brought in line with the
             ' new number and total, then the dialog closes with OK.
-            Dim nObjFolio As New QuaveTec.BFOFolio
-            nObjFolio.ParentRoot = mvarObjCurrent.ID
-            nObjFolio.FlagParent = mvarFlagType
-            nObjFolio.DBWork = mvarObjCurrent.DBWork
+            Dim objFolio As New QuaveTec.BFOFolio
+            objFolio.ParentRoot = mvarObjCurrent.ID
+            objFolio.FlagParent = mvarFlagType
+            objFolio.DBWork = mvarObjCurrent.DBWork
 
-            nObjFolio.LoadByParentRootAndFlagParent()
-            If nObjFolio.ID <> 0 Then
+            objFolio.LoadByParentRootAndFlagParent()
+            If objFolio.ID <> 0 Then
                 QuaveTec.BFOFolio.UpdateMaThanhTienByParentRootAndFlagParent(mvarObjCurrent.DBWork, mvarObjCurrent.So, mvarObjCurrent.TongSoTien, mvarObjCurrent.ID, mvarFlagType, mvarObjCurrent.NguoiDung.ID)
             End If
             DialogResult = DialogResult.OK
