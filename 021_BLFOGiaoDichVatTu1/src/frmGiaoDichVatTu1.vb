@@ -722,7 +722,7 @@ Canh_Bao:
             mvarObjCurrent.Parent = mvarObjectParent.ID
             txtGuestNote.Text = mvarObjectParent.Comments
 
-            mvarColParent.DBWork = CType(mvarObjectParent, BLData60.BNHBaseDataClass).DBWork
+            mvarColParent.DBWork = mvarObjectParent.DBWork
             mvarColParent.LoadByRoom(txtRoomNo.Text.Trim, BFOInHouseRoom05.BFOInHouseMini.TypeStatusRoom.CheckIn)
             mvarColParent.ShowToComboBox(cboGuets)
 
