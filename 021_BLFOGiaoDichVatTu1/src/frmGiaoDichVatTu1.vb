@@ -575,9 +575,7 @@ Canh_Bao:
 
         If mLib.mChongLenThue Then
             If mvarIsIncludeVAT Then
-                Dim Th As Double = 0
-                Th = nServicesCharge + nSubTotal
-                nVATCharge = Th * mLib.mOptVATCharge / 100
+                nVATCharge = (nServicesCharge + nSubTotal) * mLib.mOptVATCharge / 100
                 txtVATCharge.Text = System.Math.Round(nVATCharge, 2)
             End If
         Else
