@@ -339,7 +339,7 @@ Public Class BLColHeThongTaiKhoan
         MyBase.New()
         mCol = New SortedList
         ' TableName is the prefix of every stored procedure name used by the Load methods.
-        TableName = "DMUC_CHHeThongTaiKhoan"
+        TableName = TABLE_HeThongTaiKhoan
         Title = "Hệ thống tài khoản"
     End Sub
     Public Function ShowToListView(ByRef LV As ListView, Optional ByVal AddItem As Boolean = False) As Boolean

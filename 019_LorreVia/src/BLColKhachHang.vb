@@ -394,7 +394,7 @@ Public Class BLColKhachHang
     ''' </summary>
     Public Sub New()
         MyBase.New()
-        Me.TableName = "DMUC_CHKhachHang"
+        Me.TableName = TABLE_KhachHang
         Me.Title = "Khách hàng"
     End Sub
 

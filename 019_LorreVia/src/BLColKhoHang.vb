@@ -398,7 +398,7 @@ Public Class BLColKhoHang
     ''' </summary>
     Public Sub New()
         MyBase.New()
-        TableName = "DMUC_KHKhoHang"
+        TableName = TABLE_KhoHang
         Title = "Kho hàng"
     End Sub
 

@@ -157,7 +157,7 @@ Public Class BLColLyDoXuatNhap
 
 
     Public Sub New()
-        Me.TableName = "DMUC_KHLyDo"
+        Me.TableName = TABLE_LyDo
         Me.Title = "Lý do xu?t nh?p"
     End Sub
     Public Function ShowToListView(ByVal Lv As ListView, Optional ByVal AddItem As Boolean = False) As Boolean

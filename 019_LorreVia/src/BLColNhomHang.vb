@@ -403,7 +403,7 @@ Public Class BLColNhomHang
     ''' </summary>
     Public Sub New()
         MyBase.New()
-        Me.TableName = "DMUC_CHNhomHang"
+        Me.TableName = TABLE_NhomHang
         Title = "Nhóm vật tư, sản phẩm"
     End Sub
 #Region "Co chung cho hau het cac class"

@@ -395,7 +395,7 @@ Public Class BLColPhanLoaiSanPham
         mCol = New Collections.SortedList
         ' Every stored procedure name is built from this value, for example
         ' DMUC_CHPhanLoaiThanhPham_Load_All.
-        TableName = "DMUC_CHPhanLoaiThanhPham"
+        TableName = TABLE_PhanLoaiThanhPham
         Title = "Phân loại chất lượng sản phẩm"
     End Sub
     Public Overloads Function ShowToListView(ByRef LV As System.Windows.Forms.ListView, Optional ByVal AddItem As Boolean = False) As Boolean

@@ -157,7 +157,7 @@ Public Class BLColPhuongThucDongGoi
 
 
     Public Sub New()
-        Me.TableName = "DMUC_CHPhuongThucDongGoi"
+        Me.TableName = TABLE_PTDongGoi
         Me.Title = "Phuong th?c dóng gói"
     End Sub
     Public Function ShowToListView(ByVal Lv As ListView, Optional ByVal AddItem As Boolean = False) As Boolean

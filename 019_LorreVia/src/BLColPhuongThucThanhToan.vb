@@ -199,7 +199,7 @@ Public Class BLColPhuongThucThanhToan
     Public Sub New()
         MyBase.New()
 
-        TableName = "DMUC_CHPhuongThucThanhToan"
+        TableName = TABLE_PTThanhToan
         Title = "Phuong th?c thanh toán"
 
     End Sub

@@ -198,7 +198,7 @@ Public Class BLColPhuongThucVanChuyen
     Public Sub New()
         MyBase.New()
 
-        TableName = "DMUC_CHPhuongThucVanChuyen"
+        TableName = TABLE_PTVanChuyen
         Title = "Phuong th?c v?n chuy?n"
 
     End Sub

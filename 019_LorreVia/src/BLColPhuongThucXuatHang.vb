@@ -199,7 +199,7 @@ Public Class BLColPhuongThucXuatHang
     Public Sub New()
         MyBase.New()
 
-        TableName = "DMUC_CHPhuongThucXuatHang"
+        TableName = TABLE_PTXuatHang
         Title = "Phương thức xuất hàng"
 
     End Sub

@@ -400,7 +400,7 @@ Public Class BLColThoiGianDuTruVatTu
     Sub New()
         ' Every stored-procedure name is built from this prefix, so changing it changes all the
         ' calls.
-        TableName = "DMUC_CHThoiGianDuTru"
+        TableName = TABLE_ThoiGianDuTruVatTu
         Title = "Thời gian dữ trũ vật tư"
     End Sub
     Public Function ShowToListView(ByRef LV As ListView, Optional ByVal AddItem As Boolean = False) As Boolean

@@ -314,7 +314,7 @@ Public Class BLHeThongTaiKhoan
         MyBase.New()
         ' Counts instances created in this process; it is never decremented.
         mintCount += 1
-        TableName = "DMUC_CHHeThongTaiKhoan"
+        TableName = TABLE_HeThongTaiKhoan
         Title = "Hệ thống tài khoản"
     End Sub
 #Region " List View "

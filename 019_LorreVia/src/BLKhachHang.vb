@@ -735,7 +735,7 @@ Public Class BLKhachHang
         mvarStore1 = ""
         mvarStore2 = ""
         mvarFlagType = New BLData60.BLIndex
-        TableName = "DMUC_CHKhachHang"
+        TableName = TABLE_KhachHang
         Title = "Khách hàng"
     End Sub
     Private Sub Check_NumberData(ByVal sender As Object, _

@@ -722,7 +722,7 @@ Public Class BLKhoHang
     Public Sub New()
         mintCount = mintCount + 1
         DiaChi = New BLData60.BLDiaChi
-        TableName = "DMUC_KHKhoHang"
+        TableName = TABLE_KhoHang
         Title = "Kho hàng"
     End Sub
     ''' <summary>

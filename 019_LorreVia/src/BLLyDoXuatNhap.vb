@@ -311,7 +311,7 @@ Public Class BLLyDoXuatNhap
 
     Public Sub New()
         mintCount += 1
-        TableName = "DMUC_KHLyDo"
+        TableName = TABLE_LyDo
         ' Caption used for this class's message boxes.
         Title = "Lý do xu?t nh?p"
     End Sub

@@ -13,7 +13,7 @@ Public Class BLNhomHang : Inherits BNHBaseDataClass
         mintCount += 1
         ' Procedure names are built from this prefix, e.g. "DMUC_CHNhomHang_Load", "_Insert",
         ' "_Update", "_Delete", "_Delete_ByParent".
-        TableName = "DMUC_CHNhomHang"
+        TableName = TABLE_NhomHang
         Title = "Nhóm vật tư, sản phẩm"
     End Sub
     Dim mvarID As Integer

@@ -311,7 +311,7 @@ Public Class BLPhanLoaiSanPham
         ' Shared across all instances and only ever incremented in the shown code.
         mintCount += 1
         ' TableName prefixes every procedure name, e.g. DMUC_CHPhanLoaiThanhPham_Load.
-        TableName = "DMUC_CHPhanLoaiThanhPham"
+        TableName = TABLE_PhanLoaiThanhPham
         Title = "Phân loại chất lượng sản phẩm"
     End Sub
 #End Region

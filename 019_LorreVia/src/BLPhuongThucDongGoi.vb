@@ -245,7 +245,7 @@ Public Class BLPhuongThucDongGoi
         ' Counts every instance ever created. The shown code never lowers it.
         mintCount = mintCount + 1
         ' Procedure names are built from this prefix, e.g. "DMUC_CHPhuongThucDongGoi_Load".
-        Me.TableName = "DMUC_CHPhuongThucDongGoi"
+        Me.TableName = TABLE_PTDongGoi
         Me.Title = "Phuong th?c dóng gói"
     End Sub
 

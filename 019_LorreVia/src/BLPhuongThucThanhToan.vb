@@ -247,7 +247,7 @@ Public Class BLPhuongThucThanhToan
         mintCount += 1
         ' Procedure names are built from this, e.g. "DMUC_CHPhuongThucThanhToan_Load", "_Insert",
         ' "_Update" and "_Delete".
-        TableName = "DMUC_CHPhuongThucThanhToan"
+        TableName = TABLE_PTThanhToan
         ' This is used as the caption of the error message boxes.
         Title = "Phuong th?c thanh toán"
     End Sub

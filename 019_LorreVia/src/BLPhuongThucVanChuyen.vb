@@ -246,7 +246,7 @@ Public Class BLPhuongThucVanChuyen
         mintCount += 1
 
         ' Every procedure name is built from this prefix, e.g. "DMUC_CHPhuongThucVanChuyen_Load".
-        TableName = "DMUC_CHPhuongThucVanChuyen"
+        TableName = TABLE_PTVanChuyen
         Title = "Phuong th?c v?n chuy?n"
     End Sub
 

@@ -252,7 +252,7 @@ Public Class BLPhuongThucXuatHang
 		mintCount = mintCount + 1
 		' The table name is the prefix of every stored procedure name, for example
 		' DMUC_CHPhuongThucXuatHang_Insert for a new record.
-		Me.TableName = "DMUC_CHPhuongThucXuatHang"
+		Me.TableName = TABLE_PTXuatHang
 		Me.Title = "Phương thức xuất hàng"
 	End Sub
 #End Region

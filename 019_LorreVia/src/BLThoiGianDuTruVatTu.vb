@@ -300,7 +300,7 @@ Public Class BLThoiGianDuTruVatTu
 		' Counts every instance created, shared across the class.
 		mintCount = mintCount + 1
 		' TableName is the prefix for every stored procedure, e.g. "DMUC_CHThoiGianDuTru_Load".
-		TableName = "DMUC_CHThoiGianDuTru"
+		TableName = TABLE_ThoiGianDuTruVatTu
 		Me.Title = "Th?i gian d? tru v?t tu"
 	End Sub
 
