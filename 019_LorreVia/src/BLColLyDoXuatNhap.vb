@@ -172,7 +172,7 @@ Public Class BLColLyDoXuatNhap
             Dim j As Integer
             lvNewItem.Text = "Add New..."
             ' This Tag marks the row as the add-new entry, not a reason.
-            lvNewItem.Tag = "ZENLETEC_ADDNEW"
+            lvNewItem.Tag = ADD_NEW_ITEM
             Lv.Items.Add(lvNewItem)
             ' One blank subitem per column on top of the text, for example 2 columns gives 3
             ' subitems.

@@ -423,7 +423,7 @@ Public Class BLColNhomHang
             mItem.Text = "<Thêm mới...>"
             ' The tag lets the list handler tell the add-new row apart from rows tagged with
             ' objects.
-            mItem.Tag = "ZENLETEC_ADDNEW"
+            mItem.Tag = ADD_NEW_ITEM
             LV.Items.Add(mItem)
             ' Empty subitems give the add-new row a cell in every column.
             For i = 1 To LV.Columns.Count

@@ -172,7 +172,7 @@ Public Class BLColPhuongThucDongGoi
             Dim j As Integer
             lvNewItem.Text = "Add New..."
             ' The Tag lets handlers tell this row apart from real entries.
-            lvNewItem.Tag = "ZENLETEC_ADDNEW"
+            lvNewItem.Tag = ADD_NEW_ITEM
             Lv.Items.Add(lvNewItem)
             ' With 3 columns this gives the row 4 subitems, one more than the columns.
             For j = 1 To Lv.Columns.Count

@@ -417,7 +417,7 @@ Public Class BLColThoiGianDuTruVatTu
             mListItem = New ListViewItem
             mListItem.Text = "<Thêm mới...>"
             ' Callers recognise the placeholder row by this Tag rather than by its text.
-            mListItem.Tag = "ZENLETEC_ADDNEW"
+            mListItem.Tag = ADD_NEW_ITEM
             LV.Items.Add(mListItem)
             ' One blank subitem is added per column on top of the item's own first subitem. For
             ' example, 3 columns give 4 subitems, so the row never has fewer cells than headers.
