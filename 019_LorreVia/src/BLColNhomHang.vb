@@ -55,7 +55,7 @@ Public Class BLColNhomHang
         Dim objDataReader As SqlDataReader
         Dim strSQLString As String = ""
         Dim intIndex As Integer
-        Dim objDonVI As BLNhomHang
+        Dim objNhomHang As BLNhomHang
         Dim vObject As Object
         Dim vArr As ArrayList
         Dim vRec As Object()
@@ -82,11 +82,11 @@ Public Class BLColNhomHang
             End While
             objDataReader.Close()
             For Each vObject In vArr
-                objDonVI = New BLNhomHang
-                objDonVI.DBWork = Me.DBWork
-                objDonVI.TableName = Me.TableName
-                objDonVI.DataIOMethod = Me.DataIOMethod
-                With objDonVI
+                objNhomHang = New BLNhomHang
+                objNhomHang.DBWork = Me.DBWork
+                objNhomHang.TableName = Me.TableName
+                objNhomHang.DataIOMethod = Me.DataIOMethod
+                With objNhomHang
                     ' The procedure must return at least five columns in this order: ID, Parent,
                     ' Ma, Ten, GhiChu.
                     .ID = vObject(0)
@@ -95,8 +95,8 @@ Public Class BLColNhomHang
                     .Ten = vObject(3)
                     .GhiChu = vObject(4)
                 End With
-                Me.Add(objDonVI)
-                objDonVI = Nothing
+                Me.Add(objNhomHang)
+                objNhomHang = Nothing
             Next
             LoadAll = True
             objCommand = Nothing
@@ -113,7 +113,7 @@ Public Class BLColNhomHang
         Dim objDataReader As OleDbDataReader
         Dim strSQLString As String = ""
         Dim intIndex As Integer
-        Dim objDonVI As BLNhomHang
+        Dim objNhomHang As BLNhomHang
         Dim vObject As Object
         Dim vArr As ArrayList
         Dim vRec As Object()
@@ -134,19 +134,19 @@ Public Class BLColNhomHang
             End While
             objDataReader.Close()
             For Each vObject In vArr
-                objDonVI = New BLNhomHang
-                objDonVI.ACCWork = Me.ACCWork
-                objDonVI.TableName = Me.TableName
-                objDonVI.DataIOMethod = Me.DataIOMethod
-                With objDonVI
+                objNhomHang = New BLNhomHang
+                objNhomHang.ACCWork = Me.ACCWork
+                objNhomHang.TableName = Me.TableName
+                objNhomHang.DataIOMethod = Me.DataIOMethod
+                With objNhomHang
                     .ID = vObject(0)
                     .Parent = vObject(1)
                     .Ma = vObject(2)
                     .Ten = vObject(3)
                     .GhiChu = vObject(4)
                 End With
-                Me.Add(objDonVI)
-                objDonVI = Nothing
+                Me.Add(objNhomHang)
+                objNhomHang = Nothing
             Next
             LoadAll = True
             objCommand = Nothing
@@ -162,7 +162,7 @@ Public Class BLColNhomHang
         Dim objDataReader As SqlDataReader
         Dim strSQLString As String = ""
         Dim intIndex As Integer
-        Dim objDonVI As BLNhomHang
+        Dim objNhomHang As BLNhomHang
         Dim vObject As Object
         Dim vArr As ArrayList
         Dim vRec As Object()
@@ -185,19 +185,19 @@ Public Class BLColNhomHang
             End While
             objDataReader.Close()
             For Each vObject In vArr
-                objDonVI = New BLNhomHang
-                objDonVI.DBWork = Me.DBWork
-                objDonVI.TableName = Me.TableName
-                objDonVI.DataIOMethod = Me.DataIOMethod
-                With objDonVI
+                objNhomHang = New BLNhomHang
+                objNhomHang.DBWork = Me.DBWork
+                objNhomHang.TableName = Me.TableName
+                objNhomHang.DataIOMethod = Me.DataIOMethod
+                With objNhomHang
                     .ID = vObject(0)
                     .Parent = vObject(1)
                     .Ma = vObject(2)
                     .Ten = vObject(3)
                     .GhiChu = vObject(4)
                 End With
-                Me.Add(objDonVI)
-                objDonVI = Nothing
+                Me.Add(objNhomHang)
+                objNhomHang = Nothing
             Next
             LoadByParent = True
             objCommand = Nothing
@@ -210,7 +210,7 @@ Public Class BLColNhomHang
         Dim objDataReader As OleDbDataReader
         Dim strSQLString As String = ""
         Dim intIndex As Integer
-        Dim objDonVI As BLNhomHang
+        Dim objNhomHang As BLNhomHang
         Dim vObject As Object
         Dim vArr As ArrayList
         Dim vRec As Object()
@@ -232,19 +232,19 @@ Public Class BLColNhomHang
             End While
             objDataReader.Close()
             For Each vObject In vArr
-                objDonVI = New BLNhomHang
-                objDonVI.ACCWork = Me.ACCWork
-                objDonVI.TableName = Me.TableName
-                objDonVI.DataIOMethod = Me.DataIOMethod
-                With objDonVI
+                objNhomHang = New BLNhomHang
+                objNhomHang.ACCWork = Me.ACCWork
+                objNhomHang.TableName = Me.TableName
+                objNhomHang.DataIOMethod = Me.DataIOMethod
+                With objNhomHang
                     .ID = vObject(0)
                     .Parent = vObject(1)
                     .Ma = vObject(2)
                     .Ten = vObject(3)
                     .GhiChu = vObject(4)
                 End With
-                Me.Add(objDonVI)
-                objDonVI = Nothing
+                Me.Add(objNhomHang)
+                objNhomHang = Nothing
             Next
             LoadByParent = True
             objCommand = Nothing
@@ -261,7 +261,7 @@ Public Class BLColNhomHang
         Dim objDataReader As SqlDataReader
         Dim strSQLString As String = ""
         Dim intIndex As Integer
-        Dim objDonVI As BLNhomHang
+        Dim objNhomHang As BLNhomHang
         Dim vObject As Object
         Dim vArr As ArrayList
         Dim vRec As Object()
@@ -283,19 +283,19 @@ Public Class BLColNhomHang
             End While
             objDataReader.Close()
             For Each vObject In vArr
-                objDonVI = New BLNhomHang
-                objDonVI.DBWork = Me.DBWork
-                objDonVI.TableName = Me.TableName
-                objDonVI.DataIOMethod = Me.DataIOMethod
-                With objDonVI
+                objNhomHang = New BLNhomHang
+                objNhomHang.DBWork = Me.DBWork
+                objNhomHang.TableName = Me.TableName
+                objNhomHang.DataIOMethod = Me.DataIOMethod
+                With objNhomHang
                     .ID = vObject(0)
                     .Parent = vObject(1)
                     .Ma = vObject(2)
                     .Ten = vObject(3)
                     .GhiChu = vObject(4)
                 End With
-                Me.Add(objDonVI)
-                objDonVI = Nothing
+                Me.Add(objNhomHang)
+                objNhomHang = Nothing
             Next
             LoadAllChildrent = True
         Catch objExp As Exception
@@ -307,7 +307,7 @@ Public Class BLColNhomHang
         Dim objDataReader As OleDbDataReader
         Dim strSQLString As String = ""
         Dim intIndex As Integer
-        Dim objDonVI As BLNhomHang
+        Dim objNhomHang As BLNhomHang
         Dim vObject As Object
         Dim vArr As ArrayList
         Dim vRec As Object()
@@ -329,19 +329,19 @@ Public Class BLColNhomHang
             End While
             objDataReader.Close()
             For Each vObject In vArr
-                objDonVI = New BLNhomHang
-                objDonVI.ACCWork = Me.ACCWork
-                objDonVI.TableName = Me.TableName
-                objDonVI.DataIOMethod = Me.DataIOMethod
-                With objDonVI
+                objNhomHang = New BLNhomHang
+                objNhomHang.ACCWork = Me.ACCWork
+                objNhomHang.TableName = Me.TableName
+                objNhomHang.DataIOMethod = Me.DataIOMethod
+                With objNhomHang
                     .ID = vObject(0)
                     .Parent = vObject(1)
                     .Ma = vObject(2)
                     .Ten = vObject(3)
                     .GhiChu = vObject(4)
                 End With
-                Me.Add(objDonVI)
-                objDonVI = Nothing
+                Me.Add(objNhomHang)
+                objNhomHang = Nothing
             Next
             LoadAllChildrent = True
         Catch objExp As Exception
