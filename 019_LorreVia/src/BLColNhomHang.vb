@@ -53,8 +53,6 @@ Public Class BLColNhomHang
     Public Function LoadAll() As Boolean
         Dim objCommand As New SqlCommand
         Dim objDataReader As SqlDataReader
-        Dim strSQLString As String = ""
-        Dim intIndex As Integer
         Dim objNhomHang As BLNhomHang
         Dim vObject As Object
         Dim vArr As ArrayList
@@ -62,8 +60,7 @@ Public Class BLColNhomHang
         Try
             ' The procedure name is built from TableName, e.g. DMUC_CHNhomHang_Load_All with the
             ' name set in New.
-            strSQLString = TableName & "_Load_All"
-            objCommand.CommandText = strSQLString
+            objCommand.CommandText = TableName & "_Load_All"
             objCommand.Connection = Me.DBWork
             objCommand.CommandType = CommandType.StoredProcedure
             objDataReader = objCommand.ExecuteReader()
@@ -71,11 +68,9 @@ Public Class BLColNhomHang
             ' connection is free again when the loop runs.
             vArr = New ArrayList
             While objDataReader.Read
-                Dim FCount As Integer
-                FCount = objDataReader.FieldCount
                 ' FieldCount - 1 because ReDim takes the upper bound; five columns give vRec(0 To
                 ' 4).
-                ReDim vRec(FCount - 1)
+                ReDim vRec(objDataReader.FieldCount - 1)
                 objDataReader.GetValues(vRec)
                 vArr.Add(vRec)
                 vRec = Nothing
@@ -111,23 +106,18 @@ Public Class BLColNhomHang
     Public Function LoadAll(ByRef IsAccess As Boolean) As Boolean
         Dim objCommand As New OleDbCommand
         Dim objDataReader As OleDbDataReader
-        Dim strSQLString As String = ""
-        Dim intIndex As Integer
         Dim objNhomHang As BLNhomHang
         Dim vObject As Object
         Dim vArr As ArrayList
         Dim vRec As Object()
         Try
-            strSQLString = TableName & "_Load_All"
-            objCommand.CommandText = strSQLString
+            objCommand.CommandText = TableName & "_Load_All"
             objCommand.Connection = Me.ACCWork
             objCommand.CommandType = CommandType.StoredProcedure
             objDataReader = objCommand.ExecuteReader()
             vArr = New ArrayList
             While objDataReader.Read
-                Dim FCount As Integer
-                FCount = objDataReader.FieldCount
-                ReDim vRec(FCount - 1)
+                ReDim vRec(objDataReader.FieldCount - 1)
                 objDataReader.GetValues(vRec)
                 vArr.Add(vRec)
                 vRec = Nothing
@@ -160,15 +150,12 @@ Public Class BLColNhomHang
     Public Function LoadByParent(ByRef Parent As Integer) As Boolean
         Dim objCommand As New SqlCommand
         Dim objDataReader As SqlDataReader
-        Dim strSQLString As String = ""
-        Dim intIndex As Integer
         Dim objNhomHang As BLNhomHang
         Dim vObject As Object
         Dim vArr As ArrayList
         Dim vRec As Object()
         Try
-            strSQLString = TableName & "_Load_ByParent"
-            objCommand.CommandText = strSQLString
+            objCommand.CommandText = TableName & "_Load_ByParent"
             objCommand.Connection = Me.DBWork
             ' The parameter name must match the one declared by the _Load_ByParent procedure.
             objCommand.Parameters.Add("@mvarParent", Parent)
@@ -176,9 +163,7 @@ Public Class BLColNhomHang
             objDataReader = objCommand.ExecuteReader()
             vArr = New ArrayList
             While objDataReader.Read
-                Dim FCount As Integer
-                FCount = objDataReader.FieldCount
-                ReDim vRec(FCount - 1)
+                ReDim vRec(objDataReader.FieldCount - 1)
                 objDataReader.GetValues(vRec)
                 vArr.Add(vRec)
                 vRec = Nothing
@@ -208,24 +193,19 @@ Public Class BLColNhomHang
     Public Function LoadByParent(ByRef Parent As Integer, ByRef IsAccess As Boolean) As Boolean
         Dim objCommand As New OleDbCommand
         Dim objDataReader As OleDbDataReader
-        Dim strSQLString As String = ""
-        Dim intIndex As Integer
         Dim objNhomHang As BLNhomHang
         Dim vObject As Object
         Dim vArr As ArrayList
         Dim vRec As Object()
         Try
-            strSQLString = TableName & "_Load_ByParent"
-            objCommand.CommandText = strSQLString
+            objCommand.CommandText = TableName & "_Load_ByParent"
             objCommand.Connection = Me.ACCWork
             objCommand.Parameters.Add("@mvarParent", Parent)
             objCommand.CommandType = CommandType.StoredProcedure
             objDataReader = objCommand.ExecuteReader()
             vArr = New ArrayList
             While objDataReader.Read
-                Dim FCount As Integer
-                FCount = objDataReader.FieldCount
-                ReDim vRec(FCount - 1)
+                ReDim vRec(objDataReader.FieldCount - 1)
                 objDataReader.GetValues(vRec)
                 vArr.Add(vRec)
                 vRec = Nothing
@@ -259,24 +239,19 @@ Public Class BLColNhomHang
     Public Function LoadAllChildrent(ByRef ID As Integer) As Boolean
         Dim objCommand As New SqlCommand
         Dim objDataReader As SqlDataReader
-        Dim strSQLString As String = ""
-        Dim intIndex As Integer
         Dim objNhomHang As BLNhomHang
         Dim vObject As Object
         Dim vArr As ArrayList
         Dim vRec As Object()
         Try
-            strSQLString = TableName & "_Load_AllChildrent"
-            objCommand.CommandText = strSQLString
+            objCommand.CommandText = TableName & "_Load_AllChildrent"
             objCommand.Connection = Me.DBWork
             objCommand.Parameters.Add("@mvarID", ID)
             objCommand.CommandType = CommandType.StoredProcedure
             objDataReader = objCommand.ExecuteReader()
             vArr = New ArrayList
             While objDataReader.Read
-                Dim FCount As Integer
-                FCount = objDataReader.FieldCount
-                ReDim vRec(FCount - 1)
+                ReDim vRec(objDataReader.FieldCount - 1)
                 objDataReader.GetValues(vRec)
                 vArr.Add(vRec)
                 vRec = Nothing
@@ -305,24 +280,19 @@ Public Class BLColNhomHang
     Public Function LoadAllChildrent(ByRef ID As Integer, ByRef IsAccess As Boolean) As Boolean
         Dim objCommand As New OleDbCommand
         Dim objDataReader As OleDbDataReader
-        Dim strSQLString As String = ""
-        Dim intIndex As Integer
         Dim objNhomHang As BLNhomHang
         Dim vObject As Object
         Dim vArr As ArrayList
         Dim vRec As Object()
         Try
-            strSQLString = TableName & "_Load_AllChildrent"
-            objCommand.CommandText = strSQLString
+            objCommand.CommandText = TableName & "_Load_AllChildrent"
             objCommand.Connection = Me.ACCWork
             objCommand.Parameters.Add("@mvarID", ID)
             objCommand.CommandType = CommandType.StoredProcedure
             objDataReader = objCommand.ExecuteReader()
             vArr = New ArrayList
             While objDataReader.Read
-                Dim FCount As Integer
-                FCount = objDataReader.FieldCount
-                ReDim vRec(FCount - 1)
+                ReDim vRec(objDataReader.FieldCount - 1)
                 objDataReader.GetValues(vRec)
                 vArr.Add(vRec)
                 vRec = Nothing
