@@ -51,7 +51,7 @@ Public Class BLColThoiGianDuTruVatTu
         Dim cmdToExecute As New SqlClient.SqlCommand
         Dim rd As SqlClient.SqlDataReader
         Dim SQLCommandText As String
-        Dim smTMPNhomVatTu As Object
+        Dim vRecord As Object
         Dim objTMPLoad As BLThoiGianDuTruVatTu
         Dim listTMPLoad As ArrayList
         Dim varValuesOfRecord() As Object
@@ -76,7 +76,7 @@ Public Class BLColThoiGianDuTruVatTu
             ' connection serves only one open data reader at a time and the new objects share
             ' DBWork.
             rd.Close()
-            For Each smTMPNhomVatTu In listTMPLoad
+            For Each vRecord In listTMPLoad
                 objTMPLoad = New BLThoiGianDuTruVatTu
                 'Load giá trị cho đối tượng mới
                 objTMPLoad.DBWork = DBWork
@@ -87,11 +87,11 @@ Public Class BLColThoiGianDuTruVatTu
                     ' and GhiChu in this order. With fewer than five columns this line throws, the
                     ' method returns False, and objects built from earlier rows stay in the
                     ' collection.
-                    .ID = smTMPNhomVatTu(0)
-                    .Parent = smTMPNhomVatTu(1)
-                    .Ma = smTMPNhomVatTu(2)
-                    .Ten = smTMPNhomVatTu(3)
-                    .GhiChu = smTMPNhomVatTu(4)
+                    .ID = vRecord(0)
+                    .Parent = vRecord(1)
+                    .Ma = vRecord(2)
+                    .Ten = vRecord(3)
+                    .GhiChu = vRecord(4)
                 End With
                 'Thêm đối tượng mới vào tập hợp
                 Add(objTMPLoad)
@@ -112,7 +112,7 @@ Public Class BLColThoiGianDuTruVatTu
         Dim cmdToExecute As New OleDb.OleDbCommand
         Dim rd As OleDb.OleDbDataReader
         Dim SQLCommandText As String
-        Dim smTMPNhomVatTu As Object
+        Dim vRecord As Object
         Dim objTMPLoad As BLThoiGianDuTruVatTu
         Dim listTMPLoad As ArrayList
         Dim varValuesOfRecord() As Object
@@ -133,18 +133,18 @@ Public Class BLColThoiGianDuTruVatTu
                 varValuesOfRecord = Nothing
             Loop
             rd.Close()
-            For Each smTMPNhomVatTu In listTMPLoad
+            For Each vRecord In listTMPLoad
                 objTMPLoad = New BLThoiGianDuTruVatTu
                 'Load giá trị cho đối tượng mới
                 objTMPLoad.ACCWork = ACCWork
                 objTMPLoad.TableName = TableName
                 objTMPLoad.DataIOMethod = DataIOMethod
                 With objTMPLoad
-                    .ID = smTMPNhomVatTu(0)
-                    .Parent = smTMPNhomVatTu(1)
-                    .Ma = smTMPNhomVatTu(2)
-                    .Ten = smTMPNhomVatTu(3)
-                    .GhiChu = smTMPNhomVatTu(4)
+                    .ID = vRecord(0)
+                    .Parent = vRecord(1)
+                    .Ma = vRecord(2)
+                    .Ten = vRecord(3)
+                    .GhiChu = vRecord(4)
                 End With
                 'Thêm đối tượng mới vào tập hợp
                 Add(objTMPLoad)
@@ -161,7 +161,7 @@ Public Class BLColThoiGianDuTruVatTu
         Dim cmdToExecute As New SqlClient.SqlCommand
         Dim rd As SqlClient.SqlDataReader
         Dim SQLCommandText As String
-        Dim smTMPNhomVatTu As Object
+        Dim vRecord As Object
         Dim objTMPLoad As BLThoiGianDuTruVatTu
         Dim listTMPLoad As ArrayList
         Dim varValuesOfRecord() As Object
@@ -185,18 +185,18 @@ Public Class BLColThoiGianDuTruVatTu
                 varValuesOfRecord = Nothing
             Loop
             rd.Close()
-            For Each smTMPNhomVatTu In listTMPLoad
+            For Each vRecord In listTMPLoad
                 objTMPLoad = New BLThoiGianDuTruVatTu
                 'Load giá trị cho đối tượng mới
                 objTMPLoad.DBWork = DBWork
                 objTMPLoad.TableName = TableName
                 objTMPLoad.DataIOMethod = DataIOMethod
                 With objTMPLoad
-                    .ID = smTMPNhomVatTu(0)
-                    .Parent = smTMPNhomVatTu(1)
-                    .Ma = smTMPNhomVatTu(2)
-                    .Ten = smTMPNhomVatTu(3)
-                    .GhiChu = smTMPNhomVatTu(4)
+                    .ID = vRecord(0)
+                    .Parent = vRecord(1)
+                    .Ma = vRecord(2)
+                    .Ten = vRecord(3)
+                    .GhiChu = vRecord(4)
                 End With
                 'Thêm đối tượng mới vào tập hợp
                 Add(objTMPLoad)
@@ -213,7 +213,7 @@ Public Class BLColThoiGianDuTruVatTu
         Dim cmdToExecute As New OleDb.OleDbCommand
         Dim rd As OleDb.OleDbDataReader
         Dim SQLCommandText As String
-        Dim smTMPNhomVatTu As Object
+        Dim vRecord As Object
         Dim objTMPLoad As BLThoiGianDuTruVatTu
         Dim listTMPLoad As ArrayList
         Dim varValuesOfRecord() As Object
@@ -240,18 +240,18 @@ Public Class BLColThoiGianDuTruVatTu
                 varValuesOfRecord = Nothing
             Loop
             rd.Close()
-            For Each smTMPNhomVatTu In listTMPLoad
+            For Each vRecord In listTMPLoad
                 objTMPLoad = New BLThoiGianDuTruVatTu
                 'Load giá trị cho đối tượng mới
                 objTMPLoad.ACCWork = ACCWork
                 objTMPLoad.TableName = TableName
                 objTMPLoad.DataIOMethod = DataIOMethod
                 With objTMPLoad
-                    .ID = smTMPNhomVatTu(0)
-                    .Parent = smTMPNhomVatTu(1)
-                    .Ma = smTMPNhomVatTu(2)
-                    .Ten = smTMPNhomVatTu(3)
-                    .GhiChu = smTMPNhomVatTu(4)
+                    .ID = vRecord(0)
+                    .Parent = vRecord(1)
+                    .Ma = vRecord(2)
+                    .Ten = vRecord(3)
+                    .GhiChu = vRecord(4)
                 End With
                 'Thêm đối tượng mới vào tập hợp
                 Add(objTMPLoad)
@@ -272,7 +272,7 @@ Public Class BLColThoiGianDuTruVatTu
         Dim cmdToExecute As New SqlClient.SqlCommand
         Dim rd As SqlClient.SqlDataReader
         Dim SQLCommandText As String
-        Dim smTMPNhomVatTu As Object
+        Dim vRecord As Object
         Dim objTMPLoad As BLThoiGianDuTruVatTu
         Dim listTMPLoad As ArrayList
         Dim varValuesOfRecord() As Object
@@ -296,18 +296,18 @@ Public Class BLColThoiGianDuTruVatTu
                 varValuesOfRecord = Nothing
             Loop
             rd.Close()
-            For Each smTMPNhomVatTu In listTMPLoad
+            For Each vRecord In listTMPLoad
                 objTMPLoad = New BLThoiGianDuTruVatTu
                 'Load giá trị cho đối tượng mới
                 objTMPLoad.DBWork = DBWork
                 objTMPLoad.TableName = TableName
                 objTMPLoad.DataIOMethod = DataIOMethod
                 With objTMPLoad
-                    .ID = smTMPNhomVatTu(0)
-                    .Parent = smTMPNhomVatTu(1)
-                    .Ma = smTMPNhomVatTu(2)
-                    .Ten = smTMPNhomVatTu(3)
-                    .GhiChu = smTMPNhomVatTu(4)
+                    .ID = vRecord(0)
+                    .Parent = vRecord(1)
+                    .Ma = vRecord(2)
+                    .Ten = vRecord(3)
+                    .GhiChu = vRecord(4)
                 End With
                 'Thêm đối tượng mới vào tập hợp
                 Add(objTMPLoad)
@@ -323,7 +323,7 @@ Public Class BLColThoiGianDuTruVatTu
         Dim cmdToExecute As New OleDb.OleDbCommand
         Dim rd As OleDb.OleDbDataReader
         Dim SQLCommandText As String
-        Dim smTMPNhomVatTu As Object
+        Dim vRecord As Object
         Dim objTMPLoad As BLThoiGianDuTruVatTu
         Dim listTMPLoad As ArrayList
         Dim varValuesOfRecord() As Object
@@ -348,18 +348,18 @@ Public Class BLColThoiGianDuTruVatTu
                 varValuesOfRecord = Nothing
             Loop
             rd.Close()
-            For Each smTMPNhomVatTu In listTMPLoad
+            For Each vRecord In listTMPLoad
                 objTMPLoad = New BLThoiGianDuTruVatTu
                 'Load giá trị cho đối tượng mới
                 objTMPLoad.ACCWork = ACCWork
                 objTMPLoad.TableName = TableName
                 objTMPLoad.DataIOMethod = DataIOMethod
                 With objTMPLoad
-                    .ID = smTMPNhomVatTu(0)
-                    .Parent = smTMPNhomVatTu(1)
-                    .Ma = smTMPNhomVatTu(2)
-                    .Ten = smTMPNhomVatTu(3)
-                    .GhiChu = smTMPNhomVatTu(4)
+                    .ID = vRecord(0)
+                    .Parent = vRecord(1)
+                    .Ma = vRecord(2)
+                    .Ten = vRecord(3)
+                    .GhiChu = vRecord(4)
                 End With
                 'Thêm đối tượng mới vào tập hợp
                 Add(objTMPLoad)
