@@ -62,7 +62,7 @@ Public Class BLColKhoHang
     Public Function LoadAll() As Boolean
         Dim oCmd As New SqlCommand
         Dim oReader As SqlDataReader
-        Dim oCol As BLKhoHang
+        Dim objKhoHang As BLKhoHang
         Dim vntData As Object
         Dim strSQL As String
         Dim buffer As ArrayList
@@ -89,43 +89,43 @@ Public Class BLColKhoHang
 
             'Gan gia tri cho Collection
             For Each vntData In buffer
-                oCol = New BLKhoHang
-                oCol.DBWork = Me.DBWork
-                oCol.TableName = Me.TableName
-                oCol.DataIOMethod = Me.DataIOMethod
+                objKhoHang = New BLKhoHang
+                objKhoHang.DBWork = Me.DBWork
+                objKhoHang.TableName = Me.TableName
+                objKhoHang.DataIOMethod = Me.DataIOMethod
 
                 ' Indexes 0-19 must follow the procedure's column order. A DBNull in a CType, CInt
                 ' or CDbl column throws, loading ends there, rows already added stay, and the
                 ' result is False.
-                oCol.ID = CType(vntData(0), Integer)
-                oCol.GeoCode = CType(vntData(1), Integer)
-                oCol.Ma = CType(vntData(2), String)
-                oCol.Ten = CType(vntData(3), String)
-                oCol.DiaChi.ID = CType(vntData(4), Integer)
-                oCol.DiaChiText = vntData(5)
-                oCol.GiamDoc = vntData(6)
-                oCol.DienThoai = vntData(7)
-                oCol.Fax = vntData(8)
-                oCol.TaiKhoan = vntData(9)
-                oCol.MaSoThue = vntData(10)
-                oCol.KeToanTruong = vntData(11)
-                oCol.NguoiGiaoDich = vntData(12)
-                oCol.WebSite = vntData(13)
-                oCol.Email = vntData(14)
-                oCol.GhiChu = vntData(15)
-                oCol.Store1 = vntData(16)
-                oCol.Store2 = vntData(17)
-                oCol.Store3 = CInt(vntData(18))
-                oCol.Store4 = CDbl(vntData(19))
-                oCol.DiaChi.DBWork = DBWork
-                oCol.DiaChi.TableName = TableNameDiaChi
+                objKhoHang.ID = CType(vntData(0), Integer)
+                objKhoHang.GeoCode = CType(vntData(1), Integer)
+                objKhoHang.Ma = CType(vntData(2), String)
+                objKhoHang.Ten = CType(vntData(3), String)
+                objKhoHang.DiaChi.ID = CType(vntData(4), Integer)
+                objKhoHang.DiaChiText = vntData(5)
+                objKhoHang.GiamDoc = vntData(6)
+                objKhoHang.DienThoai = vntData(7)
+                objKhoHang.Fax = vntData(8)
+                objKhoHang.TaiKhoan = vntData(9)
+                objKhoHang.MaSoThue = vntData(10)
+                objKhoHang.KeToanTruong = vntData(11)
+                objKhoHang.NguoiGiaoDich = vntData(12)
+                objKhoHang.WebSite = vntData(13)
+                objKhoHang.Email = vntData(14)
+                objKhoHang.GhiChu = vntData(15)
+                objKhoHang.Store1 = vntData(16)
+                objKhoHang.Store2 = vntData(17)
+                objKhoHang.Store3 = CInt(vntData(18))
+                objKhoHang.Store4 = CDbl(vntData(19))
+                objKhoHang.DiaChi.DBWork = DBWork
+                objKhoHang.DiaChi.TableName = TableNameDiaChi
                 ' TableNameDiaChi must be set before loading, since each address loads from that
                 ' table.
-                oCol.DiaChi.Load()
+                objKhoHang.DiaChi.Load()
                 ' The collection is not cleared first, so repeated loads append. Keys continue
                 ' from the current Count.
-                Add(oCol)
-                oCol = Nothing
+                Add(objKhoHang)
+                objKhoHang = Nothing
             Next
 
             LoadAll = True
@@ -143,7 +143,7 @@ Public Class BLColKhoHang
     Public Function LoadAll(ByRef IsAccess As Boolean) As Boolean
         Dim oCmd As New OleDb.OleDbCommand
         Dim oReader As OleDb.OleDbDataReader
-        Dim oCol As BLKhoHang
+        Dim objKhoHang As BLKhoHang
         Dim vntData As Object
         Dim strSQL As String
         Dim buffer As ArrayList
@@ -167,36 +167,36 @@ Public Class BLColKhoHang
 
             'Gan gia tri cho Collection
             For Each vntData In buffer
-                oCol = New BLKhoHang
-                oCol.ACCWork = Me.ACCWork
-                oCol.TableName = Me.TableName
-                oCol.DataIOMethod = Me.DataIOMethod
+                objKhoHang = New BLKhoHang
+                objKhoHang.ACCWork = Me.ACCWork
+                objKhoHang.TableName = Me.TableName
+                objKhoHang.DataIOMethod = Me.DataIOMethod
 
-                oCol.ID = CType(vntData(0), Integer)
-                oCol.GeoCode = CType(vntData(1), Integer)
-                oCol.Ma = CType(vntData(2), String)
-                oCol.Ten = CType(vntData(3), String)
-                oCol.DiaChi.ID = CType(vntData(4), Integer)
-                oCol.DiaChiText = vntData(5)
-                oCol.GiamDoc = vntData(6)
-                oCol.DienThoai = vntData(7)
-                oCol.Fax = vntData(8)
-                oCol.TaiKhoan = vntData(9)
-                oCol.MaSoThue = vntData(10)
-                oCol.KeToanTruong = vntData(11)
-                oCol.NguoiGiaoDich = vntData(12)
-                oCol.WebSite = vntData(13)
-                oCol.Email = vntData(14)
-                oCol.GhiChu = vntData(15)
-                oCol.Store1 = vntData(16)
-                oCol.Store2 = vntData(17)
-                oCol.Store3 = CInt(vntData(18))
-                oCol.Store4 = CDbl(vntData(19))
-                oCol.DiaChi.ACCWork = ACCWork
-                oCol.DiaChi.TableName = TableNameDiaChi
-                oCol.DiaChi.Load(True)
-                Add(oCol)
-                oCol = Nothing
+                objKhoHang.ID = CType(vntData(0), Integer)
+                objKhoHang.GeoCode = CType(vntData(1), Integer)
+                objKhoHang.Ma = CType(vntData(2), String)
+                objKhoHang.Ten = CType(vntData(3), String)
+                objKhoHang.DiaChi.ID = CType(vntData(4), Integer)
+                objKhoHang.DiaChiText = vntData(5)
+                objKhoHang.GiamDoc = vntData(6)
+                objKhoHang.DienThoai = vntData(7)
+                objKhoHang.Fax = vntData(8)
+                objKhoHang.TaiKhoan = vntData(9)
+                objKhoHang.MaSoThue = vntData(10)
+                objKhoHang.KeToanTruong = vntData(11)
+                objKhoHang.NguoiGiaoDich = vntData(12)
+                objKhoHang.WebSite = vntData(13)
+                objKhoHang.Email = vntData(14)
+                objKhoHang.GhiChu = vntData(15)
+                objKhoHang.Store1 = vntData(16)
+                objKhoHang.Store2 = vntData(17)
+                objKhoHang.Store3 = CInt(vntData(18))
+                objKhoHang.Store4 = CDbl(vntData(19))
+                objKhoHang.DiaChi.ACCWork = ACCWork
+                objKhoHang.DiaChi.TableName = TableNameDiaChi
+                objKhoHang.DiaChi.Load(True)
+                Add(objKhoHang)
+                objKhoHang = Nothing
             Next
 
             LoadAll = True
@@ -213,7 +213,7 @@ Public Class BLColKhoHang
     Public Function LoadLikeMa(ByRef Ma As String) As Boolean
         Dim oCmd As New SqlCommand
         Dim oReader As SqlDataReader
-        Dim oCol As BLKhoHang
+        Dim objKhoHang As BLKhoHang
         Dim vntData As Object
         Dim strSQL As String
         Dim buffer As ArrayList
@@ -238,36 +238,36 @@ Public Class BLColKhoHang
 
             'Gan gia tri cho Collection
             For Each vntData In buffer
-                oCol = New BLKhoHang
-                oCol.DBWork = Me.DBWork
-                oCol.TableName = Me.TableName
-                oCol.DataIOMethod = Me.DataIOMethod
+                objKhoHang = New BLKhoHang
+                objKhoHang.DBWork = Me.DBWork
+                objKhoHang.TableName = Me.TableName
+                objKhoHang.DataIOMethod = Me.DataIOMethod
 
-                oCol.ID = CType(vntData(0), Integer)
-                oCol.GeoCode = CType(vntData(1), Integer)
-                oCol.Ma = CType(vntData(2), String)
-                oCol.Ten = CType(vntData(3), String)
-                oCol.DiaChi.ID = CType(vntData(4), Integer)
-                oCol.DiaChiText = vntData(5)
-                oCol.GiamDoc = vntData(6)
-                oCol.DienThoai = vntData(7)
-                oCol.Fax = vntData(8)
-                oCol.TaiKhoan = vntData(9)
-                oCol.MaSoThue = vntData(10)
-                oCol.KeToanTruong = vntData(11)
-                oCol.NguoiGiaoDich = vntData(12)
-                oCol.WebSite = vntData(13)
-                oCol.Email = vntData(14)
-                oCol.GhiChu = vntData(15)
-                oCol.Store1 = vntData(16)
-                oCol.Store2 = vntData(17)
-                oCol.Store3 = CInt(vntData(18))
-                oCol.Store4 = CDbl(vntData(19))
-                oCol.DiaChi.DBWork = DBWork
-                oCol.DiaChi.TableName = TableNameDiaChi
-                oCol.DiaChi.Load()
-                Add(oCol)
-                oCol = Nothing
+                objKhoHang.ID = CType(vntData(0), Integer)
+                objKhoHang.GeoCode = CType(vntData(1), Integer)
+                objKhoHang.Ma = CType(vntData(2), String)
+                objKhoHang.Ten = CType(vntData(3), String)
+                objKhoHang.DiaChi.ID = CType(vntData(4), Integer)
+                objKhoHang.DiaChiText = vntData(5)
+                objKhoHang.GiamDoc = vntData(6)
+                objKhoHang.DienThoai = vntData(7)
+                objKhoHang.Fax = vntData(8)
+                objKhoHang.TaiKhoan = vntData(9)
+                objKhoHang.MaSoThue = vntData(10)
+                objKhoHang.KeToanTruong = vntData(11)
+                objKhoHang.NguoiGiaoDich = vntData(12)
+                objKhoHang.WebSite = vntData(13)
+                objKhoHang.Email = vntData(14)
+                objKhoHang.GhiChu = vntData(15)
+                objKhoHang.Store1 = vntData(16)
+                objKhoHang.Store2 = vntData(17)
+                objKhoHang.Store3 = CInt(vntData(18))
+                objKhoHang.Store4 = CDbl(vntData(19))
+                objKhoHang.DiaChi.DBWork = DBWork
+                objKhoHang.DiaChi.TableName = TableNameDiaChi
+                objKhoHang.DiaChi.Load()
+                Add(objKhoHang)
+                objKhoHang = Nothing
             Next
 
             LoadLikeMa = True
@@ -279,7 +279,7 @@ Public Class BLColKhoHang
     Public Function LoadLikeMa(ByRef Ma As String, ByRef IsAccess As Boolean) As Boolean
         Dim oCmd As New OleDb.OleDbCommand
         Dim oReader As OleDb.OleDbDataReader
-        Dim oCol As BLKhoHang
+        Dim objKhoHang As BLKhoHang
         Dim vntData As Object
         Dim strSQL As String
         Dim buffer As ArrayList
@@ -306,36 +306,36 @@ Public Class BLColKhoHang
 
             'Gan gia tri cho Collection
             For Each vntData In buffer
-                oCol = New BLKhoHang
-                oCol.ACCWork = Me.ACCWork
-                oCol.TableName = Me.TableName
-                oCol.DataIOMethod = Me.DataIOMethod
+                objKhoHang = New BLKhoHang
+                objKhoHang.ACCWork = Me.ACCWork
+                objKhoHang.TableName = Me.TableName
+                objKhoHang.DataIOMethod = Me.DataIOMethod
 
-                oCol.ID = CType(vntData(0), Integer)
-                oCol.GeoCode = CType(vntData(1), Integer)
-                oCol.Ma = CType(vntData(2), String)
-                oCol.Ten = CType(vntData(3), String)
-                oCol.DiaChi.ID = CType(vntData(4), Integer)
-                oCol.DiaChiText = vntData(5)
-                oCol.GiamDoc = vntData(6)
-                oCol.DienThoai = vntData(7)
-                oCol.Fax = vntData(8)
-                oCol.TaiKhoan = vntData(9)
-                oCol.MaSoThue = vntData(10)
-                oCol.KeToanTruong = vntData(11)
-                oCol.NguoiGiaoDich = vntData(12)
-                oCol.WebSite = vntData(13)
-                oCol.Email = vntData(14)
-                oCol.GhiChu = vntData(15)
-                oCol.Store1 = vntData(16)
-                oCol.Store2 = vntData(17)
-                oCol.Store3 = CInt(vntData(18))
-                oCol.Store4 = CDbl(vntData(19))
-                oCol.DiaChi.ACCWork = ACCWork
-                oCol.DiaChi.TableName = TableNameDiaChi
-                oCol.DiaChi.Load(True)
-                Add(oCol)
-                oCol = Nothing
+                objKhoHang.ID = CType(vntData(0), Integer)
+                objKhoHang.GeoCode = CType(vntData(1), Integer)
+                objKhoHang.Ma = CType(vntData(2), String)
+                objKhoHang.Ten = CType(vntData(3), String)
+                objKhoHang.DiaChi.ID = CType(vntData(4), Integer)
+                objKhoHang.DiaChiText = vntData(5)
+                objKhoHang.GiamDoc = vntData(6)
+                objKhoHang.DienThoai = vntData(7)
+                objKhoHang.Fax = vntData(8)
+                objKhoHang.TaiKhoan = vntData(9)
+                objKhoHang.MaSoThue = vntData(10)
+                objKhoHang.KeToanTruong = vntData(11)
+                objKhoHang.NguoiGiaoDich = vntData(12)
+                objKhoHang.WebSite = vntData(13)
+                objKhoHang.Email = vntData(14)
+                objKhoHang.GhiChu = vntData(15)
+                objKhoHang.Store1 = vntData(16)
+                objKhoHang.Store2 = vntData(17)
+                objKhoHang.Store3 = CInt(vntData(18))
+                objKhoHang.Store4 = CDbl(vntData(19))
+                objKhoHang.DiaChi.ACCWork = ACCWork
+                objKhoHang.DiaChi.TableName = TableNameDiaChi
+                objKhoHang.DiaChi.Load(True)
+                Add(objKhoHang)
+                objKhoHang = Nothing
             Next
 
             LoadLikeMa = True
