@@ -390,7 +390,7 @@ Public Class BLColThoiGianDuTruVatTu
     End Property
     Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
         ' Enumeration follows SortedList key order, which for position keys is insertion order.
-        GetEnumerator = CType(mCol.Values, System.Collections.IEnumerable).GetEnumerator()
+        GetEnumerator = mCol.Values.GetEnumerator()
     End Function
     Public Sub Remove(ByRef mObj As BLThoiGianDuTruVatTu)
         ' The entry holding mObj is found by value, so this works whichever Add stored it.
