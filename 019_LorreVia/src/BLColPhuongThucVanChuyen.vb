@@ -238,24 +238,24 @@ Public Class BLColPhuongThucVanChuyen
     ''' returns Nothing.
     ''' </summary>
     Public Function ChoiseItemInListview(Optional ByVal frmCaption As String = "") As BLPhuongThucVanChuyen
-        Dim zfrm As frmListview
-        zfrm = New frmListview
+        Dim frm As frmListview
+        frm = New frmListview
         Try
-            If frmCaption.Trim <> "" Then zfrm.Text = frmCaption
-            zfrm.TypeShow = LorreVia.frmListview.TypeClassShowInForm.ClassPhuongThucVanChuyen
-            Me.ShowToListView(zfrm.lvList)
-            zfrm.ShowDialog()
+            If frmCaption.Trim <> "" Then frm.Text = frmCaption
+            frm.TypeShow = LorreVia.frmListview.TypeClassShowInForm.ClassPhuongThucVanChuyen
+            Me.ShowToListView(frm.lvList)
+            frm.ShowDialog()
 
 
-            If zfrm.DialogResult = DialogResult.OK Then
-                ChoiseItemInListview = zfrm.mObjSelected
+            If frm.DialogResult = DialogResult.OK Then
+                ChoiseItemInListview = frm.mObjSelected
             End If
 
         Catch ex As Exception
 
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            zfrm.Dispose()
+            frm.Dispose()
         End Try
     End Function
 
@@ -268,24 +268,24 @@ Public Class BLColPhuongThucVanChuyen
     ''' with OK. A blank caption or label keeps the form's own text.
     ''' </summary>
     Public Overloads Function InputData(Optional ByRef frmCaption As String = "", Optional ByRef lblName As String = "") As Boolean
-        Dim zfrm As frmPhuongThucVanChuyen
-        zfrm = New frmPhuongThucVanChuyen
+        Dim frm As frmPhuongThucVanChuyen
+        frm = New frmPhuongThucVanChuyen
         Try
-            zfrm.InputData = True
-            zfrm.Col = Me
-            If Trim(frmCaption) <> "" Then zfrm.Text = frmCaption
-            If Trim(lblName) <> "" Then zfrm.lblTen.Text = lblName
-            zfrm.ShowDialog()
+            frm.InputData = True
+            frm.Col = Me
+            If Trim(frmCaption) <> "" Then frm.Text = frmCaption
+            If Trim(lblName) <> "" Then frm.lblTen.Text = lblName
+            frm.ShowDialog()
 
-            If zfrm.DialogResult = DialogResult.OK Then
+            If frm.DialogResult = DialogResult.OK Then
                 InputData = True
             Else
                 InputData = False
             End If
 
-            zfrm.Dispose()
+            frm.Dispose()
 
-            zfrm = Nothing
+            frm = Nothing
         Catch ex As Exception
 
             MessageBox.Show(ex.Message)
