@@ -50,30 +50,30 @@ Partial Friend Class frmKhoHang
         End If
         ' Entry mode keeps the dialog open: each OK saves one record and resets the form.
         If mvarInputData Then
-            Dim fld As BLKhoHang = New BLKhoHang
-            fld.SetControlToObject(Me)
-            fld.TakeObject()
-            fld.TableName = mvarCol.TableName
+            Dim objNew As BLKhoHang = New BLKhoHang
+            objNew.SetControlToObject(Me)
+            objNew.TakeObject()
+            objNew.TableName = mvarCol.TableName
             Select Case mvarCol.DataIOMethod
                 ' ADOUseAPP writes nothing here; the record still goes into the collection.
                 Case BNHDatabeseIOMethod.ADOUseAPP
                 Case BNHDatabeseIOMethod.ADOUseACC
-                    fld.ACCWork = mvarCol.ACCWork
-                    fld.Save(True)
+                    objNew.ACCWork = mvarCol.ACCWork
+                    objNew.Save(True)
                 Case BNHDatabeseIOMethod.ADOUseDB
-                    fld.DBWork = mvarCol.DBWork
-                    fld.Save()
+                    objNew.DBWork = mvarCol.DBWork
+                    objNew.Save()
             End Select
             ' Added only after Save returns, so a failing Save leaves the collection and the typed
             ' values untouched.
-            mvarCol.Add(fld)
-            fld.ResetControls(Me)
+            mvarCol.Add(objNew)
+            objNew.ResetControls(Me)
             ' OK waits for the next edit with a non-blank Ten; nothing here re-enables Cancel,
             ' leaving cmdNone to close the dialog.
             cmdOk.Enabled = False
             cmdCancel.Enabled = False
             txtMa.Select()
-            fld = Nothing
+            objNew = Nothing
         Else
             Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
