@@ -168,7 +168,7 @@ InvalidInput:
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
 
-    Private Sub frmChiTietGiaoDichNhaHang_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub frmChiTietDinhMuc_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Me.cmdOk.NotifyDefault(True)
         Me.cmdOk.Enabled = False
         If mvarInputData Then
