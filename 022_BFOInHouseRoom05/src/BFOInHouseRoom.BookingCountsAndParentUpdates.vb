@@ -11,35 +11,35 @@ Partial Public Class BFOInHouseRoom
 #Region "Static Function"
 
     Public Shared Function CountRoomBooking(ByRef DBW As SqlConnection, ByVal nParentID As Int32, ByVal nRoomTypeID As Int32) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_CountRoom_Booking"
-            Conn.Parameters.AddWithValue("@mvarID", nParentID)
-            Conn.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
-            Conn.CommandType = CommandType.StoredProcedure
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.StoredProcedure
+            Cmd.Parameters.AddWithValue("@mvarID", nParentID)
+            Cmd.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.StoredProcedure
             ' If the procedure returns no rows, ExecuteScalar gives Nothing and CInt turns that
             ' into 0. A DBNull first column would make CInt throw instead.
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
             Throw
         End Try
     End Function
     Public Shared Function CountRoomBooking_Rate(ByRef DBW As SqlConnection, ByVal nParentID As Int32, ByVal nRoomTypeID As Int32, ByVal dRate As Double) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_CountRoom_Booking_Rate"
-            Conn.Parameters.AddWithValue("@mvarID", nParentID)
-            Conn.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
-            Conn.Parameters.AddWithValue("@mvarRate", dRate)
-            Conn.CommandType = CommandType.StoredProcedure
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.Parameters.AddWithValue("@mvarID", nParentID)
+            Cmd.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
+            Cmd.Parameters.AddWithValue("@mvarRate", dRate)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
             Throw
@@ -47,18 +47,18 @@ Partial Public Class BFOInHouseRoom
     End Function
 
     Public Shared Function CountRoomBooking(ByRef DBW As SqlConnection, ByVal nParentID As Int32, ByVal dNgayThang As DateTime) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_CountRoom_Booking_SameDate"
-            Conn.Parameters.AddWithValue("@mvarID", nParentID)
+            Cmd.Parameters.AddWithValue("@mvarID", nParentID)
             ' The full DateTime is sent, time of day included. Passing Now instead of Today sends
             ' a different value to the procedure.
-            Conn.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
-            Conn.CommandType = CommandType.StoredProcedure
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
             Throw
@@ -66,17 +66,17 @@ Partial Public Class BFOInHouseRoom
     End Function
 
     Public Shared Function CountRoomBooking(ByRef DBW As SqlConnection, ByVal nParentID As Int32, ByVal dNgayThang As DateTime, ByVal nRoomTypeID As Int32) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_CountRoom_Booking_SameDate"
-            Conn.Parameters.AddWithValue("@mvarID", nParentID)
-            Conn.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
-            Conn.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
-            Conn.CommandType = CommandType.StoredProcedure
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.Parameters.AddWithValue("@mvarID", nParentID)
+            Cmd.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
+            Cmd.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
             Throw
@@ -88,18 +88,18 @@ Partial Public Class BFOInHouseRoom
     ''' Rate is sent as a Double, which AddWithValue maps to SqlDbType.Float.
     ''' </summary>
     Public Shared Function CountRoomBooking_Rate(ByRef DBW As SqlConnection, ByVal nParentID As Int32, ByVal dNgayThang As DateTime, ByVal nRoomTypeID As Int32, ByVal dRate As Double) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_CountRoom_Booking_SameDate_Rate"
-            Conn.Parameters.AddWithValue("@mvarID", nParentID)
-            Conn.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
-            Conn.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
-            Conn.Parameters.AddWithValue("@mvarRate", dRate)
-            Conn.CommandType = CommandType.StoredProcedure
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.Parameters.AddWithValue("@mvarID", nParentID)
+            Cmd.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
+            Cmd.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
+            Cmd.Parameters.AddWithValue("@mvarRate", dRate)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
             Throw
@@ -107,15 +107,15 @@ Partial Public Class BFOInHouseRoom
     End Function
 
     Public Shared Function CountGuestsBooking(ByRef DBW As SqlConnection, ByVal nParentID As Int32) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_CountGuests_Booking"
-            Conn.Parameters.AddWithValue("@mvarID", nParentID)
-            Conn.CommandType = CommandType.StoredProcedure
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.Parameters.AddWithValue("@mvarID", nParentID)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
             Throw
@@ -123,66 +123,66 @@ Partial Public Class BFOInHouseRoom
     End Function
 
     Public Shared Function CountGuestsBooking(ByRef DBW As SqlConnection, ByVal nParentID As Int32, ByVal nRoomTypeID As Int32) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_CountGuests_Booking"
-            Conn.Parameters.AddWithValue("@mvarID", nParentID)
-            Conn.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
-            Conn.CommandType = CommandType.StoredProcedure
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.Parameters.AddWithValue("@mvarID", nParentID)
+            Cmd.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
             Throw
         End Try
     End Function
     Public Shared Function CountGuestsBooking(ByRef DBW As SqlConnection, ByVal nParentID As Int32, ByVal dNgayThang As DateTime) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_CountGuests_Booking_SameDate"
-            Conn.Parameters.AddWithValue("@mvarID", nParentID)
-            Conn.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
-            Conn.CommandType = CommandType.StoredProcedure
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.Parameters.AddWithValue("@mvarID", nParentID)
+            Cmd.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
             Throw
         End Try
     End Function
     Public Shared Function CountGuestsBooking(ByRef DBW As SqlConnection, ByVal nParentID As Int32, ByVal dNgayThang As DateTime, ByVal nRoomTypeID As Int32) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_CountGuests_Booking_SameDate"
-            Conn.Parameters.AddWithValue("@mvarID", nParentID)
-            Conn.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
-            Conn.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
-            Conn.CommandType = CommandType.StoredProcedure
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.Parameters.AddWithValue("@mvarID", nParentID)
+            Cmd.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
+            Cmd.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
             Throw
         End Try
     End Function
     Public Shared Function CountGuestsBooking(ByRef DBW As SqlConnection, ByVal nParentID As Int32, ByVal dNgayThang As DateTime, ByVal nRoomTypeID As Int32, ByVal dRate As Double) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_CountGuests_Booking_SameDate"
-            Conn.Parameters.AddWithValue("@mvarID", nParentID)
-            Conn.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
-            Conn.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
-            Conn.CommandType = CommandType.StoredProcedure
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.Parameters.AddWithValue("@mvarID", nParentID)
+            Cmd.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
+            Cmd.Parameters.AddWithValue("@mvarRoomType", nRoomTypeID)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
             Throw
@@ -193,27 +193,27 @@ Partial Public Class BFOInHouseRoom
     ''' type filter is applied.
     ''' </summary>
     Public Shared Function CountRoomStayOverToNight(ByRef DBW As SqlConnection, ByVal dDate As DateTime) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_CountRoomsToNight"
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.Parameters.AddWithValue("@mvarNgayThang", dDate)
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.Parameters.AddWithValue("@mvarNgayThang", dDate)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
         End Try
     End Function
     Public Shared Function CountGuestsStayOverToNight(ByRef DBW As SqlConnection, ByVal dDate As DateTime) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_CountGuestsToNight"
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.Parameters.AddWithValue("@mvarNgayThang", dDate)
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.Parameters.AddWithValue("@mvarNgayThang", dDate)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
         End Try
@@ -222,26 +222,26 @@ Partial Public Class BFOInHouseRoom
     ''' Takes no parameters, so the count covers whatever rows the procedure selects.
     ''' </summary>
     Public Shared Function CountGuestPA18(ByRef DBW As SqlConnection) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactionsGetTotalGuestPA18"
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
         End Try
     End Function
     Public Shared Function CountGuestPA18_Sex(ByRef DBW As SqlConnection, ByVal nIDSex As Integer) As Integer
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactionsGetTotalGuestPA18_GioiTinh"
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.Parameters.AddWithValue("@mvarGioiTinh", nIDSex)
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.Parameters.AddWithValue("@mvarGioiTinh", nIDSex)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
         End Try
@@ -252,14 +252,14 @@ Partial Public Class BFOInHouseRoom
     ''' </summary>
     Public Shared Function CountGuestInRoom(ByRef DBW As SqlConnection, ByVal SoPhong As String) As Integer
         'Count Sochia phong de cong giong khach
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_CountGuestInHouse"
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.Parameters.AddWithValue("@mvarSoPhong", SoPhong)
-            Conn.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.Parameters.AddWithValue("@mvarSoPhong", SoPhong)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Dim A As Integer = CInt(Cmd.ExecuteScalar)
             Return A
         Catch Exp As Exception
             ' On any error the message is shown in a dialog and the function falls through to
@@ -272,7 +272,7 @@ Partial Public Class BFOInHouseRoom
     ''' </summary>
     Public Shared Function CountGuestSharedInRoom(ByRef DBW As SqlConnection, ByVal nIDTransact As Integer, ByVal nStatus As TypeStatusRoom) As Integer
         'Count Sochia phong de cong giong khach
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String
             Select Case nStatus
@@ -286,14 +286,14 @@ Partial Public Class BFOInHouseRoom
                     sSQL = "SELECT COUNT(ID) FROM DATA_FOTransactRooms WHERE ParentMe=@ParentMe AND Status =@Status"
                     ' CInt turns the enum into its numeric value, so Status is compared with that
                     ' number. Only this branch uses @Status.
-                    Conn.Parameters.AddWithValue("@Status", CInt(nStatus))
+                    Cmd.Parameters.AddWithValue("@Status", CInt(nStatus))
             End Select
-            Conn.Parameters.AddWithValue("@ParentMe", nIDTransact)
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.Text
-            Dim Value As Integer = CInt(Conn.ExecuteScalar)
-            Conn = Nothing
+            Cmd.Parameters.AddWithValue("@ParentMe", nIDTransact)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.Text
+            Dim Value As Integer = CInt(Cmd.ExecuteScalar)
+            Cmd = Nothing
             Return Value
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, "In House Room Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -302,17 +302,17 @@ Partial Public Class BFOInHouseRoom
     Public Shared Function CountGuestSharedInRoom(ByRef DBW As SqlConnection, ByVal nIDTransact As Integer) As Integer
         'Count Sochia phong de cong giong khach
         'theo nIDInHouse
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String
             ' Status < 3 counts Status 0, 1 and 2. For non-negative statuses this is the same
             ' filter as ReservationCheckInCheckOut above.
             sSQL = "SELECT COUNT(ID) FROM DATA_FOTransactRooms WHERE ParentMe=@ParentMe AND Status <3"
-            Conn.Parameters.AddWithValue("@ParentMe", nIDTransact)
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.Text
-            Dim Value As Integer = CInt(Conn.ExecuteScalar)
+            Cmd.Parameters.AddWithValue("@ParentMe", nIDTransact)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.Text
+            Dim Value As Integer = CInt(Cmd.ExecuteScalar)
             Return Value
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, "Count Shared Guests Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -323,7 +323,7 @@ Partial Public Class BFOInHouseRoom
     ''' </summary>
     Public Shared Function CountRoomsInGroupByRoomType(ByRef DBW As SqlConnection, ByVal nIDGroup As Integer, ByVal nIDRoomType As Integer) As Integer
         'Count Sophong theo LoaiPhong cua group
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String
             ' ParentMe = 0 keeps only rows not linked to another row, so each room is counted
@@ -333,13 +333,13 @@ Partial Public Class BFOInHouseRoom
                    "       FROM            dbo.DATA_FOTransactRooms INNER JOIN " & _
                    "                          dbo.DMUC_FOPhong ON dbo.DATA_FOTransactRooms.Room = dbo.DMUC_FOPhong.ID " & _
                    "WHERE        (dbo.DMUC_FOPhong.Loai =@Loai) AND (dbo.DATA_FOTransactRooms.Status < 3) AND (dbo.DATA_FOTransactRooms.Parent =@Parent) AND (dbo.DATA_FOTransactRooms.ParentMe = 0)"
-            Conn.Parameters.AddWithValue("@Loai", nIDRoomType)
-            Conn.Parameters.AddWithValue("@Parent", nIDGroup)
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.Text
-            Dim Value As Integer = CInt(Conn.ExecuteScalar)
-            Conn = Nothing
+            Cmd.Parameters.AddWithValue("@Loai", nIDRoomType)
+            Cmd.Parameters.AddWithValue("@Parent", nIDGroup)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.Text
+            Dim Value As Integer = CInt(Cmd.ExecuteScalar)
+            Cmd = Nothing
             Return Value
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, "Count Rooms In Group Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -347,22 +347,22 @@ Partial Public Class BFOInHouseRoom
     End Function
     Public Shared Function CountRoomsInGroupByRoomTypeAndRate(ByRef DBW As SqlConnection, ByVal nIDGroup As Integer, ByVal nIDRoomType As Integer, ByVal nRate As Double) As Integer
         'Count Sophong theo LoaiPhong cua group
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String
             sSQL = "SELECT        COUNT(dbo.DATA_FOTransactRooms.ID) AS A " & _
                    "       FROM            dbo.DATA_FOTransactRooms INNER JOIN " & _
                    "                          dbo.DMUC_FOPhong ON dbo.DATA_FOTransactRooms.Room = dbo.DMUC_FOPhong.ID " & _
                    "WHERE        (dbo.DMUC_FOPhong.Loai =@Loai) AND (dbo.DATA_FOTransactRooms.Status < 3) AND (dbo.DATA_FOTransactRooms.Parent =@Parent) AND (dbo.DATA_FOTransactRooms.ParentMe = 0) AND (dbo.DATA_FOTransactRooms.Rate =@Rate) "
-            Conn.Parameters.AddWithValue("@Loai", nIDRoomType)
-            Conn.Parameters.AddWithValue("@Parent", nIDGroup)
+            Cmd.Parameters.AddWithValue("@Loai", nIDRoomType)
+            Cmd.Parameters.AddWithValue("@Parent", nIDGroup)
             ' Rate is compared with = on a Float. A rate that differs in any digit is not counted.
-            Conn.Parameters.AddWithValue("@Rate", nRate)
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.Text
-            Dim Value As Integer = CInt(Conn.ExecuteScalar)
-            Conn = Nothing
+            Cmd.Parameters.AddWithValue("@Rate", nRate)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.Text
+            Dim Value As Integer = CInt(Cmd.ExecuteScalar)
+            Cmd = Nothing
             Return Value
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, "Count Rooms In Group Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -370,7 +370,7 @@ Partial Public Class BFOInHouseRoom
     End Function
     Public Shared Function CountGuestsInGroupByRoomType(ByRef DBW As SqlConnection, ByVal nIDGroup As Integer, ByVal nIDRoomType As Integer) As Integer
         'Count Sokhach theo LoaiPhong cua group
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String
             ' Same query as CountRoomsInGroupByRoomType but without ParentMe = 0. Rows linked
@@ -380,13 +380,13 @@ Partial Public Class BFOInHouseRoom
                    "       FROM            dbo.DATA_FOTransactRooms INNER JOIN " & _
                    "                          dbo.DMUC_FOPhong ON dbo.DATA_FOTransactRooms.Room = dbo.DMUC_FOPhong.ID " & _
                    "WHERE        (dbo.DMUC_FOPhong.Loai =@Loai) AND (dbo.DATA_FOTransactRooms.Status < 3) AND (dbo.DATA_FOTransactRooms.Parent =@Parent) "
-            Conn.Parameters.AddWithValue("@Loai", nIDRoomType)
-            Conn.Parameters.AddWithValue("@Parent", nIDGroup)
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.Text
-            Dim Value As Integer = CInt(Conn.ExecuteScalar)
-            Conn = Nothing
+            Cmd.Parameters.AddWithValue("@Loai", nIDRoomType)
+            Cmd.Parameters.AddWithValue("@Parent", nIDGroup)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.Text
+            Dim Value As Integer = CInt(Cmd.ExecuteScalar)
+            Cmd = Nothing
             Return Value
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, "Count Rooms In Group Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -394,36 +394,36 @@ Partial Public Class BFOInHouseRoom
     End Function
     Public Shared Function CountGuestsInGroupByRoomTypeAndRate(ByRef DBW As SqlConnection, ByVal nIDGroup As Integer, ByVal nIDRoomType As Integer, ByVal nRate As Double) As Integer
         'Count Sokhach theo LoaiPhong cua group
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String
             sSQL = "SELECT        COUNT(dbo.DATA_FOTransactRooms.ID) AS A " & _
                    "       FROM            dbo.DATA_FOTransactRooms INNER JOIN " & _
                    "                          dbo.DMUC_FOPhong ON dbo.DATA_FOTransactRooms.Room = dbo.DMUC_FOPhong.ID " & _
                    "WHERE        (dbo.DMUC_FOPhong.Loai =@Loai) AND (dbo.DATA_FOTransactRooms.Status < 3) AND (dbo.DATA_FOTransactRooms.Parent =@Parent)  AND (dbo.DATA_FOTransactRooms.Rate =@Rate) "
-            Conn.Parameters.AddWithValue("@Loai", nIDRoomType)
-            Conn.Parameters.AddWithValue("@Parent", nIDGroup)
-            Conn.Parameters.AddWithValue("@Rate", nRate)
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.Text
-            Dim Value As Integer = CInt(Conn.ExecuteScalar)
-            Conn = Nothing
+            Cmd.Parameters.AddWithValue("@Loai", nIDRoomType)
+            Cmd.Parameters.AddWithValue("@Parent", nIDGroup)
+            Cmd.Parameters.AddWithValue("@Rate", nRate)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.Text
+            Dim Value As Integer = CInt(Cmd.ExecuteScalar)
+            Cmd = Nothing
             Return Value
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, "Count Rooms In Group Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
     Public Shared Function UpdateParentMe(ByRef DBW As SqlConnection, ByVal Value As Integer, ByVal nID As Integer) As Boolean
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "DATA_FOTransactRooms_UpdateParentMe"
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.Parameters.AddWithValue("@mvarID", nID)
-            Conn.Parameters.AddWithValue("@mvarParentMe", Value)
-            Conn.CommandType = CommandType.StoredProcedure
-            Conn.ExecuteNonQuery()
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.Parameters.AddWithValue("@mvarID", nID)
+            Cmd.Parameters.AddWithValue("@mvarParentMe", Value)
+            Cmd.CommandType = CommandType.StoredProcedure
+            Cmd.ExecuteNonQuery()
             ' True means the procedure ran without error, not that a row changed. An unknown nID
             ' still returns True.
             Return True
@@ -437,15 +437,15 @@ Partial Public Class BFOInHouseRoom
     ''' comes before the ID.
     ''' </summary>
     Public Shared Function UpdateCapDo(ByRef DBW As SqlConnection, ByVal Value As Integer, ByVal nID As Integer) As Boolean
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "Update DATA_FOTransactRooms SET CapDo =@CapDo Where ID=@ID"
-            Conn.Parameters.AddWithValue("@CapDo", Value)
-            Conn.Parameters.AddWithValue("@ID", nID)
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.Text
-            Conn.ExecuteNonQuery()
+            Cmd.Parameters.AddWithValue("@CapDo", Value)
+            Cmd.Parameters.AddWithValue("@ID", nID)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.Text
+            Cmd.ExecuteNonQuery()
             Return True
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, "In House Room Error: UpdateParentMe", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -458,16 +458,16 @@ Partial Public Class BFOInHouseRoom
     ''' </summary>
     Public Shared Function UpdateParent(ByRef DBW As SqlConnection, ByVal nNewParent As Integer, ByVal nIDInHouse As Integer) As Boolean
         'theo nIDInHouse
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "UPDATE DATA_FOTransactRooms SET PARENT=@NewParent WHERE ID=@ID"
-            Conn.Parameters.AddWithValue("@NewParent", nNewParent)
-            Conn.Parameters.AddWithValue("@ID", nIDInHouse)
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.Text
+            Cmd.Parameters.AddWithValue("@NewParent", nNewParent)
+            Cmd.Parameters.AddWithValue("@ID", nIDInHouse)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.Text
             ' The affected row count is ignored, so a missing nIDInHouse still gives True.
-            Conn.ExecuteNonQuery()
+            Cmd.ExecuteNonQuery()
             Return True
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, "In House Room Error: Update Parent", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -478,17 +478,17 @@ Partial Public Class BFOInHouseRoom
     ''' nOldParent, no value changes.
     ''' </summary>
     Public Shared Function UpdateParentByOldParent(ByRef DBW As SqlConnection, ByVal nNewParent As Integer, ByVal nOldParent As Integer) As Boolean
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "UPDATE DATA_FOTransactRooms SET PARENT=@NewParent WHERE Parent=@OldParent"
-            Conn.Parameters.AddWithValue("@NewParent", nNewParent)
-            Conn.Parameters.AddWithValue("@OldParent", nOldParent)
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.Text
+            Cmd.Parameters.AddWithValue("@NewParent", nNewParent)
+            Cmd.Parameters.AddWithValue("@OldParent", nOldParent)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.Text
             ' If no row has Parent = nOldParent, nothing is updated and the function still returns
             ' True.
-            Conn.ExecuteNonQuery()
+            Cmd.ExecuteNonQuery()
             Return True
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, "In House Room Error: Update Parent", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -499,15 +499,15 @@ Partial Public Class BFOInHouseRoom
     ''' result.
     ''' </summary>
     Public Shared Function UpdateParentByParent(ByRef DBW As SqlConnection, ByVal nNewParent As Integer, ByVal nOldParent As Integer) As Boolean
-        Dim Conn As New SqlCommand
+        Dim Cmd As New SqlCommand
         Try
             Dim sSQL As String = "UPDATE DATA_FOTransactRooms SET PARENT=@NewParent WHERE Parent=@OldParent"
-            Conn.Parameters.AddWithValue("@NewParent", nNewParent)
-            Conn.Parameters.AddWithValue("@OldParent", nOldParent)
-            Conn.CommandText = sSQL
-            Conn.Connection = DBW
-            Conn.CommandType = CommandType.Text
-            Conn.ExecuteNonQuery()
+            Cmd.Parameters.AddWithValue("@NewParent", nNewParent)
+            Cmd.Parameters.AddWithValue("@OldParent", nOldParent)
+            Cmd.CommandText = sSQL
+            Cmd.Connection = DBW
+            Cmd.CommandType = CommandType.Text
+            Cmd.ExecuteNonQuery()
             Return True
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, "In House Room Error: Update Parent", MessageBoxButtons.OK, MessageBoxIcon.Error)
