@@ -22,8 +22,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandType = CommandType.StoredProcedure
             ' If the procedure returns no rows, ExecuteScalar gives Nothing and CInt turns that
             ' into 0. A DBNull first column would make CInt throw instead.
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
             Throw
         End Try
@@ -39,8 +38,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sSQL
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
             Throw
         End Try
@@ -58,8 +56,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sSQL
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
             Throw
         End Try
@@ -76,8 +73,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sSQL
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
             Throw
         End Try
@@ -99,8 +95,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sSQL
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
             Throw
         End Try
@@ -115,8 +110,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sSQL
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
             Throw
         End Try
@@ -132,8 +126,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sSQL
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
             Throw
         End Try
@@ -148,8 +141,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sSQL
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
             Throw
         End Try
@@ -165,8 +157,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sSQL
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
             Throw
         End Try
@@ -182,8 +173,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sSQL
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
             Throw
         End Try
@@ -200,8 +190,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.Connection = DBW
             Cmd.Parameters.AddWithValue("@mvarNgayThang", dDate)
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
         End Try
     End Function
@@ -213,8 +202,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.Connection = DBW
             Cmd.Parameters.AddWithValue("@mvarNgayThang", dDate)
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
         End Try
     End Function
@@ -228,8 +216,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sSQL
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
         End Try
     End Function
@@ -241,8 +228,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.Connection = DBW
             Cmd.Parameters.AddWithValue("@mvarGioiTinh", nIDSex)
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
         End Try
     End Function
@@ -259,8 +245,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.Connection = DBW
             Cmd.Parameters.AddWithValue("@mvarSoPhong", SoPhong)
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim A As Integer = CInt(Cmd.ExecuteScalar)
-            Return A
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
             ' On any error the message is shown in a dialog and the function falls through to
             ' return 0.
@@ -312,8 +297,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sSQL
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.Text
-            Dim Value As Integer = CInt(Cmd.ExecuteScalar)
-            Return Value
+            Return CInt(Cmd.ExecuteScalar)
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, "Count Shared Guests Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
