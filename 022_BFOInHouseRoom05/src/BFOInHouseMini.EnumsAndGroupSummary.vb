@@ -109,19 +109,19 @@ Partial Public Class BFOInHouseMini
     ''' </summary>
     Public Shared Function CountRoomsOfGroup_Guests(ByRef DBW As SqlClient.SqlConnection, ByVal nGroupID As Integer) As Integer
         Try
-            Dim sSQL As New SqlCommand
+            Dim cmd As New SqlCommand
             ' Status <= 2 also keeps negative statuses. With TypeStatusRoom values, that is
             ' NoStatus, Reservation, CheckIn and CheckOut.
             Dim sSQLString As String = "SELECT        COUNT(dbo.DATA_FOTransactRooms.ID) AS SL " &
                 " FROM            dbo.DATA_FOTransactRooms INNER JOIN" & vbCrLf &
                 "                         dbo.DMUC_FOPhong ON dbo.DATA_FOTransactRooms.Room = dbo.DMUC_FOPhong.ID" & vbCrLf &
         "WHERE        (dbo.DATA_FOTransactRooms.Status <= 2) AND (dbo.DATA_FOTransactRooms.Parent =@GroupID ) AND (dbo.DMUC_FOPhong.Parent = 0)"
-            sSQL.CommandText = sSQLString
-            sSQL.Connection = DBW
-            sSQL.CommandType = CommandType.Text
-            sSQL.Parameters.AddWithValue("@GroupID", nGroupID)
+            cmd.CommandText = sSQLString
+            cmd.Connection = DBW
+            cmd.CommandType = CommandType.Text
+            cmd.Parameters.AddWithValue("@GroupID", nGroupID)
 
-            Dim myVal As Object = sSQL.ExecuteScalar()
+            Dim myVal As Object = cmd.ExecuteScalar()
             If Not IsDBNull(myVal) AndAlso myVal IsNot Nothing Then
                 CountRoomsOfGroup_Guests = CInt(myVal)
             End If
@@ -136,17 +136,17 @@ Partial Public Class BFOInHouseMini
     ''' </summary>
     Public Shared Function CountRoomsOfGroup_Rooms(ByRef DBW As SqlClient.SqlConnection, ByVal nGroupID As Integer) As Integer
         Try
-            Dim sSQL As New SqlCommand
+            Dim cmd As New SqlCommand
             Dim sSQLString As String = "SELECT        COUNT(dbo.DATA_FOTransactRooms.ID) AS SL  " &
                 " FROM            dbo.DATA_FOTransactRooms INNER JOIN" & vbCrLf &
                 "                         dbo.DMUC_FOPhong ON dbo.DATA_FOTransactRooms.Room = dbo.DMUC_FOPhong.ID" & vbCrLf &
         "WHERE        (dbo.DATA_FOTransactRooms.Status <= 2) AND (dbo.DATA_FOTransactRooms.Parent = @GroupID ) AND (dbo.DMUC_FOPhong.Parent = 0) AND (dbo.DATA_FOTransactRooms.ParentMe = 0)"
-            sSQL.CommandText = sSQLString
-            sSQL.Connection = DBW
-            sSQL.CommandType = CommandType.Text
-            sSQL.Parameters.AddWithValue("@GroupID", nGroupID)
+            cmd.CommandText = sSQLString
+            cmd.Connection = DBW
+            cmd.CommandType = CommandType.Text
+            cmd.Parameters.AddWithValue("@GroupID", nGroupID)
 
-            Dim myVal As Object = sSQL.ExecuteScalar()
+            Dim myVal As Object = cmd.ExecuteScalar()
             If Not IsDBNull(myVal) AndAlso myVal IsNot Nothing Then
                 CountRoomsOfGroup_Rooms = CInt(myVal)
             End If
@@ -161,15 +161,15 @@ Partial Public Class BFOInHouseMini
     ''' </summary>
     Public Shared Function GetTotalAmount_Deposit_Payment_ByID(ByRef DBW As SqlClient.SqlConnection, ByVal TS_ID As Integer) As Double
         Try
-            Dim sSQL As New SqlCommand
+            Dim cmd As New SqlCommand
             Dim sSQLString As String = "DATA_FOFolio_GetPaymentByInHouseID"
-            sSQL.CommandText = sSQLString
-            sSQL.Connection = DBW
+            cmd.CommandText = sSQLString
+            cmd.Connection = DBW
             ' The name must match the procedure's declared parameter, or the call fails and -1 is
             ' returned.
-            sSQL.Parameters.AddWithValue("@mvarID", TS_ID)
-            sSQL.CommandType = CommandType.StoredProcedure
-            Dim myVal As Object = sSQL.ExecuteScalar()
+            cmd.Parameters.AddWithValue("@mvarID", TS_ID)
+            cmd.CommandType = CommandType.StoredProcedure
+            Dim myVal As Object = cmd.ExecuteScalar()
             If Not IsDBNull(myVal) AndAlso myVal IsNot Nothing Then
                 GetTotalAmount_Deposit_Payment_ByID = CDbl(myVal)
             End If
@@ -184,7 +184,7 @@ Partial Public Class BFOInHouseMini
     ''' </summary>
     Public Shared Function GetTotalAmount_Deposit(ByRef DBW As SqlClient.SqlConnection, ByVal nGroupID As Integer) As Integer
         Try
-            Dim sSQL As New SqlCommand
+            Dim cmd As New SqlCommand
             ' Filtering on DATA_FOTransactRooms.Parent drops folio lines with no matching stay
             ' row. With no matching lines the SUMs are null, and 0 is returned.
             Dim sSQLString As String = "SELECT        SUM(dbo.DATA_FOFolio.ThanhTien1) - SUM(dbo.DATA_FOFolio.ThanhTien) AS AAA" & vbCrLf &
@@ -192,11 +192,11 @@ Partial Public Class BFOInHouseMini
         "                         dbo.DATA_FOFolio ON dbo.DMUC_CHTaiKhoanThongKe.Ma = dbo.DATA_FOFolio.MaTK LEFT OUTER JOIN" & vbCrLf &
         "                         dbo.DATA_FOTransactRooms ON dbo.DATA_FOFolio.InHouse = dbo.DATA_FOTransactRooms.ID" & vbCrLf &
         "WHERE        (dbo.DMUC_CHTaiKhoanThongKe.MaTK2 = N'2') AND (dbo.DATA_FOFolio.FlagType2 = 1) AND (dbo.DATA_FOTransactRooms.Parent = @GroupID) AND (dbo.DATA_FOFolio.Status = 0)"
-            sSQL.CommandText = sSQLString
-            sSQL.Connection = DBW
-            sSQL.CommandType = CommandType.Text
-            sSQL.Parameters.AddWithValue("@GroupID", nGroupID)
-            Dim myVal As Object = sSQL.ExecuteScalar()
+            cmd.CommandText = sSQLString
+            cmd.Connection = DBW
+            cmd.CommandType = CommandType.Text
+            cmd.Parameters.AddWithValue("@GroupID", nGroupID)
+            Dim myVal As Object = cmd.ExecuteScalar()
             If Not IsDBNull(myVal) AndAlso myVal IsNot Nothing Then
                 GetTotalAmount_Deposit = CInt(myVal)
             End If
