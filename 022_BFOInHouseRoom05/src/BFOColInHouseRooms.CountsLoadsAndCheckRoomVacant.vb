@@ -106,9 +106,9 @@ Partial Public Class BFOColInHouseRooms
     ''' <remarks>Client Update 06.12.2014</remarks>
     Public Function LoadLikeNameAndStatus(ByRef GuestName As String, ByRef FistName As String, ByVal Status As BFOInHouseRoom.TypeStatusRoom) As Boolean
         Try
-            Dim nSQL As String = Me.TableName & "_Load_LikeName_Status"
+            Dim sSQL As String = Me.TableName & "_Load_LikeName_Status"
             Dim mSQLCommand As New SqlClient.SqlCommand
-            mSQLCommand.CommandText = nSQL
+            mSQLCommand.CommandText = sSQL
             mSQLCommand.Connection = Me.DBWork
             mSQLCommand.Parameters.AddWithValue("@mvarGuetsName", GuestName)
             mSQLCommand.Parameters.AddWithValue("@mvarFistName", FistName)
@@ -155,9 +155,9 @@ Partial Public Class BFOColInHouseRooms
     ''' <remarks>Client Update 06.12.2014</remarks>
     Public Function LoadLikeGuestNameAndStatus(ByRef GuestName As String, ByRef Status As BFOInHouseRoom.TypeStatusRoom) As Boolean
         Try
-            Dim nSQL As String = Me.TableName & "_Load_LikeGuestName_Status"
+            Dim sSQL As String = Me.TableName & "_Load_LikeGuestName_Status"
             Dim mSQLCommand As New SqlClient.SqlCommand
-            mSQLCommand.CommandText = nSQL
+            mSQLCommand.CommandText = sSQL
             mSQLCommand.Connection = Me.DBWork
             mSQLCommand.Parameters.AddWithValue("@mvarGuestName", GuestName)
             mSQLCommand.Parameters.AddWithValue("@mvarStatus", Status)
@@ -194,9 +194,9 @@ Partial Public Class BFOColInHouseRooms
     ''' <remarks>Client Update 06.12.2014</remarks>
     Public Function LoadLikeFistNameAndStatus(ByRef FistName As String, ByVal Status As BFOInHouseRoom.TypeStatusRoom) As Boolean
         Try
-            Dim nSQL As String = Me.TableName & "_Load_LikeFistName_Status"
+            Dim sSQL As String = Me.TableName & "_Load_LikeFistName_Status"
             Dim mSQLCommand As New SqlClient.SqlCommand
-            mSQLCommand.CommandText = nSQL
+            mSQLCommand.CommandText = sSQL
             mSQLCommand.Connection = Me.DBWork
             mSQLCommand.Parameters.AddWithValue("@mvarFistName", FistName)
             mSQLCommand.Parameters.AddWithValue("@mvarStatus", Status)

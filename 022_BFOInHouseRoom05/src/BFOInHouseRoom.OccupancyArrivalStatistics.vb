@@ -15,9 +15,9 @@ Partial Public Class BFOInHouseRoom
             Dim cmdW As New SqlClient.SqlCommand
             Dim daW As New SqlClient.SqlDataAdapter
             Dim dtB As New DataTable
-            Dim nSQL As String = "DATA_FOTransactRoom_GetDEP_GUEST_Date_Forecast"
+            Dim sSQL As String = "DATA_FOTransactRoom_GetDEP_GUEST_Date_Forecast"
 
-            cmdW.CommandText = nSQL
+            cmdW.CommandText = sSQL
             cmdW.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             cmdW.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
             cmdW.CommandType = CommandType.StoredProcedure
@@ -44,9 +44,9 @@ Partial Public Class BFOInHouseRoom
             Dim cmdW As New SqlClient.SqlCommand
             Dim daW As New SqlClient.SqlDataAdapter
             Dim dtB As New DataTable
-            Dim nSQL As String = "DATA_FOTransactRoom_GetOCC_RoomType_Date"
+            Dim sSQL As String = "DATA_FOTransactRoom_GetOCC_RoomType_Date"
 
-            cmdW.CommandText = nSQL
+            cmdW.CommandText = sSQL
             cmdW.Parameters.AddWithValue("@mvarNgayThang", dNgayThang)
             cmdW.Parameters.AddWithValue("@mvarIncludeDayUse", bIncludesDayUse)
             cmdW.CommandType = CommandType.StoredProcedure
@@ -74,9 +74,9 @@ Partial Public Class BFOInHouseRoom
             Dim cmdW As New SqlClient.SqlCommand
             Dim daW As New SqlClient.SqlDataAdapter
             Dim dtB As New DataTable
-            Dim nSQL As String = "FORECAST_GET_OCC_DATE"
+            Dim sSQL As String = "FORECAST_GET_OCC_DATE"
 
-            cmdW.CommandText = nSQL
+            cmdW.CommandText = sSQL
             cmdW.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             cmdW.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
             cmdW.Parameters.AddWithValue("@mvarIncludeDayUse", bIncludesDayUse)
@@ -103,9 +103,9 @@ Partial Public Class BFOInHouseRoom
             Dim cmdW As New SqlClient.SqlCommand
             Dim daW As New SqlClient.SqlDataAdapter
             Dim dtB As New DataTable
-            Dim nSQL As String = "SELECT * FROM dbo.GetRoomsOOOForecastTotalOneDay(@mvarNgayDau, @mvarNgayCuoi)"
+            Dim sSQL As String = "SELECT * FROM dbo.GetRoomsOOOForecastTotalOneDay(@mvarNgayDau, @mvarNgayCuoi)"
 
-            cmdW.CommandText = nSQL
+            cmdW.CommandText = sSQL
             cmdW.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             cmdW.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
             ' Text rather than StoredProcedure, because a table-valued function is read through a
@@ -131,9 +131,9 @@ Partial Public Class BFOInHouseRoom
             Dim cmdW As New SqlClient.SqlCommand
             Dim daW As New SqlClient.SqlDataAdapter
             Dim dtB As New DataTable
-            Dim nSQL As String = "SELECT * FROM dbo.GetRoomsOCCForecastTotalOneDay(@mvarNgayDau, @mvarNgayCuoi)"
+            Dim sSQL As String = "SELECT * FROM dbo.GetRoomsOCCForecastTotalOneDay(@mvarNgayDau, @mvarNgayCuoi)"
 
-            cmdW.CommandText = nSQL
+            cmdW.CommandText = sSQL
             cmdW.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             cmdW.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
             cmdW.CommandType = CommandType.Text
@@ -156,9 +156,9 @@ Partial Public Class BFOInHouseRoom
             Dim cmdW As New SqlClient.SqlCommand
             Dim daW As New SqlClient.SqlDataAdapter
             Dim dtB As New DataTable
-            Dim nSQL As String = "FORECAST_GET_OOO_DATE"
+            Dim sSQL As String = "FORECAST_GET_OOO_DATE"
 
-            cmdW.CommandText = nSQL
+            cmdW.CommandText = sSQL
             cmdW.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             cmdW.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
             cmdW.CommandType = CommandType.StoredProcedure
