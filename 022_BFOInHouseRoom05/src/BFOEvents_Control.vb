@@ -112,7 +112,7 @@ Public Class BFOEvents_Control
             Lvi.Text = "Add New..."
             ' This Tag string marks the placeholder row apart from event rows, whose Tag is a
             ' BFOEvents object.
-            Lvi.Tag = "BNH_ADDNEW"
+            Lvi.Tag = ADD_NEW_ITEM
             Lv.Items.Add(Lvi)
             Dim I As Int32
             For I = 1 To Lv.Columns.Count

@@ -125,7 +125,7 @@ Public Class BFORateCodeDetails_Ctrl
             o.Text = "Add New..."
             ' This string Tag marks the "Add New..." row. Every other row carries a
             ' BFORateCodeDetails in Tag, so readers of Tag must check its type.
-            o.Tag = "BNH_ADDNEW" ''Dau hieu danh dau de biet la AddNew
+            o.Tag = ADD_NEW_ITEM ''Dau hieu danh dau de biet la AddNew
             Lv.Items.Add(o)
             nCount = Lv.Columns.Count
             For i = 1 To nCount

@@ -106,7 +106,7 @@ Public Class BFORateCode_Ctrl
         If AddItem = True Then
             lvFO = New ListViewItem
             lvFO.Text = "Add New..."
-            lvFO.Tag = "BNH_ADDNEW"
+            lvFO.Tag = ADD_NEW_ITEM
             Lv.Items.Add(lvFO)
             For ic = 1 To Lv.Columns.Count
                 lvFO.SubItems.Add("")

@@ -34,7 +34,7 @@ Public Class DATA_FOEventDeposite_Ctrl
             Lv.ListViewItemSorter = Nothing
             If AddItem Then
                 Dim LvwItem As ListViewItem = Lv.Items.Add("Add New...")
-                LvwItem.Tag = "BNH_ADDNEW"
+                LvwItem.Tag = ADD_NEW_ITEM
                 LvwItem.Font = New Font(LvwItem.Font, LvwItem.Font.Style Or FontStyle.Bold)
             End If
             For Each mObj As DATA_FOEventDeposite_Cls In mCol

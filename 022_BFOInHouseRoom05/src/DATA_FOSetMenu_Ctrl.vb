@@ -107,7 +107,7 @@ Public Class DATA_FOSetMenu_Ctrl
             LvwItem.Text = "Add New..."
             ' This tag lets handlers tell the "Add New..." row apart from data rows, whose Tag is
             ' a DATA_FOSetMenu_Cls.
-            LvwItem.Tag = "BNH_ADDNEW"
+            LvwItem.Tag = ADD_NEW_ITEM
             Lv.Items.Add(LvwItem)
 
             For i = 1 To Lv.Columns.Count

@@ -94,7 +94,7 @@ Public Class DATA_FOTransactRooms_Pickup_Ctr
         If AddItem Then
             ' This row's Tag is a marker string rather than a pickup object, so code reading Tag
             ' must check for it before casting.
-            Dim lvItem As New ListViewItem : lvItem.Text = "Add New..." : lvItem.Tag = "BNH_ADDNEW"
+            Dim lvItem As New ListViewItem : lvItem.Text = "Add New..." : lvItem.Tag = ADD_NEW_ITEM
             Lv.Items.Add(lvItem) : For i As Integer = 1 To Lv.Columns.Count : lvItem.SubItems.Add("") : Next
             lvItem.Font = New System.Drawing.Font(lvItem.Font, lvItem.Font.Style Or System.Drawing.FontStyle.Bold)
         End If

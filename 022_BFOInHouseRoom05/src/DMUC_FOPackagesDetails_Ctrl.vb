@@ -100,7 +100,7 @@ Public Class DMUC_FOPackagesDetails_Ctrl
             lvItem.Text = "Add New..."
             ' This tag string marks the add row, so it can be told apart from rows whose Tag holds
             ' a package line object.
-            lvItem.Tag = "BNH_ADDNEW"
+            lvItem.Tag = ADD_NEW_ITEM
             Lv.Items.Add(lvItem)
             For i As Integer = 1 To Lv.Columns.Count
                 lvItem.SubItems.Add("")

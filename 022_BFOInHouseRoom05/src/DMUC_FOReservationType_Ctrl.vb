@@ -84,7 +84,7 @@ Public Class DMUC_FOReservationType_Ctrl
             itmAddNew.Text = "Add New..."
             ' A string tag, not an object, marks this row, so handlers can tell it apart from
             ' reservation types.
-            itmAddNew.Tag = "BNH_ADDNEW"
+            itmAddNew.Tag = ADD_NEW_ITEM
             Lv.Items.Add(itmAddNew)
             Dim nCol, nColCount As Integer
             nColCount = Lv.Columns.Count

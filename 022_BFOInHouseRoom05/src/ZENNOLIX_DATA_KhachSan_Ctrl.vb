@@ -111,7 +111,7 @@ Public Class ZENNOLIX_DATA_KhachSan_Ctrl
         If AddItem Then
             Dim Itm As New ListViewItem
             Itm.Text = "Add New..."
-            Itm.Tag = "BNH_ADDNEW"
+            Itm.Tag = ADD_NEW_ITEM
             Lv.Items.Add(Itm)
             For i As Integer = 1 To Lv.Columns.Count
                 Itm.SubItems.Add("")
