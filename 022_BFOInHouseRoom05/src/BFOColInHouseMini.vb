@@ -113,7 +113,7 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
 
     'List All
     Public Function LoadAll() As Boolean
-        Dim x As New SqlCommand
+        Dim cmd As New SqlCommand
         Dim Reader As SqlDataReader
         Dim mObj As BFOInHouseMini = Nothing
         '---Doan nay khai bao thong tin luu du lieu cho bien tam
@@ -125,12 +125,12 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
             ' The procedure name is built from TableName, so "DATA_FOTransactionMini" gives
             ' "DATA_FOTransactionMini_Load_All".
             Sql = Me.TableName & "_Load_All"
-            x.CommandText = Sql
-            x.Connection = Me.DBWork
-            x.CommandType = CommandType.StoredProcedure
+            cmd.CommandText = Sql
+            cmd.Connection = Me.DBWork
+            cmd.CommandType = CommandType.StoredProcedure
             ' ExecuteReader throws if DBWork is not open. Like any failure in this Try, that shows
             ' a message box and LoadAll returns False, its default value.
-            Reader = x.ExecuteReader
+            Reader = cmd.ExecuteReader
             '---
             ArrDt = New ArrayList()
             While Reader.Read()
@@ -162,7 +162,7 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
     End Function
 #End Region
     Public Function LoadByRoom_Rack(ByRef So As String, dTuNgay As DateTime, dDenNgay As DateTime) As Boolean
-        Dim x As New SqlCommand
+        Dim cmd As New SqlCommand
         Dim Reader As SqlDataReader
         Dim mObj As BFOInHouseMini
         '---Doan nay khai bao thong tin luu du lieu cho bien tam
@@ -171,18 +171,18 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
         Try
             Dim Sql As String
             Sql = "DATA_FOTransactionMini_CheckInHouseRackAll"
-            x.CommandText = Sql
-            x.Connection = Me.DBWork
+            cmd.CommandText = Sql
+            cmd.Connection = Me.DBWork
             ' AddWithValue types a string as nvarchar. A Nothing So is sent as no value rather
             ' than as SQL NULL, so the procedure must then supply a default.
-            x.Parameters.AddWithValue("@mvarSo", So)
-            x.Parameters.AddWithValue("@mvarTuNgay", dTuNgay)
+            cmd.Parameters.AddWithValue("@mvarSo", So)
+            cmd.Parameters.AddWithValue("@mvarTuNgay", dTuNgay)
             ' Both dates are sent as SQL datetime. DateTime.MinValue lies outside that range, so
             ' execution fails and the error appears in the message box.
-            x.Parameters.AddWithValue("@mvarDenNgay", dDenNgay)
-            x.CommandType = CommandType.StoredProcedure
+            cmd.Parameters.AddWithValue("@mvarDenNgay", dDenNgay)
+            cmd.CommandType = CommandType.StoredProcedure
 
-            Reader = x.ExecuteReader
+            Reader = cmd.ExecuteReader
             '---
             ArrDt = New ArrayList()
             While Reader.Read()
@@ -208,7 +208,7 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
 
     '=======
     Public Function LoadByRoom_Rack_Office(ByRef So As String, dTuNgay As DateTime, dDenNgay As DateTime) As Boolean
-        Dim x As New SqlCommand
+        Dim cmd As New SqlCommand
         Dim Reader As SqlDataReader
         Dim mObj As BFOInHouseMini
         '---Doan nay khai bao thong tin luu du lieu cho bien tam
@@ -219,14 +219,14 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
             ' Same parameters and row handling as LoadByRoom_Rack; only the procedure name
             ' differs.
             Sql = "DATA_FOTransactionMini_CheckInHouseRackAll_Office"
-            x.CommandText = Sql
-            x.Connection = Me.DBWork
-            x.Parameters.AddWithValue("@mvarSo", So)
-            x.Parameters.AddWithValue("@mvarTuNgay", dTuNgay)
-            x.Parameters.AddWithValue("@mvarDenNgay", dDenNgay)
-            x.CommandType = CommandType.StoredProcedure
+            cmd.CommandText = Sql
+            cmd.Connection = Me.DBWork
+            cmd.Parameters.AddWithValue("@mvarSo", So)
+            cmd.Parameters.AddWithValue("@mvarTuNgay", dTuNgay)
+            cmd.Parameters.AddWithValue("@mvarDenNgay", dDenNgay)
+            cmd.CommandType = CommandType.StoredProcedure
 
-            Reader = x.ExecuteReader
+            Reader = cmd.ExecuteReader
             '---
             ArrDt = New ArrayList()
             While Reader.Read()
@@ -251,7 +251,7 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
     End Function
     ' Load By ConfirmNum
     Public Function LoadByExternalNumber(ByRef nConfirmNum As Integer) As Boolean
-        Dim x As New SqlCommand
+        Dim cmd As New SqlCommand
         Dim Reader As SqlDataReader
         Dim mObj As BFOInHouseMini
         Dim ArrDt As ArrayList
@@ -259,11 +259,11 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
         Try
             Dim Sql As String
             Sql = "DATA_FOTransactionMini_ConfirmNum"
-            x.CommandText = Sql
-            x.Connection = Me.DBWork
-            x.CommandType = CommandType.StoredProcedure
-            x.Parameters.AddWithValue("@mvarConfirmNum", nConfirmNum)
-            Reader = x.ExecuteReader
+            cmd.CommandText = Sql
+            cmd.Connection = Me.DBWork
+            cmd.CommandType = CommandType.StoredProcedure
+            cmd.Parameters.AddWithValue("@mvarConfirmNum", nConfirmNum)
+            Reader = cmd.ExecuteReader
             '---
             ArrDt = New ArrayList()
             While Reader.Read()
@@ -287,7 +287,7 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
     End Function
     '============================
     Public Function LoadByExternalGroupCode(ByRef sGroupCode As String) As Boolean
-        Dim x As New SqlCommand
+        Dim cmd As New SqlCommand
         Dim Reader As SqlDataReader
         Dim mObj As BFOInHouseMini
         Dim ArrDt As ArrayList
@@ -295,11 +295,11 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
         Try
             Dim Sql As String
             Sql = "DATA_FOTransactionMini_ConfirmNum"
-            x.CommandText = Sql
-            x.Connection = Me.DBWork
-            x.CommandType = CommandType.StoredProcedure
-            x.Parameters.AddWithValue("@mvarGroupCode", sGroupCode)
-            Reader = x.ExecuteReader
+            cmd.CommandText = Sql
+            cmd.Connection = Me.DBWork
+            cmd.CommandType = CommandType.StoredProcedure
+            cmd.Parameters.AddWithValue("@mvarGroupCode", sGroupCode)
+            Reader = cmd.ExecuteReader
             '---
             ArrDt = New ArrayList()
             While Reader.Read()
@@ -324,7 +324,7 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
 
     '===========================================
     Public Function LoadByParent(ByRef Parent As Integer, ByVal Status As BFOInHouseMini.TypeStatusRoom) As Boolean
-        Dim x As New SqlCommand
+        Dim cmd As New SqlCommand
         Dim Reader As SqlDataReader
         Dim mObj As BFOInHouseMini
         Dim ArrDt As ArrayList
@@ -332,13 +332,13 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
         Try
             Dim Sql As String
             Sql = "DATA_FOTransactionMini_LoadByParentStatus"
-            x.CommandText = Sql
-            x.Connection = Me.DBWork
-            x.Parameters.AddWithValue("@mvarParent", Parent)
+            cmd.CommandText = Sql
+            cmd.Connection = Me.DBWork
+            cmd.Parameters.AddWithValue("@mvarParent", Parent)
             ' The enum is sent as its underlying integer value.
-            x.Parameters.AddWithValue("@mvarStatus", Status)
-            x.CommandType = CommandType.StoredProcedure
-            Reader = x.ExecuteReader
+            cmd.Parameters.AddWithValue("@mvarStatus", Status)
+            cmd.CommandType = CommandType.StoredProcedure
+            Reader = cmd.ExecuteReader
             '---
             ArrDt = New ArrayList()
             While Reader.Read()
@@ -363,7 +363,7 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
 
     '===========================================
     Public Function LoadByParent_Sort_ByCapDo(ByRef Parent As Integer, ByVal Status As BFOInHouseMini.TypeStatusRoom) As Boolean
-        Dim x As New SqlCommand
+        Dim cmd As New SqlCommand
         Dim Reader As SqlDataReader
         Dim mObj As BFOInHouseMini
         Dim ArrDt As ArrayList
@@ -373,12 +373,12 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
             ' The procedure's row order is lost once mCol reorders the objects by key. The CapDo
             ' ordering holds only where it agrees with key order.
             Sql = "DATA_FOTransactionMini_LoadByParentStatus_RoomingList"
-            x.CommandText = Sql
-            x.Connection = Me.DBWork
-            x.Parameters.AddWithValue("@mvarParent", Parent)
-            x.Parameters.AddWithValue("@mvarStatus", Status)
-            x.CommandType = CommandType.StoredProcedure
-            Reader = x.ExecuteReader
+            cmd.CommandText = Sql
+            cmd.Connection = Me.DBWork
+            cmd.Parameters.AddWithValue("@mvarParent", Parent)
+            cmd.Parameters.AddWithValue("@mvarStatus", Status)
+            cmd.CommandType = CommandType.StoredProcedure
+            Reader = cmd.ExecuteReader
             '---
             ArrDt = New ArrayList()
             While Reader.Read()
@@ -401,7 +401,7 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
         End Try
     End Function
     Public Function LoadByParent_Sort_BySOPhong_CapDo(ByRef Parent As Integer, ByVal Status As BFOInHouseMini.TypeStatusRoom) As Boolean
-        Dim x As New SqlCommand
+        Dim cmd As New SqlCommand
         Dim Reader As SqlDataReader
         Dim mObj As BFOInHouseMini
         '---Doan nay khai bao thong tin luu du lieu cho bien tam
@@ -412,12 +412,12 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
             ' As with LoadByParent_Sort_ByCapDo, the room number and CapDo ordering survives only
             ' where it matches the key order of mCol.
             Sql = "DATA_FOTransactionMini_LoadByParentStatus_RoomingList_SoPhong"
-            x.CommandText = Sql
-            x.Connection = Me.DBWork
-            x.Parameters.AddWithValue("@mvarParent", Parent)
-            x.Parameters.AddWithValue("@mvarStatus", Status)
-            x.CommandType = CommandType.StoredProcedure
-            Reader = x.ExecuteReader
+            cmd.CommandText = Sql
+            cmd.Connection = Me.DBWork
+            cmd.Parameters.AddWithValue("@mvarParent", Parent)
+            cmd.Parameters.AddWithValue("@mvarStatus", Status)
+            cmd.CommandType = CommandType.StoredProcedure
+            Reader = cmd.ExecuteReader
             '---
             ArrDt = New ArrayList()
             While Reader.Read()
@@ -441,7 +441,7 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
     End Function
     '===========================================
     Public Function LoadByParentMe(ByRef Parent As Integer, ByVal Status As BFOInHouseMini.TypeStatusRoom) As Boolean
-        Dim x As New SqlCommand
+        Dim cmd As New SqlCommand
         Dim Reader As SqlDataReader
         Dim mObj As BFOInHouseMini
         Dim ArrDt As ArrayList
@@ -450,13 +450,13 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
         Try
             Dim Sql As String
             Sql = "DATA_FOTransactionMini_LoadByParentMeStatus"
-            x.CommandText = Sql
-            x.Connection = Me.DBWork
+            cmd.CommandText = Sql
+            cmd.Connection = Me.DBWork
             ' Parent is bound to @mvarParentMe, so this matches rows on ParentMe, not on Parent.
-            x.Parameters.AddWithValue("@mvarParentMe", Parent)
-            x.Parameters.AddWithValue("@mvarStatus", Status)
-            x.CommandType = CommandType.StoredProcedure
-            Reader = x.ExecuteReader
+            cmd.Parameters.AddWithValue("@mvarParentMe", Parent)
+            cmd.Parameters.AddWithValue("@mvarStatus", Status)
+            cmd.CommandType = CommandType.StoredProcedure
+            Reader = cmd.ExecuteReader
             '---
             ArrDt = New ArrayList()
             While Reader.Read()
@@ -485,7 +485,7 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
     Public Function LoadByCompany(ByRef nIDCompany As Integer, Optional ByVal nStatus As BFOInHouseRoom.TypeStatusRoom = -2) As Boolean
         ' When nStatus is omitted, -2 is sent as @mvarStatus. Its type is
         ' BFOInHouseRoom.TypeStatusRoom, not the BFOInHouseMini enum that LoadByParent takes.
-        Dim x As New SqlCommand
+        Dim cmd As New SqlCommand
         Dim Reader As SqlDataReader
         Dim mObj As BFOInHouseMini
         '---Doan nay khai bao thong tin luu du lieu cho bien tam
@@ -494,12 +494,12 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
         Try
             Dim Sql As String
             Sql = "DATA_FOTransactionMini_LoadByCompany"
-            x.CommandText = Sql
-            x.Connection = Me.DBWork
-            x.Parameters.AddWithValue("@mvarCompany", nIDCompany)
-            x.Parameters.AddWithValue("@mvarStatus", nStatus)
-            x.CommandType = CommandType.StoredProcedure
-            Reader = x.ExecuteReader
+            cmd.CommandText = Sql
+            cmd.Connection = Me.DBWork
+            cmd.Parameters.AddWithValue("@mvarCompany", nIDCompany)
+            cmd.Parameters.AddWithValue("@mvarStatus", nStatus)
+            cmd.CommandType = CommandType.StoredProcedure
+            Reader = cmd.ExecuteReader
             '---
             ArrDt = New ArrayList()
             While Reader.Read()
@@ -526,7 +526,7 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
     'Function ho tro cho ben DATPHONG
     '=================================================================
     Public Function LoadByReservationCode(ByRef sCode As String, Optional ByVal nStatus As BFOInHouseRoom.TypeStatusRoom = -2) As Boolean
-        Dim x As New SqlCommand
+        Dim cmd As New SqlCommand
         Dim Reader As SqlDataReader
         Dim mObj As BFOInHouseMini
         '---Doan nay khai bao thong tin luu du lieu cho bien tam
@@ -535,15 +535,15 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
         Try
             Dim Sql As String
             Sql = "DATA_FOTransactionMiniLoadByReservationCode"
-            x.CommandText = Sql
-            x.Connection = Me.DBWork
+            cmd.CommandText = Sql
+            cmd.Connection = Me.DBWork
             ' A Nothing sCode is sent as no value rather than as SQL NULL, so the procedure must
             ' then supply a default.
-            x.Parameters.AddWithValue("@mvarReservCode", sCode)
-            x.Parameters.AddWithValue("@mvarStatus", nStatus)
-            x.CommandType = CommandType.StoredProcedure
+            cmd.Parameters.AddWithValue("@mvarReservCode", sCode)
+            cmd.Parameters.AddWithValue("@mvarStatus", nStatus)
+            cmd.CommandType = CommandType.StoredProcedure
 
-            Reader = x.ExecuteReader
+            Reader = cmd.ExecuteReader
             '---
             ArrDt = New ArrayList()
             While Reader.Read()
@@ -567,7 +567,7 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
     End Function
 
     Public Function LoadByReservationCode_FlagType(ByRef sCode As String, ByVal nFlag As BFOInHouseRoom.TypeFlag, Optional ByVal nStatus As BFOInHouseRoom.TypeStatusRoom = -2) As Boolean
-        Dim x As New SqlCommand
+        Dim cmd As New SqlCommand
         Dim Reader As SqlDataReader
         Dim mObj As BFOInHouseMini
         '---Doan nay khai bao thong tin luu du lieu cho bien tam
@@ -576,15 +576,15 @@ FROM            dbo.DATA_FOTransactRooms INNER JOIN
         Try
             Dim Sql As String
             Sql = "DATA_FOTransactionMiniLoadByReservationCode_FlagType"
-            x.CommandText = Sql
-            x.Connection = Me.DBWork
+            cmd.CommandText = Sql
+            cmd.Connection = Me.DBWork
             ' nFlag and nStatus go as integers alongside the code. The same default of -2 applies
             ' to nStatus when it is omitted.
-            x.Parameters.AddWithValue("@mvarReservCode", sCode)
-            x.Parameters.AddWithValue("@mvarFlagType", nFlag)
-            x.Parameters.AddWithValue("@mvarStatus", nStatus)
-            x.CommandType = CommandType.StoredProcedure
-            Reader = x.ExecuteReader
+            cmd.Parameters.AddWithValue("@mvarReservCode", sCode)
+            cmd.Parameters.AddWithValue("@mvarFlagType", nFlag)
+            cmd.Parameters.AddWithValue("@mvarStatus", nStatus)
+            cmd.CommandType = CommandType.StoredProcedure
+            Reader = cmd.ExecuteReader
             '---
             ArrDt = New ArrayList()
             While Reader.Read()
