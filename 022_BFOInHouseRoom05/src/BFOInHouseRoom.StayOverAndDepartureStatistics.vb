@@ -294,8 +294,8 @@ Partial Public Class BFOInHouseRoom
     Public Shared Function CountStayOversRoomsByDate_Confirmed(ByRef DBW As SqlConnection, ByVal dNgayDau As Date, ByVal dNgayCuoi As Date, ByVal bConfirmed As Boolean) As Integer
         Try
             Dim ConnectCmd As New SqlCommand
-            Dim ConnectStr As String = "DATA_FOTransactionRooms_GetStayOversRooms_Confirmed_New"
-            ConnectCmd.CommandText = ConnectStr
+            Dim sSQL As String = "DATA_FOTransactionRooms_GetStayOversRooms_Confirmed_New"
+            ConnectCmd.CommandText = sSQL
             ConnectCmd.Connection = DBW
             ConnectCmd.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             ConnectCmd.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
@@ -311,8 +311,8 @@ Partial Public Class BFOInHouseRoom
     Public Shared Function CountStayOversRoomsByDate_Confirmed_IsBlock(ByRef DBW As SqlConnection, ByVal dNgayDau As Date, ByVal dNgayCuoi As Date, ByVal bConfirmed As Boolean, ByVal nIsBlock As TypeStatusBlock) As Integer
         Try
             Dim ConnectCmd As New SqlCommand
-            Dim ConnectStr As String = "DATA_FOTransactionRooms_GetStayOversRooms_Confirmed_IsBlock"
-            ConnectCmd.CommandText = ConnectStr
+            Dim sSQL As String = "DATA_FOTransactionRooms_GetStayOversRooms_Confirmed_IsBlock"
+            ConnectCmd.CommandText = sSQL
             ConnectCmd.Connection = DBW
             ConnectCmd.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             ConnectCmd.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
@@ -331,8 +331,8 @@ Partial Public Class BFOInHouseRoom
     Public Shared Function CountStayOversRoomsByDate_Waiting(ByRef DBW As SqlConnection, ByVal dNgayDau As Date, ByVal dNgayCuoi As Date) As Integer
         Try
             Dim ConnectCmd As New SqlCommand
-            Dim ConnectStr As String = "DATA_FOTransactionRooms_GetStayOversRooms_Waiting"
-            ConnectCmd.CommandText = ConnectStr
+            Dim sSQL As String = "DATA_FOTransactionRooms_GetStayOversRooms_Waiting"
+            ConnectCmd.CommandText = sSQL
             ConnectCmd.Connection = DBW
             ConnectCmd.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             ConnectCmd.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
@@ -348,8 +348,8 @@ Partial Public Class BFOInHouseRoom
     Public Shared Function CountStayOversGuestsByDate(ByRef DBW As SqlConnection, ByVal dNgayDau As Date, ByVal dNgayCuoi As Date) As Integer
         Try
             Dim ConnectCmd As New SqlCommand
-            Dim ConnectStr As String = "DATA_FOTransactionRooms_GetStayOversGuests"
-            ConnectCmd.CommandText = ConnectStr
+            Dim sSQL As String = "DATA_FOTransactionRooms_GetStayOversGuests"
+            ConnectCmd.CommandText = sSQL
             ConnectCmd.Connection = DBW
             ConnectCmd.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             ConnectCmd.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
@@ -364,8 +364,8 @@ Partial Public Class BFOInHouseRoom
     Public Shared Function CountDeparturesRoomsByDate(ByRef DBW As SqlConnection, ByVal dNgayDau As Date, ByVal dNgayCuoi As Date) As Integer
         Try
             Dim ConnectCmd As New SqlCommand
-            Dim ConnectStr As String = "DATA_FOTransactionRooms_GetDeparturesRooms"
-            ConnectCmd.CommandText = ConnectStr
+            Dim sSQL As String = "DATA_FOTransactionRooms_GetDeparturesRooms"
+            ConnectCmd.CommandText = sSQL
             ConnectCmd.Connection = DBW
             ConnectCmd.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             ConnectCmd.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
@@ -377,8 +377,8 @@ Partial Public Class BFOInHouseRoom
     Public Shared Function CountDeparturesRoomsByDateActure(ByRef DBW As SqlConnection, ByVal dNgayDau As Date, ByVal dNgayCuoi As Date) As Integer
         Try
             Dim ConnectCmd As New SqlCommand
-            Dim ConnectStr As String = "DATA_FOTransactionRooms_GetDeparturesRoomsActure"
-            ConnectCmd.CommandText = ConnectStr
+            Dim sSQL As String = "DATA_FOTransactionRooms_GetDeparturesRoomsActure"
+            ConnectCmd.CommandText = sSQL
             ConnectCmd.Connection = DBW
             ConnectCmd.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             ConnectCmd.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
@@ -390,8 +390,8 @@ Partial Public Class BFOInHouseRoom
     Public Shared Function CountDeparturesRoomsByDateExpected(ByRef DBW As SqlConnection, ByVal dNgayDau As Date, ByVal dNgayCuoi As Date) As Integer
         Try
             Dim ConnectCmd As New SqlCommand
-            Dim ConnectStr As String = "DATA_FOTransactionRooms_GetDeparturesRoomsExpected"
-            ConnectCmd.CommandText = ConnectStr
+            Dim sSQL As String = "DATA_FOTransactionRooms_GetDeparturesRoomsExpected"
+            ConnectCmd.CommandText = sSQL
             ConnectCmd.Connection = DBW
             ConnectCmd.Parameters.AddWithValue("@mvarNgayDau", dNgayDau)
             ConnectCmd.Parameters.AddWithValue("@mvarNgayCuoi", dNgayCuoi)
