@@ -258,9 +258,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.Connection = DBW
             Cmd.Parameters.AddWithValue("@mvarID", nID)
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim sSpecials As String
-            sSpecials = CStr(Cmd.ExecuteScalar)
-            Return sSpecials
+            Return CStr(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -371,9 +369,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
             Return -1
         End Try
@@ -390,9 +386,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
             Return -1
         End Try
@@ -410,9 +404,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -430,9 +422,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -449,9 +439,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -464,9 +452,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -482,9 +468,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -500,9 +484,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -515,9 +497,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -530,9 +510,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -545,9 +523,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -563,9 +539,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -583,9 +557,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -603,9 +575,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -618,9 +588,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -632,9 +600,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -656,9 +622,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -678,9 +642,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
@@ -698,9 +660,7 @@ Partial Public Class BFOInHouseRoom
             Cmd.CommandText = sPro
             Cmd.Connection = DBW
             Cmd.CommandType = CommandType.StoredProcedure
-            Dim vTemp As Integer
-            vTemp = CInt(Cmd.ExecuteScalar)
-            Return vTemp
+            Return CInt(Cmd.ExecuteScalar)
         Catch vException As Exception
         End Try
     End Function
