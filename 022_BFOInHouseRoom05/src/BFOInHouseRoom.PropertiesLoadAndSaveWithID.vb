@@ -327,9 +327,9 @@ Partial Public Class BFOInHouseRoom
     Public Overrides Function Load() As Boolean
         Dim mscmd As New SqlCommand
         Try
-            Dim msgView As String
-            msgView = MyBase.TableName & "_Load"
-            mscmd.CommandText = msgView
+            Dim sSQL As String
+            sSQL = MyBase.TableName & "_Load"
+            mscmd.CommandText = sSQL
             mscmd.Connection = Me.DBWork
             mscmd.Parameters.AddWithValue("@mvarID", mvarID)
             mscmd.CommandType = CommandType.StoredProcedure
@@ -350,15 +350,15 @@ Partial Public Class BFOInHouseRoom
     Public Function Load_SaveOccupied_RoomDetails() As Boolean
         Dim mscmd As New SqlCommand
         Try
-            Dim msgView As String
+            Dim sSQL As String
             ' The room number, parent and GUID come from DMUC_FOPhong through the join. A stay
             ' whose Room has no matching room row is therefore not returned.
-            msgView = "SELECT        dbo.DATA_FOTransactRooms.ID, dbo.DATA_FOTransactRooms.ArrivalDate, dbo.DATA_FOTransactRooms.DepartureDate, dbo.DATA_FOTransactRooms.GUID, dbo.DATA_FOTransactRooms.HotelGUID, 
+            sSQL = "SELECT        dbo.DATA_FOTransactRooms.ID, dbo.DATA_FOTransactRooms.ArrivalDate, dbo.DATA_FOTransactRooms.DepartureDate, dbo.DATA_FOTransactRooms.GUID, dbo.DATA_FOTransactRooms.HotelGUID, 
                          dbo.DATA_FOTransactRooms.HotelID, dbo.DATA_FOTransactRooms.Room AS RoomID, dbo.DMUC_FOPhong.So AS RoomNo, dbo.DMUC_FOPhong.Parent AS RoomParent, dbo.DMUC_FOPhong.GUID AS RoomGUID, dbo.DATA_FOTransactRooms.ParentMe, dbo.DATA_FOTransactRooms.ParentMeGuid
 FROM            dbo.DMUC_FOPhong INNER JOIN
                          dbo.DATA_FOTransactRooms ON dbo.DMUC_FOPhong.ID = dbo.DATA_FOTransactRooms.Room
 WHERE        (dbo.DATA_FOTransactRooms.ID = @mvarID) AND (dbo.DATA_FOTransactRooms.StatusAssign = 1) AND (dbo.DATA_FOTransactRooms.ParentMe = 0)"
-            mscmd.CommandText = msgView
+            mscmd.CommandText = sSQL
             mscmd.Connection = Me.DBWork
             mscmd.Parameters.AddWithValue("@mvarID", mvarID)
             mscmd.CommandType = CommandType.Text
@@ -391,9 +391,9 @@ WHERE        (dbo.DATA_FOTransactRooms.ID = @mvarID) AND (dbo.DATA_FOTransactRoo
     Public Function Load_SaveOccupied() As Boolean
         Dim mscmd As New SqlCommand
         Try
-            Dim msgView As String
-            msgView = MyBase.TableName & "_Load"
-            mscmd.CommandText = msgView
+            Dim sSQL As String
+            sSQL = MyBase.TableName & "_Load"
+            mscmd.CommandText = sSQL
             mscmd.Connection = Me.DBWork
             mscmd.Parameters.AddWithValue("@mvarID", mvarID)
             mscmd.CommandType = CommandType.StoredProcedure
@@ -421,9 +421,9 @@ WHERE        (dbo.DATA_FOTransactRooms.ID = @mvarID) AND (dbo.DATA_FOTransactRoo
     Public Function Load_XuatNhapCanh() As Boolean
         Dim mscmd As New SqlCommand
         Try
-            Dim msgView As String
-            msgView = MyBase.TableName & "_Load"
-            mscmd.CommandText = msgView
+            Dim sSQL As String
+            sSQL = MyBase.TableName & "_Load"
+            mscmd.CommandText = sSQL
             mscmd.Connection = Me.DBWork
             mscmd.Parameters.AddWithValue("@mvarID", mvarID)
             mscmd.CommandType = CommandType.StoredProcedure
