@@ -204,11 +204,11 @@ Partial Public Class BFOInHouseRoom
                     ' path therefore does not open a second one.
                     Dim nFolioIDCurent As Integer = BFOGroupFolio.GetFirstGroupFolio(DBWork, Me.mvarID)
                     If nFolioIDCurent = 0 Then
-                        Dim mvarTemp As New BFOGroupFolio
-                        mvarTemp.DBWork = DBWork
-                        mvarTemp.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.Insert
-                        mvarTemp.NguoiDung = mvarNguoiDung
-                        mvarTemp.CreateGroupFolio(mvarID, mvarGUID, 6, Nothing)
+                        Dim objGroupFolio As New BFOGroupFolio
+                        objGroupFolio.DBWork = DBWork
+                        objGroupFolio.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.Insert
+                        objGroupFolio.NguoiDung = mvarNguoiDung
+                        objGroupFolio.CreateGroupFolio(mvarID, mvarGUID, 6, Nothing)
                     End If
                 End If
 
