@@ -198,7 +198,7 @@ Partial Public Class BFOColInHouseRooms
             Dim dta As SqlClient.SqlDataReader
             dta = cmd.ExecuteReader
 
-            Dim objLed As BFOInHouseRoom
+            Dim objInHouse As BFOInHouseRoom
             Dim aList As ArrayList
             aList = New ArrayList
             Try
@@ -217,10 +217,10 @@ Partial Public Class BFOColInHouseRooms
 
             ' Loaded rows are added to what the collection already holds. Nothing is cleared
             ' first, so loading twice can give duplicate-key messages.
-            For Each objLead As Object In aList
-                Call Me.GetObject(objLed, objLead)
-                Me.Add(objLed)
-                objLed = Nothing
+            For Each mRowValue As Object In aList
+                Call Me.GetObject(objInHouse, mRowValue)
+                Me.Add(objInHouse)
+                objInHouse = Nothing
             Next
             ' On any exception the message is shown and the function returns False, the default
             ' for a Boolean.
@@ -259,7 +259,7 @@ Partial Public Class BFOColInHouseRooms
             Dim dta As SqlClient.SqlDataReader
             dta = cmd.ExecuteReader
 
-            Dim objLed As BFOInHouseRoom
+            Dim objInHouse As BFOInHouseRoom
             Dim aList As ArrayList
             aList = New ArrayList
             While dta.Read
@@ -270,10 +270,10 @@ Partial Public Class BFOColInHouseRooms
             End While
             dta.Close()
 
-            For Each objLead As Object In aList
-                Call Me.GetObject(objLed, objLead)
-                Me.Add(objLed)
-                objLed = Nothing
+            For Each mRowValue As Object In aList
+                Call Me.GetObject(objInHouse, mRowValue)
+                Me.Add(objInHouse)
+                objInHouse = Nothing
             Next
             Return True
         Catch ex As Exception
@@ -293,7 +293,7 @@ Partial Public Class BFOColInHouseRooms
             Dim dta As SqlClient.SqlDataReader
             dta = cmd.ExecuteReader
 
-            Dim objLed As BFOInHouseRoom
+            Dim objInHouse As BFOInHouseRoom
             Dim aList As ArrayList
             aList = New ArrayList
             While dta.Read
@@ -304,10 +304,10 @@ Partial Public Class BFOColInHouseRooms
             End While
             dta.Close()
 
-            For Each objLead As Object In aList
-                Call Me.GetObject(objLed, objLead)
-                Me.Add(objLed)
-                objLed = Nothing
+            For Each mRowValue As Object In aList
+                Call Me.GetObject(objInHouse, mRowValue)
+                Me.Add(objInHouse)
+                objInHouse = Nothing
             Next
             Return True
         Catch ex As Exception
@@ -326,7 +326,7 @@ Partial Public Class BFOColInHouseRooms
             Dim dta As SqlClient.SqlDataReader
             dta = cmd.ExecuteReader
 
-            Dim objLed As BFOInHouseRoom
+            Dim objInHouse As BFOInHouseRoom
             Dim aList As ArrayList
             aList = New ArrayList
             While dta.Read
@@ -337,10 +337,10 @@ Partial Public Class BFOColInHouseRooms
             End While
             dta.Close()
 
-            For Each objLead As Object In aList
-                Call Me.GetObject(objLed, objLead)
-                Me.Add(objLed)
-                objLed = Nothing
+            For Each mRowValue As Object In aList
+                Call Me.GetObject(objInHouse, mRowValue)
+                Me.Add(objInHouse)
+                objInHouse = Nothing
             Next
             Return True
         Catch ex As Exception
@@ -360,7 +360,7 @@ Partial Public Class BFOColInHouseRooms
             Dim dta As SqlClient.SqlDataReader
             dta = cmd.ExecuteReader
 
-            Dim objLed As BFOInHouseRoom
+            Dim objInHouse As BFOInHouseRoom
             Dim aList As ArrayList
             aList = New ArrayList
             While dta.Read
@@ -371,10 +371,10 @@ Partial Public Class BFOColInHouseRooms
             End While
             dta.Close()
 
-            For Each objLead As Object In aList
-                Call Me.GetObject(objLed, objLead)
-                Me.Add(objLed)
-                objLed = Nothing
+            For Each mRowValue As Object In aList
+                Call Me.GetObject(objInHouse, mRowValue)
+                Me.Add(objInHouse)
+                objInHouse = Nothing
             Next
             Return True
         Catch ex As Exception
