@@ -635,17 +635,17 @@ NotValid:
         Try
             Dim cmd As New SqlCommand
             Dim sSQL As String
-            Dim nCount As Object
+            Dim objID As Object
             sSQL = "SELECT ID FROM DATA_FOGiaoDichNhaHang WHERE ParentGUID=@ParentGUID"
             cmd.CommandText = sSQL
             cmd.Connection = DBW
             cmd.CommandType = CommandType.Text
             ' The GUID is sent as hyphenated text in "D" format.
             cmd.Parameters.AddWithValue("@ParentGUID", guidEvent.ToString("D"))
-            nCount = cmd.ExecuteScalar
-            If Not IsDBNull(nCount) Then
-                If Not nCount Is Nothing Then
-                    Return nCount
+            objID = cmd.ExecuteScalar
+            If Not IsDBNull(objID) Then
+                If Not objID Is Nothing Then
+                    Return objID
                 End If
             End If
         Catch ex As Exception
@@ -660,16 +660,16 @@ NotValid:
         Try
             Dim cmd As New SqlCommand
             Dim sSQL As String
-            Dim nCount As Object
+            Dim objID As Object
             sSQL = "SELECT ID FROM DMUC_CHHangHoaDichVu WHERE EventGUID=@EventGUID"
             cmd.CommandText = sSQL
             cmd.Connection = DBW
             cmd.CommandType = CommandType.Text
             cmd.Parameters.AddWithValue("@EventGUID", guidEvent.ToString("D"))
-            nCount = cmd.ExecuteScalar
-            If Not IsDBNull(nCount) Then
-                If Not nCount Is Nothing Then
-                    Return nCount
+            objID = cmd.ExecuteScalar
+            If Not IsDBNull(objID) Then
+                If Not objID Is Nothing Then
+                    Return objID
                 End If
             End If
         Catch ex As Exception
