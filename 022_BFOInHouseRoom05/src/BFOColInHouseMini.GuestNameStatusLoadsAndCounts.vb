@@ -11,7 +11,7 @@ Partial Public Class BFOColInHouseMini
     ''' the collection.
     ''' </summary>
     Public Function LoadLikeGuestNameAndStatus(ByRef GuestName As String, ByRef Status As BFOInHouseMini.TypeStatusRoom) As Boolean
-        Dim nResult As Boolean
+        Dim bResult As Boolean
         Dim mSQLString As String
         Dim mSqlCommand As New SqlCommand
         Dim mSqlDataReader As SqlDataReader
@@ -58,19 +58,19 @@ Partial Public Class BFOColInHouseMini
 
             ' This is also True when no rows matched, so an empty result shows only as an
             ' unchanged Count.
-            nResult = True
+            bResult = True
         Catch ex As Exception
             If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        Return nResult
+        Return bResult
     End Function
     ''' <summary>
     ''' This is the full filter form, taking name, status, company, agent and both date ranges. The
     ''' append and failure rules are the same as in the two-argument overload.
     ''' </summary>
     Public Function LoadLikeGuestNameAndStatus(ByRef GuestName As String, ByRef Status As BFOInHouseMini.TypeStatusRoom, ByRef ArrFrom As Date, ByRef ArrTo As Date, ByRef DepFrom As Date, ByRef DepTo As Date, ByRef ComID As Integer, ByRef AgentID As Integer) As Boolean
-        Dim nResult As Boolean
+        Dim bResult As Boolean
         Dim mSQLString As String
         Dim mSqlCommand As New SqlCommand
         Dim mSqlDataReader As SqlDataReader
@@ -115,19 +115,19 @@ Partial Public Class BFOColInHouseMini
                 Me.Add(objBFOInHouse)
                 objBFOInHouse = Nothing
             Loop
-            nResult = True
+            bResult = True
         Catch ex As Exception
             If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        Return nResult
+        Return bResult
     End Function
     ''' <summary>
     ''' Sends name, status and the arrival range only. Departure, company and agent fall to the
     ''' procedure's defaults.
     ''' </summary>
     Public Function LoadLikeGuestNameAndStatusAndArrival(ByRef GuestName As String, ByRef Status As BFOInHouseMini.TypeStatusRoom, ByRef ArrFrom As Date, ByRef ArrTo As Date) As Boolean
-        Dim nResult As Boolean
+        Dim bResult As Boolean
         Dim mSQLString As String
         Dim mSqlCommand As New SqlCommand
         Dim mSqlDataReader As SqlDataReader
@@ -167,19 +167,19 @@ Partial Public Class BFOColInHouseMini
                 Me.Add(objBFOInHouse)
                 objBFOInHouse = Nothing
             Loop
-            nResult = True
+            bResult = True
         Catch ex As Exception
             If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        Return nResult
+        Return bResult
     End Function
     ''' <summary>
     ''' Sends name, status and the departure range only. Arrival, company and agent fall to the
     ''' procedure's defaults.
     ''' </summary>
     Public Function LoadLikeGuestNameAndStatusAndDeparture(ByRef GuestName As String, ByRef Status As BFOInHouseMini.TypeStatusRoom, ByRef DepFrom As Date, ByRef DepTo As Date) As Boolean
-        Dim nResult As Boolean
+        Dim bResult As Boolean
         Dim mSQLString As String
         Dim mSqlCommand As New SqlCommand
         Dim mSqlDataReader As SqlDataReader
@@ -218,15 +218,15 @@ Partial Public Class BFOColInHouseMini
                 Me.Add(objBFOInHouse)
                 objBFOInHouse = Nothing
             Loop
-            nResult = True
+            bResult = True
         Catch ex As Exception
             If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        Return nResult
+        Return bResult
     End Function
     Public Function LoadLikeFistNameAndStatus(ByRef FistName As String, ByVal Status As BFOInHouseMini.TypeStatusRoom) As Boolean
-        Dim nResult As Boolean
+        Dim bResult As Boolean
         Dim mSQLString As String
         Dim mSqlCommand As New SqlCommand
         Dim mSqlDataReader As SqlDataReader
@@ -262,19 +262,19 @@ Partial Public Class BFOColInHouseMini
                 objBFOInHouse = Nothing
             Loop
 
-            nResult = True
+            bResult = True
         Catch ex As Exception
             If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        Return nResult
+        Return bResult
     End Function
     ''' <summary>
     ''' Full filter form of the first-name load: company, agent and both date ranges. An unset date
     ''' among the four makes the call fail and return False.
     ''' </summary>
     Public Function LoadLikeFistNameAndStatus(ByRef FistName As String, ByVal Status As BFOInHouseMini.TypeStatusRoom, ByRef ArrFrom As Date, ByRef ArrTo As Date, ByRef DepFrom As Date, ByRef DepTo As Date, ByRef ComID As Integer, ByRef AgentID As Integer) As Boolean
-        Dim nResult As Boolean
+        Dim bResult As Boolean
         Dim mSQLString As String
         Dim mSqlCommand As New SqlCommand
         Dim mSqlDataReader As SqlDataReader
@@ -316,19 +316,19 @@ Partial Public Class BFOColInHouseMini
                 Me.Add(objBFOInHouse)
                 objBFOInHouse = Nothing
             Loop
-            nResult = True
+            bResult = True
         Catch ex As Exception
             If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        Return nResult
+        Return bResult
     End Function
     ''' <summary>
     ''' First-name load narrowed by the arrival range only. Parameters not sent fall to the
     ''' procedure's defaults.
     ''' </summary>
     Public Function LoadLikeFistNameAndStatusAndArrival(ByRef FistName As String, ByVal Status As BFOInHouseMini.TypeStatusRoom, ByRef ArrFrom As Date, ByRef ArrTo As Date) As Boolean
-        Dim nResult As Boolean
+        Dim bResult As Boolean
         Dim mSQLString As String
         Dim mSqlCommand As New SqlCommand
         Dim mSqlDataReader As SqlDataReader
@@ -365,19 +365,19 @@ Partial Public Class BFOColInHouseMini
                 Me.Add(objBFOInHouse)
                 objBFOInHouse = Nothing
             Loop
-            nResult = True
+            bResult = True
         Catch ex As Exception
             If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        Return nResult
+        Return bResult
     End Function
     ''' <summary>
     ''' First-name load narrowed by the departure range only. Parameters not sent fall to the
     ''' procedure's defaults.
     ''' </summary>
     Public Function LoadLikeFistNameAndStatusAndDeparture(ByRef FistName As String, ByVal Status As BFOInHouseMini.TypeStatusRoom, ByRef DepFrom As Date, ByRef DepTo As Date) As Boolean
-        Dim nResult As Boolean
+        Dim bResult As Boolean
         Dim mSQLString As String
         Dim mSqlCommand As New SqlCommand
         Dim mSqlDataReader As SqlDataReader
@@ -414,15 +414,15 @@ Partial Public Class BFOColInHouseMini
                 Me.Add(objBFOInHouse)
                 objBFOInHouse = Nothing
             Loop
-            nResult = True
+            bResult = True
         Catch ex As Exception
             If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        Return nResult
+        Return bResult
     End Function
     Public Function LoadLikeFistNameAndStatus(ByRef FistName As String, ByVal Status As BFOInHouseMini.TypeStatusRoom, ByVal Company As Integer) As Boolean
-        Dim nResult As Boolean
+        Dim bResult As Boolean
         Dim mSQLString As String
         Dim mSqlCommand As New SqlCommand
         Dim mSqlDataReader As SqlDataReader
@@ -459,12 +459,12 @@ Partial Public Class BFOColInHouseMini
                 objBFOInHouse = Nothing
             Loop
 
-            nResult = True
+            bResult = True
         Catch ex As Exception
             If mSqlDataReader IsNot Nothing AndAlso Not mSqlDataReader.IsClosed Then mSqlDataReader.Close()
             MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        Return nResult
+        Return bResult
     End Function
 
     ''' <summary>
