@@ -962,7 +962,7 @@ Public Class BFOEvents
                 objSpy.DataIOMethod = Me.DataIOMethod
                 objSpy.Parent = mvarNguoiDung
                 objSpy.ObjectID = mvarID
-                If IsUpdateMode Then objSpy.ActionID = 4 Else objSpy.ActionID = 1
+                If IsUpdateMode Then objSpy.ActionID = BSHotelSercurity.BSTheoDoiAction.Edit Else objSpy.ActionID = BSHotelSercurity.BSTheoDoiAction.Add
 
                 objSpy.TableID = 200
 

@@ -388,9 +388,9 @@ Public Class BFORateCode
                 myAction.Parent = mvarNguoiDung
                 myAction.ObjectID = mvarID
                 If IsUpdate = True Then
-                    myAction.ActionID = 4
+                    myAction.ActionID = BSTheoDoiAction.Edit
                 Else
-                    myAction.ActionID = 1
+                    myAction.ActionID = BSTheoDoiAction.Add
                 End If
                 myAction.TableID = 36
                 GetServeDate(myAction.NgayThang, DBWork)

@@ -737,9 +737,9 @@ Public Class DATA_FOExtraCharge_Cls
         myActionTrace.Parent = mvarNguoiDung
         myActionTrace.ObjectID = mvarID
         If bFlagUpdate Then
-            myActionTrace.ActionID = 4
+            myActionTrace.ActionID = BSHotelSercurity.BSTheoDoiAction.Edit
         Else
-            myActionTrace.ActionID = 1
+            myActionTrace.ActionID = BSHotelSercurity.BSTheoDoiAction.Add
         End If
         myActionTrace.TableID = 114
         BSHotelSercurity.BSHSubFunctions.GetServeDate(myActionTrace.NgayThang, DBWork)

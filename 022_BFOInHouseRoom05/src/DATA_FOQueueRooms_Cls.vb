@@ -301,9 +301,9 @@ Public Class DATA_FOQueueRooms_Cls
                 objSpy.Parent = mvarNguoiDung
                 objSpy.ObjectID = mvarID
                 If IsUpdate = True Then
-                    objSpy.ActionID = 4 'update
+                    objSpy.ActionID = BSHotelSercurity.BSTheoDoiAction.Edit
                 Else
-                    objSpy.ActionID = 1 'insert
+                    objSpy.ActionID = BSHotelSercurity.BSTheoDoiAction.Add
                 End If
                 objSpy.TableID = 131 'bang room queue
                 GetServeDate(objSpy.NgayThang, DBWork)

@@ -359,7 +359,7 @@ Public Class DATA_FOTransactRoomsRateDetails_Cls
                 rTDHD.ObjectID = mvarID
                 ' mbEditFlag was set before the insert wrote the new key into mvarID, so it still
                 ' tells an insert from an update here.
-                If mbEditFlag Then rTDHD.ActionID = 4 Else rTDHD.ActionID = 1
+                If mbEditFlag Then rTDHD.ActionID = BSHotelSercurity.BSTheoDoiAction.Edit Else rTDHD.ActionID = BSHotelSercurity.BSTheoDoiAction.Add
                 rTDHD.TableID = 117
                 Call GetServeDate(rTDHD.NgayThang, Me.DBWork)
                 rTDHD.Save()

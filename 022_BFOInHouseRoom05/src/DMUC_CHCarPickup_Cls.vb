@@ -544,9 +544,9 @@ Public Class DMUC_CHCarPickup_Cls
                 objSpy.Parent = mvarNguoiDung
                 objSpy.ObjectID = mvarID
                 If IsUpdate = True Then
-                    objSpy.ActionID = 4
+                    objSpy.ActionID = BSTheoDoiAction.Edit
                 Else
-                    objSpy.ActionID = 1
+                    objSpy.ActionID = BSTheoDoiAction.Add
                 End If
                 objSpy.TableID = 101
                 GetServeDate(objSpy.NgayThang, DBWork)
