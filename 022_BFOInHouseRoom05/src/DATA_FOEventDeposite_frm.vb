@@ -237,12 +237,12 @@ ErrorHandler:
                 ' A nonzero amount is shown with group separators and two decimals, for example
                 ' 1234567.5 becomes "1,234,567.50". TakeObject reads it back with CDbl under the
                 ' current culture.
-                txtSoTien.Text = IIf(.SoTien <> 0, .SoTien.ToString("###,###,###,###.00"), 0)
+                txtSoTien.Text = IIf(.SoTien <> 0, .SoTien.ToString(FORMAT_NUMBER), 0)
                 txtPaymentBy.Text = .PaymentBy
                 txtGhiChu.Text = .GhiChu
                 txtGhiChu2.Text = .GhiChu2
                 ' The value gets a ".00" suffix here, but TakeObject reads it back with CInt.
-                txtFlagType.Text = IIf(.FlagType <> 0, .FlagType.ToString("###,###,###,###.00"), 0)
+                txtFlagType.Text = IIf(.FlagType <> 0, .FlagType.ToString(FORMAT_NUMBER), 0)
                 ' A record with ID 0 has not been saved, so there is nothing to print yet.
                 If .ID = 0 Then cmdPrint.Enabled = False
             End With

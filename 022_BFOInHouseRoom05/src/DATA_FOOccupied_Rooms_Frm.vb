@@ -283,11 +283,11 @@ InvalidData:
                 Me.txtNgayThang.Text = IIf(.NgayThang <> #1/1/1900#, .NgayThang, Date.Now)
                 ' A non-zero value gets two decimals and group separators, so 1234 shows as
                 ' "1,234.00". Zero shows as a plain "0".
-                Me.txtArrivals.Text = IIf(.Arrivals <> 0, .Arrivals.ToString("###,###,###,###.00"), 0)
-                Me.txtDepartures.Text = IIf(.Departures <> 0, .Departures.ToString("###,###,###,###.00"), 0)
-                Me.txtDefinites.Text = IIf(.Definites <> 0, .Definites.ToString("###,###,###,###.00"), 0)
-                Me.txtTentatives.Text = IIf(.Tentatives <> 0, .Tentatives.ToString("###,###,###,###.00"), 0)
-                Me.txtParentMe.Text = IIf(.ParentMe <> 0, .ParentMe.ToString("###,###,###,###.00"), 0)
+                Me.txtArrivals.Text = IIf(.Arrivals <> 0, .Arrivals.ToString(FORMAT_NUMBER), 0)
+                Me.txtDepartures.Text = IIf(.Departures <> 0, .Departures.ToString(FORMAT_NUMBER), 0)
+                Me.txtDefinites.Text = IIf(.Definites <> 0, .Definites.ToString(FORMAT_NUMBER), 0)
+                Me.txtTentatives.Text = IIf(.Tentatives <> 0, .Tentatives.ToString(FORMAT_NUMBER), 0)
+                Me.txtParentMe.Text = IIf(.ParentMe <> 0, .ParentMe.ToString(FORMAT_NUMBER), 0)
                 ' A record with ID 0 has not been stored yet, so printing is disabled. Nothing
                 ' here enables it again.
                 If .ID = 0 Then

@@ -267,18 +267,18 @@ NotValid:
             With mvarObjCurrent
                 ' Zero is shown as "0" because this format would turn 0 into ".00". Example: 1234
                 ' shows as "1,234.00".
-                txtTSRoomID.Text = IIf(.TSRoomID <> 0, .TSRoomID.ToString("###,###,###,###.00"), 0)
+                txtTSRoomID.Text = IIf(.TSRoomID <> 0, .TSRoomID.ToString(FORMAT_NUMBER), 0)
                 txtNgayThang.Text = IIf(.NgayThang <> #1/1/1900#, .NgayThang, Date.Now)
 
-                txtRoomTypeID.Text = IIf(.RoomTypeID <> 0, .RoomTypeID.ToString("###,###,###,###.00"), 0)
+                txtRoomTypeID.Text = IIf(.RoomTypeID <> 0, .RoomTypeID.ToString(FORMAT_NUMBER), 0)
                 txtRoomTypeCode.Text = .RoomTypeCode
                 txtRoomTypeName.Text = .RoomTypeName
-                txtSoLuong.Text = IIf(.SoLuong <> 0, .SoLuong.ToString("###,###,###,###.00"), 0)
-                txtRoomRate.Text = IIf(.RoomRate <> 0, .RoomRate.ToString("###,###,###,###.00"), 0)
+                txtSoLuong.Text = IIf(.SoLuong <> 0, .SoLuong.ToString(FORMAT_NUMBER), 0)
+                txtRoomRate.Text = IIf(.RoomRate <> 0, .RoomRate.ToString(FORMAT_NUMBER), 0)
                 txtTGTN.Text = IIf(.TGTN <> #1/1/1900#, .TGTN, Date.Now)
-                txtStatus.Text = IIf(.Status <> 0, CInt(.Status).ToString("###,###,###,###.00"), 0)
-                txtFlagType.Text = IIf(.FlagType <> 0, .FlagType.ToString("###,###,###,###.00"), 0)
-                txtParentMe.Text = IIf(.ParentMe <> 0, .ParentMe.ToString("###,###,###,###.00"), 0)
+                txtStatus.Text = IIf(.Status <> 0, CInt(.Status).ToString(FORMAT_NUMBER), 0)
+                txtFlagType.Text = IIf(.FlagType <> 0, .FlagType.ToString(FORMAT_NUMBER), 0)
+                txtParentMe.Text = IIf(.ParentMe <> 0, .ParentMe.ToString(FORMAT_NUMBER), 0)
 
                 ' A record with ID 0 cannot be printed. Nothing here enables Print again.
                 If .ID = 0 Then

@@ -228,7 +228,7 @@ Friend Class DMUC_CHHotels_frm
                 txtHotelNotes.Text = .HotelNotes
                 ' A non-zero port is shown grouped with two decimals, e.g. 8080 as 8,080.00 in a
                 ' culture using comma and period. Zero is shown as 0.
-                txtPortNo.Text = IIf(.PortNo <> 0, .PortNo.ToString("###,###,###,###.00"), 0)
+                txtPortNo.Text = IIf(.PortNo <> 0, .PortNo.ToString(FORMAT_NUMBER), 0)
 
                 txtHotelCode1.Text = .HotelCode1
                 txtHotelCode2.Text = .HotelCode2

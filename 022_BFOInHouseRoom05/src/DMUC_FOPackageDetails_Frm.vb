@@ -225,12 +225,12 @@ Friend Class DMUC_FOPackageDetails_Frm
                 txtMaTK.Text = .MaTK
                 ' Zero is shown as "0" because this pattern drops the leading zero: 1234.5 gives
                 ' "1,234.50", 0.5 gives ".50" and 0 gives ".00".
-                txtSoLuong.Text = IIf(.SoLuong <> 0, .SoLuong.ToString("###,###,###,###.00"), 0)
-                txtDonGia.Text = IIf(.DonGia <> 0, .DonGia.ToString("###,###,###,###.00"), 0)
-                txtThanhTien.Text = IIf(.ThanhTien <> 0, .ThanhTien.ToString("###,###,###,###.00"), 0)
+                txtSoLuong.Text = IIf(.SoLuong <> 0, .SoLuong.ToString(FORMAT_NUMBER), 0)
+                txtDonGia.Text = IIf(.DonGia <> 0, .DonGia.ToString(FORMAT_NUMBER), 0)
+                txtThanhTien.Text = IIf(.ThanhTien <> 0, .ThanhTien.ToString(FORMAT_NUMBER), 0)
                 ' TypeCharge is turned into an Integer first, because an enum's ToString takes
                 ' only its own format letters and would throw on this pattern.
-                txtTypeCharge.Text = IIf(.TypeCharge <> 0, CInt(.TypeCharge).ToString("###,###,###,###.00"), 0)
+                txtTypeCharge.Text = IIf(.TypeCharge <> 0, CInt(.TypeCharge).ToString(FORMAT_NUMBER), 0)
                 txtGhiChu.Text = .GhiChu
                 ' FindStringExact returns -1 for a name not in the list, which clears the
                 ' selection.
@@ -240,8 +240,8 @@ Friend Class DMUC_FOPackageDetails_Frm
                 txtTGTN.Text = IIf(.TGTN <> #1/1/1900#, .TGTN, Date.Now)
                 cboNguoiDung2.SelectedIndex = cboNguoiDung2.FindStringExact(.NguoiDung2.UserName.Trim)
                 txtTGTN2.Text = IIf(.TGTN2 <> #1/1/1900#, .TGTN2, Date.Now)
-                txtFlagType.Text = IIf(.FlagType <> 0, .FlagType.ToString("###,###,###,###.00"), 0)
-                txtStatus.Text = IIf(.Status <> 0, CInt(.Status).ToString("###,###,###,###.00"), 0)
+                txtFlagType.Text = IIf(.FlagType <> 0, .FlagType.ToString(FORMAT_NUMBER), 0)
+                txtStatus.Text = IIf(.Status <> 0, CInt(.Status).ToString(FORMAT_NUMBER), 0)
                 ' An unsaved line (ID 0) cannot be printed; nothing here turns Print back on.
                 If .ID = 0 Then
                     cmdPrint.Enabled = False

@@ -231,7 +231,7 @@ ErrP:
                 ' the same marker back for an empty box.
                 txtCreateDate.Text = IIf(.CreateDate <> #1/1/1900#, .CreateDate, Date.Now)
                 ' Example: 1234 is shown as "1,234.00". Zero is shown as "0".
-                txtAutoID.Text = IIf(.AutoID <> 0, .AutoID.ToString("###,###,###,###.00"), 0)
+                txtAutoID.Text = IIf(.AutoID <> 0, .AutoID.ToString(FORMAT_NUMBER), 0)
                 txtNgayBatDau.Text = IIf(.NgayBatDau <> #1/1/1900#, .NgayBatDau, Date.Now)
                 txtNgayKetThuc.Text = IIf(.NgayKetThuc <> #1/1/1900#, .NgayKetThuc, Date.Now)
                 ' A record with ID 0 cannot be printed. Nothing here enables Print again.

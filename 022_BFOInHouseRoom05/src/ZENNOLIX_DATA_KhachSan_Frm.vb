@@ -295,7 +295,7 @@ txtAutoID.KeyPress
                 ' A non-zero value is shown with group separators and two decimals, for example
                 ' 1234 becomes "1,234.00". Zero is shown as "0". TakeObject reads this text back
                 ' with CInt.
-                txtSequency.Text = IIf(.Sequency <> 0, .Sequency.ToString("###,###,###,###.00"), 0)
+                txtSequency.Text = IIf(.Sequency <> 0, .Sequency.ToString(FORMAT_NUMBER), 0)
                 txtMa.Text = .Ma
                 txtHotelName.Text = .HotelName
                 txtGhiChu.Text = .GhiChu
@@ -304,7 +304,7 @@ txtAutoID.KeyPress
                 ' 1/1/1900 means no date. An unset date is shown as the current time, so it is
                 ' saved as that time unless the user clears the box.
                 txtCreateDate.Text = IIf(.CreateDate <> #1/1/1900#, .CreateDate, Date.Now)
-                txtAutoID.Text = IIf(.AutoID <> 0, .AutoID.ToString("###,###,###,###.00"), 0)
+                txtAutoID.Text = IIf(.AutoID <> 0, .AutoID.ToString(FORMAT_NUMBER), 0)
                 txtMELREMEX_DBName.Text = .MELREMEX_DBName
                 txtMELREMEX_IPAddress.Text = .MELREMEX_IPAddress
                 txtNgayBatDau.Text = IIf(.NgayBatDau <> #1/1/1900#, .NgayBatDau, Date.Now)

@@ -340,7 +340,7 @@ NotValid:
                 txtStore.Text = .Store
                 txtGhiChu.Text = .GhiChu
                 cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact(.NguoiDung.UserName.Trim)
-                txtCapDo.Text = IIf(.CapDo <> 0, .CapDo.ToString("###,###,###,###.00"), 0)
+                txtCapDo.Text = IIf(.CapDo <> 0, .CapDo.ToString(FORMAT_NUMBER), 0)
                 txtTGTN.Text = IIf(.TGTN <> #1/1/1900#, .TGTN, Date.Now)
                 cboNguoiDung2.SelectedIndex = cboNguoiDung2.FindStringExact(.NguoiDung2.UserName.Trim)
                 txtTGTN2.Text = IIf(.TGTN2 <> #1/1/1900#, .TGTN2, Date.Now)
@@ -550,7 +550,7 @@ NotValid:
                 DATA_FOEventDeposite_Ctrl.ShowToListView(mObj, lvDeposite, lvDeposite.SelectedItems(0).Index)
             End If
         End If
-        txtDeposit.Text = mvarObjCurrent.DepositeCol.Sum.ToString("###,###,###,###.00")
+        txtDeposit.Text = mvarObjCurrent.DepositeCol.Sum.ToString(FORMAT_NUMBER)
     End Sub
     Public Function CreateInputDeposite() As DATA_FOEventDeposite_Coll
         Try

@@ -222,19 +222,19 @@ Partial Friend Class frmRateCode
 
                 ' Zero is special-cased because this format prints 0 as ".00" and 0.5 as ".50",
                 ' with no leading digit. 1234.5 shows as "1,234.50".
-                txtParrent.Text = IIf(.Parrent <> 0, .Parrent.ToString("###,###,###,###.00"), 0)
+                txtParrent.Text = IIf(.Parrent <> 0, .Parrent.ToString(FORMAT_NUMBER), 0)
                 txtMa.Text = .Ma
                 txtTen.Text = .Ten
                 txtGhiChu.Text = .GhiChu
-                txtDiscountFB.Text = IIf(.DiscountFB <> 0, .DiscountFB.ToString("###,###,###,###.00"), 0)
-                txtDiscountLaundry.Text = IIf(.DiscountLaundry <> 0, .DiscountLaundry.ToString("###,###,###,###.00"), 0)
-                txtDiscountOther.Text = IIf(.DiscountOther <> 0, .DiscountOther.ToString("###,###,###,###.00"), 0)
-                txtDiscountMinibar.Text = IIf(.DiscountMinibar <> 0, .DiscountMinibar.ToString("###,###,###,###.00"), 0)
+                txtDiscountFB.Text = IIf(.DiscountFB <> 0, .DiscountFB.ToString(FORMAT_NUMBER), 0)
+                txtDiscountLaundry.Text = IIf(.DiscountLaundry <> 0, .DiscountLaundry.ToString(FORMAT_NUMBER), 0)
+                txtDiscountOther.Text = IIf(.DiscountOther <> 0, .DiscountOther.ToString(FORMAT_NUMBER), 0)
+                txtDiscountMinibar.Text = IIf(.DiscountMinibar <> 0, .DiscountMinibar.ToString(FORMAT_NUMBER), 0)
                 ' FindStringExact gives -1 when the name is not listed, which clears the
                 ' selection. A changed index raises Combo_SelectedIndexChanged, which writes the
                 ' item back to mvarObjCurrent and enables cmdOk.
                 cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact(.NguoiDung.UserName.Trim)
-                txtCapDo.Text = IIf(.CapDo <> 0, .CapDo.ToString("###,###,###,###.00"), 0)
+                txtCapDo.Text = IIf(.CapDo <> 0, .CapDo.ToString(FORMAT_NUMBER), 0)
                 ' 1/1/1900 marks an unset date; the current time is shown instead.
                 txtTGTN.Text = IIf(.TGTN <> #1/1/1900#, .TGTN, Date.Now)
 

@@ -279,7 +279,7 @@ Friend Class frmRateCodeDetails
                     .NguoiDung = mvarUserLogin
                     .NguoiDung2 = mvarUserLogin
                 End If
-                txtRoomTypeCode.Text = IIf(.RoomTypeCode <> Nothing, .RoomTypeCode.ToString("###,###,###,###.00"), 0)
+                txtRoomTypeCode.Text = IIf(.RoomTypeCode <> Nothing, .RoomTypeCode.ToString(FORMAT_NUMBER), 0)
                 Me.cboRoomType.SelectedIndex = cboRoomType.FindStringExact(.RoomType.Ten.Trim)
                 ' The custom format renders 0 as an empty string, so a zero rate is shown as 0
                 ' instead. With comma grouping, 1500000 appears as "1,500,000".
@@ -289,7 +289,7 @@ Friend Class frmRateCodeDetails
                 ' Changing the index fires Combo_SelectedIndexChanged, which writes the selected
                 ' item back into the object.
                 cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact(.NguoiDung.UserName.Trim)
-                txtCapDo.Text = IIf(.CapDo <> Nothing, .CapDo.ToString("###,###,###,###.00"), 0)
+                txtCapDo.Text = IIf(.CapDo <> Nothing, .CapDo.ToString(FORMAT_NUMBER), 0)
                 ' 1/1/1900 marks an unset time, and the current time is shown in its place.
                 txtTGTN.Text = IIf(.TGTN <> #1/1/1900#, .TGTN, Date.Now)
                 cboNguoiDung2.SelectedIndex = cboNguoiDung2.FindStringExact(.NguoiDung2.UserName.Trim)
