@@ -410,13 +410,13 @@ Public Class BFOColRateCode
     End Sub
 
     Public Sub New()
-        TableName = "DMUC_FORateCode"
+        TableName = TABLE_RateCode
     End Sub
     ''' <summary>
     ''' The default table name is replaced by Table.
     ''' </summary>
     Public Sub New(ByVal Table As String)
-        TableName = "DMUC_FORateCode"
+        TableName = TABLE_RateCode
         TableName = Table
     End Sub
 

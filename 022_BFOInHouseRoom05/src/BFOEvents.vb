@@ -100,10 +100,10 @@ Public Class BFOEvents
     ''' Each lookup is bound to its table name here. Reassigning Source, EventType or EventMarket
     ''' replaces that binding with whatever the caller's object holds.
     ''' </summary>
-    Private mvarSource As New BLMaTenParent("DMUC_FOReservationSource")
+    Private mvarSource As New BLMaTenParent(TABLE_ReservSource)
 
-    Private mvarEventType As New BLMaTenParent("DMUC_FOEventType")
-    Private mvarEventMarket As New BLMaTenParent("DMUC_FOEventMarket")
+    Private mvarEventType As New BLMaTenParent(TABLE_EVENT_TYPE)
+    Private mvarEventMarket As New BLMaTenParent(TABLE_EVENT_Market)
 
     Public Property EventMarket() As BLMaTenParent
         Get

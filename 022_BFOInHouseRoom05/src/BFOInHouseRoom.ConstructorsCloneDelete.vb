@@ -55,12 +55,12 @@ Partial Public Class BFOInHouseRoom
         mvarResContactPhone = ""
         mvarResContactEmail = ""
         mvarResContactFax = ""
-        mvarResMarket = New BLMaTenParent("DMUC_FOReservationMarket")
-        mvarResType = New DMUC_FOReservationType_Cls("DMUC_FOReservationType")
-        mvarResSource = New BLMaTenParent("DMUC_FOReservationSource")
-        mvarResChanel = New BLMaTenParent("DMUC_FOReservationChanel")
+        mvarResMarket = New BLMaTenParent(TABLE_ReserMarket)
+        mvarResType = New DMUC_FOReservationType_Cls(TABLE_ReservType)
+        mvarResSource = New BLMaTenParent(TABLE_ReservSource)
+        mvarResChanel = New BLMaTenParent(TABLE_ReservChanel)
         mvarResGroupCode = ""
-        mvarResSpecial = New BLMaTenParent("DMUC_FOSpecial")
+        mvarResSpecial = New BLMaTenParent(TABLE_Special)
         mvarOldValues = New BFOInHouseOldValue()
         ' mvarCountMe takes the value of mintCount after the increment; the third increment, for
         ' example, gives 3.
@@ -68,11 +68,11 @@ Partial Public Class BFOInHouseRoom
         mvarCountMe = mintCount
         mvarRoom = New BFOPhong()
         mvarGuest = New BFOGuest()
-        mvarRateCode = New BFORateCode("DMUC_FORateCode")
-        mvarCurrencyUnit = New BLIndex("DMUC_CHDonViTienTe")
-        mvarRoomType = New BFORoomType("DMUC_FOLoaiPhong")
-        mvarRoomTypeUgr = New BFORoomType("DMUC_FOLoaiPhong")
-        mvarPaymentMethod = New BLIndex("DMUC_CHPaymentMethod")
+        mvarRateCode = New BFORateCode(TABLE_RateCode)
+        mvarCurrencyUnit = New BLIndex(TABLE_DonViTienTe)
+        mvarRoomType = New BFORoomType(TABLE_LoaiPhong)
+        mvarRoomTypeUgr = New BFORoomType(TABLE_LoaiPhong)
+        mvarPaymentMethod = New BLIndex(TABLE_PaymentMethod)
         mvarComments = ""
         mvarFlightNo = ""
         mvarSpecials = ""
@@ -82,7 +82,7 @@ Partial Public Class BFOInHouseRoom
         mvarArrivalDate = #1/1/1900#
         mvarDepartureDate = #1/1/1900#
         mvarCutOfDate = #1/1/1900#
-        mvarPackage = New BLMaTenParent("DMUC_FOPackages")
+        mvarPackage = New BLMaTenParent(TABLE_Packages)
         mvarColMessage = New BFOColMessage()
         mvarColTracerMessage = New BFOColTracerMessage()
         mvarColGuestsShared = New BFOColInHouseRooms()
@@ -132,14 +132,14 @@ Partial Public Class BFOInHouseRoom
         mvarResContactPhone = ""
         mvarResContactEmail = ""
         mvarResContactFax = ""
-        mvarResChanel = New BLMaTenParent("DMUC_FOReservationChanel")
+        mvarResChanel = New BLMaTenParent(TABLE_ReservChanel)
         mvarRoom = New BFOPhong()
         mvarGuest = New BFOGuest()
-        mvarRateCode = New BFORateCode("DMUC_FORateCode")
-        mvarCurrencyUnit = New BLIndex("DMUC_CHDonViTienTe")
-        mvarRoomType = New BFORoomType("DMUC_FOLoaiPhong")
-        mvarRoomTypeUgr = New BFORoomType("DMUC_FOLoaiPhong")
-        mvarPaymentMethod = New BLIndex("DMUC_CHPaymentMethod")
+        mvarRateCode = New BFORateCode(TABLE_RateCode)
+        mvarCurrencyUnit = New BLIndex(TABLE_DonViTienTe)
+        mvarRoomType = New BFORoomType(TABLE_LoaiPhong)
+        mvarRoomTypeUgr = New BFORoomType(TABLE_LoaiPhong)
+        mvarPaymentMethod = New BLIndex(TABLE_PaymentMethod)
         mvarComments = ""
         mvarPrintRate = True
         mvarFlightNo = ""
@@ -152,7 +152,7 @@ Partial Public Class BFOInHouseRoom
         mvarColMessage = New BFOColMessage()
         mvarColTracerMessage = New BFOColTracerMessage()
         mvarColGuestsShared = New BFOColInHouseRooms()
-        mvarPackage = New BLMaTenParent("DMUC_FOPackages")
+        mvarPackage = New BLMaTenParent(TABLE_Packages)
         MyBase.TableName = Table
     End Sub
 #End Region

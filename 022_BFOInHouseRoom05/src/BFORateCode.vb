@@ -24,7 +24,7 @@ Public Class BFORateCode
         End Set
     End Property
 
-    Private mvarMarket As New BLMaTenParent("DMUC_FOReservationMarket")
+    Private mvarMarket As New BLMaTenParent(TABLE_ReserMarket)
     Public Property Market As BLMaTenParent
         Get
             Market = mvarMarket
@@ -628,7 +628,7 @@ Public Class BFORateCode
     Public Sub New()
         mvarCount = mvarCount + 1
         mvarCountMe = mvarCount
-        MyBase.TableName = "DMUC_FORateCode"
+        MyBase.TableName = TABLE_RateCode
     End Sub
     ''' <summary>
     ''' Table replaces the default table name. Procedure names are built from it, so "X" gives
@@ -637,7 +637,7 @@ Public Class BFORateCode
     Public Sub New(ByVal Table As String)
         mvarCount = mvarCount + 1
         mvarCountMe = mvarCount
-        MyBase.TableName = "DMUC_FORateCode"
+        MyBase.TableName = TABLE_RateCode
         TableName = Table
     End Sub
 End Class

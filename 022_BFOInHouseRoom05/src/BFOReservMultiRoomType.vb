@@ -186,7 +186,7 @@ Public Class BFOReservMultiRoomType
     Public Sub New()
         mintCount += 1
 
-        mvarRoomType = New BLFOPhong05.BFORoomType("DMUC_FOLoaiPhong")
+        mvarRoomType = New BLFOPhong05.BFORoomType(TABLE_LoaiPhong)
         mvarDiscountReason = New BLData60.BLIndex
         mvarDiscountAuthor = New BLData60.BLMaTenParent
 
@@ -198,9 +198,9 @@ Public Class BFOReservMultiRoomType
     Public Sub New(ByVal Table As String)
         mintCount += 1
 
-        mvarRoomType = New BLFOPhong05.BFORoomType("DMUC_FOLoaiPhong")
-        mvarDiscountReason = New BLData60.BLIndex("DMUC_FODiscountReason")
-        mvarDiscountAuthor = New BLData60.BLMaTenParent("DMUC_FODiscountAuthority")
+        mvarRoomType = New BLFOPhong05.BFORoomType(TABLE_LoaiPhong)
+        mvarDiscountReason = New BLData60.BLIndex(TABLE_DiscountReason)
+        mvarDiscountAuthor = New BLData60.BLMaTenParent(TABLE_DiscountAuthority)
         mvarRateCode = New BFORateCode()
         Me.TableName = Table
     End Sub

@@ -408,21 +408,21 @@ Public Class BFOReservation
     Private mvarNighs As Integer = 1
     Private mvarAudults As Integer = 1
     Private mvarChilds As Integer
-    Private mvarMarket As New BLMaTenParent("DMUC_FOReservationMarket")
-    Private mvarReservationType As New DMUC_FOReservationType_Cls("DMUC_FOReservationType")
-    Private mvarResevationSource As New BLMaTenParent("DMUC_FOReservationSource")
+    Private mvarMarket As New BLMaTenParent(TABLE_ReserMarket)
+    Private mvarReservationType As New DMUC_FOReservationType_Cls(TABLE_ReservType)
+    Private mvarResevationSource As New BLMaTenParent(TABLE_ReservSource)
     Private mvarBookedBy As String = ""
     Private mvarDiscounts As Double
-    Private mvarDiscountReason As New BLIndex("DMUC_FODiscountReason")
-    Private mvarDiscountAuthorrity As New BLMaTenParent("DMUC_FODiscountAuthority")
+    Private mvarDiscountReason As New BLIndex(TABLE_DiscountReason)
+    Private mvarDiscountAuthorrity As New BLMaTenParent(TABLE_DiscountAuthority)
     Private mvarApproximateCode As String = ""
     Private mvarAmounts As Double
-    Private mvarPaymentMethod As New BLIndex("DMUC_CHPaymentMethod")
+    Private mvarPaymentMethod As New BLIndex(TABLE_PaymentMethod)
     Private mvarCCNo As String = ""
     Private mvarCCExpDate As Date = #1/1/1900#
-    Private mvarCCMadeBy As New BLIndex("DMUC_CHCreditCardMadeBy")
-    Private mvarPackages As New BLMaTenParent("DMUC_FOPackages")
-    Private mvarSpecial As New BLMaTenParent("DMUC_FOSpecial")
+    Private mvarCCMadeBy As New BLIndex(TABLE_CCMadeBy)
+    Private mvarPackages As New BLMaTenParent(TABLE_Packages)
+    Private mvarSpecial As New BLMaTenParent(TABLE_Special)
     Private mvarConf As Integer
     Private mvarComments As String = ""
     Private mvarStatus As BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom
@@ -727,7 +727,7 @@ Public Class BFOReservation
     ''' </summary>
     Public Sub New()
         mintCount += 1
-        TableName = "DATA_FOReservation"
+        TableName = TABLE_Reservation
     End Sub
     Public Sub New(ByVal Table As String)
         mintCount += 1

@@ -300,13 +300,13 @@ Public Class DMUC_FOReservationType_Cls
         mvarCount += 1
         mvarCountMe = mvarCount
         ' Sets the stored procedure prefix, e.g. DMUC_FOReservationType_Load.
-        Me.TableName = "DMUC_FOReservationType"
+        Me.TableName = TABLE_ReservType
     End Sub
     Public Sub New(ByVal Table As String)
         MyBase.New()
         mvarCount += 1
         mvarCountMe = mvarCount
-        Me.TableName = "DMUC_FOReservationType"
+        Me.TableName = TABLE_ReservType
         ' The given name replaces the default, so a table "X" uses X_Load, X_Insert and so on.
         Me.TableName = Table
     End Sub

@@ -32,6 +32,6 @@ Public Class DMUC_FOReservationType_Coll
     End Function
     Public Sub New()
         MyBase.New()
-        TableName = "DMUC_FOReservationType"
+        TableName = TABLE_ReservType
     End Sub
 End Class

@@ -610,7 +610,7 @@ NotValid:
     ''' items only by that tag, so an untagged item is never found again.
     ''' </summary>
     Private Function CreateHangHoaDichVu_Events(ByVal sTen As String, ByVal sNumberRef As String, Optional ByVal nOutLet As Integer = 0) As BLVatTu1
-        Dim mObj As New BLVatTu1("DMUC_CHHangHoaDichVu")
+        Dim mObj As New BLVatTu1(TABLE_HangHoaDichVu)
         mObj.DBWork = DBW
         mObj.Ma = "SET"
         mObj.Ten = sTen
@@ -758,7 +758,7 @@ NotValid:
             ' new item is created here only when no row carries this EventGUID.
             nIDHangHoaDichVu = GetIDHangHoaDichVuFromEvent(mvarObjCurrent.GUID)
             If nIDHangHoaDichVu > 0 Then
-                mObjHangHoaEvent = New BLVatTu1("DMUC_CHHangHoaDichVu")
+                mObjHangHoaEvent = New BLVatTu1(TABLE_HangHoaDichVu)
                 mObjHangHoaEvent.ID = nIDHangHoaDichVu
                 mObjHangHoaEvent.DBWork = DBW
                 mObjHangHoaEvent.Load()
@@ -822,7 +822,7 @@ NotValid:
             Dim nIDHangHoaDichVu As Integer = 0
             nIDHangHoaDichVu = GetIDHangHoaDichVuFromEvent(mvarObjCurrent.GUID)
             If nIDHangHoaDichVu > 0 Then
-                mObjHangHoaEvent = New BLVatTu1("DMUC_CHHangHoaDichVu")
+                mObjHangHoaEvent = New BLVatTu1(TABLE_HangHoaDichVu)
                 mObjHangHoaEvent.ID = nIDHangHoaDichVu
                 mObjHangHoaEvent.DBWork = DBW
                 mObjHangHoaEvent.Load()
@@ -1129,7 +1129,7 @@ NotValid:
             If Not mObjUserLogIn.CheckRight(114, True) Then Exit Sub
 
             '2. Khởi tạo nhóm hàng
-            Dim mColNhom As New DMUC_CHNhomHang_Coll("DMUC_CHNhomHang")
+            Dim mColNhom As New DMUC_CHNhomHang_Coll(TABLE_NhomHang)
             mColNhom.DataIOMethod = BNHEnumData.BNHDatabeseIOMethod.Method_StoredProcedure
             mColNhom.DBWork = DBW
             mColNhom.Title = "Nhóm hàng"

@@ -7,7 +7,7 @@ Imports BLKVatTu60
 Public Class frmTreeList
     Public Shared mCount As Integer
     Public mObjUserLogIn As BSNguoiDung
-    Public mColAllNhom As New DMUC_CHNhomHang_Coll("DMUC_CHNhomHang")
+    Public mColAllNhom As New DMUC_CHNhomHang_Coll(TABLE_NhomHang)
     Public mColHangBan As BLKVatTu60.BLColVatTu1
     Public DBW As SqlConnection
     Public sPreferredUICulture As String
@@ -58,7 +58,7 @@ Public Class frmTreeList
         Try
 
             Dim mCol As New DMUC_CHNhomHang_Coll
-            mCol = New DMUC_CHNhomHang_Coll("DMUC_CHNhomHang")
+            mCol = New DMUC_CHNhomHang_Coll(TABLE_NhomHang)
             mCol.DBWork = DBW
             mCol.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNH_IO_QueryData
             DMUC_CHNhomHang_Ctrl.InputData(DBW, mObjParent, mCol, "", True)
@@ -232,7 +232,7 @@ Public Class frmTreeList
     Public Function CreateInputVatTu1(Optional ByRef mColAdd As BLKVatTu60.BLColVatTu1 = Nothing, Optional ByVal Nhom As BLKVatTu60.DMUC_CHNhomHang_Cls = Nothing) As BLKVatTu60.BLColVatTu1
         Try
             Dim nPhanLoai As Int32
-            Dim mCol As New BLKVatTu60.BLColVatTu1("DMUC_CHHangHoaDichVu")
+            Dim mCol As New BLKVatTu60.BLColVatTu1(TABLE_HangHoaDichVu)
             mCol.DBWork = DBW
             mCol.DataIOMethod = BLData60.BNHEnumData.BNHDatabeseIOMethod.BNH_IO_QueryData
             If mCol.InputData(nPhanLoai, Nhom, mCol.Title, "", "") Then
