@@ -125,15 +125,15 @@ Partial Public Class BFOInHouseMini
                 Cmd.CommandText = strSQL
                 Cmd.Connection = DBWork
                 Cmd.CommandType = CommandType.Text
-                Dim Red As SqlDataReader = Cmd.ExecuteReader
+                Dim myReader As SqlDataReader = Cmd.ExecuteReader
                 Dim PakageCode As String, SpecialCode As String
-                If Red.Read Then
+                If myReader.Read Then
                     ' Each NULL column becomes "" on its own. A NULL package code still shows the
                     ' special code.
-                    PakageCode = IIf(Red.IsDBNull(0), "", Red.GetValue(0))
-                    SpecialCode = IIf(Red.IsDBNull(1), "", Red.GetValue(1))
+                    PakageCode = IIf(myReader.IsDBNull(0), "", myReader.GetValue(0))
+                    SpecialCode = IIf(myReader.IsDBNull(1), "", myReader.GetValue(1))
                 End If
-                Red.Close()
+                myReader.Close()
                 ' When no row matches, both codes stay Nothing and concatenate as empty, so the
                 ' text is "PACKAGES:  - SPECIAL: " rather than "".
                 Return "PACKAGES: " & PakageCode & " - SPECIAL: " & SpecialCode
