@@ -46,10 +46,10 @@ Public Class TelviBexWebAPI
 
     End Function
     Private Function LoadLastesNight() As BFOCheckNightAuditor_WebAPI
-        Dim mCol As New BFOCheckNightAuditor_WebAPI()
-        mCol.DBWork = SQLOpen
-        mCol.LoadLastNightRun()
-        Return mCol
+        Dim mObj As New BFOCheckNightAuditor_WebAPI()
+        mObj.DBWork = SQLOpen
+        mObj.LoadLastNightRun()
+        Return mObj
     End Function
     ''' <summary>
     ''' The connection is used as passed in and is not opened here. Any failure returns False
