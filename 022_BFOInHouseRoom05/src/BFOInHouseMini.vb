@@ -684,8 +684,8 @@ Partial Public Class BFOInHouseMini
         Get
             Return mvarIsChangesArrival
         End Get
-        Set(ByVal nValue As Boolean)
-            mvarIsChangesArrival = nValue
+        Set(ByVal value As Boolean)
+            mvarIsChangesArrival = value
         End Set
 
     End Property
@@ -694,8 +694,8 @@ Partial Public Class BFOInHouseMini
         Get
             Return mvarIsChangedDeparture
         End Get
-        Set(ByVal nValue As Boolean)
-            mvarIsChangedDeparture = nValue
+        Set(ByVal value As Boolean)
+            mvarIsChangedDeparture = value
         End Set
 
     End Property
@@ -704,8 +704,8 @@ Partial Public Class BFOInHouseMini
         Get
             Return mvarIsChangedProperty
         End Get
-        Set(ByVal nValue As Boolean)
-            mvarIsChangedProperty = nValue
+        Set(ByVal value As Boolean)
+            mvarIsChangedProperty = value
         End Set
 
     End Property
