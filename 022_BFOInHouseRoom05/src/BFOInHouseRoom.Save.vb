@@ -21,12 +21,12 @@ Partial Public Class BFOInHouseRoom
             Dim iCommand As SqlClient.SqlCommand
             iCommand = New SqlClient.SqlCommand
             Dim vUpdate As Boolean = False
-            Dim mvarNew As Boolean = False
+            Dim bIsNew As Boolean = False
             If Me.mvarID = 0 Then
                 iCommand.CommandText = Me.TableName & "_Insert"
                 iCommand.Parameters.AddWithValue("@mvarID", Me.mvarID)
                 iCommand.Parameters("@mvarID").Direction = ParameterDirection.Output
-                mvarNew = True
+                bIsNew = True
             Else
                 vUpdate = True
                 iCommand.Parameters.AddWithValue("@mvarID", Me.mvarID)
@@ -320,7 +320,7 @@ Partial Public Class BFOInHouseRoom
 
                 ' Rate details are synced for every new row and whenever a rate or its details
                 ' changed.
-                If (Me.IsChangeRate OrElse Me.IsChangeRateDetails OrElse mvarNew) Then
+                If (Me.IsChangeRate OrElse Me.IsChangeRateDetails OrElse bIsNew) Then
 
                     Dim _Error As String = ""
                     If Not SyncRateDetails(ConnectStringToPRIRELORServer, Me.mvarID, Me.mvarGUID,
@@ -349,7 +349,7 @@ Partial Public Class BFOInHouseRoom
                 ' Any failure after the command is built ends up here. The user sees the message,
                 ' the caller gets False, and the scope is disposed without Complete. A new row
                 ' is rolled back, so its ID is cleared.
-                If mvarNew Then Me.mvarID = 0
+                If bIsNew Then Me.mvarID = 0
                 MessageBox.Show(ex.Message.ToString, Me.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End Try
