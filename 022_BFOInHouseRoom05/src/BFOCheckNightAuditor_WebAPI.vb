@@ -42,7 +42,7 @@ Public Class BFOCheckNightAuditor_WebAPI
         End Set
     End Property
 
-    Dim mvarTuNgay As Date = New Date(1900, 1, 1)
+    Dim mvarTuNgay As Date = BNH_MIN_DATE
     Public Property TuNgay() As Date
         Get
             Return mvarTuNgay
@@ -51,7 +51,7 @@ Public Class BFOCheckNightAuditor_WebAPI
             mvarTuNgay = value
         End Set
     End Property
-    Dim mvarDenNgay As Date = New Date(1900, 1, 1)
+    Dim mvarDenNgay As Date = BNH_MIN_DATE
     Public Property DenNgay() As Date
         Get
             Return mvarDenNgay
@@ -64,9 +64,9 @@ Public Class BFOCheckNightAuditor_WebAPI
     Dim mvarID As Integer
     Dim mvarParent As Integer
     Dim mvarNguoiDung As BSNguoiDung = New BSNguoiDung
-    Dim mvarNgayThang As Date = New Date(1900, 1, 1)
-    Dim mvarBatDau As Date = New Date(1900, 1, 1)
-    Dim mvarKetThuc As Date = New Date(1900, 1, 1)
+    Dim mvarNgayThang As Date = BNH_MIN_DATE
+    Dim mvarBatDau As Date = BNH_MIN_DATE
+    Dim mvarKetThuc As Date = BNH_MIN_DATE
 
     Dim mvarServerName As String = ""
     Dim mvarRermark As String = ""
@@ -191,15 +191,15 @@ Public Class BFOCheckNightAuditor_WebAPI
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
-                mvarNgayThang = IIf(myReader.IsDBNull(3), New Date(1900, 1, 1), myReader.GetValue(3))
+                mvarNgayThang = IIf(myReader.IsDBNull(3), BNH_MIN_DATE, myReader.GetValue(3))
                 mvarBatDau = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
                 mvarKetThuc = IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5))
                 mvarServerName = IIf(myReader.IsDBNull(6), "", myReader.GetValue(6))
                 mvarRermark = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarStatus = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
                 mvarFlagType = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                mvarTuNgay = IIf(myReader.IsDBNull(10), New Date(1900, 1, 1), myReader.GetValue(10))
-                mvarDenNgay = IIf(myReader.IsDBNull(11), New Date(1900, 1, 1), myReader.GetValue(11))
+                mvarTuNgay = IIf(myReader.IsDBNull(10), BNH_MIN_DATE, myReader.GetValue(10))
+                mvarDenNgay = IIf(myReader.IsDBNull(11), BNH_MIN_DATE, myReader.GetValue(11))
             End If
             myReader.Close()
             'Load user
@@ -344,18 +344,18 @@ Public Class BFOCheckNightAuditor_WebAPI
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
-                mvarNgayThang = IIf(myReader.IsDBNull(3), New Date(1900, 1, 1), myReader.GetValue(3))
+                mvarNgayThang = IIf(myReader.IsDBNull(3), BNH_MIN_DATE, myReader.GetValue(3))
                 ' 1900-01-01 is the "no date" value used for the date fields throughout this
                 ' class.
-                mvarBatDau = IIf(myReader.IsDBNull(4), New Date(1900, 1, 1), myReader.GetValue(4))
-                mvarKetThuc = IIf(myReader.IsDBNull(5), New Date(1900, 1, 1), myReader.GetValue(5))
+                mvarBatDau = IIf(myReader.IsDBNull(4), BNH_MIN_DATE, myReader.GetValue(4))
+                mvarKetThuc = IIf(myReader.IsDBNull(5), BNH_MIN_DATE, myReader.GetValue(5))
                 mvarServerName = IIf(myReader.IsDBNull(6), "", myReader.GetValue(6))
                 mvarRermark = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 ' A null status reads as 0, which is Success.
                 mvarStatus = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
                 mvarFlagType = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                mvarTuNgay = IIf(myReader.IsDBNull(10), New Date(1900, 1, 1), myReader.GetValue(10))
-                mvarDenNgay = IIf(myReader.IsDBNull(11), New Date(1900, 1, 1), myReader.GetValue(11))
+                mvarTuNgay = IIf(myReader.IsDBNull(10), BNH_MIN_DATE, myReader.GetValue(10))
+                mvarDenNgay = IIf(myReader.IsDBNull(11), BNH_MIN_DATE, myReader.GetValue(11))
             End If
             ' The reader is closed before the user is loaded, so the user lookup can run its own
             ' command on DBWork.

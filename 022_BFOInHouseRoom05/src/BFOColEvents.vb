@@ -189,10 +189,10 @@ Public Class BFOColEvents
 
             mObj.NguoiDung.ID = CInt(IIf(Not IsDBNull(mRow(23)), mRow(23), 0))
             mObj.CapDo = CInt(IIf(Not IsDBNull(mRow(24)), mRow(24), 0))
-            mObj.TGTN = CDate(IIf(Not IsDBNull(mRow(25)), mRow(25), #1/1/1900#))
+            mObj.TGTN = CDate(IIf(Not IsDBNull(mRow(25)), mRow(25), BNH_MIN_DATE))
 
             mObj.NguoiDung2.ID = CInt(IIf(Not IsDBNull(mRow(26)), mRow(26), 0))
-            mObj.TGTN2 = CDate(IIf(Not IsDBNull(mRow(27)), mRow(27), #1/1/1900#))
+            mObj.TGTN2 = CDate(IIf(Not IsDBNull(mRow(27)), mRow(27), BNH_MIN_DATE))
 
             mObj.Account = CStr(IIf(Not IsDBNull(mRow(28)), mRow(28), ""))
             mObj.Person = CStr(IIf(Not IsDBNull(mRow(29)), mRow(29), ""))
@@ -278,11 +278,11 @@ Public Class BFOColEvents
             mObj.NguoiDung.ID = CInt(IIf(Not IsDBNull(mRow(23)), mRow(23), 0))
             mObj.CapDo = CInt(IIf(Not IsDBNull(mRow(24)), mRow(24), 0))
             ' A NULL time becomes 1 Jan 1900.
-            mObj.TGTN = CDate(IIf(Not IsDBNull(mRow(25)), mRow(25), #1/1/1900#))
+            mObj.TGTN = CDate(IIf(Not IsDBNull(mRow(25)), mRow(25), BNH_MIN_DATE))
 
 
             mObj.NguoiDung2.ID = CInt(IIf(Not IsDBNull(mRow(26)), mRow(26), 0))
-            mObj.TGTN2 = CDate(IIf(Not IsDBNull(mRow(27)), mRow(27), #1/1/1900#))
+            mObj.TGTN2 = CDate(IIf(Not IsDBNull(mRow(27)), mRow(27), BNH_MIN_DATE))
 
 
             mObj.Account = CStr(IIf(Not IsDBNull(mRow(28)), mRow(28), ""))

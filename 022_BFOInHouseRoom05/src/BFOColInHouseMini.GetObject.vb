@@ -25,8 +25,8 @@ Partial Public Class BFOColInHouseMini
             mObj.GuestFirstName = CStr(IIf(Not IsDBNull(mRow(4)), mRow(4), ""))
             mObj.GuestLastName = CStr(IIf(Not IsDBNull(mRow(5)), mRow(5), ""))
             ' A null date becomes 1/1/1900, the same placeholder used for Birthday.
-            mObj.ArrivalDate = IIf(Not IsDBNull(mRow(6)), mRow(6), #1/1/1900#)
-            mObj.DepartureDate = IIf(Not IsDBNull(mRow(7)), mRow(7), #1/1/1900#)
+            mObj.ArrivalDate = IIf(Not IsDBNull(mRow(6)), mRow(6), BNH_MIN_DATE)
+            mObj.DepartureDate = IIf(Not IsDBNull(mRow(7)), mRow(7), BNH_MIN_DATE)
             mObj.Status = CInt(IIf(Not IsDBNull(mRow(8)), mRow(8), 0))
             mObj.FlagType = CInt(IIf(Not IsDBNull(mRow(9)), mRow(9), 0))
             mObj.Company = CStr(IIf(Not IsDBNull(mRow(10)), mRow(10), ""))
@@ -96,7 +96,7 @@ Partial Public Class BFOColInHouseMini
                 mObj.guestVillage = IIf(Not IsDBNull(mRow(66)), mRow(66), "")
                 mObj.guestAddress = IIf(Not IsDBNull(mRow(67)), mRow(67), "")
                 mObj.guestSoNhaDuong = IIf(Not IsDBNull(mRow(68)), mRow(68), "")
-                mObj.Birthday = IIf(Not IsDBNull(mRow(69)), mRow(69), #1/1/1900#)
+                mObj.Birthday = IIf(Not IsDBNull(mRow(69)), mRow(69), BNH_MIN_DATE)
                 mObj.guestPhone = IIf(Not IsDBNull(mRow(70)), mRow(70), "")
                 mObj.IsBlock = IIf(Not IsDBNull(mRow(71)), mRow(71), 0)
                 'ticketcode 72, IsNet 73

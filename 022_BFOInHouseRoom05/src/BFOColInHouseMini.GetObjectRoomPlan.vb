@@ -28,8 +28,8 @@ Partial Public Class BFOColInHouseMini
             mObj.GuestLastName = IIf(IsDBNull(mRow(5)) = False, mRow(5), "") 'LastName
             ' A null date becomes 1 January 1900, so code checking for a missing date must compare
             ' against that value.
-            mObj.ArrivalDate = IIf(IsDBNull(mRow(6)) = False, mRow(6), #1/1/1900#)
-            mObj.DepartureDate = IIf(IsDBNull(mRow(7)) = False, mRow(7), #1/1/1900#)
+            mObj.ArrivalDate = IIf(IsDBNull(mRow(6)) = False, mRow(6), BNH_MIN_DATE)
+            mObj.DepartureDate = IIf(IsDBNull(mRow(7)) = False, mRow(7), BNH_MIN_DATE)
             mObj.Status = IIf(IsDBNull(mRow(8)) = False, mRow(8), 0)
             mObj.FlagType = IIf(IsDBNull(mRow(9)) = False, mRow(9), 0) 'FlagType
             mObj.Company = IIf(IsDBNull(mRow(10)) = False, mRow(10), "")
@@ -97,7 +97,7 @@ Partial Public Class BFOColInHouseMini
                 mObj.guestVillage = IIf(IsDBNull(mRow(66)) = False, mRow(66), "")
                 mObj.guestAddress = IIf(IsDBNull(mRow(67)) = False, mRow(67), "")
                 mObj.guestSoNhaDuong = IIf(IsDBNull(mRow(68)) = False, mRow(68), "")
-                mObj.Birthday = IIf(IsDBNull(mRow(69)) = False, mRow(69), #1/1/1900#)
+                mObj.Birthday = IIf(IsDBNull(mRow(69)) = False, mRow(69), BNH_MIN_DATE)
                 mObj.guestPhone = IIf(IsDBNull(mRow(70)) = False, mRow(70), "")
             Catch ex As Exception
 

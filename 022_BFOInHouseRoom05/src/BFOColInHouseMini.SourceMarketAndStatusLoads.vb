@@ -62,7 +62,7 @@ Partial Public Class BFOColInHouseMini
     ''' When the arrival bounds are omitted, both are sent as the default literal. How the stored
     ''' procedure treats that value decides whether it filters at all.
     ''' </summary>
-    Public Function LoadBySource(nIDSource As Integer, Status As BFOInHouseMini.TypeStatusRoom, Optional dArrFrom As Date = #1/1/1900#, Optional dArrTo As Date = #1/1/1900#) As Boolean
+    Public Function LoadBySource(nIDSource As Integer, Status As BFOInHouseMini.TypeStatusRoom, Optional dArrFrom As Date = BNH_MIN_DATE, Optional dArrTo As Date = BNH_MIN_DATE) As Boolean
         Try
             Dim sql As String
             Dim myCMD As New SqlClient.SqlCommand
@@ -102,7 +102,7 @@ Partial Public Class BFOColInHouseMini
         End Try
 
     End Function
-    Public Function LoadByMarket(nIDMarket As Integer, Status As BFOInHouseMini.TypeStatusRoom, Optional dArrFrom As Date = #1/1/1900#, Optional dArrTo As Date = #1/1/1900#) As Boolean
+    Public Function LoadByMarket(nIDMarket As Integer, Status As BFOInHouseMini.TypeStatusRoom, Optional dArrFrom As Date = BNH_MIN_DATE, Optional dArrTo As Date = BNH_MIN_DATE) As Boolean
         Try
             Dim sql As String
             Dim myCMD As New SqlClient.SqlCommand

@@ -44,9 +44,9 @@ Partial Public Class BFOColInHouseRooms
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
             mObj.Room.ID = IIf(Not IsDBNull(mRow(2)), mRow(2), 0)
             mObj.Guest.ID = IIf(Not IsDBNull(mRow(3)), mRow(3), 0)
-            ' #1/1/1900# serves as the "no date" value for every date column here.
-            mObj.ArrivalDate = IIf(Not IsDBNull(mRow(4)), mRow(4), #1/1/1900#)
-            mObj.DepartureDate = IIf(Not IsDBNull(mRow(5)), mRow(5), #1/1/1900#)
+            ' BNH_MIN_DATE serves as the "no date" value for every date column here.
+            mObj.ArrivalDate = IIf(Not IsDBNull(mRow(4)), mRow(4), BNH_MIN_DATE)
+            mObj.DepartureDate = IIf(Not IsDBNull(mRow(5)), mRow(5), BNH_MIN_DATE)
             mObj.Nights = IIf(Not IsDBNull(mRow(6)), mRow(6), 0)
             mObj.Audults = IIf(Not IsDBNull(mRow(7)), mRow(7), 0)
             mObj.Childs = IIf(Not IsDBNull(mRow(8)), mRow(8), 0)
@@ -68,7 +68,7 @@ Partial Public Class BFOColInHouseRooms
             mObj.FlagType = IIf(Not IsDBNull(mRow(24)), mRow(24), 0)
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(25)), mRow(25), 0)
             mObj.CapDo = IIf(Not IsDBNull(mRow(26)), mRow(26), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(27)), mRow(27), #1/1/1900#)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(27)), mRow(27), BNH_MIN_DATE)
             mObj.GroupMaster = IIf(Not IsDBNull(mRow(28)), mRow(28), 0)
 
             mObj.Balance = IIf(Not IsDBNull(mRow(29)), mRow(29), 0)
@@ -82,9 +82,9 @@ Partial Public Class BFOColInHouseRooms
             mObj.PaymentMethod.ID = IIf(Not IsDBNull(mRow(37)), mRow(37), 0)
             mObj.Specials = IIf(Not IsDBNull(mRow(38)), mRow(38), "")
             mObj.NguoiDung2.ID = IIf(Not IsDBNull(mRow(39)), mRow(39), 0)
-            mObj.TGTN2 = IIf(Not IsDBNull(mRow(40)), mRow(40), #1/1/1900#)
+            mObj.TGTN2 = IIf(Not IsDBNull(mRow(40)), mRow(40), BNH_MIN_DATE)
             mObj.IsBlock = IIf(Not IsDBNull(mRow(41)), mRow(41), False)
-            mObj.CutOfDate = IIf(Not IsDBNull(mRow(42)), mRow(42), #1/1/1900#)
+            mObj.CutOfDate = IIf(Not IsDBNull(mRow(42)), mRow(42), BNH_MIN_DATE)
             mObj.Package.ID = IIf(Not IsDBNull(mRow(43)), mRow(43), 0)
 
             mObj.ArrivalPickUp = IIf(Not IsDBNull(mRow(44)), mRow(44), False)
@@ -138,14 +138,14 @@ Partial Public Class BFOColInHouseRooms
                 mObj.DoNotMove = IIf(Not IsDBNull(mRow(67)), mRow(67), False)
                 mObj.SeriCall = IIf(Not IsDBNull(mRow(68)), mRow(68), System.Guid.Empty)
 
-                mObj.Arrival = IIf(Not IsDBNull(mRow(69)), mRow(69), #1/1/1900#)
-                mObj.Departure = IIf(Not IsDBNull(mRow(70)), mRow(70), #1/1/1900#)
+                mObj.Arrival = IIf(Not IsDBNull(mRow(69)), mRow(69), BNH_MIN_DATE)
+                mObj.Departure = IIf(Not IsDBNull(mRow(70)), mRow(70), BNH_MIN_DATE)
 
                 mObj.ParentMeGUID = IIf(Not IsDBNull(mRow(71)), mRow(71), System.Guid.Empty)
                 mObj.ResChanel.ID = IIf(Not IsDBNull(mRow(72)), mRow(72), 0)
                 mObj.FolioNum = IIf(Not IsDBNull(mRow(73)), mRow(73), 0)
                 mObj.CarPickup = IIf(Not IsDBNull(mRow(74)), mRow(74), System.Guid.Empty)
-                mObj.CarPickupTime = IIf(Not IsDBNull(mRow(75)), mRow(75), #1/1/1900#)
+                mObj.CarPickupTime = IIf(Not IsDBNull(mRow(75)), mRow(75), BNH_MIN_DATE)
                 mObj.CompanyAgent = IIf(Not IsDBNull(mRow(76)), mRow(76), 0)
 
                 mObj.CompanyAgentGUID = IIf(Not IsDBNull(mRow(77)), mRow(77), System.Guid.Empty)

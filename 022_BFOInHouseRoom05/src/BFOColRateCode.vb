@@ -95,15 +95,15 @@ Public Class BFOColRateCode
 
             mObj.CapDo = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
 
-            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), #1/1/1900#)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), BNH_MIN_DATE)
 
             mObj.NguoiDung2.ID = IIf(Not IsDBNull(mRow(12)), mRow(12), 0)
 
-            mObj.TGTN2 = IIf(Not IsDBNull(mRow(13)), mRow(13), #1/1/1900#)
+            mObj.TGTN2 = IIf(Not IsDBNull(mRow(13)), mRow(13), BNH_MIN_DATE)
 
-            mObj.DateFrom = IIf(Not IsDBNull(mRow(14)), mRow(14), #1/1/1900#)
+            mObj.DateFrom = IIf(Not IsDBNull(mRow(14)), mRow(14), BNH_MIN_DATE)
 
-            mObj.DateTo = IIf(Not IsDBNull(mRow(15)), mRow(15), #1/1/1900#)
+            mObj.DateTo = IIf(Not IsDBNull(mRow(15)), mRow(15), BNH_MIN_DATE)
 
             mObj.Market.ID = IIf(Not IsDBNull(mRow(16)), mRow(16), 0)
 

@@ -47,7 +47,7 @@ Public Class BFOEvents
     ''' Dates start at 1/1/1900 instead of Date.MinValue. A record that was never loaded therefore
     ''' sends that date on save.
     ''' </summary>
-    Private mvarNgayThang As Date = #1/1/1900#
+    Private mvarNgayThang As Date = BNH_MIN_DATE
 
     Private mvarDonVi As String = ""
     Private mvarNumberRef As String = ""
@@ -72,9 +72,9 @@ Public Class BFOEvents
     Private mvarGhiChu As String = ""
     Private mvarNguoiDung As New BNH_SECURYTY05.BSNguoiDung
     Private mvarCapDo As Integer
-    Private mvarTGTN As Date = #1/1/1900#
+    Private mvarTGTN As Date = BNH_MIN_DATE
     Private mvarNguoiDung2 As New BNH_SECURYTY05.BSNguoiDung
-    Private mvarTGTN2 As Date = #1/1/1900#
+    Private mvarTGTN2 As Date = BNH_MIN_DATE
 
     Private mvarAccount As String = ""
     Private mvarPerson As String = ""
@@ -562,7 +562,7 @@ Public Class BFOEvents
                 ' NULL. The DBNull it returns is discarded in favour of the fallback.
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), BNH_MIN_DATE, myReader.GetValue(2))
 
                 mvarDonVi = IIf(myReader.IsDBNull(3), "", myReader.GetValue(3))
                 mvarNumberRef = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
@@ -588,9 +588,9 @@ Public Class BFOEvents
 
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(23), 0, myReader.GetValue(23))
                 mvarCapDo = IIf(myReader.IsDBNull(24), 0, myReader.GetValue(24))
-                mvarTGTN = IIf(myReader.IsDBNull(25), #1/1/1900#, myReader.GetValue(25))
+                mvarTGTN = IIf(myReader.IsDBNull(25), BNH_MIN_DATE, myReader.GetValue(25))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(26), 0, myReader.GetValue(26))
-                mvarTGTN2 = IIf(myReader.IsDBNull(27), #1/1/1900#, myReader.GetValue(27))
+                mvarTGTN2 = IIf(myReader.IsDBNull(27), BNH_MIN_DATE, myReader.GetValue(27))
 
                 mvarAccount = IIf(myReader.IsDBNull(28), "", myReader.GetValue(28))
                 mvarPerson = IIf(myReader.IsDBNull(29), "", myReader.GetValue(29))
@@ -634,7 +634,7 @@ Public Class BFOEvents
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), BNH_MIN_DATE, myReader.GetValue(2))
 
                 mvarDonVi = IIf(myReader.IsDBNull(3), "", myReader.GetValue(3))
                 mvarNumberRef = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
@@ -660,9 +660,9 @@ Public Class BFOEvents
 
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(23), 0, myReader.GetValue(23))
                 mvarCapDo = IIf(myReader.IsDBNull(24), 0, myReader.GetValue(24))
-                mvarTGTN = IIf(myReader.IsDBNull(25), #1/1/1900#, myReader.GetValue(25))
+                mvarTGTN = IIf(myReader.IsDBNull(25), BNH_MIN_DATE, myReader.GetValue(25))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(26), 0, myReader.GetValue(26))
-                mvarTGTN2 = IIf(myReader.IsDBNull(27), #1/1/1900#, myReader.GetValue(27))
+                mvarTGTN2 = IIf(myReader.IsDBNull(27), BNH_MIN_DATE, myReader.GetValue(27))
 
                 mvarAccount = IIf(myReader.IsDBNull(28), "", myReader.GetValue(28))
                 mvarPerson = IIf(myReader.IsDBNull(29), "", myReader.GetValue(29))

@@ -127,14 +127,14 @@ Public Class BFOEvents_Control
         Next
         Return True
     End Function
-    Public Shared Function Show(ByRef mColTKTK As BFOColTaiKhoanThongKe, ByVal mTyGiaNgamDinh As Double, ByRef mColOption As BLColHotelOptions, ByRef mColLocation As BLColMaTenParent, ByRef mObjNhomHang As DMUC_CHNhomHang_Cls, ByRef mColAllMenu As BLColVatTu1, ByRef mObj As BFOEvents, ByRef mColEventType As BLColMaTenParent, ByRef mColSource As BLColMaTenParent, ByRef mColEventMarket As BLColMaTenParent, Optional ByRef frmCaption As String = "", Optional ByRef mObjLogin As BSNguoiDung = Nothing, Optional ByVal dNgay As Date = #1/1/1900#, Optional ByRef mObjLocationSelected As BLMaTenParent = Nothing) As Boolean
+    Public Shared Function Show(ByRef mColTKTK As BFOColTaiKhoanThongKe, ByVal mTyGiaNgamDinh As Double, ByRef mColOption As BLColHotelOptions, ByRef mColLocation As BLColMaTenParent, ByRef mObjNhomHang As DMUC_CHNhomHang_Cls, ByRef mColAllMenu As BLColVatTu1, ByRef mObj As BFOEvents, ByRef mColEventType As BLColMaTenParent, ByRef mColSource As BLColMaTenParent, ByRef mColEventMarket As BLColMaTenParent, Optional ByRef frmCaption As String = "", Optional ByRef mObjLogin As BSNguoiDung = Nothing, Optional ByVal dNgay As Date = BNH_MIN_DATE, Optional ByRef mObjLocationSelected As BLMaTenParent = Nothing) As Boolean
         Dim frm As New frmFOEvents
         Try
 
             With frm
                 If Trim(frmCaption) <> "" Then .Text = frmCaption
                 ' A date of 1/1/1900 means no date was passed, so the event keeps its own date.
-                If dNgay <> #1/1/1900# Then mObj.NgayThang = dNgay
+                If dNgay <> BNH_MIN_DATE Then mObj.NgayThang = dNgay
                 .mObject = mObj
                 .DBW = mObj.DBWork
 

@@ -37,9 +37,9 @@ Public Class BFOFlyInformation : Inherits BNHBaseDataClass
     ''' <summary>
     ''' 1/1/1900 is the "no time entered" value until Load or a caller sets it.
     ''' </summary>
-    Private mvarArrival As Date = #1/1/1900#
+    Private mvarArrival As Date = BNH_MIN_DATE
     Private mvarFlyDeparture As String = ""
-    Private mvarDeparture As Date = #1/1/1900#
+    Private mvarDeparture As Date = BNH_MIN_DATE
     Private mvarRemark As String = ""
 
     Public Property ReportFileName() As String
@@ -137,9 +137,9 @@ Public Class BFOFlyInformation : Inherits BNHBaseDataClass
                 mvarID = IIf(rData.IsDBNull(0), 0, rData.GetValue(0))
                 mvarParent = IIf(rData.IsDBNull(1), 0, rData.GetValue(1))
                 mvarFlyArrival = IIf(rData.IsDBNull(2), "", rData.GetValue(2))
-                mvarArrival = IIf(rData.IsDBNull(3), #1/1/1900#, rData.GetValue(3))
+                mvarArrival = IIf(rData.IsDBNull(3), BNH_MIN_DATE, rData.GetValue(3))
                 mvarFlyDeparture = IIf(rData.IsDBNull(4), "", rData.GetValue(4))
-                mvarDeparture = IIf(rData.IsDBNull(5), #1/1/1900#, rData.GetValue(5))
+                mvarDeparture = IIf(rData.IsDBNull(5), BNH_MIN_DATE, rData.GetValue(5))
                 mvarRemark = IIf(rData.IsDBNull(6), "", rData.GetValue(6))
             End If
             rData.Close()
@@ -168,9 +168,9 @@ Public Class BFOFlyInformation : Inherits BNHBaseDataClass
                 mvarID = IIf(rData.IsDBNull(0), 0, rData.GetValue(0))
                 mvarParent = IIf(rData.IsDBNull(1), 0, rData.GetValue(1))
                 mvarFlyArrival = IIf(rData.IsDBNull(2), "", rData.GetValue(2))
-                mvarArrival = IIf(rData.IsDBNull(3), #1/1/1900#, rData.GetValue(3))
+                mvarArrival = IIf(rData.IsDBNull(3), BNH_MIN_DATE, rData.GetValue(3))
                 mvarFlyDeparture = IIf(rData.IsDBNull(4), "", rData.GetValue(4))
-                mvarDeparture = IIf(rData.IsDBNull(5), #1/1/1900#, rData.GetValue(5))
+                mvarDeparture = IIf(rData.IsDBNull(5), BNH_MIN_DATE, rData.GetValue(5))
                 mvarRemark = IIf(rData.IsDBNull(6), "", rData.GetValue(6))
             End If
             rData.Close()

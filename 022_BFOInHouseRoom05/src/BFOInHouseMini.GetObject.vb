@@ -27,8 +27,8 @@ Partial Public Class BFOInHouseMini
                 mvarGuestLastName = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
                 ' A null date becomes 1 January 1900 rather than Nothing. Callers can test for
                 ' that date to detect a missing arrival or departure.
-                mvarArrivalDate = IIf(myReader.IsDBNull(6), New Date(1900, 1, 1), myReader.GetValue(6))
-                mvarDepartureDate = IIf(myReader.IsDBNull(7), New Date(1900, 1, 1), myReader.GetValue(7))
+                mvarArrivalDate = IIf(myReader.IsDBNull(6), BNH_MIN_DATE, myReader.GetValue(6))
+                mvarDepartureDate = IIf(myReader.IsDBNull(7), BNH_MIN_DATE, myReader.GetValue(7))
 
                 ' Status and flag are set from the raw integer. A null becomes enum value 0,
                 ' whether or not 0 is a named member.
@@ -132,7 +132,7 @@ Partial Public Class BFOInHouseMini
                     guestAddress = IIf(myReader.IsDBNull(67), "", myReader.GetValue(67))
                     guestSoNhaDuong = IIf(myReader.IsDBNull(68), "", myReader.GetValue(68))
                     'Birthday
-                    Birthday = IIf(myReader.IsDBNull(69), New Date(1900, 1, 1), myReader.GetValue(69))
+                    Birthday = IIf(myReader.IsDBNull(69), BNH_MIN_DATE, myReader.GetValue(69))
 
                     guestPhone = IIf(myReader.IsDBNull(70), "", myReader.GetValue(70))
                     IsBlock = IIf(myReader.IsDBNull(71), 0, myReader.GetValue(71))

@@ -414,7 +414,7 @@ Partial Public Class BFOInHouseMini
             row(12) = ""  '12->Current balance
             row(13) = mvarParentMe  '13->ParentMe
             ' The same fixed date of 1 Jan 1900 is written here on every call.
-            row(14) = New Date(1900, 1, 1)  '14->Time of call  (ngày được tính như là ttdtof trong folio file
+            row(14) = BNH_MIN_DATE  '14->Time of call  (ngày được tính như là ttdtof trong folio file
             ' Math.Round rounds halves to even by default, so 0.125 becomes 0.12 and 0.375
             ' becomes 0.38.
             row(15) = Math.Round(mvarRate, 2)  '15->rate

@@ -25,8 +25,8 @@ Partial Public Class BFOInHouseMini
                 mvarGuestLastName = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
                 ' A NULL date becomes 1/1/1900 rather than Nothing, so callers that need to detect
                 ' a missing date must compare against that value.
-                mvarArrivalDate = IIf(myReader.IsDBNull(6), #1/1/1900#, myReader.GetValue(6))
-                mvarDepartureDate = IIf(myReader.IsDBNull(7), #1/1/1900#, myReader.GetValue(7))
+                mvarArrivalDate = IIf(myReader.IsDBNull(6), BNH_MIN_DATE, myReader.GetValue(6))
+                mvarDepartureDate = IIf(myReader.IsDBNull(7), BNH_MIN_DATE, myReader.GetValue(7))
                 mvarStatus = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
                 mvarFlagType = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
                 mvarCompany = IIf(myReader.IsDBNull(10), "", myReader.GetValue(10))
@@ -75,8 +75,8 @@ Partial Public Class BFOInHouseMini
                     ' Ordinals 42 and 43 have their own inner Try, so a result set that stops at
                     ' column 41 still fills the package and specials text fields.
                     Try
-                        mvarArrival = IIf(myReader.IsDBNull(42), #1/1/1900#, myReader.GetValue(42))
-                        mvarDeparture = IIf(myReader.IsDBNull(43), #1/1/1900#, myReader.GetValue(43))
+                        mvarArrival = IIf(myReader.IsDBNull(42), BNH_MIN_DATE, myReader.GetValue(42))
+                        mvarDeparture = IIf(myReader.IsDBNull(43), BNH_MIN_DATE, myReader.GetValue(43))
                     Catch ex As Exception
 
                     End Try

@@ -655,16 +655,16 @@ Partial Public Class BFOInHouseMini
         mvarSeriCall = System.Guid.Empty : mvarAllotmentGuid = System.Guid.Empty
         ' Dates start at 1/1/1900 rather than Date.MinValue. On a fresh object, Arr_Dep gives
         ' "1/1-1/1".
-        mvarBirthday = #1/1/1900#
+        mvarBirthday = BNH_MIN_DATE
         mvarHotelName = ""
         mvarRoom = ""
         mvarGuestFirstName = ""
         mvarGuestLastName = ""
         mvarRoomType = ""
-        mvarArrivalDate = #1/1/1900#
-        mvarDepartureDate = #1/1/1900#
-        mvarArrival = #1/1/1900#
-        mvarDeparture = #1/1/1900#
+        mvarArrivalDate = BNH_MIN_DATE
+        mvarDepartureDate = BNH_MIN_DATE
+        mvarArrival = BNH_MIN_DATE
+        mvarDeparture = BNH_MIN_DATE
         ' The collections are created here, so they are never Nothing before a load.
         mvarColExtraCharge = New DATA_FOExtraCharge_Coll
         mvarColRateDetails = New DATA_FOTransactRoomsRateDetails_Col
@@ -694,16 +694,16 @@ Partial Public Class BFOInHouseMini
         mvarGUID = System.Guid.Empty : mvarParentGUID = System.Guid.Empty : mvarDockGuid = System.Guid.Empty
         mvarHotelGUID = System.Guid.Empty : mvarParentMeGUID = System.Guid.Empty
         mvarSeriCall = System.Guid.Empty : mvarAllotmentGuid = System.Guid.Empty
-        mvarBirthday = #1/1/1900#
+        mvarBirthday = BNH_MIN_DATE
         mvarHotelName = ""
         mvarRoom = ""
         mvarGuestFirstName = ""
         mvarGuestLastName = ""
         mvarRoomType = ""
-        mvarArrivalDate = #1/1/1900#
-        mvarDepartureDate = #1/1/1900#
-        mvarArrival = #1/1/1900#
-        mvarDeparture = #1/1/1900#
+        mvarArrivalDate = BNH_MIN_DATE
+        mvarDepartureDate = BNH_MIN_DATE
+        mvarArrival = BNH_MIN_DATE
+        mvarDeparture = BNH_MIN_DATE
         mvarColExtraCharge = New DATA_FOExtraCharge_Coll
         mvarColRateDetails = New DATA_FOTransactRoomsRateDetails_Col
         mvarComments = "" : mvarCompany = "" : mvarAgent = ""

@@ -337,12 +337,12 @@ Partial Public Class BFOInHouseMini
                 sFisrtName = IIf(re.IsDBNull(0), "", re.GetValue(0))
                 sLastName = IIf(re.IsDBNull(1), "", re.GetValue(1))
                 ' Missing dates come back as 1/1/1900 rather than as an empty value.
-                dBirthday = IIf(re.IsDBNull(2), #1/1/1900#, re.GetValue(2))
+                dBirthday = IIf(re.IsDBNull(2), BNH_MIN_DATE, re.GetValue(2))
                 sMaQuocGia = IIf(re.IsDBNull(3), "", re.GetValue(3))
                 sTenQuocGia = IIf(re.IsDBNull(4), "", re.GetValue(4))
                 sTenQuocGia = sTenQuocGia.Trim
                 sPassport = IIf(re.IsDBNull(5), "", re.GetValue(5))
-                dPassportExpiry = IIf(re.IsDBNull(6), #1/1/1900#, re.GetValue(6))
+                dPassportExpiry = IIf(re.IsDBNull(6), BNH_MIN_DATE, re.GetValue(6))
                 sGioiTinh = IIf(re.IsDBNull(7), "", re.GetValue(7))
             End If
             re.Close()

@@ -60,7 +60,7 @@ Partial Public Class BFOInHouseRoom
                 End If
                 ' An old date of 1/1/1900 means no date was held before, so setting the first
                 ' arrival date writes no entry. The same rule applies to departure below.
-                If .OldArrival.Date <> mvarArrivalDate.Date And .OldArrival.Date <> #1/1/1900# Then
+                If .OldArrival.Date <> mvarArrivalDate.Date And .OldArrival.Date <> BNH_MIN_DATE Then
                     WriteValueChange(TypeActionCode.ArrivalDateChange, .OldArrival.Date.ToString, mvarArrivalDate.Date.ToString, .OldArrival, mvarArrivalDate.Date)
                     mvarIsChangesArrival = True
                 End If
@@ -68,7 +68,7 @@ Partial Public Class BFOInHouseRoom
                 If .OldAudult <> mvarAudults Then
                     ' Counts go in the last pair of arguments. The date pair is filled with
                     ' 1/1/1900 and the amount pair with 0, as in the other typed calls.
-                    WriteValueChange(TypeActionCode.AudultsChange, .OldAudult.ToString, mvarAudults.ToString, #1/1/1900#, #1/1/1900#, 0, 0, .OldAudult, mvarAudults)
+                    WriteValueChange(TypeActionCode.AudultsChange, .OldAudult.ToString, mvarAudults.ToString, BNH_MIN_DATE, BNH_MIN_DATE, 0, 0, .OldAudult, mvarAudults)
                 End If
                 If .OldCheckInTime <> CheckInTime Then
                     WriteValueChange(TypeActionCode.CheckInTimeChange, .OldCheckInTime, CheckInTime)
@@ -77,7 +77,7 @@ Partial Public Class BFOInHouseRoom
                     WriteValueChange(TypeActionCode.CheckOutTimeChange, .OldCheckOutTime, CheckOutTime)
                 End If
                 If .OldChildrent <> mvarChilds Then
-                    WriteValueChange(TypeActionCode.ChildrentChange, .OldChildrent.ToString, mvarChilds.ToString, #1/1/1900#, #1/1/1900#, 0, 0, .OldChildrent, mvarChilds)
+                    WriteValueChange(TypeActionCode.ChildrentChange, .OldChildrent.ToString, mvarChilds.ToString, BNH_MIN_DATE, BNH_MIN_DATE, 0, 0, .OldChildrent, mvarChilds)
                 End If
                 If .OldComments.Trim <> mvarComments.Trim Then
                     WriteValueChange(TypeActionCode.CommentsChange, .OldComments, mvarComments)
@@ -95,7 +95,7 @@ Partial Public Class BFOInHouseRoom
                         WriteValueChange(TypeActionCode.ComplimentaryChange, "Un Set Complimentary", "Set Complimentary")
                     End If
                 End If
-                If .OldDeparrture.Date <> mvarDepartureDate.Date And .OldDeparrture.Date <> #1/1/1900# Then
+                If .OldDeparrture.Date <> mvarDepartureDate.Date And .OldDeparrture.Date <> BNH_MIN_DATE Then
                     WriteValueChange(TypeActionCode.DepartureDateChange, .OldDeparrture.Date.ToString, mvarDepartureDate.Date.ToString, .OldDeparrture.Date, mvarDepartureDate.Date)
                     mvarIsChangedDeparture = True
                 End If
@@ -103,7 +103,7 @@ Partial Public Class BFOInHouseRoom
                     ' The log text and the numeric values are rounded to 2 places, so a discount
                     ' of 10.456 is recorded as 10.46. The comparison itself uses the unrounded
                     ' values.
-                    WriteValueChange(TypeActionCode.DiscountChange, Math.Round(.OldDis, 2).ToString, Math.Round(mvarDiscount, 2).ToString, #1/1/1900#, #1/1/1900#, Math.Round(.OldDis, 2), Math.Round(mvarDiscount, 2))
+                    WriteValueChange(TypeActionCode.DiscountChange, Math.Round(.OldDis, 2).ToString, Math.Round(mvarDiscount, 2).ToString, BNH_MIN_DATE, BNH_MIN_DATE, Math.Round(.OldDis, 2), Math.Round(mvarDiscount, 2))
                 End If
                 If .OldFixRate <> mvarFixedRate Then
                     If .OldFixRate = True Then
@@ -116,7 +116,7 @@ Partial Public Class BFOInHouseRoom
                     WriteValueChange(TypeActionCode.FlyChange, .OldFlyDeparture, mvarFlightNo)
                 End If
                 If .OldGroupMaster <> mvarGroupMaster Then
-                    WriteValueChange(TypeActionCode.GroupMaster, .OldGroupMaster.ToString, mvarGroupMaster.ToString, #1/1/1900#, #1/1/1900#, 0, 0, .OldGroupMaster, mvarGroupMaster)
+                    WriteValueChange(TypeActionCode.GroupMaster, .OldGroupMaster.ToString, mvarGroupMaster.ToString, BNH_MIN_DATE, BNH_MIN_DATE, 0, 0, .OldGroupMaster, mvarGroupMaster)
                 End If
                 ' This reuses AgentChange, so switching agent can write two AgentChange entries,
                 ' one for the name above and one for the ID.
@@ -132,7 +132,7 @@ Partial Public Class BFOInHouseRoom
                     WriteValueChange(TypeActionCode.GuestFirstNameChange, .OldGuestFisrtName.Trim, mvarGuest.FistName.Trim)
                 End If
                 If .OldGuestID <> mvarGuest.ID Then
-                    WriteValueChange(TypeActionCode.GuestIDChange, .OldGuestID.ToString, mvarGuest.ID.ToString, #1/1/1900#, #1/1/1900#, 0, 0, .OldGuestID, mvarGuest.ID)
+                    WriteValueChange(TypeActionCode.GuestIDChange, .OldGuestID.ToString, mvarGuest.ID.ToString, BNH_MIN_DATE, BNH_MIN_DATE, 0, 0, .OldGuestID, mvarGuest.ID)
                 End If
 
                 If .OldGuestLastName.Trim <> mvarGuest.GuestName.Trim Then
@@ -178,7 +178,7 @@ Partial Public Class BFOInHouseRoom
                     WriteValueChange(TypeActionCode.PackageChange, .OldPakacges.Trim, mvarPackage.Ten.Trim)
                 End If
                 If .OldParentMe <> mvarParentMe Then
-                    WriteValueChange(TypeActionCode.ParentMe, .OldParentMe.ToString, mvarParentMe.ToString, #1/1/1900#, #1/1/1900#, 0, 0, .OldParentMe, mvarParentMe)
+                    WriteValueChange(TypeActionCode.ParentMe, .OldParentMe.ToString, mvarParentMe.ToString, BNH_MIN_DATE, BNH_MIN_DATE, 0, 0, .OldParentMe, mvarParentMe)
                 End If
 
                 ' The payment method is checked again here against mvarPaymentMethod. Only the
@@ -197,7 +197,7 @@ Partial Public Class BFOInHouseRoom
                 ' against new 120.004 rounds to 120.00 and logs nothing. Math.Round uses banker's
                 ' rounding at the midpoint, so 0.125 becomes 0.12.
                 If .OldRate <> Math.Round(mvarRate, 2) Then
-                    WriteValueChange(TypeActionCode.RateChange, "Old Rate: " & Math.Round(.OldRate, 2).ToString, "New Rate: " & Math.Round(mvarRate, 2).ToString, #1/1/1900#, #1/1/1900#, Math.Round(.OldRate, 2), Math.Round(mvarRate, 2))
+                    WriteValueChange(TypeActionCode.RateChange, "Old Rate: " & Math.Round(.OldRate, 2).ToString, "New Rate: " & Math.Round(mvarRate, 2).ToString, BNH_MIN_DATE, BNH_MIN_DATE, Math.Round(.OldRate, 2), Math.Round(mvarRate, 2))
                 End If
 
 
@@ -251,7 +251,7 @@ Partial Public Class BFOInHouseRoom
                     mvarIsChangeResChanel = True
                 End If
                 If .OldRateRef <> Math.Round(mvarRateRef, 2) Then
-                    WriteValueChange(TypeActionCode.RateChangeRef, "Old Rate: " & Math.Round(.OldRateRef, 2).ToString, "New Rate: " & Math.Round(mvarRateRef, 2).ToString, #1/1/1900#, #1/1/1900#, Math.Round(.OldRateRef, 2), Math.Round(mvarRateRef, 2))
+                    WriteValueChange(TypeActionCode.RateChangeRef, "Old Rate: " & Math.Round(.OldRateRef, 2).ToString, "New Rate: " & Math.Round(mvarRateRef, 2).ToString, BNH_MIN_DATE, BNH_MIN_DATE, Math.Round(.OldRateRef, 2), Math.Round(mvarRateRef, 2))
                 End If
             End With
 

@@ -834,7 +834,7 @@ Partial Public Class BFOInHouseRoom
             ' Example: arrival on the 10th with a cut-off on the 3rd gives 7. A cut-off of
             ' 1/1/1900, or one on or after the arrival day, gives 0, so the result is never
             ' negative.
-            If mvarCutOfDate <> #1/1/1900# And mvarCutOfDate < mvarArrivalDate.Date Then
+            If mvarCutOfDate <> BNH_MIN_DATE And mvarCutOfDate < mvarArrivalDate.Date Then
                 ' This reads mvarArrivalDate, not mvarArrival behind the Arrival property, so
                 ' setting Arrival does not change this value.
                 Return mvarArrivalDate.Date.Subtract(mvarCutOfDate.Date).Days

@@ -29,8 +29,8 @@ Partial Public Class BFOInHouseRoom
                 mvarGuest.ID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 ' IIf evaluates both arguments, so GetValue runs even for null columns. It returns
                 ' DBNull there, and that result is discarded.
-                mvarArrivalDate = IIf(myReader.IsDBNull(4), #1/1/1900#, myReader.GetValue(4))
-                mvarDepartureDate = IIf(myReader.IsDBNull(5), #1/1/1900#, myReader.GetValue(5))
+                mvarArrivalDate = IIf(myReader.IsDBNull(4), BNH_MIN_DATE, myReader.GetValue(4))
+                mvarDepartureDate = IIf(myReader.IsDBNull(5), BNH_MIN_DATE, myReader.GetValue(5))
                 mvarNights = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarAudults = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
 
@@ -54,7 +54,7 @@ Partial Public Class BFOInHouseRoom
                 mvarFlagType = IIf(myReader.IsDBNull(24), 0, myReader.GetValue(24))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(25), 0, myReader.GetValue(25))
                 mvarCapDo = IIf(myReader.IsDBNull(26), 0, myReader.GetValue(26))
-                mvarTGTN = IIf(myReader.IsDBNull(27), #1/1/1900#, myReader.GetValue(27))
+                mvarTGTN = IIf(myReader.IsDBNull(27), BNH_MIN_DATE, myReader.GetValue(27))
                 mvarGroupMaster = IIf(myReader.IsDBNull(28), 0, myReader.GetValue(28))
                 mvarBalance = IIf(myReader.IsDBNull(29), 0, myReader.GetValue(29))
                 mvarRoomTypeUgr.ID = IIf(myReader.IsDBNull(30), 0, myReader.GetValue(30))
@@ -70,9 +70,9 @@ Partial Public Class BFOInHouseRoom
                 mvarSpecials = IIf(myReader.IsDBNull(38), "", myReader.GetValue(38))
 
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(39), 0, myReader.GetValue(39))
-                mvarTGTN2 = IIf(myReader.IsDBNull(40), #1/1/1900#, myReader.GetValue(40))
+                mvarTGTN2 = IIf(myReader.IsDBNull(40), BNH_MIN_DATE, myReader.GetValue(40))
                 mvarIsBlock = IIf(myReader.IsDBNull(41), 0, myReader.GetValue(41))
-                mvarCutOfDate = IIf(myReader.IsDBNull(42), #1/1/1900#, myReader.GetValue(42))
+                mvarCutOfDate = IIf(myReader.IsDBNull(42), BNH_MIN_DATE, myReader.GetValue(42))
                 mvarPackage.ID = IIf(myReader.IsDBNull(43), 0, myReader.GetValue(43))
                 mvarArrivalPickUp = IIf(myReader.IsDBNull(44), False, myReader.GetValue(44))
                 mvarDeparturePickUp = IIf(myReader.IsDBNull(45), False, myReader.GetValue(45))
@@ -126,14 +126,14 @@ Partial Public Class BFOInHouseRoom
                     mvarDoNotMove = IIf(myReader.IsDBNull(67), 0, myReader.GetValue(67))
                     mvarSeriCall = IIf(myReader.IsDBNull(68), Guid.Empty, myReader.GetValue(68))
 
-                    mvarArrival = IIf(myReader.IsDBNull(69), #1/1/1900#, myReader.GetValue(69))
-                    mvarDeparture = IIf(myReader.IsDBNull(70), #1/1/1900#, myReader.GetValue(70))
+                    mvarArrival = IIf(myReader.IsDBNull(69), BNH_MIN_DATE, myReader.GetValue(69))
+                    mvarDeparture = IIf(myReader.IsDBNull(70), BNH_MIN_DATE, myReader.GetValue(70))
 
                     mvarParentMeGUID = IIf(myReader.IsDBNull(71), Guid.Empty, myReader.GetValue(71))
                     mvarResChanel.ID = IIf(myReader.IsDBNull(72), 0, myReader.GetValue(72))
                     mvarFolioNum = IIf(myReader.IsDBNull(73), 0, myReader.GetValue(73))
                     mvarCarPickup = IIf(myReader.IsDBNull(74), Guid.Empty, myReader.GetValue(74))
-                    mvarCarPickupTime = IIf(myReader.IsDBNull(75), #1/1/1900#, myReader.GetValue(75))
+                    mvarCarPickupTime = IIf(myReader.IsDBNull(75), BNH_MIN_DATE, myReader.GetValue(75))
 
                     ' fields for Booking.com
                     mvarCompanyAgent = IIf(myReader.IsDBNull(76), 0, myReader.GetValue(76))

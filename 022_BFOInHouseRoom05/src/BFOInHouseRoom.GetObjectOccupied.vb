@@ -24,8 +24,8 @@ Partial Public Class BFOInHouseRoom
                 mvarGuest.ID = CInt(IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3)))
                 ' Null dates are stored as this fixed default date rather than Nothing. Date
                 ' checks elsewhere have to compare against that value.
-                mvarArrivalDate = CDate(IIf(myReader.IsDBNull(4), New Date(1900, 1, 1), myReader.GetValue(4)))
-                mvarDepartureDate = CDate(IIf(myReader.IsDBNull(5), New Date(1900, 1, 1), myReader.GetValue(5)))
+                mvarArrivalDate = CDate(IIf(myReader.IsDBNull(4), BNH_MIN_DATE, myReader.GetValue(4)))
+                mvarDepartureDate = CDate(IIf(myReader.IsDBNull(5), BNH_MIN_DATE, myReader.GetValue(5)))
                 mvarNights = CInt(IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6)))
                 mvarAudults = CInt(IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7)))
                 mvarChilds = CInt(IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8)))
@@ -49,7 +49,7 @@ Partial Public Class BFOInHouseRoom
 
                 mvarNguoiDung.ID = CInt(IIf(myReader.IsDBNull(25), 0, myReader.GetValue(25)))
                 mvarCapDo = CInt(IIf(myReader.IsDBNull(26), 0, myReader.GetValue(26)))
-                mvarTGTN = CDate(IIf(myReader.IsDBNull(27), New Date(1900, 1, 1), myReader.GetValue(27)))
+                mvarTGTN = CDate(IIf(myReader.IsDBNull(27), BNH_MIN_DATE, myReader.GetValue(27)))
                 mvarGroupMaster = CInt(IIf(myReader.IsDBNull(28), 0, myReader.GetValue(28)))
                 mvarBalance = CDbl(IIf(myReader.IsDBNull(29), 0, myReader.GetValue(29)))
                 mvarRoomTypeUgr.ID = CInt(IIf(myReader.IsDBNull(30), 0, myReader.GetValue(30)))
@@ -64,10 +64,10 @@ Partial Public Class BFOInHouseRoom
                 mvarSpecials = CStr(IIf(myReader.IsDBNull(38), "", myReader.GetValue(38)))
 
                 mvarNguoiDung2.ID = CInt(IIf(myReader.IsDBNull(39), 0, myReader.GetValue(39)))
-                mvarTGTN2 = CDate(IIf(myReader.IsDBNull(40), New Date(1900, 1, 1), myReader.GetValue(40)))
+                mvarTGTN2 = CDate(IIf(myReader.IsDBNull(40), BNH_MIN_DATE, myReader.GetValue(40)))
 
                 mvarIsBlock = CInt(IIf(myReader.IsDBNull(41), 0, myReader.GetValue(41)))
-                mvarCutOfDate = CDate(IIf(myReader.IsDBNull(42), New Date(1900, 1, 1), myReader.GetValue(42)))
+                mvarCutOfDate = CDate(IIf(myReader.IsDBNull(42), BNH_MIN_DATE, myReader.GetValue(42)))
 
                 '+++ 20200117: Find Package
 
@@ -132,8 +132,8 @@ Partial Public Class BFOInHouseRoom
 
                     mvarSeriCall = CType(IIf(myReader.IsDBNull(68), System.Guid.Empty, (myReader.GetValue(68))), Guid)
 
-                    mvarArrival = CDate(IIf(myReader.IsDBNull(69), New Date(1900, 1, 1), myReader.GetValue(69)))
-                    mvarDeparture = CDate(IIf(myReader.IsDBNull(70), New Date(1900, 1, 1), myReader.GetValue(70)))
+                    mvarArrival = CDate(IIf(myReader.IsDBNull(69), BNH_MIN_DATE, myReader.GetValue(69)))
+                    mvarDeparture = CDate(IIf(myReader.IsDBNull(70), BNH_MIN_DATE, myReader.GetValue(70)))
 
                     mvarParentMeGUID = CType(IIf(myReader.IsDBNull(71), System.Guid.Empty, (myReader.GetValue(71))), Guid)
 
@@ -142,7 +142,7 @@ Partial Public Class BFOInHouseRoom
 
                     mvarCarPickup = CType(IIf(myReader.IsDBNull(74), System.Guid.Empty, (myReader.GetValue(74))), Guid)
 
-                    mvarCarPickupTime = CDate(IIf(myReader.IsDBNull(75), New Date(1900, 1, 1), myReader.GetValue(75)))
+                    mvarCarPickupTime = CDate(IIf(myReader.IsDBNull(75), BNH_MIN_DATE, myReader.GetValue(75)))
 
                     mvarCompanyAgent = CInt(IIf(myReader.IsDBNull(76), 0, myReader.GetValue(76)))
 

@@ -17,8 +17,8 @@ Partial Public Class BFOInHouseRoom : Inherits BLData60.BNHBaseDataClass
                 ' IIf evaluates both branches, so GetValue also runs on a null column; the
                 ' DBNull it returns is discarded.
                 Me.mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
-                Me.mvarArrivalDate = IIf(myReader.IsDBNull(1), New Date(1900, 1, 1), myReader.GetValue(1))
-                Me.mvarDepartureDate = IIf(myReader.IsDBNull(2), New Date(1900, 1, 1), myReader.GetValue(2))
+                Me.mvarArrivalDate = IIf(myReader.IsDBNull(1), BNH_MIN_DATE, myReader.GetValue(1))
+                Me.mvarDepartureDate = IIf(myReader.IsDBNull(2), BNH_MIN_DATE, myReader.GetValue(2))
                 Me.mvarGUID = IIf(myReader.IsDBNull(3), Guid.Empty, myReader.GetValue(3))
                 Me.mvarHotelGUID = IIf(myReader.IsDBNull(4), Guid.Empty, myReader.GetValue(4))
 

@@ -418,8 +418,8 @@ Partial Public Class BFOInHouseRoom
     Public Function WriteValueChange(ByRef nActionCode As BSTraceInHouse.TypeActionCode, _
                                      Optional ByVal sOldValue As String = "", _
                                      Optional ByVal sNewValue As String = "", _
-                                     Optional ByRef dOldDate As Date = #1/1/1900#, _
-                                     Optional ByRef dNewDate As Date = #1/1/1900#, _
+                                     Optional ByRef dOldDate As Date = BNH_MIN_DATE, _
+                                     Optional ByRef dNewDate As Date = BNH_MIN_DATE, _
                                      Optional ByRef dOldDouble As Double = 0, _
                                      Optional ByRef dNewDouble As Double = 0, _
                                      Optional ByRef iOldInterger As Integer = 0, _

@@ -307,7 +307,7 @@ Partial Public Class BFOInHouseRoom
                         BSHotelSercurity.BSTraceInHouse.CreateNewTrace(Me.DBWork, mvarID, CType(1000, BSHotelSercurity.BSTraceInHouse.TypeActionCode), sUserName, _
                                                       "Old Exc. rate: " & Math.Round(mvarExchangeRateRef, 2) & " - Old Rate:  " & oldRate, _
                                                       "New Exc Rate: " & dNewExcRate & " - New Rate: " & mvarRate, _
-                                                      oldRate, mvarRate, #1/1/1900#, #1/1/1900#, 0, 0)
+                                                      oldRate, mvarRate, BNH_MIN_DATE, BNH_MIN_DATE, 0, 0)
                     End If
 
 

@@ -37,7 +37,7 @@ Public Class BFORateCode
     ''' 1/1/1900 stands for "no date" throughout this class, both by default and when the column is
     ''' NULL.
     ''' </summary>
-    Private mvarDateTo As Date = #1/1/1900#
+    Private mvarDateTo As Date = BNH_MIN_DATE
     Public Property DateTo() As Date
         Get
             DateTo = mvarDateTo
@@ -48,7 +48,7 @@ Public Class BFORateCode
 
         End Set
     End Property
-    Private mvarDateFrom As Date = #1/1/1900#
+    Private mvarDateFrom As Date = BNH_MIN_DATE
     Public Property DateFrom() As Date
         Get
             DateFrom = mvarDateFrom
@@ -162,7 +162,7 @@ Public Class BFORateCode
             mvarCapDo = Value
         End Set
     End Property
-    Private mvarTGTN As Date = #1/1/1900#
+    Private mvarTGTN As Date = BNH_MIN_DATE
     Public Property TGTN() As Date
         Get
             TGTN = mvarTGTN
@@ -180,7 +180,7 @@ Public Class BFORateCode
             mvarNguoiDung2 = Value
         End Set
     End Property
-    Private mvarTGTN2 As Date = #1/1/1900#
+    Private mvarTGTN2 As Date = BNH_MIN_DATE
     Public Property TGTN2() As Date
         Get
             TGTN2 = mvarTGTN2
@@ -233,11 +233,11 @@ Public Class BFORateCode
                 mvarCapDo = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
                 ' A NULL time becomes 1/1/1900 rather than Nothing, so callers can compare dates
                 ' without a null check.
-                mvarTGTN = IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11))
+                mvarTGTN = IIf(myReader.IsDBNull(11), BNH_MIN_DATE, myReader.GetValue(11))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
-                mvarTGTN2 = IIf(myReader.IsDBNull(13), #1/1/1900#, myReader.GetValue(13))
-                mvarDateFrom = IIf(myReader.IsDBNull(14), #1/1/1900#, myReader.GetValue(14))
-                mvarDateTo = IIf(myReader.IsDBNull(15), #1/1/1900#, myReader.GetValue(15))
+                mvarTGTN2 = IIf(myReader.IsDBNull(13), BNH_MIN_DATE, myReader.GetValue(13))
+                mvarDateFrom = IIf(myReader.IsDBNull(14), BNH_MIN_DATE, myReader.GetValue(14))
+                mvarDateTo = IIf(myReader.IsDBNull(15), BNH_MIN_DATE, myReader.GetValue(15))
                 ' Only the market ID is read here. The market's other fields come from its Load
                 ' call below.
                 mvarMarket.ID = IIf(myReader.IsDBNull(16), 0, myReader.GetValue(16))

@@ -133,7 +133,7 @@ Public Class BFORateCodeDetails
     ''' <summary>
     ''' This is the same date GetObject uses for a null time, so 1/1/1900 stands for "not set".
     ''' </summary>
-    Private mvarTGTN As Date = #1/1/1900# 'local copy
+    Private mvarTGTN As Date = BNH_MIN_DATE 'local copy
     Public Property NguoiDung2() As BSNguoiDung 'local copy
         Get
             NguoiDung2 = mvarNguoiDung2
@@ -151,7 +151,7 @@ Public Class BFORateCodeDetails
             mvarTGTN2 = value
         End Set
     End Property
-    Private mvarTGTN2 As Date = #1/1/1900# 'local copy
+    Private mvarTGTN2 As Date = BNH_MIN_DATE 'local copy
     Public Property GhiChu() As String 'local copy
         Get
             GhiChu = mvarGhiChu
@@ -175,9 +175,9 @@ Public Class BFORateCodeDetails
                 mvarBenefit = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5))
                 mvarCapDo = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
-                mvarTGTN = IIf(myReader.IsDBNull(7), #1/1/1900#, myReader.GetValue(7))
+                mvarTGTN = IIf(myReader.IsDBNull(7), BNH_MIN_DATE, myReader.GetValue(7))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
-                mvarTGTN2 = IIf(myReader.IsDBNull(9), #1/1/1900#, myReader.GetValue(9))
+                mvarTGTN2 = IIf(myReader.IsDBNull(9), BNH_MIN_DATE, myReader.GetValue(9))
                 mvarGhiChu = IIf(myReader.IsDBNull(10), "", myReader.GetValue(10))
             End If
             ' The reader is closed before the two user records load, because they run their own
@@ -209,9 +209,9 @@ Public Class BFORateCodeDetails
                 mvarBenefit = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5))
                 mvarCapDo = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
-                mvarTGTN = IIf(myReader.IsDBNull(7), #1/1/1900#, myReader.GetValue(7))
+                mvarTGTN = IIf(myReader.IsDBNull(7), BNH_MIN_DATE, myReader.GetValue(7))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
-                mvarTGTN2 = IIf(myReader.IsDBNull(9), #1/1/1900#, myReader.GetValue(9))
+                mvarTGTN2 = IIf(myReader.IsDBNull(9), BNH_MIN_DATE, myReader.GetValue(9))
                 mvarGhiChu = IIf(myReader.IsDBNull(10), "", myReader.GetValue(10))
             End If
             ' The reader is closed before the two user records load, because they run their own

@@ -256,7 +256,7 @@ Public Class BFOReservation
             mvarBookByPhone = value
         End Set
     End Property
-    Private mvarCutOfDate As Date = #1/1/1900#
+    Private mvarCutOfDate As Date = BNH_MIN_DATE
     Public Property CutOfDate() As Date
         Get
             CutOfDate = mvarCutOfDate
@@ -396,12 +396,12 @@ Public Class BFOReservation
 #Region " DB Column Names = Member Variable Names "
     Private mvarID As Integer             'Not Used
     Private mvarParent As Integer
-    Private mvarReservationDate As Date = #1/1/1900#   'Not used
+    Private mvarReservationDate As Date = BNH_MIN_DATE   'Not used
     Private mvarGroupsMaster As Integer          '(GroupsMaster INT Default 0, --Noi lap cac tour, doan)
     Private mvarReservCode As String = ""        '(ReservCode nvarchar(50), --Ma so nhom)
     Private mvarGuest As New BFOGuest05.BFOGuest
-    Private mvarArrivalDate As Date = #1/1/1900#
-    Private mvarDepartureDate As Date = #1/1/1900#
+    Private mvarArrivalDate As Date = BNH_MIN_DATE
+    Private mvarDepartureDate As Date = BNH_MIN_DATE
     ''' <summary>
     ''' A new reservation starts at one night and one adult.
     ''' </summary>
@@ -419,7 +419,7 @@ Public Class BFOReservation
     Private mvarAmounts As Double
     Private mvarPaymentMethod As New BLIndex(TABLE_PaymentMethod)
     Private mvarCCNo As String = ""
-    Private mvarCCExpDate As Date = #1/1/1900#
+    Private mvarCCExpDate As Date = BNH_MIN_DATE
     Private mvarCCMadeBy As New BLIndex(TABLE_CCMadeBy)
     Private mvarPackages As New BLMaTenParent(TABLE_Packages)
     Private mvarSpecial As New BLMaTenParent(TABLE_Special)

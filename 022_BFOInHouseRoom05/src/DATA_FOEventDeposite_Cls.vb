@@ -40,7 +40,7 @@ Public Class DATA_FOEventDeposite_Cls
             mvarParentGUID = value
         End Set
     End Property
-    Private mvarNgayThang As Date = #1/1/1900#
+    Private mvarNgayThang As Date = BNH_MIN_DATE
     Public Property NgayThang() As Date
         Get
             Return mvarNgayThang
@@ -121,7 +121,7 @@ Public Class DATA_FOEventDeposite_Cls
             mvarNguoiDung = value
         End Set
     End Property
-    Private mvarTGTN As Date = #1/1/1900#
+    Private mvarTGTN As Date = BNH_MIN_DATE
     Public Property TGTN() As Date
         Get
             Return mvarTGTN
@@ -139,7 +139,7 @@ Public Class DATA_FOEventDeposite_Cls
             mvarNguoiDung2 = value
         End Set
     End Property
-    Private mvarTGTN2 As Date = #1/1/1900#
+    Private mvarTGTN2 As Date = BNH_MIN_DATE
     Public Property TGTN2() As Date
         Get
             Return mvarTGTN2
@@ -166,7 +166,7 @@ Public Class DATA_FOEventDeposite_Cls
             mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
             mvarGUID = IIf(myReader.IsDBNull(2), Guid.Empty, myReader.GetValue(2))
             mvarParentGUID = IIf(myReader.IsDBNull(3), Guid.Empty, myReader.GetValue(3))
-            mvarNgayThang = IIf(myReader.IsDBNull(4), #1/1/1900#, myReader.GetValue(4))
+            mvarNgayThang = IIf(myReader.IsDBNull(4), BNH_MIN_DATE, myReader.GetValue(4))
             mvarNguoiDat = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
             mvarCMT = IIf(myReader.IsDBNull(6), "", myReader.GetValue(6))
             mvarSoTien = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
@@ -175,9 +175,9 @@ Public Class DATA_FOEventDeposite_Cls
             mvarGhiChu2 = IIf(myReader.IsDBNull(10), "", myReader.GetValue(10))
             mvarFlagType = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
             mvarNguoiDung.ID = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
-            mvarTGTN = IIf(myReader.IsDBNull(13), #1/1/1900#, myReader.GetValue(13))
+            mvarTGTN = IIf(myReader.IsDBNull(13), BNH_MIN_DATE, myReader.GetValue(13))
             mvarNguoiDung2.ID = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
-            mvarTGTN2 = IIf(myReader.IsDBNull(15), #1/1/1900#, myReader.GetValue(15))
+            mvarTGTN2 = IIf(myReader.IsDBNull(15), BNH_MIN_DATE, myReader.GetValue(15))
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)

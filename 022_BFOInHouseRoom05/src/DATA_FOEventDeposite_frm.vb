@@ -231,7 +231,7 @@ ErrorHandler:
                 End If
                 ' 1/1/1900 is the "no date" value that TakeObject writes for an empty box, so an
                 ' empty date is shown as today's date rather than 1900.
-                txtNgayThang.Text = IIf(.NgayThang <> #1/1/1900#, .NgayThang, Date.Now.Date)
+                txtNgayThang.Text = IIf(.NgayThang <> BNH_MIN_DATE, .NgayThang, Date.Now.Date)
                 txtNguoiDat.Text = .NguoiDat
                 txtCMT.Text = .CMT
                 ' A nonzero amount is shown with group separators and two decimals, for example
@@ -262,7 +262,7 @@ ErrorHandler:
                 If txtNgayThang.Text.Trim <> "" Then
                     .NgayThang = CDate(txtNgayThang.Text.Trim)
                 Else
-                    .NgayThang = #1/1/1900#
+                    .NgayThang = BNH_MIN_DATE
                 End If
                 .NguoiDat = txtNguoiDat.Text.Trim
                 .CMT = txtCMT.Text.Trim

@@ -153,13 +153,13 @@ Public Class DATA_FOExtraCharge_Cls
     ''' <summary>
     ''' 1900-01-01 stands for "no date". GetObject maps NULL to the same value.
     ''' </summary>
-    Private mvarTGTN As Date = #1/1/1900#
+    Private mvarTGTN As Date = BNH_MIN_DATE
     Private mvarNguoiDung2 As New BNH_SECURYTY05.BSNguoiDung
-    Private mvarTGTN2 As Date = #1/1/1900#
+    Private mvarTGTN2 As Date = BNH_MIN_DATE
     Dim mvarGhiChu As String = ""
     '=================add
     Dim mvarColDetails As New DATA_FOExtraCharge_Details_Coll
-    Private mvarNgayThang As Date = #1/1/1900#
+    Private mvarNgayThang As Date = BNH_MIN_DATE
     ''' <summary>
     ''' Stored as an integer in the KieuNgay column and passed to the sync procedure, so existing
     ''' values must keep their numbers.

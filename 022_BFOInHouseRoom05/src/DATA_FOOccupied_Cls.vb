@@ -104,7 +104,7 @@ Public Class DATA_FOOccupied_Cls
         End Set
     End Property
     'local variable(s) to hold property value(s)
-    Private mvarNgayThang As Date = #1/1/1900#
+    Private mvarNgayThang As Date = BNH_MIN_DATE
     ''' <summary>
     ''' 1/1/1900 is the same value GetObject writes for a NULL date, so it stands for no date in
     ''' both places.
@@ -170,7 +170,7 @@ Public Class DATA_FOOccupied_Cls
     End Property
 
     'local variable(s) to hold property value(s)
-    Private mvarTGTN As Date = #1/1/1900#
+    Private mvarTGTN As Date = BNH_MIN_DATE
     ''' <summary>
     ''' TGTN is bound only in the OleDb save; the SQL Server save does not send it.
     ''' </summary>
@@ -246,13 +246,13 @@ Public Class DATA_FOOccupied_Cls
                 mvarHotelId = IIf(myReader.IsDBNull(2), System.Guid.Empty, myReader.GetValue(2))
                 mvarTSRoomID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarTSRoomGuid = IIf(myReader.IsDBNull(4), System.Guid.Empty, myReader.GetValue(4))
-                mvarNgayThang = IIf(myReader.IsDBNull(5), #1/1/1900#, myReader.GetValue(5))
+                mvarNgayThang = IIf(myReader.IsDBNull(5), BNH_MIN_DATE, myReader.GetValue(5))
                 mvarRoomTypeID = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarRoomTypeCode = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarRoomTypeName = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarSoLuong = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
                 mvarRoomRate = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
-                mvarTGTN = IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11))
+                mvarTGTN = IIf(myReader.IsDBNull(11), BNH_MIN_DATE, myReader.GetValue(11))
                 ' A NULL status maps to 0, which is TypeStatus.Active.
                 mvarStatus = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
                 mvarFlagType = IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13))
@@ -282,13 +282,13 @@ Public Class DATA_FOOccupied_Cls
                 mvarHotelId = IIf(myReader.IsDBNull(2), System.Guid.Empty, myReader.GetValue(2))
                 mvarTSRoomID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarTSRoomGuid = IIf(myReader.IsDBNull(4), System.Guid.Empty, myReader.GetValue(4))
-                mvarNgayThang = IIf(myReader.IsDBNull(5), #1/1/1900#, myReader.GetValue(5))
+                mvarNgayThang = IIf(myReader.IsDBNull(5), BNH_MIN_DATE, myReader.GetValue(5))
                 mvarRoomTypeID = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarRoomTypeCode = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarRoomTypeName = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarSoLuong = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
                 mvarRoomRate = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
-                mvarTGTN = IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11))
+                mvarTGTN = IIf(myReader.IsDBNull(11), BNH_MIN_DATE, myReader.GetValue(11))
                 mvarStatus = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
                 mvarFlagType = IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13))
                 mvarParentMe = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))

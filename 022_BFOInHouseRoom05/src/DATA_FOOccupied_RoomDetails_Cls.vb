@@ -32,7 +32,7 @@ Public Class DATA_FOOccupied_RoomDetails_Cls
                     mvarTSRoomID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                     mvarTSRoomGuid = IIf(myReader.IsDBNull(4), Guid.Empty, myReader.GetValue(4))
                     ' A null date loads as 1/1/1900, the same value a new object starts with.
-                    mvarNgayThang = IIf(myReader.IsDBNull(5), #1/1/1900#, myReader.GetValue(5))
+                    mvarNgayThang = IIf(myReader.IsDBNull(5), BNH_MIN_DATE, myReader.GetValue(5))
                     mvarRoomID = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                     mvarRoomGUID = IIf(myReader.IsDBNull(7), Guid.Empty, myReader.GetValue(7))
                     mvarRoomNo = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
@@ -55,7 +55,7 @@ Public Class DATA_FOOccupied_RoomDetails_Cls
                     mvarHotelId = IIf(myReader.IsDBNull(2), Guid.Empty, myReader.GetValue(2))
                     mvarTSRoomID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                     mvarTSRoomGuid = IIf(myReader.IsDBNull(4), Guid.Empty, myReader.GetValue(4))
-                    mvarNgayThang = IIf(myReader.IsDBNull(5), #1/1/1900#, myReader.GetValue(5))
+                    mvarNgayThang = IIf(myReader.IsDBNull(5), BNH_MIN_DATE, myReader.GetValue(5))
                     mvarRoomID = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                     mvarRoomGUID = IIf(myReader.IsDBNull(7), Guid.Empty, myReader.GetValue(7))
                     mvarRoomNo = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
@@ -341,7 +341,7 @@ Public Class DATA_FOOccupied_RoomDetails_Cls
     End Property
 
 
-    Private mvarNgayThang As Date = #1/1/1900#
+    Private mvarNgayThang As Date = BNH_MIN_DATE
     Public Property NgayThang() As Date
         Get
             NgayThang = mvarNgayThang

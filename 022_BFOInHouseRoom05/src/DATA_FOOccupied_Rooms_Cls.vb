@@ -79,7 +79,7 @@ Public Class DATA_FOOccupied_Rooms_Cls
     ''' This default is the same date GetObject uses for a NULL date, so an unloaded record and a
     ''' NULL row look alike.
     ''' </summary>
-    Private mvarNgayThang As Date = #1/1/1900#
+    Private mvarNgayThang As Date = BNH_MIN_DATE
     'local copy
     Public Property NgayThang() As Date
         Get
@@ -169,7 +169,7 @@ Public Class DATA_FOOccupied_Rooms_Cls
                 mvarHotelId = IIf(myReader.IsDBNull(2), Guid.Empty, myReader.GetValue(2))
                 mvarTSRoomID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarTSRoomGuid = IIf(myReader.IsDBNull(4), Guid.Empty, myReader.GetValue(4))
-                mvarNgayThang = IIf(myReader.IsDBNull(5), #1/1/1900#, myReader.GetValue(5))
+                mvarNgayThang = IIf(myReader.IsDBNull(5), BNH_MIN_DATE, myReader.GetValue(5))
                 mvarArrivals = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarDepartures = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
                 mvarDefinites = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
@@ -195,7 +195,7 @@ Public Class DATA_FOOccupied_Rooms_Cls
                 mvarHotelId = IIf(myReader.IsDBNull(2), Guid.Empty, myReader.GetValue(2))
                 mvarTSRoomID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarTSRoomGuid = IIf(myReader.IsDBNull(4), Guid.Empty, myReader.GetValue(4))
-                mvarNgayThang = IIf(myReader.IsDBNull(5), #1/1/1900#, myReader.GetValue(5))
+                mvarNgayThang = IIf(myReader.IsDBNull(5), BNH_MIN_DATE, myReader.GetValue(5))
                 mvarArrivals = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarDepartures = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
                 mvarDefinites = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))

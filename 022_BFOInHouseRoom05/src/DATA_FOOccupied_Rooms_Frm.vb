@@ -280,7 +280,7 @@ InvalidData:
             With mvarObjCurrent
                 ' 1/1/1900 marks "no date". It is shown as today's date, and TakeObject writes it
                 ' back when the box is empty.
-                Me.txtNgayThang.Text = IIf(.NgayThang <> #1/1/1900#, .NgayThang, Date.Now)
+                Me.txtNgayThang.Text = IIf(.NgayThang <> BNH_MIN_DATE, .NgayThang, Date.Now)
                 ' A non-zero value gets two decimals and group separators, so 1234 shows as
                 ' "1,234.00". Zero shows as a plain "0".
                 Me.txtArrivals.Text = IIf(.Arrivals <> 0, .Arrivals.ToString(FORMAT_NUMBER), 0)
@@ -310,7 +310,7 @@ InvalidData:
             If txtNgayThang.Text.Trim <> "" Then
                 mvarObjCurrent.NgayThang = CDate(txtNgayThang.Text.Trim)
             Else
-                mvarObjCurrent.NgayThang = #1/1/1900#
+                mvarObjCurrent.NgayThang = BNH_MIN_DATE
             End If
 
             ' An empty box stores 0. Text that CInt cannot convert raises an error, which is

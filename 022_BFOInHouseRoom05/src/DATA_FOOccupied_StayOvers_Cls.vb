@@ -118,7 +118,7 @@ Public Class DATA_FOOccupied_StayOvers_Cls
                 mvarHotelId = IIf(myReader.IsDBNull(2), System.Guid.Empty, myReader.GetValue(2))
                 mvarTSRoomID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarTSRoomGuid = IIf(myReader.IsDBNull(4), System.Guid.Empty, myReader.GetValue(4))
-                mvarNgayThang = IIf(myReader.IsDBNull(5), #1/1/1900#, myReader.GetValue(5))
+                mvarNgayThang = IIf(myReader.IsDBNull(5), BNH_MIN_DATE, myReader.GetValue(5))
                 mvarSoLuong = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarParentMe = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
                 mvarParentMeGuid = IIf(myReader.IsDBNull(8), System.Guid.Empty, myReader.GetValue(8))
@@ -138,7 +138,7 @@ Public Class DATA_FOOccupied_StayOvers_Cls
                 mvarHotelId = IIf(myReader.IsDBNull(2), System.Guid.Empty, myReader.GetValue(2))
                 mvarTSRoomID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarTSRoomGuid = IIf(myReader.IsDBNull(4), System.Guid.Empty, myReader.GetValue(4))
-                mvarNgayThang = IIf(myReader.IsDBNull(5), #1/1/1900#, myReader.GetValue(5))
+                mvarNgayThang = IIf(myReader.IsDBNull(5), BNH_MIN_DATE, myReader.GetValue(5))
                 mvarSoLuong = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarParentMe = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
                 mvarParentMeGuid = IIf(myReader.IsDBNull(8), System.Guid.Empty, myReader.GetValue(8))
@@ -300,7 +300,7 @@ Public Class DATA_FOOccupied_StayOvers_Cls
         ' that is not empty.
         mvarGUID = System.Guid.NewGuid
         ' 1/1/1900 stands for "no date". GetObject also uses it when the column is null.
-        mvarNgayThang = #1/1/1900#
+        mvarNgayThang = BNH_MIN_DATE
         Me.TableName = "DATA_FOOccupied_StayOvers"
     End Sub
     ''' <summary>
@@ -311,7 +311,7 @@ Public Class DATA_FOOccupied_StayOvers_Cls
         mvarCount = mvarCount + 1
         mvarCountMe = mvarCount
         mvarGUID = System.Guid.NewGuid
-        mvarNgayThang = #1/1/1900#
+        mvarNgayThang = BNH_MIN_DATE
         Me.TableName = "DATA_FOOccupied_StayOvers"
         Me.TableName = Table
     End Sub

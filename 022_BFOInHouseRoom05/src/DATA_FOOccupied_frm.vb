@@ -268,14 +268,14 @@ NotValid:
                 ' Zero is shown as "0" because this format would turn 0 into ".00". Example: 1234
                 ' shows as "1,234.00".
                 txtTSRoomID.Text = IIf(.TSRoomID <> 0, .TSRoomID.ToString(FORMAT_NUMBER), 0)
-                txtNgayThang.Text = IIf(.NgayThang <> #1/1/1900#, .NgayThang, Date.Now)
+                txtNgayThang.Text = IIf(.NgayThang <> BNH_MIN_DATE, .NgayThang, Date.Now)
 
                 txtRoomTypeID.Text = IIf(.RoomTypeID <> 0, .RoomTypeID.ToString(FORMAT_NUMBER), 0)
                 txtRoomTypeCode.Text = .RoomTypeCode
                 txtRoomTypeName.Text = .RoomTypeName
                 txtSoLuong.Text = IIf(.SoLuong <> 0, .SoLuong.ToString(FORMAT_NUMBER), 0)
                 txtRoomRate.Text = IIf(.RoomRate <> 0, .RoomRate.ToString(FORMAT_NUMBER), 0)
-                txtTGTN.Text = IIf(.TGTN <> #1/1/1900#, .TGTN, Date.Now)
+                txtTGTN.Text = IIf(.TGTN <> BNH_MIN_DATE, .TGTN, Date.Now)
                 txtStatus.Text = IIf(.Status <> 0, CInt(.Status).ToString(FORMAT_NUMBER), 0)
                 txtFlagType.Text = IIf(.FlagType <> 0, .FlagType.ToString(FORMAT_NUMBER), 0)
                 txtParentMe.Text = IIf(.ParentMe <> 0, .ParentMe.ToString(FORMAT_NUMBER), 0)
@@ -305,9 +305,9 @@ NotValid:
                 If txtNgayThang.Text.Trim <> "" Then
                     .NgayThang = CDate(txtNgayThang.Text.Trim)
                 Else
-                    ' #1/1/1900# marks "no date"; ShowObject treats the same value as empty and
+                    ' BNH_MIN_DATE marks "no date"; ShowObject treats the same value as empty and
                     ' shows the current time instead.
-                    .NgayThang = #1/1/1900#
+                    .NgayThang = BNH_MIN_DATE
                 End If
 
                 .RoomTypeID = If(txtRoomTypeID.Text.Trim <> "", CInt(txtRoomTypeID.Text.Trim), 0)

@@ -35,17 +35,17 @@ Public Class DATA_FOQueueRooms_Cls
 
         ' 1 Jan 1900 stands for "no date". It is the same value GetObject puts in place of a null
         ' date column.
-        mvarNgayThang = #1/1/1900#
+        mvarNgayThang = BNH_MIN_DATE
         mvarGuestsFullName = ""
         mvarRoomNo = ""
-        mvarNgayGioDen = #1/1/1900#
+        mvarNgayGioDen = BNH_MIN_DATE
         mvarGhiChu = ""
         ' Both user objects are created here so GetObject and Save can set and read their ID
         ' without a null check.
         mvarNguoiDung = New BSNguoiDung
-        mvarTGTN = #1/1/1900#
+        mvarTGTN = BNH_MIN_DATE
         mvarNguoiDung2 = New BSNguoiDung
-        mvarTGTN2 = #1/1/1900#
+        mvarTGTN2 = BNH_MIN_DATE
 
         TableName = "DATA_FOQueueRooms"
     End Sub
@@ -55,15 +55,15 @@ Public Class DATA_FOQueueRooms_Cls
         mvarGUID = Guid.NewGuid
         mvarParentGUID = Guid.Empty
 
-        mvarNgayThang = #1/1/1900#
+        mvarNgayThang = BNH_MIN_DATE
         mvarGuestsFullName = ""
         mvarRoomNo = ""
-        mvarNgayGioDen = #1/1/1900#
+        mvarNgayGioDen = BNH_MIN_DATE
         mvarGhiChu = ""
         mvarNguoiDung = New BSNguoiDung
-        mvarTGTN = #1/1/1900#
+        mvarTGTN = BNH_MIN_DATE
         mvarNguoiDung2 = New BSNguoiDung
-        mvarTGTN2 = #1/1/1900#
+        mvarTGTN2 = BNH_MIN_DATE
 
         TableName = "DATA_FOQueueRooms"
         ' The name passed in replaces the default. Every procedure name is built from it, so "X"
@@ -111,22 +111,22 @@ Public Class DATA_FOQueueRooms_Cls
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
                 mvarGUID = IIf(myReader.IsDBNull(2), Guid.Empty, myReader.GetValue(2))
                 mvarParentGUID = IIf(myReader.IsDBNull(3), Guid.Empty, myReader.GetValue(3))
-                mvarNgayThang = IIf(myReader.IsDBNull(4), #1/1/1900#, myReader.GetValue(4))
+                mvarNgayThang = IIf(myReader.IsDBNull(4), BNH_MIN_DATE, myReader.GetValue(4))
                 mvarInHouse = IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5))
                 mvarInHouseGUID = IIf(myReader.IsDBNull(6), Guid.Empty, myReader.GetValue(6))
                 mvarGuestsFullName = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarRoomNo = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarRoomID = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                mvarNgayGioDen = IIf(myReader.IsDBNull(10), #1/1/1900#, myReader.GetValue(10))
+                mvarNgayGioDen = IIf(myReader.IsDBNull(10), BNH_MIN_DATE, myReader.GetValue(10))
                 mvarSegPriority = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
                 mvarCheckedIn = IIf(myReader.IsDBNull(12), False, myReader.GetValue(12))
                 mvarGhiChu = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
                 mvarStatus = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
                 mvarStatusAssign = IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(16), 0, myReader.GetValue(16))
-                mvarTGTN = IIf(myReader.IsDBNull(17), #1/1/1900#, myReader.GetValue(17))
+                mvarTGTN = IIf(myReader.IsDBNull(17), BNH_MIN_DATE, myReader.GetValue(17))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
-                mvarTGTN2 = IIf(myReader.IsDBNull(19), #1/1/1900#, myReader.GetValue(19))
+                mvarTGTN2 = IIf(myReader.IsDBNull(19), BNH_MIN_DATE, myReader.GetValue(19))
 
 
             End If
@@ -157,22 +157,22 @@ Public Class DATA_FOQueueRooms_Cls
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
                 mvarGUID = IIf(myReader.IsDBNull(2), Guid.Empty, myReader.GetValue(2))
                 mvarParentGUID = IIf(myReader.IsDBNull(3), Guid.Empty, myReader.GetValue(3))
-                mvarNgayThang = IIf(myReader.IsDBNull(4), #1/1/1900#, myReader.GetValue(4))
+                mvarNgayThang = IIf(myReader.IsDBNull(4), BNH_MIN_DATE, myReader.GetValue(4))
                 mvarInHouse = IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5))
                 mvarInHouseGUID = IIf(myReader.IsDBNull(6), Guid.Empty, myReader.GetValue(6))
                 mvarGuestsFullName = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarRoomNo = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarRoomID = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                mvarNgayGioDen = IIf(myReader.IsDBNull(10), #1/1/1900#, myReader.GetValue(10))
+                mvarNgayGioDen = IIf(myReader.IsDBNull(10), BNH_MIN_DATE, myReader.GetValue(10))
                 mvarSegPriority = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
                 mvarCheckedIn = IIf(myReader.IsDBNull(12), False, myReader.GetValue(12))
                 mvarGhiChu = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
                 mvarStatus = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
                 mvarStatusAssign = IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(16), 0, myReader.GetValue(16))
-                mvarTGTN = IIf(myReader.IsDBNull(17), #1/1/1900#, myReader.GetValue(17))
+                mvarTGTN = IIf(myReader.IsDBNull(17), BNH_MIN_DATE, myReader.GetValue(17))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
-                mvarTGTN2 = IIf(myReader.IsDBNull(19), #1/1/1900#, myReader.GetValue(19))
+                mvarTGTN2 = IIf(myReader.IsDBNull(19), BNH_MIN_DATE, myReader.GetValue(19))
 
 
             End If

@@ -205,15 +205,15 @@ Public Class DATA_FOTransactRoomsRateDetails_Cls
                 mvarParent = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
                 mvarParentGuid = IIf(myReader.IsDBNull(3), System.Guid.Empty, myReader.GetValue(3))
                 ' 1/1/1900 marks an unset date, the same value the constructors use.
-                mvarNgayThang = IIf(myReader.IsDBNull(4), #1/1/1900#, myReader.GetValue(4))
+                mvarNgayThang = IIf(myReader.IsDBNull(4), BNH_MIN_DATE, myReader.GetValue(4))
                 mvarRate = IIf(myReader.IsDBNull(5), 0, myReader.GetValue(5))
                 mvarRateNET = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarPackageCode = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarGhiChu = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                mvarTGTN = IIf(myReader.IsDBNull(10), #1/1/1900#, myReader.GetValue(10))
+                mvarTGTN = IIf(myReader.IsDBNull(10), BNH_MIN_DATE, myReader.GetValue(10))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
-                mvarTGTN2 = IIf(myReader.IsDBNull(12), #1/1/1900#, myReader.GetValue(12))
+                mvarTGTN2 = IIf(myReader.IsDBNull(12), BNH_MIN_DATE, myReader.GetValue(12))
                 mvarCapDo = IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13))
                 mvarFlagType = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
                 mvarNgayThu = IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15))
@@ -377,7 +377,7 @@ Public Class DATA_FOTransactRoomsRateDetails_Cls
         MyBase.New()
         mvarCount += 1
         mvarCountMe = mvarCount
-        mvarNgayThang = #1/1/1900#
+        mvarNgayThang = BNH_MIN_DATE
         mvarPackageCode = ""
         mvarGhiChu = ""
         ' Each new object gets a fresh Guid. ParentGuid stays empty until it is set.
@@ -387,25 +387,25 @@ Public Class DATA_FOTransactRoomsRateDetails_Cls
         ' Both user objects always exist, because GetObject and Save read their ID without a null
         ' check.
         mvarNguoiDung = New BSNguoiDung
-        mvarTGTN = #1/1/1900#
+        mvarTGTN = BNH_MIN_DATE
         mvarNguoiDung2 = New BSNguoiDung
-        mvarTGTN2 = #1/1/1900#
+        mvarTGTN2 = BNH_MIN_DATE
         Me.TableName = "DATA_FOTransactRoomsRateDetails"
     End Sub
     Public Sub New(ByVal Table As String)
         MyBase.New()
         mvarCount += 1
         mvarCountMe = mvarCount
-        mvarNgayThang = #1/1/1900#
+        mvarNgayThang = BNH_MIN_DATE
         mvarPackageCode = ""
         mvarGhiChu = ""
         mvarGuid = System.Guid.NewGuid
         mvarParentGuid = System.Guid.Empty
 
         mvarNguoiDung = New BSNguoiDung
-        mvarTGTN = #1/1/1900#
+        mvarTGTN = BNH_MIN_DATE
         mvarNguoiDung2 = New BSNguoiDung
-        mvarTGTN2 = #1/1/1900#
+        mvarTGTN2 = BNH_MIN_DATE
         Me.TableName = "DATA_FOTransactRoomsRateDetails"
         ' Replaces the default table name, and with it the names of all procedures built from
         ' TableName.

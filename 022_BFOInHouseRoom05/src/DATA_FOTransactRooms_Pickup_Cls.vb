@@ -69,14 +69,14 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
     ''' <summary>
     ''' 1/1/1900 is the unset date, both here and when a null column is read.
     ''' </summary>
-    Private mvarPickUpTime As Date = #1/1/1900#
+    Private mvarPickUpTime As Date = BNH_MIN_DATE
     Private mvarNguoiDung As New BNH_SECURYTY05.BSNguoiDung
-    Private mvarTGTN As Date = #1/1/1900#
+    Private mvarTGTN As Date = BNH_MIN_DATE
     ''' <summary>
     ''' Set to the saving user only on insert and sent back unchanged on updates.
     ''' </summary>
     Private mvarNguoiDung2 As New BNH_SECURYTY05.BSNguoiDung
-    Private mvarTGTN2 As Date = #1/1/1900#
+    Private mvarTGTN2 As Date = BNH_MIN_DATE
     Private mvarIsDeleted As Boolean
     Private mvarStatus As TypeStatus
 
@@ -281,11 +281,11 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
                 mvarDienThoai = IIf(myReader.IsDBNull(7) = True, "", myReader.GetValue(7))
                 mvarGhiChu = IIf(myReader.IsDBNull(8) = True, "", myReader.GetValue(8))
                 mvarPickUpVehicle = IIf(myReader.IsDBNull(9) = True, Guid.Empty, myReader.GetValue(9))
-                mvarPickUpTime = IIf(myReader.IsDBNull(10) = True, #1/1/1900#, myReader.GetValue(10))
+                mvarPickUpTime = IIf(myReader.IsDBNull(10) = True, BNH_MIN_DATE, myReader.GetValue(10))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(11) = True, 0, myReader.GetValue(11))
-                mvarTGTN = IIf(myReader.IsDBNull(12) = True, #1/1/1900#, myReader.GetValue(12))
+                mvarTGTN = IIf(myReader.IsDBNull(12) = True, BNH_MIN_DATE, myReader.GetValue(12))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(13) = True, 0, myReader.GetValue(13))
-                mvarTGTN2 = IIf(myReader.IsDBNull(14) = True, #1/1/1900#, myReader.GetValue(14))
+                mvarTGTN2 = IIf(myReader.IsDBNull(14) = True, BNH_MIN_DATE, myReader.GetValue(14))
                 mvarIsDeleted = IIf(myReader.IsDBNull(15) = True, False, myReader.GetValue(15))
                 mvarStatus = IIf(myReader.IsDBNull(16) = True, 0, myReader.GetValue(16))
             End If
@@ -323,11 +323,11 @@ Public Class DATA_FOTransactRooms_Pickup_Cls
                 mvarDienThoai = IIf(myReader.IsDBNull(7) = True, "", myReader.GetValue(7))
                 mvarGhiChu = IIf(myReader.IsDBNull(8) = True, "", myReader.GetValue(8))
                 mvarPickUpVehicle = IIf(myReader.IsDBNull(9) = True, Guid.Empty, myReader.GetValue(9))
-                mvarPickUpTime = IIf(myReader.IsDBNull(10) = True, #1/1/1900#, myReader.GetValue(10))
+                mvarPickUpTime = IIf(myReader.IsDBNull(10) = True, BNH_MIN_DATE, myReader.GetValue(10))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(11) = True, 0, myReader.GetValue(11))
-                mvarTGTN = IIf(myReader.IsDBNull(12) = True, #1/1/1900#, myReader.GetValue(12))
+                mvarTGTN = IIf(myReader.IsDBNull(12) = True, BNH_MIN_DATE, myReader.GetValue(12))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(13) = True, 0, myReader.GetValue(13))
-                mvarTGTN2 = IIf(myReader.IsDBNull(14) = True, #1/1/1900#, myReader.GetValue(14))
+                mvarTGTN2 = IIf(myReader.IsDBNull(14) = True, BNH_MIN_DATE, myReader.GetValue(14))
                 mvarIsDeleted = IIf(myReader.IsDBNull(15) = True, False, myReader.GetValue(15))
                 mvarStatus = IIf(myReader.IsDBNull(16) = True, 0, myReader.GetValue(16))
                 mvarDiemTraKhach = IIf(myReader.IsDBNull(17) = True, "", myReader.GetValue(17))

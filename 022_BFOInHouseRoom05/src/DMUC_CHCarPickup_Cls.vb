@@ -212,7 +212,7 @@ Public Class DMUC_CHCarPickup_Cls
     ''' <summary>
     ''' 1900-01-01 stands for no timestamp. A NULL read from the database becomes this same date.
     ''' </summary>
-    Private mvarTGTN As New Date(1900, 1, 1)
+    Private mvarTGTN As Date = BNH_MIN_DATE
 
     Public Property NguoiDung2() As BSNguoiDung
         Get
@@ -232,7 +232,7 @@ Public Class DMUC_CHCarPickup_Cls
             mvarTGTN2 = Value
         End Set
     End Property
-    Private mvarTGTN2 As New Date(1900, 1, 1)
+    Private mvarTGTN2 As Date = BNH_MIN_DATE
 
     Public Property Status() As TypeStatus
         Get
@@ -280,9 +280,9 @@ Public Class DMUC_CHCarPickup_Cls
                 mvarGUID = IIf(myReader.IsDBNull(12), Guid.Empty, myReader.GetValue(12))
                 mvarIsDeleted = IIf(myReader.IsDBNull(13), False, myReader.GetValue(13))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
-                mvarTGTN = IIf(myReader.IsDBNull(15), #1/1/1900#, myReader.GetValue(15))
+                mvarTGTN = IIf(myReader.IsDBNull(15), BNH_MIN_DATE, myReader.GetValue(15))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(16), 0, myReader.GetValue(16))
-                mvarTGTN2 = IIf(myReader.IsDBNull(17), #1/1/1900#, myReader.GetValue(17))
+                mvarTGTN2 = IIf(myReader.IsDBNull(17), BNH_MIN_DATE, myReader.GetValue(17))
                 mvarStatus = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
             End If
             ' The reader is closed before the two users are loaded, since their loads run their
@@ -325,9 +325,9 @@ Public Class DMUC_CHCarPickup_Cls
                 mvarGUID = IIf(myReader.IsDBNull(12), Guid.Empty, myReader.GetValue(12))
                 mvarIsDeleted = IIf(myReader.IsDBNull(13), False, myReader.GetValue(13))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
-                mvarTGTN = IIf(myReader.IsDBNull(15), #1/1/1900#, myReader.GetValue(15))
+                mvarTGTN = IIf(myReader.IsDBNull(15), BNH_MIN_DATE, myReader.GetValue(15))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(16), 0, myReader.GetValue(16))
-                mvarTGTN2 = IIf(myReader.IsDBNull(17), #1/1/1900#, myReader.GetValue(17))
+                mvarTGTN2 = IIf(myReader.IsDBNull(17), BNH_MIN_DATE, myReader.GetValue(17))
                 mvarStatus = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
             End If
             ' Closed so DBWork can run its next command, since SqlClient allows one open reader

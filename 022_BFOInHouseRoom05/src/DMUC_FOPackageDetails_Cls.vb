@@ -47,9 +47,9 @@ Public Class DMUC_FOPackageDetails_Cls
     ''' 1900-01-01 stands for a time that has not been set. Save passes TGTN to GetServeDate on
     ''' every save before sending it.
     ''' </summary>
-    Private mvarTGTN As Date = #1/1/1900#
+    Private mvarTGTN As Date = BNH_MIN_DATE
     Private mvarNguoiDung2 As New BNH_SECURYTY05.BSNguoiDung
-    Private mvarTGTN2 As Date = #1/1/1900#
+    Private mvarTGTN2 As Date = BNH_MIN_DATE
     Private mvarFlagType As Integer
     Private mvarStatus As TypeStatus
     ''' <summary>
@@ -297,9 +297,9 @@ Public Class DMUC_FOPackageDetails_Cls
                 mvarTypeCharge = CType(IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8)), Enum_TypeCharge)
                 mvarGhiChu = CType(IIf(myReader.IsDBNull(9), "", myReader.GetValue(9)), String)
                 mvarNguoiDung.ID = CType(IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10)), Integer)
-                mvarTGTN = CType(IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11)), Date)
+                mvarTGTN = CType(IIf(myReader.IsDBNull(11), BNH_MIN_DATE, myReader.GetValue(11)), Date)
                 mvarNguoiDung2.ID = CType(IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12)), Integer)
-                mvarTGTN2 = CType(IIf(myReader.IsDBNull(13), #1/1/1900#, myReader.GetValue(13)), Date)
+                mvarTGTN2 = CType(IIf(myReader.IsDBNull(13), BNH_MIN_DATE, myReader.GetValue(13)), Date)
                 mvarFlagType = CType(IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14)), Integer)
                 mvarStatus = CType(IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15)), TypeStatus)
                 mvarActive = CType(IIf(myReader.IsDBNull(16), False, myReader.GetValue(16)), Boolean)
@@ -332,9 +332,9 @@ Public Class DMUC_FOPackageDetails_Cls
                 mvarTypeCharge = CType(IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8)), Enum_TypeCharge)
                 mvarGhiChu = CType(IIf(myReader.IsDBNull(9), "", myReader.GetValue(9)), String)
                 mvarNguoiDung.ID = CType(IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10)), Integer)
-                mvarTGTN = CType(IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11)), Date)
+                mvarTGTN = CType(IIf(myReader.IsDBNull(11), BNH_MIN_DATE, myReader.GetValue(11)), Date)
                 mvarNguoiDung2.ID = CType(IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12)), Integer)
-                mvarTGTN2 = CType(IIf(myReader.IsDBNull(13), #1/1/1900#, myReader.GetValue(13)), Date)
+                mvarTGTN2 = CType(IIf(myReader.IsDBNull(13), BNH_MIN_DATE, myReader.GetValue(13)), Date)
                 mvarFlagType = CType(IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14)), Integer)
                 mvarStatus = CType(IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15)), TypeStatus)
                 mvarActive = CType(IIf(myReader.IsDBNull(16), False, myReader.GetValue(16)), Boolean)

@@ -237,9 +237,9 @@ Friend Class DMUC_FOPackageDetails_Frm
                 cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact(.NguoiDung.UserName.Trim)
                 ' 1/1/1900 marks an unset time and is shown as now. TakeObject stamps both times
                 ' with Date.Now anyway, so these boxes only display.
-                txtTGTN.Text = IIf(.TGTN <> #1/1/1900#, .TGTN, Date.Now)
+                txtTGTN.Text = IIf(.TGTN <> BNH_MIN_DATE, .TGTN, Date.Now)
                 cboNguoiDung2.SelectedIndex = cboNguoiDung2.FindStringExact(.NguoiDung2.UserName.Trim)
-                txtTGTN2.Text = IIf(.TGTN2 <> #1/1/1900#, .TGTN2, Date.Now)
+                txtTGTN2.Text = IIf(.TGTN2 <> BNH_MIN_DATE, .TGTN2, Date.Now)
                 txtFlagType.Text = IIf(.FlagType <> 0, .FlagType.ToString(FORMAT_NUMBER), 0)
                 txtStatus.Text = IIf(.Status <> 0, CInt(.Status).ToString(FORMAT_NUMBER), 0)
                 ' An unsaved line (ID 0) cannot be printed; nothing here turns Print back on.

@@ -18,9 +18,9 @@ Public Class ZENNOLIX_DATA_KhachHang_Cls
         mvarTenNN = ""
         mvarGhiChu = ""
         ' 1/1/1900 stands for "no date", the same value GetObject uses for null date columns.
-        mvarCreateDate = #1/1/1900#
-        mvarNgayBatDau = #1/1/1900#
-        mvarNgayKetThuc = #1/1/1900#
+        mvarCreateDate = BNH_MIN_DATE
+        mvarNgayBatDau = BNH_MIN_DATE
+        mvarNgayKetThuc = BNH_MIN_DATE
         MyBase.TableName = "DATA_KhachHang"
     End Sub
     Public Sub New(ByVal Table As String)
@@ -31,9 +31,9 @@ Public Class ZENNOLIX_DATA_KhachHang_Cls
         mvarTen = ""
         mvarTenNN = ""
         mvarGhiChu = ""
-        mvarCreateDate = #1/1/1900#
-        mvarNgayBatDau = #1/1/1900#
-        mvarNgayKetThuc = #1/1/1900#
+        mvarCreateDate = BNH_MIN_DATE
+        mvarNgayBatDau = BNH_MIN_DATE
+        mvarNgayKetThuc = BNH_MIN_DATE
         MyBase.TableName = "DATA_KhachHang"
         ' Replaces the default table name, so every procedure name follows it. For example, a
         ' Table of "X" calls "X_Save" procedures named "X_Insert" and "X_Update".
@@ -77,11 +77,11 @@ Public Class ZENNOLIX_DATA_KhachHang_Cls
                 mvarTenNN = Iif(myReader.IsDBNull(4), "", myReader.GetValue(4))
                 mvarGhiChu = Iif(myReader.IsDBNull(5), "", myReader.GetValue(5))
                 mvarIsDeleted = Iif(myReader.IsDBNull(6), False, myReader.GetValue(6))
-                mvarCreateDate = Iif(myReader.IsDBNull(7), #1/1/1900#, myReader.GetValue(7))
+                mvarCreateDate = Iif(myReader.IsDBNull(7), BNH_MIN_DATE, myReader.GetValue(7))
                 mvarUserID = Iif(myReader.IsDBNull(8), System.Guid.Empty, myReader.GetValue(8))
                 mvarAutoID = Iif(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                mvarNgayBatDau = Iif(myReader.IsDBNull(10), #1/1/1900#, myReader.GetValue(10))
-                mvarNgayKetThuc = Iif(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11))
+                mvarNgayBatDau = Iif(myReader.IsDBNull(10), BNH_MIN_DATE, myReader.GetValue(10))
+                mvarNgayKetThuc = Iif(myReader.IsDBNull(11), BNH_MIN_DATE, myReader.GetValue(11))
                 mvarAdvanceFuntion = Iif(myReader.IsDBNull(12), 0, myReader.GetValue(12))
 
             End If

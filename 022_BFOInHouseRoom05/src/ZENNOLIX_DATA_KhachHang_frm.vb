@@ -227,13 +227,13 @@ ErrP:
                 txtTen.Text = .Ten
                 txtTenNN.Text = .TenNN
                 txtGhiChu.Text = .GhiChu
-                ' #1/1/1900# marks "no date" and is shown as the current time. TakeObject writes
+                ' BNH_MIN_DATE marks "no date" and is shown as the current time. TakeObject writes
                 ' the same marker back for an empty box.
-                txtCreateDate.Text = IIf(.CreateDate <> #1/1/1900#, .CreateDate, Date.Now)
+                txtCreateDate.Text = IIf(.CreateDate <> BNH_MIN_DATE, .CreateDate, Date.Now)
                 ' Example: 1234 is shown as "1,234.00". Zero is shown as "0".
                 txtAutoID.Text = IIf(.AutoID <> 0, .AutoID.ToString(FORMAT_NUMBER), 0)
-                txtNgayBatDau.Text = IIf(.NgayBatDau <> #1/1/1900#, .NgayBatDau, Date.Now)
-                txtNgayKetThuc.Text = IIf(.NgayKetThuc <> #1/1/1900#, .NgayKetThuc, Date.Now)
+                txtNgayBatDau.Text = IIf(.NgayBatDau <> BNH_MIN_DATE, .NgayBatDau, Date.Now)
+                txtNgayKetThuc.Text = IIf(.NgayKetThuc <> BNH_MIN_DATE, .NgayKetThuc, Date.Now)
                 ' A record with ID 0 cannot be printed. Nothing here enables Print again.
                 If .ID = 0 Then
                     cmdPrint.Enabled = False
@@ -256,7 +256,7 @@ ErrP:
                 If txtCreateDate.Text.Trim <> "" Then
                     .CreateDate = txtCreateDate.Text.Trim
                 Else
-                    .CreateDate = #1/1/1900#
+                    .CreateDate = BNH_MIN_DATE
                 End If
                 ' CInt reads the grouped form back, so "1,234.00" becomes 1234 where comma is the
                 ' group separator. Non-numeric text throws, and the catch below reports it.
@@ -264,12 +264,12 @@ ErrP:
                 If txtNgayBatDau.Text.Trim <> "" Then
                     .NgayBatDau = txtNgayBatDau.Text.Trim
                 Else
-                    .NgayBatDau = #1/1/1900#
+                    .NgayBatDau = BNH_MIN_DATE
                 End If
                 If txtNgayKetThuc.Text.Trim <> "" Then
                     .NgayKetThuc = txtNgayKetThuc.Text.Trim
                 Else
-                    .NgayKetThuc = #1/1/1900#
+                    .NgayKetThuc = BNH_MIN_DATE
                 End If
             End With
             TakeObject = True

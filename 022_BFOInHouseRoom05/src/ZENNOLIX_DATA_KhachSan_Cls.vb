@@ -17,14 +17,14 @@ Public Class ZENNOLIX_DATA_KhachSan_Cls
     Private mvarDBName As String = ""
     Private mvarIPAddress As String = ""
     Private mvarIsDeleted As Boolean
-    Private mvarCreateDate As Date = New Date(1900, 1, 1)
+    Private mvarCreateDate As Date = BNH_MIN_DATE
     Private mvarUserID As Guid
     Private mvarAutoID As Integer
     Private mvarMELREMEX_DBName As String = ""
     Private mvarMELREMEX_IPAddress As String = ""
-    Private mvarNgayBatDau As Date = New Date(1900, 1, 1)
+    Private mvarNgayBatDau As Date = BNH_MIN_DATE
     ' Ngay ket thuc
-    Private mvarNgayKetThuc As Date = New Date(1900, 1, 1)
+    Private mvarNgayKetThuc As Date = BNH_MIN_DATE
     Public ReadOnly Property Count() As Integer
         Get
             Return mvarCountMe
@@ -207,13 +207,13 @@ Public Class ZENNOLIX_DATA_KhachSan_Cls
                 mvarIsDeleted = CBool(IIf(myReader.IsDBNull(10), False, myReader.GetValue(10)))
                 ' A null date is stored as 1 Jan 1900, the same value the fields start with, so
                 ' that date also stands for "not set" when the record is saved again.
-                mvarCreateDate = CDate(IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11)))
+                mvarCreateDate = CDate(IIf(myReader.IsDBNull(11), BNH_MIN_DATE, myReader.GetValue(11)))
                 mvarUserID = IIf(myReader.IsDBNull(12), System.Guid.Empty, myReader.GetValue(12))
                 mvarAutoID = CInt(IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13)))
                 mvarMELREMEX_DBName = CStr(IIf(myReader.IsDBNull(14), "", myReader.GetValue(14)))
                 mvarMELREMEX_IPAddress = CStr(IIf(myReader.IsDBNull(15), "", myReader.GetValue(15)))
-                mvarNgayBatDau = CDate(IIf(myReader.IsDBNull(16), #1/1/1900#, myReader.GetValue(16)))
-                mvarNgayKetThuc = CDate(IIf(myReader.IsDBNull(17), #1/1/1900#, myReader.GetValue(17)))
+                mvarNgayBatDau = CDate(IIf(myReader.IsDBNull(16), BNH_MIN_DATE, myReader.GetValue(16)))
+                mvarNgayKetThuc = CDate(IIf(myReader.IsDBNull(17), BNH_MIN_DATE, myReader.GetValue(17)))
             End If
             ' The reader is closed here rather than by the caller. On an exception the message is
             ' shown and the function ends with the default result, False.
@@ -240,13 +240,13 @@ Public Class ZENNOLIX_DATA_KhachSan_Cls
                 mvarDBName = CStr(IIf(myReader.IsDBNull(8), "", myReader.GetValue(8)))
                 mvarIPAddress = CStr(IIf(myReader.IsDBNull(9), "", myReader.GetValue(9)))
                 mvarIsDeleted = CBool(IIf(myReader.IsDBNull(10), False, myReader.GetValue(10)))
-                mvarCreateDate = CDate(IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11)))
+                mvarCreateDate = CDate(IIf(myReader.IsDBNull(11), BNH_MIN_DATE, myReader.GetValue(11)))
                 mvarUserID = IIf(myReader.IsDBNull(12), System.Guid.Empty, myReader.GetValue(12))
                 mvarAutoID = CInt(IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13)))
                 mvarMELREMEX_DBName = CStr(IIf(myReader.IsDBNull(14), "", myReader.GetValue(14)))
                 mvarMELREMEX_IPAddress = CStr(IIf(myReader.IsDBNull(15), "", myReader.GetValue(15)))
-                mvarNgayBatDau = CDate(IIf(myReader.IsDBNull(16), #1/1/1900#, myReader.GetValue(16)))
-                mvarNgayKetThuc = CDate(IIf(myReader.IsDBNull(17), #1/1/1900#, myReader.GetValue(17)))
+                mvarNgayBatDau = CDate(IIf(myReader.IsDBNull(16), BNH_MIN_DATE, myReader.GetValue(16)))
+                mvarNgayKetThuc = CDate(IIf(myReader.IsDBNull(17), BNH_MIN_DATE, myReader.GetValue(17)))
             End If
             myReader.Close()
             Return True

@@ -303,12 +303,12 @@ txtAutoID.KeyPress
                 txtIPAddress.Text = .IPAddress
                 ' 1/1/1900 means no date. An unset date is shown as the current time, so it is
                 ' saved as that time unless the user clears the box.
-                txtCreateDate.Text = IIf(.CreateDate <> #1/1/1900#, .CreateDate, Date.Now)
+                txtCreateDate.Text = IIf(.CreateDate <> BNH_MIN_DATE, .CreateDate, Date.Now)
                 txtAutoID.Text = IIf(.AutoID <> 0, .AutoID.ToString(FORMAT_NUMBER), 0)
                 txtMELREMEX_DBName.Text = .MELREMEX_DBName
                 txtMELREMEX_IPAddress.Text = .MELREMEX_IPAddress
-                txtNgayBatDau.Text = IIf(.NgayBatDau <> #1/1/1900#, .NgayBatDau, Date.Now)
-                txtNgayKetThuc.Text = IIf(.NgayKetThuc <> #1/1/1900#, .NgayKetThuc, Date.Now)
+                txtNgayBatDau.Text = IIf(.NgayBatDau <> BNH_MIN_DATE, .NgayBatDau, Date.Now)
+                txtNgayKetThuc.Text = IIf(.NgayKetThuc <> BNH_MIN_DATE, .NgayKetThuc, Date.Now)
 
                 ' A record with ID 0 cannot be printed.
                 If .ID = 0 Then cmdPrint.Enabled = False
@@ -337,7 +337,7 @@ txtAutoID.KeyPress
                 If txtCreateDate.Text.Trim <> "" Then
                     .CreateDate = CDate(txtCreateDate.Text.Trim)
                 Else
-                    .CreateDate = #1/1/1900#
+                    .CreateDate = BNH_MIN_DATE
                 End If
                 .AutoID = If(txtAutoID.Text.Trim <> "", CInt(txtAutoID.Text.Trim), 0)
                 .MELREMEX_DBName = txtMELREMEX_DBName.Text.Trim
@@ -345,12 +345,12 @@ txtAutoID.KeyPress
                 If txtNgayBatDau.Text.Trim <> "" Then
                     .NgayBatDau = CDate(txtNgayBatDau.Text.Trim)
                 Else
-                    .NgayBatDau = #1/1/1900#
+                    .NgayBatDau = BNH_MIN_DATE
                 End If
                 If txtNgayKetThuc.Text.Trim <> "" Then
                     .NgayKetThuc = CDate(txtNgayKetThuc.Text.Trim)
                 Else
-                    .NgayKetThuc = #1/1/1900#
+                    .NgayKetThuc = BNH_MIN_DATE
                 End If
             End With
             Return True

@@ -306,7 +306,7 @@ NotValid:
                     .NguoiDung = mvarUserLogin
                     .NguoiDung2 = mvarUserLogin
                 End If
-                txtNgayThang.Text = IIf(.NgayThang <> #1/1/1900#, .NgayThang, Date.Now)
+                txtNgayThang.Text = IIf(.NgayThang <> BNH_MIN_DATE, .NgayThang, Date.Now)
                 txtDonVi.Text = .DonVi.Trim
                 txtNumberRef.Text = .NumberRef.Trim
                 txtTitle.Text = .Title.Trim
@@ -341,9 +341,9 @@ NotValid:
                 txtGhiChu.Text = .GhiChu
                 cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact(.NguoiDung.UserName.Trim)
                 txtCapDo.Text = IIf(.CapDo <> 0, .CapDo.ToString(FORMAT_NUMBER), 0)
-                txtTGTN.Text = IIf(.TGTN <> #1/1/1900#, .TGTN, Date.Now)
+                txtTGTN.Text = IIf(.TGTN <> BNH_MIN_DATE, .TGTN, Date.Now)
                 cboNguoiDung2.SelectedIndex = cboNguoiDung2.FindStringExact(.NguoiDung2.UserName.Trim)
-                txtTGTN2.Text = IIf(.TGTN2 <> #1/1/1900#, .TGTN2, Date.Now)
+                txtTGTN2.Text = IIf(.TGTN2 <> BNH_MIN_DATE, .TGTN2, Date.Now)
                 txtAccount.Text = .Account
                 txtPerson.Text = .Person
                 txtContactPerson.Text = .ContactPerson
@@ -371,7 +371,7 @@ NotValid:
             If txtNgayThang.Text.Trim <> "" Then
                 mvarObjCurrent.NgayThang = txtNgayThang.Text.Trim
             Else
-                mvarObjCurrent.NgayThang = #1/1/1900#
+                mvarObjCurrent.NgayThang = BNH_MIN_DATE
             End If
             ' CDbl accepts grouped text such as "1,500,000" from ShowObject when the separator
             ' matches the current culture.

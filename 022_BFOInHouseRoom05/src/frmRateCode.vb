@@ -236,11 +236,11 @@ Partial Friend Class frmRateCode
                 cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact(.NguoiDung.UserName.Trim)
                 txtCapDo.Text = IIf(.CapDo <> 0, .CapDo.ToString(FORMAT_NUMBER), 0)
                 ' 1/1/1900 marks an unset date; the current time is shown instead.
-                txtTGTN.Text = IIf(.TGTN <> #1/1/1900#, .TGTN, Date.Now)
+                txtTGTN.Text = IIf(.TGTN <> BNH_MIN_DATE, .TGTN, Date.Now)
 
                 cboNguoiDung2.SelectedIndex = cboNguoiDung2.FindStringExact(.NguoiDung2.UserName.Trim)
 
-                txtTGTN2.Text = IIf(.TGTN2 <> #1/1/1900#, .TGTN2, Date.Now)
+                txtTGTN2.Text = IIf(.TGTN2 <> BNH_MIN_DATE, .TGTN2, Date.Now)
                 'Ngày 
                 Dim dNgay As Date
                 Try
@@ -252,12 +252,12 @@ Partial Friend Class frmRateCode
                 ' Unset dates default to the server date through the server date one year later.
                 ' For example, a server date of 15 Mar gives 15 Mar of the next year. 29 Feb maps
                 ' to 28 Feb.
-                If mvarObjCurrent.DateFrom > #1/1/1900# Then
+                If mvarObjCurrent.DateFrom > BNH_MIN_DATE Then
                     dtpArrival.Value = mvarObjCurrent.DateFrom
                 Else
                     dtpArrival.Value = dNgay.Date
                 End If
-                If mvarObjCurrent.DateTo > #1/1/1900# Then
+                If mvarObjCurrent.DateTo > BNH_MIN_DATE Then
                     dtpDeparture.Value = mvarObjCurrent.DateTo
                 Else
                     dtpDeparture.Value = dNgay.AddYears(1).Date

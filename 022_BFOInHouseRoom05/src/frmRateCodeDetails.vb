@@ -291,9 +291,9 @@ Friend Class frmRateCodeDetails
                 cboNguoiDung.SelectedIndex = cboNguoiDung.FindStringExact(.NguoiDung.UserName.Trim)
                 txtCapDo.Text = IIf(.CapDo <> Nothing, .CapDo.ToString(FORMAT_NUMBER), 0)
                 ' 1/1/1900 marks an unset time, and the current time is shown in its place.
-                txtTGTN.Text = IIf(.TGTN <> #1/1/1900#, .TGTN, Date.Now)
+                txtTGTN.Text = IIf(.TGTN <> BNH_MIN_DATE, .TGTN, Date.Now)
                 cboNguoiDung2.SelectedIndex = cboNguoiDung2.FindStringExact(.NguoiDung2.UserName.Trim)
-                txtTGTN2.Text = IIf(.TGTN2 <> #1/1/1900#, .TGTN2, Date.Now)
+                txtTGTN2.Text = IIf(.TGTN2 <> BNH_MIN_DATE, .TGTN2, Date.Now)
                 txtGhiChu.Text = .GhiChu
                 If .ID = 0 Then
                     cmdPrint.Enabled = False
