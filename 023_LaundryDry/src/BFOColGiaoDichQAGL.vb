@@ -130,7 +130,7 @@ Public Class BFOColGiaoDichQAGL
             ' return its columns in exactly this order. A DBNull becomes 0, "", False or 1/1/1900.
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(2)), mRow(2), #1/1/1900#)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(2)), mRow(2), ZENLETEC_MIN_DATE)
             mObj.So = IIf(Not IsDBNull(mRow(3)), mRow(3), "")
 
             mObj.ThanhTien = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
@@ -142,7 +142,7 @@ Public Class BFOColGiaoDichQAGL
 
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
             mObj.CapDo = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), #1/1/1900#)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), ZENLETEC_MIN_DATE)
             mObj.Guest.ID = IIf(Not IsDBNull(mRow(12)), mRow(12), 0)
 
             mObj.FreeCharge = IIf(Not IsDBNull(mRow(13)), mRow(13), False)
@@ -192,7 +192,7 @@ Public Class BFOColGiaoDichQAGL
 
             mObj.ID = IIf(Not IsDBNull(mRow(0)), mRow(0), 0)
             mObj.Parent = IIf(Not IsDBNull(mRow(1)), mRow(1), 0)
-            mObj.NgayThang = IIf(Not IsDBNull(mRow(2)), mRow(2), #1/1/1900#)
+            mObj.NgayThang = IIf(Not IsDBNull(mRow(2)), mRow(2), ZENLETEC_MIN_DATE)
             mObj.So = IIf(Not IsDBNull(mRow(3)), mRow(3), "")
 
             mObj.ThanhTien = IIf(Not IsDBNull(mRow(4)), mRow(4), 0)
@@ -204,7 +204,7 @@ Public Class BFOColGiaoDichQAGL
 
             mObj.NguoiDung.ID = IIf(Not IsDBNull(mRow(9)), mRow(9), 0)
             mObj.CapDo = IIf(Not IsDBNull(mRow(10)), mRow(10), 0)
-            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), #1/1/1900#)
+            mObj.TGTN = IIf(Not IsDBNull(mRow(11)), mRow(11), ZENLETEC_MIN_DATE)
             mObj.Guest.ID = IIf(Not IsDBNull(mRow(12)), mRow(12), 0)
 
             mObj.FreeCharge = IIf(Not IsDBNull(mRow(13)), mRow(13), False)

@@ -663,7 +663,7 @@ Public Class BFOGiaoDichQAGL
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), ZENLETEC_MIN_DATE, myReader.GetValue(2))
                 mvarSo = IIf(myReader.IsDBNull(3), "", myReader.GetValue(3))
 
                 mvarThanhTien = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
@@ -679,7 +679,7 @@ Public Class BFOGiaoDichQAGL
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
                 mvarCapDo = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
 
-                mvarTGTN = IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11))
+                mvarTGTN = IIf(myReader.IsDBNull(11), ZENLETEC_MIN_DATE, myReader.GetValue(11))
                 mvarGuest.ID = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
                 mvarFreeCharge = IIf(myReader.IsDBNull(13), False, myReader.GetValue(13))
                 mvarStatus = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
@@ -724,7 +724,7 @@ Public Class BFOGiaoDichQAGL
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), ZENLETEC_MIN_DATE, myReader.GetValue(2))
                 mvarSo = IIf(myReader.IsDBNull(3), "", myReader.GetValue(3))
 
                 mvarThanhTien = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
@@ -740,7 +740,7 @@ Public Class BFOGiaoDichQAGL
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
                 mvarCapDo = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
 
-                mvarTGTN = IIf(myReader.IsDBNull(11), #1/1/1900#, myReader.GetValue(11))
+                mvarTGTN = IIf(myReader.IsDBNull(11), ZENLETEC_MIN_DATE, myReader.GetValue(11))
                 mvarGuest.ID = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
                 mvarFreeCharge = IIf(myReader.IsDBNull(13), False, myReader.GetValue(13))
                 mvarStatus = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))

@@ -56,14 +56,14 @@ Public Class BHSKBlockRooms
     ''' <summary>
     ''' Dates start at 1 Jan 1900 and keep that value until loaded or set.
     ''' </summary>
-    Private mvarNgayThang As Date = #1/1/1900#
-    Private mvarDateFrom As Date = #1/1/1900#
-    Private mvarDateTo As Date = #1/1/1900#
+    Private mvarNgayThang As Date = ZENLETEC_MIN_DATE
+    Private mvarDateFrom As Date = ZENLETEC_MIN_DATE
+    Private mvarDateTo As Date = ZENLETEC_MIN_DATE
     Private mvarTinhTrang As New BLIndex(TABLE_TinhTrang)
     Private mvarRemark As String = ""
     Private mvarNguoiDung As New BSNguoiDung
     Private mvarCapDo As Integer 'local copy
-    Private mvarTGTN As Date = #1/1/1900#
+    Private mvarTGTN As Date = ZENLETEC_MIN_DATE
     Private mvarFlagType As Integer 'Local copy
     Private mvarStatus As TypeStatus 'Local copy
     Private mvarOnlyReservation As Boolean 'Local copy
@@ -330,14 +330,14 @@ Public Class BHSKBlockRooms
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
                 mvarRoom.ID = IIf(myReader.IsDBNull(2), 0, myReader.GetValue(2))
-                mvarNgayThang = IIf(myReader.IsDBNull(3), #1/1/1900#, myReader.GetValue(3))
-                mvarDateFrom = IIf(myReader.IsDBNull(4), #1/1/1900#, myReader.GetValue(4))
-                mvarDateTo = IIf(myReader.IsDBNull(5), #1/1/1900#, myReader.GetValue(5))
+                mvarNgayThang = IIf(myReader.IsDBNull(3), ZENLETEC_MIN_DATE, myReader.GetValue(3))
+                mvarDateFrom = IIf(myReader.IsDBNull(4), ZENLETEC_MIN_DATE, myReader.GetValue(4))
+                mvarDateTo = IIf(myReader.IsDBNull(5), ZENLETEC_MIN_DATE, myReader.GetValue(5))
                 mvarTinhTrang.ID = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarRemark = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
                 mvarCapDo = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                mvarTGTN = IIf(myReader.IsDBNull(10), #1/1/1900#, myReader.GetValue(10))
+                mvarTGTN = IIf(myReader.IsDBNull(10), ZENLETEC_MIN_DATE, myReader.GetValue(10))
                 mvarFlagType = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
                 mvarStatus = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
                 mvarOnlyReservation = IIf(myReader.IsDBNull(13), False, myReader.GetValue(13))

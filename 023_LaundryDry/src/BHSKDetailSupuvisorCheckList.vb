@@ -247,7 +247,7 @@ Public Class BHSKDetailSupuvisorCheckList
     ''' 1900-01-01 serves as the "not set" marker. ShowObject shows the current time instead, and
     ''' the SQL reader maps a null date back to it.
     ''' </summary>
-    Private mvarTGTN As Date = New Date(1900, 1, 1)
+    Private mvarTGTN As Date = ZENLETEC_MIN_DATE
     Public Property TGTN() As Date
         Get
             TGTN = mvarTGTN
@@ -475,7 +475,7 @@ Public Class BHSKDetailSupuvisorCheckList
             ' Non-zero values are shown with grouping and two decimals, so 1234 appears as
             ' "1,234.00". Zero is shown as a plain "0".
             txtCapDo.Text = IIf(mvarCapDo <> 0, mvarCapDo.ToString(FORMAT_NUMBER), 0)
-            txtTGTN.Text = IIf(mvarTGTN <> New Date(1900, 1, 1), mvarTGTN, Now)
+            txtTGTN.Text = IIf(mvarTGTN <> ZENLETEC_MIN_DATE, mvarTGTN, Now)
             txtStatus.Text = IIf(mvarStatus <> 0, mvarStatus.ToString(FORMAT_NUMBER), 0)
             ' Print stays off for a record that has not been saved yet. Nothing here turns it back
             ' on.
@@ -532,7 +532,7 @@ Public Class BHSKDetailSupuvisorCheckList
                 mvarPMRemark = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
                 mvarCapDo = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
-                mvarTGTN = IIf(myReader.IsDBNull(11), New Date(1900, 1, 1), myReader.GetValue(11))
+                mvarTGTN = IIf(myReader.IsDBNull(11), ZENLETEC_MIN_DATE, myReader.GetValue(11))
                 mvarStatus = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
             End If
             ' The reader is closed before Room and NguoiDung load, so their own commands can run
@@ -571,7 +571,7 @@ Public Class BHSKDetailSupuvisorCheckList
                 mvarCapDo = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
                 ' A null date becomes the 1900-01-01 marker. Columns 13 to 16 are expected only on
                 ' the SQL Server procedure.
-                mvarTGTN = IIf(myReader.IsDBNull(11), New Date(1900, 1, 1), myReader.GetValue(11))
+                mvarTGTN = IIf(myReader.IsDBNull(11), ZENLETEC_MIN_DATE, myReader.GetValue(11))
                 mvarStatus = IIf(myReader.IsDBNull(12), 0, myReader.GetValue(12))
                 '//      Upgrade   version
                 mvarAMInHouseID = IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13))

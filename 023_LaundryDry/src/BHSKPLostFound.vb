@@ -64,7 +64,7 @@ Public Class BHSKPLostFound
     '=======Field declaration
     Private mvarID As Integer 'local copy
     Private mvarParent As Integer 'local copy
-    Private mvarNgayThang As Date = #1/1/1900# 'local copy
+    Private mvarNgayThang As Date = ZENLETEC_MIN_DATE 'local copy
     Private mvarInRoom As Boolean 'local copy
     Private mvarLocation As String = "" 'local copy
     Private mvarCode As String = ""       '//Số phiếu
@@ -72,7 +72,7 @@ Public Class BHSKPLostFound
     Private mvarFounderName As String = "" 'local copy
     Private mvarFounderPos As String = "" 'local copy
     Private mvarFounderDept As String = "" 'local copy
-    Private mvarReturnedDate As Date = #1/1/1900# 'local copy
+    Private mvarReturnedDate As Date = ZENLETEC_MIN_DATE 'local copy
     Private mvarClaimantIDCard As String = "" 'local copy
     Private mvarWitnessedFO As String = "" 'local copy
     Private mvarWitnessesHSK As String = "" 'local copy
@@ -82,9 +82,9 @@ Public Class BHSKPLostFound
     Private mvarFlagType As Integer 'local copy
     Private mvarNguoiDung As New BNH_SECURYTY05.BSNguoiDung
     Private mvarCapDo As Integer 'local copy
-    Private mvarTGTN As Date = #1/1/1900# 'local copy
+    Private mvarTGTN As Date = ZENLETEC_MIN_DATE 'local copy
     Private mvarNguoiDung2 As New BNH_SECURYTY05.BSNguoiDung
-    Private mvarTGTN2 As Date = #1/1/1900# 'local copy
+    Private mvarTGTN2 As Date = ZENLETEC_MIN_DATE 'local copy
     Private mvarClaimantName As String = "" 'local copy
     '=======Property declaration
     Public Property ClaimantName() As String
@@ -313,7 +313,7 @@ Public Class BHSKPLostFound
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), ZENLETEC_MIN_DATE, myReader.GetValue(2))
                 mvarInRoom = IIf(myReader.IsDBNull(3), False, myReader.GetValue(3))
                 mvarLocation = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
                 mvarCode = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
@@ -321,7 +321,7 @@ Public Class BHSKPLostFound
                 mvarFounderName = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarFounderPos = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarFounderDept = IIf(myReader.IsDBNull(9), "", myReader.GetValue(9))
-                mvarReturnedDate = IIf(myReader.IsDBNull(10), #1/1/1900#, myReader.GetValue(10))
+                mvarReturnedDate = IIf(myReader.IsDBNull(10), ZENLETEC_MIN_DATE, myReader.GetValue(10))
                 mvarClaimantIDCard = IIf(myReader.IsDBNull(11), "", myReader.GetValue(11))
                 mvarWitnessedFO = IIf(myReader.IsDBNull(12), "", myReader.GetValue(12))
                 mvarWitnessesHSK = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
@@ -333,9 +333,9 @@ Public Class BHSKPLostFound
                 mvarFlagType = IIf(myReader.IsDBNull(17), 0, myReader.GetValue(17))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
                 mvarCapDo = IIf(myReader.IsDBNull(19), 0, myReader.GetValue(19))
-                mvarTGTN = IIf(myReader.IsDBNull(20), #1/1/1900#, myReader.GetValue(20))
+                mvarTGTN = IIf(myReader.IsDBNull(20), ZENLETEC_MIN_DATE, myReader.GetValue(20))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(21), 0, myReader.GetValue(21))
-                mvarTGTN2 = IIf(myReader.IsDBNull(22), #1/1/1900#, myReader.GetValue(22))
+                mvarTGTN2 = IIf(myReader.IsDBNull(22), ZENLETEC_MIN_DATE, myReader.GetValue(22))
             End If
             ' The reader is closed before the related objects load, because each of them runs its
             ' own command on the same connection.
@@ -360,7 +360,7 @@ Public Class BHSKPLostFound
             If myReader.Read Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), ZENLETEC_MIN_DATE, myReader.GetValue(2))
                 mvarInRoom = IIf(myReader.IsDBNull(3), False, myReader.GetValue(3))
                 mvarLocation = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
                 mvarCode = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
@@ -368,7 +368,7 @@ Public Class BHSKPLostFound
                 mvarFounderName = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarFounderPos = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarFounderDept = IIf(myReader.IsDBNull(9), "", myReader.GetValue(9))
-                mvarReturnedDate = IIf(myReader.IsDBNull(10), #1/1/1900#, myReader.GetValue(10))
+                mvarReturnedDate = IIf(myReader.IsDBNull(10), ZENLETEC_MIN_DATE, myReader.GetValue(10))
                 mvarClaimantIDCard = IIf(myReader.IsDBNull(11), "", myReader.GetValue(11))
                 mvarWitnessedFO = IIf(myReader.IsDBNull(12), "", myReader.GetValue(12))
                 mvarWitnessesHSK = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
@@ -379,9 +379,9 @@ Public Class BHSKPLostFound
                 mvarFlagType = IIf(myReader.IsDBNull(17), 0, myReader.GetValue(17))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
                 mvarCapDo = IIf(myReader.IsDBNull(19), 0, myReader.GetValue(19))
-                mvarTGTN = IIf(myReader.IsDBNull(20), #1/1/1900#, myReader.GetValue(20))
+                mvarTGTN = IIf(myReader.IsDBNull(20), ZENLETEC_MIN_DATE, myReader.GetValue(20))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(21), 0, myReader.GetValue(21))
-                mvarTGTN2 = IIf(myReader.IsDBNull(22), #1/1/1900#, myReader.GetValue(22))
+                mvarTGTN2 = IIf(myReader.IsDBNull(22), ZENLETEC_MIN_DATE, myReader.GetValue(22))
                 mvarClaimantName = IIf(myReader.IsDBNull(23), "", myReader.GetValue(23))
 
             End If

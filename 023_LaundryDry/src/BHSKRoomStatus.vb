@@ -15,7 +15,7 @@ Private Shared mintCount As Integer
     Dim mvarCountMe As Integer
     Dim mvarID As Integer
     Dim mvarParent As Integer
-    Dim mvarNgayThang As Date = #1/1/1900#
+    Dim mvarNgayThang As Date = ZENLETEC_MIN_DATE
     ''' <summary>
     ''' Room and user objects exist from construction, so GetObject can set their IDs and load them
     ''' directly.
@@ -31,7 +31,7 @@ Private Shared mintCount As Integer
     Dim mvarGhiChu As String = ""
     Dim mvarNguoiDung As BNH_SECURYTY05.BSNguoiDung = New BNH_SECURYTY05.BSNguoiDung
     Dim mvarCapDo As Integer
-    Dim mvarTGTN As Date = #1/1/1900#
+    Dim mvarTGTN As Date = ZENLETEC_MIN_DATE
     Dim mvarRoomNo As String
     Dim mvarOOO As Boolean
     Dim mvarOOS As Boolean
@@ -275,7 +275,7 @@ Private Shared mintCount As Integer
                 ' DBNull there, and the True branch discards it.
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), ZENLETEC_MIN_DATE, myReader.GetValue(2))
                 mvarRoom.ID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarSO = IIf(myReader.IsDBNull(4), False, myReader.GetValue(4))
                 mvarLB = IIf(myReader.IsDBNull(5), False, myReader.GetValue(5))
@@ -285,7 +285,7 @@ Private Shared mintCount As Integer
                 mvarGhiChu = IIf(myReader.IsDBNull(9), "", myReader.GetValue(9))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
                 mvarCapDo = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
-                mvarTGTN = IIf(myReader.IsDBNull(12), #1/1/1900#, myReader.GetValue(12))
+                mvarTGTN = IIf(myReader.IsDBNull(12), ZENLETEC_MIN_DATE, myReader.GetValue(12))
                 mvarRoomNo = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
                 mvarOOO = IIf(myReader.IsDBNull(14), False, myReader.GetValue(14))
                 mvarOOS = IIf(myReader.IsDBNull(15), False, myReader.GetValue(15))
@@ -320,7 +320,7 @@ Private Shared mintCount As Integer
             If myReader.Read() Then
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), ZENLETEC_MIN_DATE, myReader.GetValue(2))
                 mvarRoom.ID = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarSO = IIf(myReader.IsDBNull(4), False, myReader.GetValue(4))
                 mvarLB = IIf(myReader.IsDBNull(5), False, myReader.GetValue(5))
@@ -330,7 +330,7 @@ Private Shared mintCount As Integer
                 mvarGhiChu = IIf(myReader.IsDBNull(9), "", myReader.GetValue(9))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
                 mvarCapDo = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
-                mvarTGTN = IIf(myReader.IsDBNull(12), #1/1/1900#, myReader.GetValue(12))
+                mvarTGTN = IIf(myReader.IsDBNull(12), ZENLETEC_MIN_DATE, myReader.GetValue(12))
                 mvarRoomNo = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
                 mvarOOO = IIf(myReader.IsDBNull(14), False, myReader.GetValue(14))
                 mvarOOS = IIf(myReader.IsDBNull(15), False, myReader.GetValue(15))

@@ -44,7 +44,7 @@ Public Class BHSKSupervisorCheckList
     'local variable(s) to hold property value(s)
     Private mvarID As Integer
     Private mvarParent As Integer
-    Private mvarNgayThang As Date = #1/1/1900#
+    Private mvarNgayThang As Date = ZENLETEC_MIN_DATE
     Private mvarFloor As Integer
     Private mvarAMSupervisor As String = ""
     Private mvarPMSupervisor As String = ""
@@ -72,7 +72,7 @@ Public Class BHSKSupervisorCheckList
     ''' </summary>
     Private mvarNguoiDung As New BNH_SECURYTY05.BSNguoiDung
     Private mvarCapDo As Integer
-    Private mvarTGTN As Date = #1/1/1900#
+    Private mvarTGTN As Date = ZENLETEC_MIN_DATE
     ''' <summary>
     ''' lưu ghi chú của Auditor
     ''' </summary>
@@ -417,7 +417,7 @@ Public Class BHSKSupervisorCheckList
                 '0-ID, 1-Parent, 2-NgayThang, 3-Floor, 4-AMSupervisor, 5-RASectionA, 6-RASectionB, 7-RASectionC, 8-VIP, 9-LSGP, 10-ExtraBed, 11-BabyCot, 12-BLANKET, 13-PILLOW, 14-BALTHROBE, 15-IRONRBOARD, 16-RAROR, 17-HAIRDRYER, 18-TRANSFOMER, 19-ADAPTER, 20-OILHEATER, 21-VASE, 22-FLOWERPOT, 23-Status, 24-NguoiDung, 25-CapDo, 26-TGTN ,27- PMSupervisor , 28- Remark
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), ZENLETEC_MIN_DATE, myReader.GetValue(2))
                 mvarFloor = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarAMSupervisor = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
                 mvarRASectionA = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
@@ -445,7 +445,7 @@ Public Class BHSKSupervisorCheckList
                 mvarCapDo = IIf(myReader.IsDBNull(25), 0, myReader.GetValue(25))
                 ' 1/1/1900 is the same value the field starts with, so a null TGTN reads back as
                 ' the initial value.
-                mvarTGTN = IIf(myReader.IsDBNull(26), #1/1/1900#, myReader.GetValue(26))
+                mvarTGTN = IIf(myReader.IsDBNull(26), ZENLETEC_MIN_DATE, myReader.GetValue(26))
                 ' Bổ sung PMSupervisor
 
                 mvarPMSupervisor = IIf(myReader.IsDBNull(27), "", myReader.GetValue(27))
@@ -477,7 +477,7 @@ Public Class BHSKSupervisorCheckList
                 '0-ID, 1-Parent, 2-NgayThang, 3-Floor, 4-AMSupervisor, 5-RASectionA, 6-RASectionB, 7-RASectionC, 8-VIP, 9-LSGP, 10-ExtraBed, 11-BabyCot, 12-BLANKET, 13-PILLOW, 14-BALTHROBE, 15-IRONRBOARD, 16-RAROR, 17-HAIRDRYER, 18-TRANSFOMER, 19-ADAPTER, 20-OILHEATER, 21-VASE, 22-FLOWERPOT, 23-Status, 24-NguoiDung, 25-CapDo, 26-TGTN ,27- PMSupervisor ,28-Remark
                 mvarID = IIf(myReader.IsDBNull(0), 0, myReader.GetValue(0))
                 mvarParent = IIf(myReader.IsDBNull(1), 0, myReader.GetValue(1))
-                mvarNgayThang = IIf(myReader.IsDBNull(2), #1/1/1900#, myReader.GetValue(2))
+                mvarNgayThang = IIf(myReader.IsDBNull(2), ZENLETEC_MIN_DATE, myReader.GetValue(2))
                 mvarFloor = IIf(myReader.IsDBNull(3), 0, myReader.GetValue(3))
                 mvarAMSupervisor = IIf(myReader.IsDBNull(4), "", myReader.GetValue(4))
                 mvarRASectionA = IIf(myReader.IsDBNull(5), "", myReader.GetValue(5))
@@ -501,7 +501,7 @@ Public Class BHSKSupervisorCheckList
                 mvarStatus = IIf(myReader.IsDBNull(23), 0, myReader.GetValue(23))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(24), 0, myReader.GetValue(24))
                 mvarCapDo = IIf(myReader.IsDBNull(25), 0, myReader.GetValue(25))
-                mvarTGTN = IIf(myReader.IsDBNull(26), #1/1/1900#, myReader.GetValue(26))
+                mvarTGTN = IIf(myReader.IsDBNull(26), ZENLETEC_MIN_DATE, myReader.GetValue(26))
                 ' Them PMSupervisor
                 mvarPMSupervisor = IIf(myReader.IsDBNull(27), "", myReader.GetValue(27))
                 mvarRemark = IIf(myReader.IsDBNull(28), "", myReader.GetValue(28))

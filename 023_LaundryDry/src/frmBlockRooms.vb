@@ -331,17 +331,17 @@ Err_Renamed:
             Else
                 ' 1/1/1900 marks an empty date. ShowObject turns it back into a default based on
                 ' the server date.
-                mvarObjCurrent.NgayThang = #1/1/1900#
+                mvarObjCurrent.NgayThang = ZENLETEC_MIN_DATE
             End If
             If txtDateFrom.Text.Trim <> "" Then
                 mvarObjCurrent.DateFrom = CDate(txtDateFrom.Text.Trim)
             Else
-                mvarObjCurrent.DateFrom = #1/1/1900#
+                mvarObjCurrent.DateFrom = ZENLETEC_MIN_DATE
             End If
             If txtDateTo.Text.Trim <> "" Then
                 mvarObjCurrent.DateTo = CDate(txtDateTo.Text.Trim)
             Else
-                mvarObjCurrent.DateTo = #1/1/1900#
+                mvarObjCurrent.DateTo = ZENLETEC_MIN_DATE
             End If
             mvarObjCurrent.Remark = Me.txtRemark.Text.Trim
             ' Empty CapDo or FlagType become 0. Non-numeric text makes CInt throw, which is caught
@@ -420,11 +420,11 @@ Err_Renamed:
             ' Defaults come from the server date, not the workstation clock.
             BSHotelSercurity.BSHSubFunctions.GetServeDate(dServeDate, mvarObjCurrent.DBWork)
             txtRoom.Text = mvarObjCurrent.Room.So
-            txtNgayThang.Text = IIf(mvarObjCurrent.NgayThang <> #1/1/1900#, mvarObjCurrent.NgayThang, dServeDate.Date)
+            txtNgayThang.Text = IIf(mvarObjCurrent.NgayThang <> ZENLETEC_MIN_DATE, mvarObjCurrent.NgayThang, dServeDate.Date)
             ' Empty dates default to a block from the next day to four days out. For example,
             ' server date 10th gives from 11th to 14th.
-            txtDateFrom.Text = IIf(mvarObjCurrent.DateFrom <> #1/1/1900#, mvarObjCurrent.DateFrom, dServeDate.Date.AddDays(1))
-            txtDateTo.Text = IIf(mvarObjCurrent.DateTo <> #1/1/1900#, mvarObjCurrent.DateTo, dServeDate.Date.AddDays(4))
+            txtDateFrom.Text = IIf(mvarObjCurrent.DateFrom <> ZENLETEC_MIN_DATE, mvarObjCurrent.DateFrom, dServeDate.Date.AddDays(1))
+            txtDateTo.Text = IIf(mvarObjCurrent.DateTo <> ZENLETEC_MIN_DATE, mvarObjCurrent.DateTo, dServeDate.Date.AddDays(4))
             ' FindStringExact returns -1 when no entry matches, which leaves the combo with no
             ' selection.
             Me.cboTinhTrang.SelectedIndex = cboTinhTrang.FindStringExact(mvarObjCurrent.TinhTrang.Ten.Trim)

@@ -993,10 +993,10 @@ Invalid:
         Try
             ' 1/1/1900 marks a date that was never set. It is replaced by the server date before
             ' display.
-            If mvarObjCurrent.NgayThang = #1/1/1900# Then
+            If mvarObjCurrent.NgayThang = ZENLETEC_MIN_DATE Then
                 Call BSHotelSercurity.BSHSubFunctions.GetServeDate(mvarObjCurrent.NgayThang, mvarObjCurrent.DBWork)
             End If
-            txtNgayThang.Text = IIf(mvarObjCurrent.NgayThang <> #1/1/1900#, mvarObjCurrent.NgayThang.Date, Today)
+            txtNgayThang.Text = IIf(mvarObjCurrent.NgayThang <> ZENLETEC_MIN_DATE, mvarObjCurrent.NgayThang.Date, Today)
             ' Numbers are shown with two decimals, for example Floor 3 becomes "3.00". CInt reads
             ' that text back as 3 in TakeObject and cmdShow.
             txtFloor.Text = IIf(mvarObjCurrent.Floor <> 0, mvarObjCurrent.Floor.ToString(FORMAT_NUMBER), 0)
@@ -1044,7 +1044,7 @@ Invalid:
             If txtNgayThang.Text.Trim <> "" Then
                 mvarObjCurrent.NgayThang = CDate(txtNgayThang.Text.Trim)
             Else
-                mvarObjCurrent.NgayThang = #1/1/1900#
+                mvarObjCurrent.NgayThang = ZENLETEC_MIN_DATE
             End If
             mvarObjCurrent.Floor = CInt(If(txtFloor.Text.Trim <> "", CInt(txtFloor.Text.Trim), 0))
             mvarObjCurrent.AMSupervisor = txtAMSupervisor.Text.Trim
