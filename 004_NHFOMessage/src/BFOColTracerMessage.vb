@@ -532,7 +532,8 @@ Public Class BFOColTracerMessage
     Public Sub Remove(ByRef mObj As BFOTracerMessage)
         ' Removes the entry that holds mObj, whatever its key; an object not in the list is
         ' ignored.
-        If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
+        Dim nIndex As Integer = mCol.IndexOfValue(mObj)
+        If nIndex >= 0 Then mCol.RemoveAt(nIndex)
     End Sub
     Public Sub Remove(ByRef Key As Object)
         Try

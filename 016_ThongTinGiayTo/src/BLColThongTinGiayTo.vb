@@ -703,7 +703,8 @@ Public Class BLColThongTinGiayTo
 	''' not in the list changes nothing.
 	''' </summary>
 	Public Sub Remove(ByRef mObj As BLThongTinGiayTo)
-		If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
+		Dim nIndex As Integer = mCol.IndexOfValue(mObj)
+		If nIndex >= 0 Then mCol.RemoveAt(nIndex)
 	End Sub
 
 	Public Sub Remove(ByRef Key As Object)

@@ -529,7 +529,8 @@ Public Class BFOColGiaoDichSLGiaVatTu1
     ''' </summary>
     Public Sub Remove(ByRef mObj As BFOGiaoDichSLGiaVatTu1)
         'used when removing an element from the collection
-        If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
+        Dim nIndex As Integer = mCol.IndexOfValue(mObj)
+        If nIndex >= 0 Then mCol.RemoveAt(nIndex)
     End Sub
     Public Sub Remove(ByRef Key As Object)
         'used when removing an element from the collection

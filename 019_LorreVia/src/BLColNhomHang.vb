@@ -345,7 +345,8 @@ Public Class BLColNhomHang
     ''' </summary>
     Public Sub Remove(ByRef mObj As BLNhomHang)
         Try
-            If mCol.IndexOfValue(mObj) >= 0 Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
+            Dim nIndex As Integer = mCol.IndexOfValue(mObj)
+            If nIndex >= 0 Then mCol.RemoveAt(nIndex)
         Catch objExp As Exception
             MessageBox.Show(objExp.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -385,8 +385,9 @@ Public Class BLColPhanLoaiSanPham
     ''' which can be a different object, or none.
     ''' </summary>
     Public Sub Remove(ByRef mObj As BLPhanLoaiSanPham)
-        If mCol.IndexOfValue(mObj) >= 0 Then
-            mCol.RemoveAt(mCol.IndexOfValue(mObj))
+        Dim nIndex As Integer = mCol.IndexOfValue(mObj)
+        If nIndex >= 0 Then
+            mCol.RemoveAt(nIndex)
         Else
             mCol.Remove(mObj.ID)
         End If
