@@ -621,8 +621,8 @@ Public Class BFOInHouseOldValue
         mvarOldGuestTitle = ""
         ' Both dates start at this fixed early date rather than Date.MinValue. Code that tests for
         ' an unset arrival or departure must compare with this value.
-        mvarOldArrival = New DateTime(1900, 1, 1)
-        mvarOldDeparrture = New DateTime(1900, 1, 1)
+        mvarOldArrival = BNH_MIN_DATE
+        mvarOldDeparrture = BNH_MIN_DATE
         mvarOldRate = 0
         mvarOldComments = ""
         mvarOldGuestFisrtName = ""

@@ -1016,7 +1016,7 @@ Public Class BFOReservation
     ''' <summary>
     ''' Sets only the fields given. Everything else on the object keeps its current value.
     ''' </summary>
-    Public Function CreateDefault(Optional ByVal dArr As Date = #01/01/1900#, Optional ByVal dDep As Date = #01/01/1900#, Optional ByVal sGroupCode As String = "", Optional ByVal bConfirm As Boolean = True, Optional ByVal mFlag As TypeReservation = TypeReservation.ReservationIndividual, Optional ByVal nMarketID As Integer = 0, Optional ByVal nStatus As BFOInHouseRoom.TypeStatusRoom = BFOInHouseRoom.TypeStatusRoom.Reservation) As Boolean
+    Public Function CreateDefault(Optional ByVal dArr As Date = BNH_MIN_DATE, Optional ByVal dDep As Date = BNH_MIN_DATE, Optional ByVal sGroupCode As String = "", Optional ByVal bConfirm As Boolean = True, Optional ByVal mFlag As TypeReservation = TypeReservation.ReservationIndividual, Optional ByVal nMarketID As Integer = 0, Optional ByVal nStatus As BFOInHouseRoom.TypeStatusRoom = BFOInHouseRoom.TypeStatusRoom.Reservation) As Boolean
         Try
             mvarArrivalDate = dArr
             mvarDepartureDate = dDep

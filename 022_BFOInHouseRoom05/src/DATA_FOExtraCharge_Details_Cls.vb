@@ -49,7 +49,7 @@ Public Class DATA_FOExtraCharge_Details_Cls
                 mvarParentGUID = IIf(myReader.IsDBNull(3), System.Guid.Empty, myReader.GetValue(3))
                 mvarInHouse = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
                 mvarInHouseGUID = IIf(myReader.IsDBNull(5), System.Guid.Empty, myReader.GetValue(5))
-                mvarNgayThang = IIf(myReader.IsDBNull(6), New Date(1900, 1, 1, 0, 0, 0), myReader.GetValue(6))
+                mvarNgayThang = IIf(myReader.IsDBNull(6), BNH_MIN_DATE, myReader.GetValue(6))
                 mvarMaTK = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarTenTK = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarSoLuong = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
@@ -58,9 +58,9 @@ Public Class DATA_FOExtraCharge_Details_Cls
                 ' A null status is read as Active, which is 0.
                 mvarStatus = IIf(myReader.IsDBNull(12), TypeStatus.Active, myReader.GetValue(12))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13))
-                mvarTGTN = IIf(myReader.IsDBNull(14), New Date(1900, 1, 1, 0, 0, 0), myReader.GetValue(14))
+                mvarTGTN = IIf(myReader.IsDBNull(14), BNH_MIN_DATE, myReader.GetValue(14))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15))
-                mvarTGTN2 = IIf(myReader.IsDBNull(16), New Date(1900, 1, 1, 0, 0, 0), myReader.GetValue(16))
+                mvarTGTN2 = IIf(myReader.IsDBNull(16), BNH_MIN_DATE, myReader.GetValue(16))
                 mvarGhiChu = IIf(myReader.IsDBNull(17), "", myReader.GetValue(17))
             End If
 
@@ -97,7 +97,7 @@ Public Class DATA_FOExtraCharge_Details_Cls
                 mvarParentGUID = IIf(myReader.IsDBNull(3), System.Guid.Empty, myReader.GetValue(3))
                 mvarInHouse = IIf(myReader.IsDBNull(4), 0, myReader.GetValue(4))
                 mvarInHouseGUID = IIf(myReader.IsDBNull(5), System.Guid.Empty, myReader.GetValue(5))
-                mvarNgayThang = IIf(myReader.IsDBNull(6), New Date(1900, 1, 1, 0, 0, 0), myReader.GetValue(6))
+                mvarNgayThang = IIf(myReader.IsDBNull(6), BNH_MIN_DATE, myReader.GetValue(6))
                 mvarMaTK = IIf(myReader.IsDBNull(7), "", myReader.GetValue(7))
                 mvarTenTK = IIf(myReader.IsDBNull(8), "", myReader.GetValue(8))
                 mvarSoLuong = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
@@ -105,9 +105,9 @@ Public Class DATA_FOExtraCharge_Details_Cls
                 mvarThanhTien = IIf(myReader.IsDBNull(11), 0, myReader.GetValue(11))
                 mvarStatus = IIf(myReader.IsDBNull(12), TypeStatus.Active, myReader.GetValue(12))
                 mvarNguoiDung.ID = IIf(myReader.IsDBNull(13), 0, myReader.GetValue(13))
-                mvarTGTN = IIf(myReader.IsDBNull(14), New Date(1900, 1, 1, 0, 0, 0), myReader.GetValue(14))
+                mvarTGTN = IIf(myReader.IsDBNull(14), BNH_MIN_DATE, myReader.GetValue(14))
                 mvarNguoiDung2.ID = IIf(myReader.IsDBNull(15), 0, myReader.GetValue(15))
-                mvarTGTN2 = IIf(myReader.IsDBNull(16), New Date(1900, 1, 1, 0, 0, 0), myReader.GetValue(16))
+                mvarTGTN2 = IIf(myReader.IsDBNull(16), BNH_MIN_DATE, myReader.GetValue(16))
                 mvarGhiChu = IIf(myReader.IsDBNull(17), "", myReader.GetValue(17))
                 ' Column 18 is the in-memory day count.
                 NgayThu = IIf(myReader.IsDBNull(18), 0, myReader.GetValue(18))
@@ -328,16 +328,16 @@ Public Class DATA_FOExtraCharge_Details_Cls
     Public Sub New()
         mvarCount = mvarCount + 1
         mvarCountMe = mvarCount
-        mvarNgayThang = New Date(1900, 1, 1, 0, 0, 0)
+        mvarNgayThang = BNH_MIN_DATE
         mvarGuid = System.Guid.Empty
         mvarParentGUID = System.Guid.Empty
         mvarInHouseGUID = System.Guid.Empty
         mvarMaTK = ""
         mvarTenTK = ""
         mvarNguoiDung = New BNH_SECURYTY05.BSNguoiDung
-        mvarTGTN = New Date(1900, 1, 1, 0, 0, 0)
+        mvarTGTN = BNH_MIN_DATE
         mvarNguoiDung2 = New BNH_SECURYTY05.BSNguoiDung
-        mvarTGTN2 = New Date(1900, 1, 1, 0, 0, 0)
+        mvarTGTN2 = BNH_MIN_DATE
         mvarGhiChu = ""
         TableName = "DATA_FOExtraCharge_Details"
 
@@ -350,16 +350,16 @@ Public Class DATA_FOExtraCharge_Details_Cls
     Public Sub New(ByVal Table As String)
         mvarCount = mvarCount + 1
         mvarCountMe = mvarCount
-        mvarNgayThang = New Date(1900, 1, 1, 0, 0, 0)
+        mvarNgayThang = BNH_MIN_DATE
         mvarGuid = System.Guid.Empty
         mvarParentGUID = System.Guid.Empty
         mvarInHouseGUID = System.Guid.Empty
         mvarMaTK = ""
         mvarTenTK = ""
         mvarNguoiDung = New BNH_SECURYTY05.BSNguoiDung
-        mvarTGTN = New Date(1900, 1, 1, 0, 0, 0)
+        mvarTGTN = BNH_MIN_DATE
         mvarNguoiDung2 = New BNH_SECURYTY05.BSNguoiDung
-        mvarTGTN2 = New Date(1900, 1, 1, 0, 0, 0)
+        mvarTGTN2 = BNH_MIN_DATE
 
         mvarGhiChu = ""
         TableName = "DATA_FOExtraCharge_Details"
