@@ -262,15 +262,15 @@ Friend Class DMUC_FOPackageDetails_Frm
             ' An empty box is stored as 0. Text that cannot be converted shows the message,
             ' TakeObject returns False and no save happens. Fields assigned before the bad one
             ' keep their new values.
-            mvarObjCurrent.SoLuong = CDbl(If(txtSoLuong.Text.Trim <> "", CDbl(txtSoLuong.Text.Trim), 0))
-            mvarObjCurrent.DonGia = CDbl(If(txtDonGia.Text.Trim <> "", CDbl(txtDonGia.Text.Trim), 0))
-            mvarObjCurrent.ThanhTien = CDbl(If(txtThanhTien.Text.Trim <> "", CDbl(txtThanhTien.Text.Trim), 0))
+            mvarObjCurrent.SoLuong = If(txtSoLuong.Text.Trim <> "", CDbl(txtSoLuong.Text.Trim), 0)
+            mvarObjCurrent.DonGia = If(txtDonGia.Text.Trim <> "", CDbl(txtDonGia.Text.Trim), 0)
+            mvarObjCurrent.ThanhTien = If(txtThanhTien.Text.Trim <> "", CDbl(txtThanhTien.Text.Trim), 0)
             ' The ".00" text that ShowObject writes is read back here as the code.
             mvarObjCurrent.TypeCharge = CInt(If(txtTypeCharge.Text.Trim <> "", CType(txtTypeCharge.Text.Trim, DMUC_FOPackageDetails_Cls.Enum_TypeCharge), 0))
             mvarObjCurrent.GhiChu = txtGhiChu.Text.Trim
             mvarObjCurrent.TGTN = Date.Now
             mvarObjCurrent.TGTN2 = Date.Now
-            mvarObjCurrent.FlagType = CInt(If(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0))
+            mvarObjCurrent.FlagType = If(txtFlagType.Text.Trim <> "", CInt(txtFlagType.Text.Trim), 0)
             mvarObjCurrent.Status = CType(If(txtStatus.Text.Trim <> "", CType(txtStatus.Text.Trim, DMUC_FOPackageDetails_Cls.TypeStatus), 0), DMUC_FOPackageDetails_Cls.TypeStatus)
             Return True
         Catch ex As Exception

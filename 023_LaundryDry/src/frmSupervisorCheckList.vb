@@ -1046,7 +1046,7 @@ Invalid:
             Else
                 mvarObjCurrent.NgayThang = ZENLETEC_MIN_DATE
             End If
-            mvarObjCurrent.Floor = CInt(If(txtFloor.Text.Trim <> "", CInt(txtFloor.Text.Trim), 0))
+            mvarObjCurrent.Floor = If(txtFloor.Text.Trim <> "", CInt(txtFloor.Text.Trim), 0)
             mvarObjCurrent.AMSupervisor = txtAMSupervisor.Text.Trim
             mvarObjCurrent.PMSupervisor = txtPMSupervisor.Text.Trim
             mvarObjCurrent.RASectionA = txtRASectionA.Text.Trim
@@ -1068,8 +1068,8 @@ Invalid:
             mvarObjCurrent.VASE = txtVASE.Text.Trim
             mvarObjCurrent.FLOWERPOT = txtFLOWERPOT.Text.Trim
 
-            mvarObjCurrent.Status = CInt(If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0))
-            mvarObjCurrent.CapDo = CInt(If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0))
+            mvarObjCurrent.Status = If(txtStatus.Text.Trim <> "", CInt(txtStatus.Text.Trim), 0)
+            mvarObjCurrent.CapDo = If(txtCapDo.Text.Trim <> "", CInt(txtCapDo.Text.Trim), 0)
             mvarObjCurrent.Remark = txtRemark.Text.Trim
 
             ' On any conversion error, the function returns False, so cmdOk_Click stops before
