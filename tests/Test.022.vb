@@ -324,6 +324,8 @@ Public Class Test_022
         s.DBWork = cn
         s.ID = 987653
         Assert.IsFalse(s.Load())
+        Assert.IsFalse(s.Load_XuatNhapCanh())
+        Assert.IsFalse(s.Load_SaveOccupied())
         Assert.IsFalse(s.LoadByRoom("Z999", BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn))
     End Sub
 

@@ -9,8 +9,8 @@ Partial Public Class BFOInHouseRoom
     ''' <summary>
     ''' Reads at most one row. The reader is always closed on a normal exit, and the caller gets it
     ''' back closed. When no row is read, the fields keep their earlier values, the loads below
-    ''' still run, and the result is True. After an exception the message box shows and the function
-    ''' returns False, the default Boolean.
+    ''' do not run, and the result is False. After an exception the message box shows and the
+    ''' function returns False, the default Boolean.
     ''' </summary>
     Private Function GetObject_SaveOcuupied(ByRef myReader As SqlDataReader) As Boolean
         Try
@@ -176,6 +176,9 @@ Partial Public Class BFOInHouseRoom
                 Catch ex As Exception
 
                 End Try
+            Else
+                myReader.Close()
+                Return False
             End If
             ' Closed before the lookups below, so they never run while this reader is still open.
             myReader.Close()

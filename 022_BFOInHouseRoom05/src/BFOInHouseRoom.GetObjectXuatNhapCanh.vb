@@ -11,8 +11,8 @@ Partial Public Class BFOInHouseRoom
 
     ''' <summary>
     ''' Fills this stay from the next row of myReader by fixed column positions 0 to 81, then loads
-    ''' the linked records. It returns True even when no row was read. It shows an error box and
-    ''' returns False when anything outside the inner Try blocks throws.
+    ''' the linked records. With no row it closes the reader and returns False. It shows an error
+    ''' box and returns False when anything outside the inner Try blocks throws.
     ''' </summary>
     Private Function GetObject_XuatNhapCanh(ByRef myReader As SqlDataReader) As Boolean
         Try
@@ -88,8 +88,11 @@ Partial Public Class BFOInHouseRoom
                 Catch ex As Exception
 
                 End Try
+            Else
+                myReader.Close()
+                Return False
             End If
-            ' These reads sit outside the Read check. With no current row they throw and are
+            ' These reads sit outside the Read check; a column the row lacks throws and is
             ' swallowed, leaving these fields unchanged.
             Try
                 mvarIsNet = IIf(myReader.IsDBNull(53), False, myReader.GetValue(53))

@@ -399,7 +399,7 @@ WHERE        (dbo.DATA_FOTransactRooms.ID = @mvarID) AND (dbo.DATA_FOTransactRoo
             mscmd.CommandType = CommandType.StoredProcedure
             Dim mdData As SqlClient.SqlDataReader
             mdData = mscmd.ExecuteReader
-            Call GetObject_SaveOcuupied(mdData)
+            If Not GetObject_SaveOcuupied(mdData) Then Return False
             mdData = Nothing
             mscmd = Nothing
             Return True
@@ -429,7 +429,7 @@ WHERE        (dbo.DATA_FOTransactRooms.ID = @mvarID) AND (dbo.DATA_FOTransactRoo
             mscmd.CommandType = CommandType.StoredProcedure
             Dim mdData As SqlClient.SqlDataReader
             mdData = mscmd.ExecuteReader
-            Call GetObject_XuatNhapCanh(mdData)
+            If Not GetObject_XuatNhapCanh(mdData) Then Return False
             mdData = Nothing
             mscmd = Nothing
             Return True
