@@ -80,6 +80,22 @@ Public Class Test_023
     End Sub
 
     <Test()> _
+    Public Sub VoucherCopiedAndSavedAsANewRowWithItsLinesLeavesTheOriginal()
+        Dim nHang As Integer = Hang("S241", 2)
+        Dim nStay As Integer = Khach("R241")
+        Dim nID As Integer = Test_024.Chay("INSERT INTO DATA_GiaoDichQuanAoGiatLa (Parent, So, ThanhTien, TongSoTien) VALUES (" & nStay & ", N'C241', 6, 6); SELECT SCOPE_IDENTITY()")
+        Dim nDong As Integer = Test_024.Chay("INSERT INTO DATA_FOChiTietGiaoDichLaundry (Parent, HangHoa, SoLuong, DonGia, ThanhTien, FlagType) VALUES (" & nID & ", " & nHang & ", 3, 2, 6, 0); SELECT SCOPE_IDENTITY()")
+        Dim o As New LaundryDry.BFOGiaoDichQAGL With {.DBWork = Start.Program.DBWork, .ID = nID}
+        Assert.IsTrue(o.Load())
+        Dim c As LaundryDry.BFOGiaoDichQAGL = o.Copy(False, True)
+        Assert.AreEqual(nID, o.ID)
+        Assert.AreEqual(nDong, o.ColChiTiet.Cast(Of LaundryDry.BFOChiTietGiaoDichQAGL)().Single().ID)
+        Assert.AreEqual(nID, Test_024.Chay("SELECT Parent FROM DATA_FOChiTietGiaoDichLaundry WHERE ID = " & nDong))
+        Assert.AreEqual(2, Test_024.Chay("SELECT COUNT(*) FROM DATA_GiaoDichQuanAoGiatLa WHERE So = N'C241'"))
+        Assert.AreEqual(1, Test_024.Chay("SELECT COUNT(*) FROM DATA_FOChiTietGiaoDichLaundry WHERE SoLuong = 3 AND HangHoa = " & nHang & " AND Parent = " & c.ID))
+    End Sub
+
+    <Test()> _
     Public Sub J023_5_RoomBlockedOutOfOrderThenReleasedAtNightAudit()
         Dim nStay As Integer = Khach("R235")
         Test_024.Khi("frmBlockRooms", Sub(f)

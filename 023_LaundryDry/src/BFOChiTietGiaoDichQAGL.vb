@@ -286,6 +286,15 @@ Public Class BFOChiTietGiaoDichQAGL
         Return True
     End Function
 
+    ''' <summary>
+    ''' A separate line with the same values, ID and Parent 0, so its Save inserts a new row.
+    ''' </summary>
+    Public Function Copy() As BFOChiTietGiaoDichQAGL
+        Copy = CType(Me.MemberwiseClone(), BFOChiTietGiaoDichQAGL)
+        Copy.ID = 0
+        Copy.Parent = 0
+    End Function
+
     Public Sub New()
         MyBase.TableName = TABLE_ChiTietGiaoDichGiatLa
     End Sub

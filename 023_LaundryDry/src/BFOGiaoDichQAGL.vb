@@ -1277,13 +1277,14 @@ Public Class BFOGiaoDichQAGL
 
         Try
             mGiaoDich = New BFOGiaoDichQAGL
-            mGiaoDich = Me
-            ' Setting the header and line IDs, and the line parents, to 0 makes the following Save
-            ' take the insert path for all of them.
+            mGiaoDich = CType(Me.MemberwiseClone(), BFOGiaoDichQAGL)
+            ' The copy takes its own copies of the lines. Its header ID and the line IDs and
+            ' parents are 0, so the following Save takes the insert path for all of them and this
+            ' voucher keeps its rows.
             mGiaoDich.ID = 0
-            For Each mChiTiet In mGiaoDich.ColChiTiet
-                mChiTiet.ID = 0
-                mChiTiet.Parent = 0
+            mGiaoDich.ColChiTiet = New BFOColChiTietGiaoDichQAGL
+            For Each mChiTiet In mvarColChiTiet
+                mGiaoDich.ColChiTiet.Add(mChiTiet.Copy())
             Next
             If IsSave Then
                 If Not IsAccess Then
