@@ -73,7 +73,7 @@ Partial Friend Class frmDetailSupuvisorCheckList
         'cmdCancel
         '
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.cmdCancel.Location = New System.Drawing.Point(452, 147)
+        Me.cmdCancel.Location = New System.Drawing.Point(452, 380)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(80, 25)
         Me.cmdCancel.TabIndex = 5
@@ -81,7 +81,7 @@ Partial Friend Class frmDetailSupuvisorCheckList
         '
         'cmdOk
         '
-        Me.cmdOk.Location = New System.Drawing.Point(373, 147)
+        Me.cmdOk.Location = New System.Drawing.Point(373, 380)
         Me.cmdOk.Name = "cmdOk"
         Me.cmdOk.Size = New System.Drawing.Size(80, 25)
         Me.cmdOk.TabIndex = 4
@@ -90,7 +90,7 @@ Partial Friend Class frmDetailSupuvisorCheckList
         'cmdNone
         '
         Me.cmdNone.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdNone.Location = New System.Drawing.Point(294, 147)
+        Me.cmdNone.Location = New System.Drawing.Point(294, 380)
         Me.cmdNone.Name = "cmdNone"
         Me.cmdNone.Size = New System.Drawing.Size(80, 25)
         Me.cmdNone.Text = "&Dõng"
@@ -98,7 +98,7 @@ Partial Friend Class frmDetailSupuvisorCheckList
         'cmdPrint
         '
         Me.cmdPrint.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdPrint.Location = New System.Drawing.Point(100, 147)
+        Me.cmdPrint.Location = New System.Drawing.Point(100, 380)
         Me.cmdPrint.Name = "cmdPrint"
         Me.cmdPrint.Size = New System.Drawing.Size(80, 25)
         Me.cmdPrint.Text = "&In"
@@ -123,14 +123,14 @@ Partial Friend Class frmDetailSupuvisorCheckList
         'lblAMStatus
         '
         Me.lblAMStatus.AutoSize = True
-        Me.lblAMStatus.Location = New System.Drawing.Point(37, 42)
+        Me.lblAMStatus.Location = New System.Drawing.Point(37, 72)
         Me.lblAMStatus.Name = "lblAMStatus"
         Me.lblAMStatus.Size = New System.Drawing.Size(87, 19)
         Me.lblAMStatus.Text = "AMStatus"
         '
         'txtAMStatus
         '
-        Me.txtAMStatus.Location = New System.Drawing.Point(147, 40)
+        Me.txtAMStatus.Location = New System.Drawing.Point(147, 70)
         Me.txtAMStatus.MaxLength = 50
         Me.txtAMStatus.Name = "txtAMStatus"
         Me.txtAMStatus.Size = New System.Drawing.Size(116, 23)
@@ -140,14 +140,14 @@ Partial Friend Class frmDetailSupuvisorCheckList
         'lblAMCheck
         '
         Me.lblAMCheck.AutoSize = True
-        Me.lblAMCheck.Location = New System.Drawing.Point(37, 42)
+        Me.lblAMCheck.Location = New System.Drawing.Point(37, 102)
         Me.lblAMCheck.Name = "lblAMCheck"
         Me.lblAMCheck.Size = New System.Drawing.Size(87, 19)
         Me.lblAMCheck.Text = "AMCheck"
         '
         'txtAMCheck
         '
-        Me.txtAMCheck.Location = New System.Drawing.Point(147, 40)
+        Me.txtAMCheck.Location = New System.Drawing.Point(147, 100)
         Me.txtAMCheck.MaxLength = 3
         Me.txtAMCheck.Name = "txtAMCheck"
         Me.txtAMCheck.Size = New System.Drawing.Size(116, 23)
@@ -157,14 +157,14 @@ Partial Friend Class frmDetailSupuvisorCheckList
         'lblAMRemark
         '
         Me.lblAMRemark.AutoSize = True
-        Me.lblAMRemark.Location = New System.Drawing.Point(37, 42)
+        Me.lblAMRemark.Location = New System.Drawing.Point(37, 132)
         Me.lblAMRemark.Name = "lblAMRemark"
         Me.lblAMRemark.Size = New System.Drawing.Size(87, 19)
         Me.lblAMRemark.Text = "AMRemark"
         '
         'txtAMRemark
         '
-        Me.txtAMRemark.Location = New System.Drawing.Point(147, 40)
+        Me.txtAMRemark.Location = New System.Drawing.Point(147, 130)
         Me.txtAMRemark.MaxLength = 20
         Me.txtAMRemark.Name = "txtAMRemark"
         Me.txtAMRemark.Size = New System.Drawing.Size(116, 23)
@@ -174,14 +174,14 @@ Partial Friend Class frmDetailSupuvisorCheckList
         'lblPMStatus
         '
         Me.lblPMStatus.AutoSize = True
-        Me.lblPMStatus.Location = New System.Drawing.Point(37, 42)
+        Me.lblPMStatus.Location = New System.Drawing.Point(37, 162)
         Me.lblPMStatus.Name = "lblPMStatus"
         Me.lblPMStatus.Size = New System.Drawing.Size(87, 19)
         Me.lblPMStatus.Text = "PMStatus"
         '
         'txtPMStatus
         '
-        Me.txtPMStatus.Location = New System.Drawing.Point(147, 40)
+        Me.txtPMStatus.Location = New System.Drawing.Point(147, 160)
         Me.txtPMStatus.MaxLength = 3
         Me.txtPMStatus.Name = "txtPMStatus"
         Me.txtPMStatus.Size = New System.Drawing.Size(116, 23)
@@ -191,14 +191,14 @@ Partial Friend Class frmDetailSupuvisorCheckList
         'lblPMCheck
         '
         Me.lblPMCheck.AutoSize = True
-        Me.lblPMCheck.Location = New System.Drawing.Point(37, 42)
+        Me.lblPMCheck.Location = New System.Drawing.Point(37, 192)
         Me.lblPMCheck.Name = "lblPMCheck"
         Me.lblPMCheck.Size = New System.Drawing.Size(87, 19)
         Me.lblPMCheck.Text = "PMCheck"
         '
         'txtPMCheck
         '
-        Me.txtPMCheck.Location = New System.Drawing.Point(147, 40)
+        Me.txtPMCheck.Location = New System.Drawing.Point(147, 190)
         Me.txtPMCheck.MaxLength = 3
         Me.txtPMCheck.Name = "txtPMCheck"
         Me.txtPMCheck.Size = New System.Drawing.Size(116, 23)
@@ -208,14 +208,14 @@ Partial Friend Class frmDetailSupuvisorCheckList
         'lblPMRemark
         '
         Me.lblPMRemark.AutoSize = True
-        Me.lblPMRemark.Location = New System.Drawing.Point(37, 42)
+        Me.lblPMRemark.Location = New System.Drawing.Point(37, 222)
         Me.lblPMRemark.Name = "lblPMRemark"
         Me.lblPMRemark.Size = New System.Drawing.Size(87, 19)
         Me.lblPMRemark.Text = "PMRemark"
         '
         'txtPMRemark
         '
-        Me.txtPMRemark.Location = New System.Drawing.Point(147, 40)
+        Me.txtPMRemark.Location = New System.Drawing.Point(147, 220)
         Me.txtPMRemark.MaxLength = 20
         Me.txtPMRemark.Name = "txtPMRemark"
         Me.txtPMRemark.Size = New System.Drawing.Size(116, 23)
@@ -225,14 +225,14 @@ Partial Friend Class frmDetailSupuvisorCheckList
         'lblNguoiDung
         '
         Me.lblNguoiDung.AutoSize = True
-        Me.lblNguoiDung.Location = New System.Drawing.Point(37, 42)
+        Me.lblNguoiDung.Location = New System.Drawing.Point(37, 252)
         Me.lblNguoiDung.Name = "lblNguoiDung"
         Me.lblNguoiDung.Size = New System.Drawing.Size(87, 19)
         Me.lblNguoiDung.Text = "NguoiDung"
         '
         'cboNguoiDung
         '
-        Me.cboNguoiDung.Location = New System.Drawing.Point(147, 40)
+        Me.cboNguoiDung.Location = New System.Drawing.Point(147, 250)
         Me.cboNguoiDung.Name = "cboNguoiDung"
         Me.cboNguoiDung.Size = New System.Drawing.Size(116, 23)
         Me.cboNguoiDung.TabIndex = 9
@@ -242,14 +242,14 @@ Partial Friend Class frmDetailSupuvisorCheckList
         'lblCapDo
         '
         Me.lblCapDo.AutoSize = True
-        Me.lblCapDo.Location = New System.Drawing.Point(37, 42)
+        Me.lblCapDo.Location = New System.Drawing.Point(37, 282)
         Me.lblCapDo.Name = "lblCapDo"
         Me.lblCapDo.Size = New System.Drawing.Size(87, 19)
         Me.lblCapDo.Text = "CapDo"
         '
         'txtCapDo
         '
-        Me.txtCapDo.Location = New System.Drawing.Point(147, 40)
+        Me.txtCapDo.Location = New System.Drawing.Point(147, 280)
         Me.txtCapDo.MaxLength = 30
         Me.txtCapDo.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtCapDo.Name = "txtCapDo"
@@ -260,14 +260,14 @@ Partial Friend Class frmDetailSupuvisorCheckList
         'lblTGTN
         '
         Me.lblTGTN.AutoSize = True
-        Me.lblTGTN.Location = New System.Drawing.Point(37, 42)
+        Me.lblTGTN.Location = New System.Drawing.Point(37, 312)
         Me.lblTGTN.Name = "lblTGTN"
         Me.lblTGTN.Size = New System.Drawing.Size(87, 19)
         Me.lblTGTN.Text = "TGTN"
         '
         'txtTGTN
         '
-        Me.txtTGTN.Location = New System.Drawing.Point(147, 40)
+        Me.txtTGTN.Location = New System.Drawing.Point(147, 310)
         Me.txtTGTN.MaxLength = 15
         Me.txtTGTN.Name = "txtTGTN"
         Me.txtTGTN.Size = New System.Drawing.Size(116, 23)
@@ -277,14 +277,14 @@ Partial Friend Class frmDetailSupuvisorCheckList
         'lblStatus
         '
         Me.lblStatus.AutoSize = True
-        Me.lblStatus.Location = New System.Drawing.Point(37, 42)
+        Me.lblStatus.Location = New System.Drawing.Point(37, 342)
         Me.lblStatus.Name = "lblStatus"
         Me.lblStatus.Size = New System.Drawing.Size(87, 19)
         Me.lblStatus.Text = "Status"
         '
         'txtStatus
         '
-        Me.txtStatus.Location = New System.Drawing.Point(147, 40)
+        Me.txtStatus.Location = New System.Drawing.Point(147, 340)
         Me.txtStatus.MaxLength = 30
         Me.txtStatus.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtStatus.Name = "txtStatus"
@@ -297,7 +297,7 @@ Partial Friend Class frmDetailSupuvisorCheckList
         Me.AutoScaleBaseSize = New System.Drawing.Size(6, 16)
         Me.CancelButton = Me.cmdCancel
         Me.AcceptButton = Me.cmdOk
-        Me.ClientSize = New System.Drawing.Size(557, 194)
+        Me.ClientSize = New System.Drawing.Size(557, 427)
         Me.Controls.Add(Me.cboRoom)
         Me.Controls.Add(Me.lblRoom)
         Me.Controls.Add(Me.txtAMStatus)
