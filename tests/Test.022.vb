@@ -403,4 +403,20 @@ Public Class Test_022
         Assert.AreEqual(#1/2/2025 9:00:00 AM#, Scalar("SELECT TGTN2 FROM DMUC_FORateCode WHERE ID = " & nID))
     End Sub
 
+    <Test()> _
+    Public Sub RateCodeCopySavedAsANewCodeLeavesTheOriginalItsDetail()
+        Dim nID As Integer = Scalar("INSERT INTO DMUC_FORateCode (Ma, Ten, NguoiDung, NguoiDung2) VALUES (N'RC14', N'Long stay', 1, 1); SELECT SCOPE_IDENTITY()")
+        Dim nDetail As Integer = Scalar("INSERT INTO DMUC_FORateCodeDetails (Parent, Rate) VALUES (" & nID & ", 70); SELECT SCOPE_IDENTITY()")
+        Dim r As New BFOInHouseRoom05.BFORateCode
+        r.DBWork = cn
+        r.ID = nID
+        Assert.IsTrue(r.Load())
+        Dim c As BFOInHouseRoom05.BFORateCode = r.Copy(False, True)
+        Assert.AreNotEqual(nID, c.ID)
+        ' The original keeps its detail; the copy's detail is a row of its own under the copy.
+        Dim d As BFOInHouseRoom05.BFORateCodeDetails = r.RateCodeDetails.Cast(Of BFOInHouseRoom05.BFORateCodeDetails)().Single()
+        Assert.AreEqual(New Integer() {nID, nDetail}, New Integer() {d.Parent, d.ID})
+        Assert.AreEqual(70.0, Scalar("SELECT Rate FROM DMUC_FORateCodeDetails WHERE Parent = " & c.ID))
+    End Sub
+
 End Class

@@ -494,11 +494,13 @@ Public Class BFORateCode
             ' set.
             Copy.ID = 0
 
-            ' Detail IDs and parents are cleared so the details are inserted again and then linked
-            ' to the new parent ID during Save.
-            For Each Obj1 In Copy.RateCodeDetails
-                Obj1.ID = 0
-                Obj1.Parent = 0
+            ' The copy takes copies of the details with ID and parent 0, so they are inserted again
+            ' and linked to the new parent ID during Save, and the original keeps its own.
+            Copy.RateCodeDetails = New BFOColRateCodeDetails
+            For Each Obj1 As BFORateCodeDetails In mvarRateCodeDetails
+                Dim Obj1Copy As BFORateCodeDetails = Obj1.Copy()
+                Obj1Copy.Parent = 0
+                Copy.RateCodeDetails.Add(Obj1Copy)
             Next
 
             If IsSave = True Then
