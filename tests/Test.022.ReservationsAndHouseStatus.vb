@@ -22,6 +22,36 @@ Public Class Test_022_2
     End Sub
 
     <Test()> _
+    Public Sub ReservationCopySavedAsANewOneLeavesTheOriginalItsRoomAndTraces()
+        Dim res As New BFOInHouseRoom05.BFOReservation
+        res.DBWork = cn
+        res.NguoiDung = Start.Program.UserLogin
+        res.CreateDefault(#7/15/2026#, #7/17/2026#, "CPY715")
+        Dim stay As New BFOInHouseRoom05.BFOInHouseRoom With {.NguoiDung = Start.Program.UserLogin, .NguoiDung2 = Start.Program.UserLogin, .ArrivalDate = res.ArrivalDate, .DepartureDate = res.DepartureDate, .Rate = 90}
+        res.ListInHouseRooms.Add(stay)
+        ' Under Mono the reservation's own scope is completed inside a plain one, as the J022.9 job does.
+        Using scope As New Transactions.TransactionScope()
+            Assert.IsTrue(res.Save())
+            scope.Complete()
+        End Using
+        Dim nTrace As Integer = Scalar("INSERT INTO DATA_FOTracerMessage (Reservation, MessageSubject) VALUES (" & res.ID & ", N'Late arrival'); SELECT SCOPE_IDENTITY()")
+        Dim back As New BFOInHouseRoom05.BFOReservation
+        back.DBWork = cn
+        back.ID = res.ID
+        Assert.IsTrue(back.Load())
+        Dim c As BFOInHouseRoom05.BFOReservation
+        Using scope As New Transactions.TransactionScope()
+            c = back.Copy(False, True)
+            scope.Complete()
+        End Using
+        Assert.AreNotEqual(res.ID, c.ID)
+        ' The original keeps its room line and its trace; the copy has a room line of its own.
+        Assert.AreEqual(stay.ID, Scalar("SELECT ID FROM DATA_FOTransactRooms WHERE Parent = " & res.ID))
+        Assert.AreEqual(1, Scalar("SELECT COUNT(*) FROM DATA_FOTransactRooms WHERE Parent = " & c.ID))
+        Assert.AreEqual(res.ID, Scalar("SELECT Reservation FROM DATA_FOTracerMessage WHERE ID = " & nTrace))
+    End Sub
+
+    <Test()> _
     Public Sub J022_9_MultiRoomTypeBookingPutsEachLineInItsOwnVacantRoom()
         Dim n1 As Integer = Scalar("INSERT INTO DMUC_FOPhong (So, Floor, Parent) VALUES (N'M731', N'7', 9731); SELECT SCOPE_IDENTITY()")
         Dim n2 As Integer = Scalar("INSERT INTO DMUC_FOPhong (So, Floor, Parent) VALUES (N'M732', N'7', 9731); SELECT SCOPE_IDENTITY()")

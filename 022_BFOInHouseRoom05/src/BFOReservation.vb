@@ -1772,6 +1772,8 @@ Public Class BFOReservation
                 objInHouseCopy.Parent = 0
                 Copy.ListInHouseRooms.Add(objInHouseCopy)
             Next
+            ' The copy starts with no tracer messages, so saving it does not move the original's.
+            Copy.ColTracerMessage = New BFOColTracerMessage
             If IsSave Then
                 If Not IsAccess Then
                     Copy.Save()
