@@ -117,6 +117,29 @@ Public Class Test_022_3
     End Sub
 
     <Test()> _
+    Public Sub GoodsCopiedInTheTreeIsANewRowAndTheListedOriginalKeepsItsOwn()
+        Dim nNhom As Integer = Scalar("INSERT INTO DMUC_CHNhomHang (Ma, Ten) VALUES (N'BQ16', N'Banquet snacks'); SELECT SCOPE_IDENTITY()")
+        Dim nHang As Integer = Scalar("INSERT INTO DMUC_CHVatTu (Ma, Ten, NhomHang, GUID) VALUES (N'NU16', N'Salted nuts', " & nNhom & ", NEWID()); SELECT SCOPE_IDENTITY()")
+        Dim aID As New List(Of Integer)
+        Test_024.Khi("frmTreeList", Sub(f)
+                                        Dim tv As TreeView = Test_024.O(f, "tvTree")
+                                        tv.SelectedNode = tv.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Banquet snacks")
+                                        Dim lv As ListView = Test_024.O(f, "lvListview")
+                                        ' Row 0 is the add-new row; row 1 holds the goods.
+                                        lv.Items(1).Selected = True
+                                        lv.ContextMenu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Sao chép và dán đối tượng").PerformClick()
+                                        aID.AddRange(lv.Items.Cast(Of ListViewItem)().Select(Function(i) i.Tag).OfType(Of BLKVatTu60.BLVatTu1)().Select(Function(v) v.ID))
+                                        Test_024.Go(f, "cmdClose")
+                                    End Sub)
+        Start.Jobs.J022_22(New String() {})
+        Dim nCopy As Integer = Scalar("SELECT MAX(ID) FROM DMUC_CHVatTu WHERE Ma = N'NU16' AND Ten = N'Salted nuts'")
+        Assert.AreNotEqual(nHang, nCopy)
+        ' The listed original keeps its row next to the copy's; the copy has a GUID of its own.
+        CollectionAssert.AreEqual({nHang, nCopy}, aID)
+        Assert.AreNotEqual(Scalar("SELECT GUID FROM DMUC_CHVatTu WHERE ID = " & nHang), Scalar("SELECT GUID FROM DMUC_CHVatTu WHERE ID = " & nCopy))
+    End Sub
+
+    <Test()> _
     Public Sub J022_14_EventBookedWithDepositAndSetMenuInTheDialog()
         Dim nNhaHang As Integer = Scalar("INSERT INTO DMUC_NHNhaHang (Ten) VALUES (N'Lotus'); SELECT SCOPE_IDENTITY()")
         Scalar("INSERT INTO DMUC_FOEventLocation (Parent, Ma, Ten) VALUES (" & nNhaHang & ", N'HALL14', N'Grand Hall')")

@@ -279,8 +279,14 @@ Public Class frmTreeList
                 Dim mObj As BLKVatTu60.BLVatTu1
 
                 For Each mObjItem In Me.lvListview.SelectedItems
-                    mObj = Me.lvListview.SelectedItems.Item(I).Tag
+                    ' The copy is a new object read from the selected goods' row, with ID 0 and no
+                    ' GUID, so saving inserts a new row and the listed original keeps its own.
+                    mObj = New BLKVatTu60.BLVatTu1(Me.lvListview.SelectedItems.Item(I).Tag.TableName)
+                    mObj.DBWork = DBW
+                    mObj.ID = Me.lvListview.SelectedItems.Item(I).Tag.ID
+                    mObj.Load()
                     mObj.ID = 0
+                    mObj.GUID = Guid.Empty
                     If mObj.Save Then
                         If Me.mColHangBan IsNot Nothing Then Me.mColHangBan.Add(mObj)
                     End If
