@@ -49,6 +49,26 @@ Public Class Test_025
     End Sub
 
     <Test()> _
+    Public Sub J025_1_BanSaoLaDoiTuongRiengVaGiuNguyenBanGoc()
+        Dim nID As Integer = GiaoDichMoi("GD254")
+        Test_024.Chay("INSERT INTO DMUC_FOPhong (So) VALUES (N'254')")
+        Start.Jobs.J026_1(New String() {nID.ToString(), "add", "254", "2026-12-10 14:00", "2026-12-12 12:00", "400000"})
+        Test_024.Chay("INSERT INTO DATA_FOGiaoDichNhaHang (Parent, DonGia, TongSoTien) VALUES (" & nID & ", 120000, 120000)")
+        Test_024.Chay("INSERT INTO DATA_GiaoDichHangHoaDichVu_KhachHang (Parent, SoLuong, TongSoTien) VALUES (" & nID & ", N'1', 30000)")
+        Test_024.Chay("INSERT INTO DATA_CHThongTinGiayTo (Parent, So) VALUES (" & nID & ", N'P254')")
+        Dim mObj As BLFOGiaoDichKhach.BFOGiaoDichKhach = Nap(nID)
+        Dim mCopy As BLFOGiaoDichKhach.BFOGiaoDichKhach = mObj.Copy(False, True)
+        Assert.AreEqual(nID, mObj.ID)
+        Assert.AreNotEqual(nID, mCopy.ID)
+        For Each nParent As Integer In New Integer() {nID, mCopy.ID}
+            For Each sBang As String In New String() {"DATA_FOGiaoDichPhong", "DATA_FOGiaoDichNhaHang", "DATA_GiaoDichHangHoaDichVu_KhachHang", "DATA_CHThongTinGiayTo"}
+                Assert.AreEqual(1, Test_024.Chay("SELECT COUNT(*) FROM " & sBang & " WHERE Parent = " & nParent), sBang)
+            Next
+        Next
+        Assert.AreEqual(550000, Nap(mCopy.ID).TongSoTien)
+    End Sub
+
+    <Test()> _
     Public Sub J025_2_NhapTheoMaKhachRoiKetThucGiaoDich()
         Test_024.Chay("INSERT INTO DMUC_CHKhachHang (Ma, Ten) VALUES (N'K252', N'Khách Bình')")
         Test_024.Chay("INSERT INTO DMUC_NHNhaHang (Ten) VALUES (N'Nhà hàng Sen')")

@@ -1294,32 +1294,41 @@ Public Class BFOGiaoDichKhach
 #Region "CopyPaste"
 
        ''' <summary>
-       ''' Returns the object with all IDs cleared so that a later save inserts new rows. It saves
-       ''' at once only when IsSave is True.
+       ''' Returns a separate copy with all IDs cleared so that a later save inserts new rows. It
+       ''' saves at once only when IsSave is True.
        ''' </summary>
        Public Function Copy(Optional IsAccess As Boolean = False, Optional IsSave As Boolean = False) As BFOGiaoDichKhach
            Try
                Dim mObject As New BFOGiaoDichKhach
-               mObject = Me
-               ' Setting ID to 0 and every detail ID and Parent to 0 makes Save take the insert
-               ' path for the header and each detail row.
+               mObject = CType(Me.MemberwiseClone(), BFOGiaoDichKhach)
+               ' The copy has ID 0 and its own detail lists of copies with ID and Parent 0, so Save
+               ' takes the insert path for the header and each detail row and the original keeps
+               ' its own.
                mObject.ID = 0
 
-               For Each iGiayTo As Object In mObject.ChiTietGiayTo
-                   iGiayTo.ID = 0
-                   iGiayTo.Parent = 0
+               mObject.ChiTietGiayTo = New BLColThongTinGiayTo(mvarChiTietGiayTo.TableName)
+               For Each iGiayTo As BLThongTinGiayTo In mvarChiTietGiayTo
+                   Dim objCopy As BLThongTinGiayTo = iGiayTo.Copy()
+                   objCopy.Parent = 0
+                   mObject.ChiTietGiayTo.Add(objCopy)
                Next
-               For Each iPhong As Object In mObject.ChiTietPhong
-                   iPhong.ID = 0
-                   iPhong.Parent = 0
+               mObject.ChiTietPhong = New BLFOGiaoDichPhong.BFOColGiaoDichPhong With {.TableName = mvarChiTietPhong.TableName}
+               For Each iPhong As BLFOGiaoDichPhong.BFOGiaoDichPhong In mvarChiTietPhong
+                   Dim objCopy As BLFOGiaoDichPhong.BFOGiaoDichPhong = iPhong.Copy()
+                   objCopy.Parent = 0
+                   mObject.ChiTietPhong.Add(objCopy)
                Next
-               For Each iNhaHang As Object In mObject.ChiTietNhaHang
-                   iNhaHang.ID = 0
-                   iNhaHang.Parent = 0
+               mObject.ChiTietNhaHang = New GiaoDichNhaHang.BFOColGiaoDichNhaHang With {.TableName = mvarChiTietNhaHang.TableName}
+               For Each iNhaHang As GiaoDichNhaHang.BFOGiaoDichNhaHang In mvarChiTietNhaHang
+                   Dim objCopy As GiaoDichNhaHang.BFOGiaoDichNhaHang = iNhaHang.Copy()
+                   objCopy.Parent = 0
+                   mObject.ChiTietNhaHang.Add(objCopy)
                Next
-               For Each iKhac As Object In mObject.ChiTietGiaoDichKhac
-                   iKhac.ID = 0
-                   iKhac.Parent = 0
+               mObject.ChiTietGiaoDichKhac = New BLFOGiaoDichSLGiaVatTu1.BFOColGiaoDichSLGiaVatTu1(mvarChiTietGiaoDichKhac.TableName) With {.TableNameHangHoa = mvarChiTietGiaoDichKhac.TableNameHangHoa}
+               For Each iKhac As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1 In mvarChiTietGiaoDichKhac
+                   Dim objCopy As BLFOGiaoDichSLGiaVatTu1.BFOGiaoDichSLGiaVatTu1 = iKhac.Copy()
+                   objCopy.Parent = 0
+                   mObject.ChiTietGiaoDichKhac.Add(objCopy)
                Next
                ' With IsSave False the object is returned with zero IDs and nothing is written.
                ' The caller must save it to give it database IDs.

@@ -344,6 +344,17 @@ Public Class BFOGiaoDichNhaHang
         End Try
     End Function
 
+    ''' <summary>
+    ''' A separate bill with ID 0 and no GUID, so that its Save inserts a row with a GUID of its own;
+    ''' it takes no lines (the bills read by LoadByParent hold none).
+    ''' </summary>
+    Public Function Copy() As BFOGiaoDichNhaHang
+        Copy = CType(Me.MemberwiseClone(), BFOGiaoDichNhaHang)
+        Copy.mvarID = 0
+        Copy.mvarGUID = Guid.Empty
+        Copy.mvarColChiTiet = New BFOColChiTietGiaoDichNhaHang
+    End Function
+
     Public Overrides Function Delete() As Boolean
         If mvarID = 0 Then Return True
         Delete = Xoa(New SqlClient.SqlCommand(TableName & "_Delete", DBWork), "@mvarID", mvarID)
