@@ -74,7 +74,7 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'cmdCancel
         '
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.cmdCancel.Location = New System.Drawing.Point(452, 147)
+        Me.cmdCancel.Location = New System.Drawing.Point(452, 475)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(80, 25)
         Me.cmdCancel.TabIndex = 5
@@ -82,7 +82,7 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         '
         'cmdOk
         '
-        Me.cmdOk.Location = New System.Drawing.Point(373, 147)
+        Me.cmdOk.Location = New System.Drawing.Point(373, 475)
         Me.cmdOk.Name = "cmdOk"
         Me.cmdOk.Size = New System.Drawing.Size(80, 25)
         Me.cmdOk.TabIndex = 4
@@ -91,7 +91,7 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'cmdNone
         '
         Me.cmdNone.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdNone.Location = New System.Drawing.Point(294, 147)
+        Me.cmdNone.Location = New System.Drawing.Point(294, 475)
         Me.cmdNone.Name = "cmdNone"
         Me.cmdNone.Size = New System.Drawing.Size(80, 25)
         Me.cmdNone.Text = "&Done"
@@ -118,14 +118,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblParent
         '
         Me.lblParent.AutoSize = True
-        Me.lblParent.Location = New System.Drawing.Point(37, 42)
+        Me.lblParent.Location = New System.Drawing.Point(37, 70)
         Me.lblParent.Name = "lblParent"
         Me.lblParent.Size = New System.Drawing.Size(87, 19)
         Me.lblParent.Text = "Parent"
         '
         'txtParent
         '
-        Me.txtParent.Location = New System.Drawing.Point(147, 40)
+        Me.txtParent.Location = New System.Drawing.Point(147, 68)
         Me.txtParent.MaxLength = 30
         Me.txtParent.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtParent.Name = "txtParent"
@@ -137,14 +137,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblMa
         '
         Me.lblMa.AutoSize = True
-        Me.lblMa.Location = New System.Drawing.Point(37, 42)
+        Me.lblMa.Location = New System.Drawing.Point(37, 98)
         Me.lblMa.Name = "lblMa"
         Me.lblMa.Size = New System.Drawing.Size(87, 19)
         Me.lblMa.Text = "Ma"
         '
         'txtMa
         '
-        Me.txtMa.Location = New System.Drawing.Point(147, 40)
+        Me.txtMa.Location = New System.Drawing.Point(147, 96)
         Me.txtMa.MaxLength = 10
         Me.txtMa.Name = "txtMa"
         Me.txtMa.Size = New System.Drawing.Size(116, 23)
@@ -155,14 +155,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblTen
         '
         Me.lblTen.AutoSize = True
-        Me.lblTen.Location = New System.Drawing.Point(37, 42)
+        Me.lblTen.Location = New System.Drawing.Point(37, 126)
         Me.lblTen.Name = "lblTen"
         Me.lblTen.Size = New System.Drawing.Size(87, 19)
         Me.lblTen.Text = "Ten"
         '
         'txtTen
         '
-        Me.txtTen.Location = New System.Drawing.Point(147, 40)
+        Me.txtTen.Location = New System.Drawing.Point(147, 124)
         Me.txtTen.MaxLength = 50
         Me.txtTen.Name = "txtTen"
         Me.txtTen.Size = New System.Drawing.Size(116, 23)
@@ -173,14 +173,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblGhiChu
         '
         Me.lblGhiChu.AutoSize = True
-        Me.lblGhiChu.Location = New System.Drawing.Point(37, 42)
+        Me.lblGhiChu.Location = New System.Drawing.Point(37, 154)
         Me.lblGhiChu.Name = "lblGhiChu"
         Me.lblGhiChu.Size = New System.Drawing.Size(87, 19)
         Me.lblGhiChu.Text = "Ghichu"
         '
         'txtGhiChu
         '
-        Me.txtGhiChu.Location = New System.Drawing.Point(147, 40)
+        Me.txtGhiChu.Location = New System.Drawing.Point(147, 152)
         Me.txtGhiChu.MaxLength = 100
         Me.txtGhiChu.Name = "txtGhiChu"
         Me.txtGhiChu.Size = New System.Drawing.Size(116, 23)
@@ -192,14 +192,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblMaTK1
         '
         Me.lblMaTK1.AutoSize = True
-        Me.lblMaTK1.Location = New System.Drawing.Point(37, 42)
+        Me.lblMaTK1.Location = New System.Drawing.Point(37, 182)
         Me.lblMaTK1.Name = "lblMaTK1"
         Me.lblMaTK1.Size = New System.Drawing.Size(87, 19)
         Me.lblMaTK1.Text = "Matk1"
         '
         'txtMaTK1
         '
-        Me.txtMaTK1.Location = New System.Drawing.Point(147, 40)
+        Me.txtMaTK1.Location = New System.Drawing.Point(147, 180)
         Me.txtMaTK1.MaxLength = 10
         Me.txtMaTK1.Name = "txtMaTK1"
         Me.txtMaTK1.Size = New System.Drawing.Size(116, 23)
@@ -210,14 +210,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblMaTK2
         '
         Me.lblMaTK2.AutoSize = True
-        Me.lblMaTK2.Location = New System.Drawing.Point(37, 42)
+        Me.lblMaTK2.Location = New System.Drawing.Point(37, 210)
         Me.lblMaTK2.Name = "lblMaTK2"
         Me.lblMaTK2.Size = New System.Drawing.Size(87, 19)
         Me.lblMaTK2.Text = "Matk2"
         '
         'txtMaTK2
         '
-        Me.txtMaTK2.Location = New System.Drawing.Point(147, 40)
+        Me.txtMaTK2.Location = New System.Drawing.Point(147, 208)
         Me.txtMaTK2.MaxLength = 10
         Me.txtMaTK2.Name = "txtMaTK2"
         Me.txtMaTK2.Size = New System.Drawing.Size(116, 23)
@@ -228,14 +228,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblMaTK3
         '
         Me.lblMaTK3.AutoSize = True
-        Me.lblMaTK3.Location = New System.Drawing.Point(37, 42)
+        Me.lblMaTK3.Location = New System.Drawing.Point(37, 238)
         Me.lblMaTK3.Name = "lblMaTK3"
         Me.lblMaTK3.Size = New System.Drawing.Size(87, 19)
         Me.lblMaTK3.Text = "Matk3"
         '
         'txtMaTK3
         '
-        Me.txtMaTK3.Location = New System.Drawing.Point(147, 40)
+        Me.txtMaTK3.Location = New System.Drawing.Point(147, 236)
         Me.txtMaTK3.MaxLength = 10
         Me.txtMaTK3.Name = "txtMaTK3"
         Me.txtMaTK3.Size = New System.Drawing.Size(116, 23)
@@ -246,14 +246,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblMaTk4
         '
         Me.lblMaTk4.AutoSize = True
-        Me.lblMaTk4.Location = New System.Drawing.Point(37, 42)
+        Me.lblMaTk4.Location = New System.Drawing.Point(37, 266)
         Me.lblMaTk4.Name = "lblMaTk4"
         Me.lblMaTk4.Size = New System.Drawing.Size(87, 19)
         Me.lblMaTk4.Text = "Matk4"
         '
         'txtMaTk4
         '
-        Me.txtMaTk4.Location = New System.Drawing.Point(147, 40)
+        Me.txtMaTk4.Location = New System.Drawing.Point(147, 264)
         Me.txtMaTk4.MaxLength = 30
         Me.txtMaTk4.Name = "txtMaTk4"
         Me.txtMaTk4.Size = New System.Drawing.Size(116, 23)
@@ -264,14 +264,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblSoTK1
         '
         Me.lblSoTK1.AutoSize = True
-        Me.lblSoTK1.Location = New System.Drawing.Point(37, 42)
+        Me.lblSoTK1.Location = New System.Drawing.Point(37, 294)
         Me.lblSoTK1.Name = "lblSoTK1"
         Me.lblSoTK1.Size = New System.Drawing.Size(87, 19)
         Me.lblSoTK1.Text = "Sotk1"
         '
         'txtSoTK1
         '
-        Me.txtSoTK1.Location = New System.Drawing.Point(147, 40)
+        Me.txtSoTK1.Location = New System.Drawing.Point(147, 292)
         Me.txtSoTK1.MaxLength = 30
         Me.txtSoTK1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtSoTK1.Name = "txtSoTK1"
@@ -283,14 +283,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblSoTK2
         '
         Me.lblSoTK2.AutoSize = True
-        Me.lblSoTK2.Location = New System.Drawing.Point(37, 42)
+        Me.lblSoTK2.Location = New System.Drawing.Point(37, 322)
         Me.lblSoTK2.Name = "lblSoTK2"
         Me.lblSoTK2.Size = New System.Drawing.Size(87, 19)
         Me.lblSoTK2.Text = "Sotk2"
         '
         'txtSoTK2
         '
-        Me.txtSoTK2.Location = New System.Drawing.Point(147, 40)
+        Me.txtSoTK2.Location = New System.Drawing.Point(147, 320)
         Me.txtSoTK2.MaxLength = 30
         Me.txtSoTK2.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtSoTK2.Name = "txtSoTK2"
@@ -302,14 +302,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblFlagType
         '
         Me.lblFlagType.AutoSize = True
-        Me.lblFlagType.Location = New System.Drawing.Point(37, 42)
+        Me.lblFlagType.Location = New System.Drawing.Point(37, 350)
         Me.lblFlagType.Name = "lblFlagType"
         Me.lblFlagType.Size = New System.Drawing.Size(87, 19)
         Me.lblFlagType.Text = "Flagtype"
         '
         'txtFlagType
         '
-        Me.txtFlagType.Location = New System.Drawing.Point(147, 40)
+        Me.txtFlagType.Location = New System.Drawing.Point(147, 348)
         Me.txtFlagType.MaxLength = 30
         Me.txtFlagType.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtFlagType.Name = "txtFlagType"
@@ -321,14 +321,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblStatus
         '
         Me.lblStatus.AutoSize = True
-        Me.lblStatus.Location = New System.Drawing.Point(37, 42)
+        Me.lblStatus.Location = New System.Drawing.Point(37, 378)
         Me.lblStatus.Name = "lblStatus"
         Me.lblStatus.Size = New System.Drawing.Size(87, 19)
         Me.lblStatus.Text = "Status"
         '
         'txtStatus
         '
-        Me.txtStatus.Location = New System.Drawing.Point(147, 40)
+        Me.txtStatus.Location = New System.Drawing.Point(147, 376)
         Me.txtStatus.MaxLength = 30
         Me.txtStatus.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtStatus.Name = "txtStatus"
@@ -340,14 +340,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblTinhChat
         '
         Me.lblTinhChat.AutoSize = True
-        Me.lblTinhChat.Location = New System.Drawing.Point(37, 42)
+        Me.lblTinhChat.Location = New System.Drawing.Point(37, 406)
         Me.lblTinhChat.Name = "lblTinhChat"
         Me.lblTinhChat.Size = New System.Drawing.Size(87, 19)
         Me.lblTinhChat.Text = "Tinhchat"
         '
         'txtTinhChat
         '
-        Me.txtTinhChat.Location = New System.Drawing.Point(147, 40)
+        Me.txtTinhChat.Location = New System.Drawing.Point(147, 404)
         Me.txtTinhChat.MaxLength = 2
         Me.txtTinhChat.Name = "txtTinhChat"
         Me.txtTinhChat.Size = New System.Drawing.Size(116, 23)
@@ -358,14 +358,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblMaTK5
         '
         Me.lblMaTK5.AutoSize = True
-        Me.lblMaTK5.Location = New System.Drawing.Point(37, 42)
+        Me.lblMaTK5.Location = New System.Drawing.Point(37, 434)
         Me.lblMaTK5.Name = "lblMaTK5"
         Me.lblMaTK5.Size = New System.Drawing.Size(87, 19)
         Me.lblMaTK5.Text = "Matk5"
         '
         'txtMaTK5
         '
-        Me.txtMaTK5.Location = New System.Drawing.Point(147, 40)
+        Me.txtMaTK5.Location = New System.Drawing.Point(147, 432)
         Me.txtMaTK5.MaxLength = 30
         Me.txtMaTK5.Name = "txtMaTK5"
         Me.txtMaTK5.Size = New System.Drawing.Size(116, 23)
@@ -376,14 +376,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblMaTK6
         '
         Me.lblMaTK6.AutoSize = True
-        Me.lblMaTK6.Location = New System.Drawing.Point(37, 42)
+        Me.lblMaTK6.Location = New System.Drawing.Point(290, 42)
         Me.lblMaTK6.Name = "lblMaTK6"
         Me.lblMaTK6.Size = New System.Drawing.Size(87, 19)
         Me.lblMaTK6.Text = "Matk6"
         '
         'txtMaTK6
         '
-        Me.txtMaTK6.Location = New System.Drawing.Point(147, 40)
+        Me.txtMaTK6.Location = New System.Drawing.Point(400, 40)
         Me.txtMaTK6.MaxLength = 30
         Me.txtMaTK6.Name = "txtMaTK6"
         Me.txtMaTK6.Size = New System.Drawing.Size(116, 23)
@@ -394,14 +394,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblMaTK7
         '
         Me.lblMaTK7.AutoSize = True
-        Me.lblMaTK7.Location = New System.Drawing.Point(37, 42)
+        Me.lblMaTK7.Location = New System.Drawing.Point(290, 70)
         Me.lblMaTK7.Name = "lblMaTK7"
         Me.lblMaTK7.Size = New System.Drawing.Size(87, 19)
         Me.lblMaTK7.Text = "Matk7"
         '
         'txtMaTK7
         '
-        Me.txtMaTK7.Location = New System.Drawing.Point(147, 40)
+        Me.txtMaTK7.Location = New System.Drawing.Point(400, 68)
         Me.txtMaTK7.MaxLength = 30
         Me.txtMaTK7.Name = "txtMaTK7"
         Me.txtMaTK7.Size = New System.Drawing.Size(116, 23)
@@ -412,14 +412,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblMaTK8
         '
         Me.lblMaTK8.AutoSize = True
-        Me.lblMaTK8.Location = New System.Drawing.Point(37, 42)
+        Me.lblMaTK8.Location = New System.Drawing.Point(290, 98)
         Me.lblMaTK8.Name = "lblMaTK8"
         Me.lblMaTK8.Size = New System.Drawing.Size(87, 19)
         Me.lblMaTK8.Text = "Matk8"
         '
         'txtMaTK8
         '
-        Me.txtMaTK8.Location = New System.Drawing.Point(147, 40)
+        Me.txtMaTK8.Location = New System.Drawing.Point(400, 96)
         Me.txtMaTK8.MaxLength = 30
         Me.txtMaTK8.Name = "txtMaTK8"
         Me.txtMaTK8.Size = New System.Drawing.Size(116, 23)
@@ -430,14 +430,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblMaTK9
         '
         Me.lblMaTK9.AutoSize = True
-        Me.lblMaTK9.Location = New System.Drawing.Point(37, 42)
+        Me.lblMaTK9.Location = New System.Drawing.Point(290, 126)
         Me.lblMaTK9.Name = "lblMaTK9"
         Me.lblMaTK9.Size = New System.Drawing.Size(87, 19)
         Me.lblMaTK9.Text = "Matk9"
         '
         'txtMaTK9
         '
-        Me.txtMaTK9.Location = New System.Drawing.Point(147, 40)
+        Me.txtMaTK9.Location = New System.Drawing.Point(400, 124)
         Me.txtMaTK9.MaxLength = 30
         Me.txtMaTK9.Name = "txtMaTK9"
         Me.txtMaTK9.Size = New System.Drawing.Size(116, 23)
@@ -448,14 +448,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblMaTK10
         '
         Me.lblMaTK10.AutoSize = True
-        Me.lblMaTK10.Location = New System.Drawing.Point(37, 42)
+        Me.lblMaTK10.Location = New System.Drawing.Point(290, 154)
         Me.lblMaTK10.Name = "lblMaTK10"
         Me.lblMaTK10.Size = New System.Drawing.Size(87, 19)
         Me.lblMaTK10.Text = "Matk10"
         '
         'txtMaTK10
         '
-        Me.txtMaTK10.Location = New System.Drawing.Point(147, 40)
+        Me.txtMaTK10.Location = New System.Drawing.Point(400, 152)
         Me.txtMaTK10.MaxLength = 30
         Me.txtMaTK10.Name = "txtMaTK10"
         Me.txtMaTK10.Size = New System.Drawing.Size(116, 23)
@@ -466,14 +466,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblMaTK11
         '
         Me.lblMaTK11.AutoSize = True
-        Me.lblMaTK11.Location = New System.Drawing.Point(37, 42)
+        Me.lblMaTK11.Location = New System.Drawing.Point(290, 182)
         Me.lblMaTK11.Name = "lblMaTK11"
         Me.lblMaTK11.Size = New System.Drawing.Size(87, 19)
         Me.lblMaTK11.Text = "Matk11"
         '
         'txtMaTK11
         '
-        Me.txtMaTK11.Location = New System.Drawing.Point(147, 40)
+        Me.txtMaTK11.Location = New System.Drawing.Point(400, 180)
         Me.txtMaTK11.MaxLength = 30
         Me.txtMaTK11.Name = "txtMaTK11"
         Me.txtMaTK11.Size = New System.Drawing.Size(116, 23)
@@ -484,14 +484,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblMaTK12
         '
         Me.lblMaTK12.AutoSize = True
-        Me.lblMaTK12.Location = New System.Drawing.Point(37, 42)
+        Me.lblMaTK12.Location = New System.Drawing.Point(290, 210)
         Me.lblMaTK12.Name = "lblMaTK12"
         Me.lblMaTK12.Size = New System.Drawing.Size(87, 19)
         Me.lblMaTK12.Text = "Matk12"
         '
         'txtMaTK12
         '
-        Me.txtMaTK12.Location = New System.Drawing.Point(147, 40)
+        Me.txtMaTK12.Location = New System.Drawing.Point(400, 208)
         Me.txtMaTK12.MaxLength = 30
         Me.txtMaTK12.Name = "txtMaTK12"
         Me.txtMaTK12.Size = New System.Drawing.Size(116, 23)
@@ -502,14 +502,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblSoTK3
         '
         Me.lblSoTK3.AutoSize = True
-        Me.lblSoTK3.Location = New System.Drawing.Point(37, 42)
+        Me.lblSoTK3.Location = New System.Drawing.Point(290, 238)
         Me.lblSoTK3.Name = "lblSoTK3"
         Me.lblSoTK3.Size = New System.Drawing.Size(87, 19)
         Me.lblSoTK3.Text = "Sotk3"
         '
         'txtSoTK3
         '
-        Me.txtSoTK3.Location = New System.Drawing.Point(147, 40)
+        Me.txtSoTK3.Location = New System.Drawing.Point(400, 236)
         Me.txtSoTK3.MaxLength = 30
         Me.txtSoTK3.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtSoTK3.Name = "txtSoTK3"
@@ -521,14 +521,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblSoTK4
         '
         Me.lblSoTK4.AutoSize = True
-        Me.lblSoTK4.Location = New System.Drawing.Point(37, 42)
+        Me.lblSoTK4.Location = New System.Drawing.Point(290, 266)
         Me.lblSoTK4.Name = "lblSoTK4"
         Me.lblSoTK4.Size = New System.Drawing.Size(87, 19)
         Me.lblSoTK4.Text = "Sotk4"
         '
         'txtSoTK4
         '
-        Me.txtSoTK4.Location = New System.Drawing.Point(147, 40)
+        Me.txtSoTK4.Location = New System.Drawing.Point(400, 264)
         Me.txtSoTK4.MaxLength = 30
         Me.txtSoTK4.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtSoTK4.Name = "txtSoTK4"
@@ -540,14 +540,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblSoTK5
         '
         Me.lblSoTK5.AutoSize = True
-        Me.lblSoTK5.Location = New System.Drawing.Point(37, 42)
+        Me.lblSoTK5.Location = New System.Drawing.Point(290, 294)
         Me.lblSoTK5.Name = "lblSoTK5"
         Me.lblSoTK5.Size = New System.Drawing.Size(87, 19)
         Me.lblSoTK5.Text = "Sotk5"
         '
         'txtSoTK5
         '
-        Me.txtSoTK5.Location = New System.Drawing.Point(147, 40)
+        Me.txtSoTK5.Location = New System.Drawing.Point(400, 292)
         Me.txtSoTK5.MaxLength = 30
         Me.txtSoTK5.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtSoTK5.Name = "txtSoTK5"
@@ -559,14 +559,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblSoTK6
         '
         Me.lblSoTK6.AutoSize = True
-        Me.lblSoTK6.Location = New System.Drawing.Point(37, 42)
+        Me.lblSoTK6.Location = New System.Drawing.Point(290, 322)
         Me.lblSoTK6.Name = "lblSoTK6"
         Me.lblSoTK6.Size = New System.Drawing.Size(87, 19)
         Me.lblSoTK6.Text = "Sotk6"
         '
         'txtSoTK6
         '
-        Me.txtSoTK6.Location = New System.Drawing.Point(147, 40)
+        Me.txtSoTK6.Location = New System.Drawing.Point(400, 320)
         Me.txtSoTK6.MaxLength = 30
         Me.txtSoTK6.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtSoTK6.Name = "txtSoTK6"
@@ -578,14 +578,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblSoTK7
         '
         Me.lblSoTK7.AutoSize = True
-        Me.lblSoTK7.Location = New System.Drawing.Point(37, 42)
+        Me.lblSoTK7.Location = New System.Drawing.Point(290, 350)
         Me.lblSoTK7.Name = "lblSoTK7"
         Me.lblSoTK7.Size = New System.Drawing.Size(87, 19)
         Me.lblSoTK7.Text = "Sotk7"
         '
         'txtSoTK7
         '
-        Me.txtSoTK7.Location = New System.Drawing.Point(147, 40)
+        Me.txtSoTK7.Location = New System.Drawing.Point(400, 348)
         Me.txtSoTK7.MaxLength = 30
         Me.txtSoTK7.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtSoTK7.Name = "txtSoTK7"
@@ -597,14 +597,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblSoTK8
         '
         Me.lblSoTK8.AutoSize = True
-        Me.lblSoTK8.Location = New System.Drawing.Point(37, 42)
+        Me.lblSoTK8.Location = New System.Drawing.Point(290, 378)
         Me.lblSoTK8.Name = "lblSoTK8"
         Me.lblSoTK8.Size = New System.Drawing.Size(87, 19)
         Me.lblSoTK8.Text = "Sotk8"
         '
         'txtSoTK8
         '
-        Me.txtSoTK8.Location = New System.Drawing.Point(147, 40)
+        Me.txtSoTK8.Location = New System.Drawing.Point(400, 376)
         Me.txtSoTK8.MaxLength = 30
         Me.txtSoTK8.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtSoTK8.Name = "txtSoTK8"
@@ -616,14 +616,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblSoTK9
         '
         Me.lblSoTK9.AutoSize = True
-        Me.lblSoTK9.Location = New System.Drawing.Point(37, 42)
+        Me.lblSoTK9.Location = New System.Drawing.Point(290, 406)
         Me.lblSoTK9.Name = "lblSoTK9"
         Me.lblSoTK9.Size = New System.Drawing.Size(87, 19)
         Me.lblSoTK9.Text = "Sotk9"
         '
         'txtSoTK9
         '
-        Me.txtSoTK9.Location = New System.Drawing.Point(147, 40)
+        Me.txtSoTK9.Location = New System.Drawing.Point(400, 404)
         Me.txtSoTK9.MaxLength = 30
         Me.txtSoTK9.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtSoTK9.Name = "txtSoTK9"
@@ -635,14 +635,14 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         'lblSoTK10
         '
         Me.lblSoTK10.AutoSize = True
-        Me.lblSoTK10.Location = New System.Drawing.Point(37, 42)
+        Me.lblSoTK10.Location = New System.Drawing.Point(290, 434)
         Me.lblSoTK10.Name = "lblSoTK10"
         Me.lblSoTK10.Size = New System.Drawing.Size(87, 19)
         Me.lblSoTK10.Text = "Sotk10"
         '
         'txtSoTK10
         '
-        Me.txtSoTK10.Location = New System.Drawing.Point(147, 40)
+        Me.txtSoTK10.Location = New System.Drawing.Point(400, 432)
         Me.txtSoTK10.MaxLength = 30
         Me.txtSoTK10.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtSoTK10.Name = "txtSoTK10"
@@ -656,7 +656,7 @@ Partial Class DMUC_CHTaiKhoanThongKe_FRM
         Me.AutoScaleBaseSize = New System.Drawing.Size(6, 16)
         Me.CancelButton = Me.cmdCancel
         Me.AcceptButton = Me.cmdOk
-        Me.ClientSize = New System.Drawing.Size(557, 194)
+        Me.ClientSize = New System.Drawing.Size(557, 522)
         Me.Controls.Add(Me.txtID)
         Me.Controls.Add(Me.lblID)
         Me.Controls.Add(Me.txtParent)
