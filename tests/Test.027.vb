@@ -117,6 +117,13 @@ Public Class Test_027
             Assert.AreEqual("154B K2", Acc("SELECT tk_no + ' ' + ma_kho FROM ph1501 WHERE dien_giai LIKE '%B003%' AND ma_mon_an = 'MB'"))
             Assert.AreEqual("154C K2", Acc("SELECT tk_no + ' ' + ma_kho FROM ph1501 WHERE dien_giai LIKE '%B003%' AND ma_mon_an = 'MM'"))
             Assert.AreEqual(2, Acc("SELECT COUNT(*) FROM ph1500 WHERE dien_giai LIKE '%Outlet NH03%'"))
+            ' One warehouse only: the lines still go to the food and beverage vouchers, both from it.
+            Account(cn, "NH05", "154A;154B;154C;154D", "K1", "")
+            Bill(cn, "B005", "NH05", "MF", "MB")
+            Start.Jobs.J027_2(New String() {"NH05", "2026-01-05", "2026-01-05"})
+            Assert.AreEqual("154A K1", Acc("SELECT tk_no + ' ' + ma_kho FROM ph1501 WHERE dien_giai LIKE N'%B005 (Đồ ăn)' AND ma_mon_an = 'MF'"))
+            Assert.AreEqual("154B K1", Acc("SELECT tk_no + ' ' + ma_kho FROM ph1501 WHERE dien_giai LIKE '%B005%' AND ma_mon_an = 'MB'"))
+            Assert.AreEqual(2, Acc("SELECT COUNT(*) FROM ph1500 WHERE dien_giai LIKE '%Outlet NH05%'"))
         End Using
     End Sub
 

@@ -496,8 +496,8 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
                 Dim bIsTKDoanhThu As Boolean = True
 
                 ' bIsTKDoanhThu stays True unless both MaTK9 and MaTK10 are filled. While it is
-                ' True, every row posts to MaTK9, and in the split branch no food or beverage flag
-                ' is set.
+                ' True, every row posts to MaTK9; in the split branch the dish group still sets the
+                ' food or beverage flag.
                 If mOBjTKTK.MaTK9.Trim <> "" And mOBjTKTK.MaTK10.Trim <> "" Then _
                     bIsTKDoanhThu = False
 
@@ -528,6 +528,8 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
 
                         If bIsTKDoanhThu Then
                             sTK_GVHB = mOBjTKTK.MaTK9.Trim
+                            bIsFoodAccount = (sMaNhomHang.ToUpper = "F" Or sMaNhomHang.ToUpper = "OF")
+                            bIsBeverageAccount = Not bIsFoodAccount
                         Else
                             ' Dish groups F and OF, in any case, are treated as food and use
                             ' MaTK9. Every other group, including the empty code returned by a
@@ -554,8 +556,8 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
                             sTK_Vat_Tu = sTaiKhoanMatHang
                         End If
                         ' Food-flagged rows go to the food voucher and beverage-flagged rows to
-                        ' the beverage voucher. Unflagged rows, which only occur in the
-                        ' single-revenue setup, are added to arrQuery2.
+                        ' the beverage voucher. Every row carries one of the two flags, so none
+                        ' reaches the arrQuery2 arm.
                         If bIsFoodAccount Then
 
                             PhieuNhap_XuatInsertDetail(arrQueryFood, RecIDFood, sCol_Ma_NVL, sTK_GVHB, dCol_So_Luong, sFoodDienGiai, sTK_Food, sTK_Vat_Tu, , , , , "", sMaVuViec, sMaKhoanMuc, sCol_Ma_MonAn)
