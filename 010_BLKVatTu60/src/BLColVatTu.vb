@@ -349,7 +349,7 @@ Public Class BLColVatTu
         Dim blnOK As Boolean
         Dim mCmd As New OleDb.OleDbCommand
         Try
-            Dim sPro As String = TableName & "_Load_ByParent"
+            Dim sPro As String = TableName & "_Load_AllChildrent"
             mCmd.CommandText = sPro
             mCmd.Connection = ACCWork
             mCmd.Parameters.AddWithValue("@mvarID", ParentID)

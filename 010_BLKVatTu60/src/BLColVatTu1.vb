@@ -343,7 +343,7 @@ Public Class BLColVatTu1
         Dim SQLCmd As New OleDb.OleDbCommand
         Dim cmdSQL As String
         Try
-            cmdSQL = Me.TableName + "_Load_ByParent"
+            cmdSQL = Me.TableName + "_Load_AllChildrent"
             SQLCmd.CommandText = cmdSQL
             SQLCmd.Connection = Me.ACCWork
             SQLCmd.Parameters.AddWithValue("@mvarID", ParentID)
