@@ -51,6 +51,31 @@ Public Class Test_019
     End Sub
 
     <Test()> _
+    Public Sub J019_1_SaoChepNhomRoiSuaNhomGocSuaDungNhomGoc()
+        ' The copy is saved as a row of its own; the copied row then still edits its own group.
+        Doc("DELETE FROM DMUC_CHNhomHang WHERE Ma <> @p", "")
+        Khi("frmNhomHang", Sub(f) Go(f, "txtMa", "NH2", "txtTen", "Đồ uống", "cmdOK", "cmdNone"))
+        Khi("frmTreeList", Sub(f)
+                               Dim tv As TreeView = O(f, "tvTree"), lv As ListView = O(f, "lvListview")
+                               tv.SelectedNode = tv.Nodes(0)
+                               lv.Items(0).Selected = True
+                               Khi("frmNhomHang", Sub(g) Go(g, "txtMa", "NH2.1", "txtTen", "Bia", "cmdOK", "cmdNone"))
+                               CObj(f).mnuAddObject.PerformClick()
+                               lv.SelectedItems.Clear()
+                               lv.Items(1).Selected = True
+                               Menu(tv, "Sao chép và dán đối tượng")
+                               lv.SelectedItems.Clear()
+                               lv.Items(1).Selected = True
+                               Khi("frmNhomHang", Sub(g) Go(g, "txtTen", "Bia chai", "cmdOK"))
+                               CObj(f).mnuEditObject.PerformClick()
+                               Menu(tv, "Đồng ý")
+                           End Sub)
+        Start.Jobs.J019_1(New String() {"them"})
+        Assert.AreEqual("Bia chai", Doc("SELECT Ten FROM DMUC_CHNhomHang WHERE ID = (SELECT MIN(ID) FROM DMUC_CHNhomHang WHERE Ma = @p)", "NH2.1"))
+        Assert.AreEqual("Bia", Doc("SELECT Ten FROM DMUC_CHNhomHang WHERE ID = (SELECT MAX(ID) FROM DMUC_CHNhomHang WHERE Ma = @p)", "NH2.1"))
+    End Sub
+
+    <Test()> _
     Public Sub J019_2_TaiKhoanKhongMaVanLuuVaTaiKhoanConChonTrongCay()
         Dim sGoc As String = Nothing
         Khi("frmHeThongTaiKhoan", Sub(f) Go(f, "txtTen", "Tiền mặt", "cmdOK", "cmdNone"))

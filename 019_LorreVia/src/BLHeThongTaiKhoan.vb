@@ -488,6 +488,13 @@ Public Class BLHeThongTaiKhoan
         ' The trimmed name is what shows wherever the object is turned into text.
         Return mvarTen.Trim
     End Function
+    ''' <summary>
+    ''' A separate object with the same details and ID 0, so its Save inserts a new row.
+    ''' </summary>
+    Public Function Copy() As BLHeThongTaiKhoan
+        Copy = CType(Me.MemberwiseClone(), BLHeThongTaiKhoan)
+        Copy.ID = 0
+    End Function
 #End Region
 
 End Class

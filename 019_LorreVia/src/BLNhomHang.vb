@@ -494,4 +494,11 @@ Public Class BLNhomHang : Inherits BNHBaseDataClass
         ' The display text is the trimmed Ten.
         Return mvarTen.Trim
     End Function
+    ''' <summary>
+    ''' A separate object with the same details and ID 0, so its Save inserts a new row.
+    ''' </summary>
+    Public Function Copy() As BLNhomHang
+        Copy = CType(Me.MemberwiseClone(), BLNhomHang)
+        Copy.ID = 0
+    End Function
 End Class

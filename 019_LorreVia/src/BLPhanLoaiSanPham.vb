@@ -474,5 +474,12 @@ Public Class BLPhanLoaiSanPham
     Public Overrides Function ToString() As String
         Return mvarTen.Trim
     End Function
+    ''' <summary>
+    ''' A separate object with the same details and ID 0, so its Save inserts a new row.
+    ''' </summary>
+    Public Function Copy() As BLPhanLoaiSanPham
+        Copy = CType(Me.MemberwiseClone(), BLPhanLoaiSanPham)
+        Copy.ID = 0
+    End Function
 
 End Class

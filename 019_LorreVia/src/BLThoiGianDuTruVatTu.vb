@@ -459,6 +459,13 @@ Public Class BLThoiGianDuTruVatTu
 	Public Overrides Function ToString() As String
 		Return mvarTen.Trim
 	End Function
+	''' <summary>
+	''' A separate object with the same details and ID 0, so its Save inserts a new row.
+	''' </summary>
+	Public Function Copy() As BLThoiGianDuTruVatTu
+		Copy = CType(Me.MemberwiseClone(), BLThoiGianDuTruVatTu)
+		Copy.ID = 0
+	End Function
 
 #End Region
 

@@ -176,12 +176,11 @@ Partial Friend Class frmTreeList
             If TypeOf mTag Is String Then Exit Sub
             Dim Col As Object = Activator.CreateInstance(mvarColNhomHang.GetType)
             Dim i As Integer
-            ' reset the ID
+            ' copy, with the ID reset
             For Each a As ListViewItem In lvListview.SelectedItems
-                Dim c As Object = lvListview.SelectedItems(i).Tag
-                ' The ID is set to 0 on the object held by the row itself before Save. Only
-                ' objects whose Save returns True are listed again.
-                c.ID = 0
+                Dim c As Object = lvListview.SelectedItems(i).Tag.Copy
+                ' A copy of the row's object, with ID 0, is saved, so the row keeps its own. Only
+                ' copies whose Save returns True are listed again.
                 If c.Save Then
                     Col.Add(c)
                 End If
