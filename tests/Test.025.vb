@@ -24,6 +24,17 @@ Public Class Test_025
         Return Test_024.Chay("SELECT ID FROM DATA_FOGiaoDichKhach WHERE Ma = N'" & sMa & "'")
     End Function
 
+    ''' <summary>A stay "GD" &amp; sSo with room sSo booked through J026.1, a restaurant bill, a goods line and a paper.</summary>
+    Private Function GiaoDichDayDu(ByVal sSo As String) As Integer
+        Dim nID As Integer = GiaoDichMoi("GD" & sSo)
+        Test_024.Chay("INSERT INTO DMUC_FOPhong (So) VALUES (N'" & sSo & "')")
+        Start.Jobs.J026_1(New String() {nID.ToString(), "add", sSo, "2026-12-10 14:00", "2026-12-12 12:00", "400000"})
+        Test_024.Chay("INSERT INTO DATA_FOGiaoDichNhaHang (Parent, DonGia, TongSoTien) VALUES (" & nID & ", 120000, 120000)")
+        Test_024.Chay("INSERT INTO DATA_GiaoDichHangHoaDichVu_KhachHang (Parent, SoLuong, TongSoTien) VALUES (" & nID & ", N'1', 30000)")
+        Test_024.Chay("INSERT INTO DATA_CHThongTinGiayTo (Parent, So) VALUES (" & nID & ", N'P" & sSo & "')")
+        Return nID
+    End Function
+
     Private Function Nap(ByVal nID As Integer) As BLFOGiaoDichKhach.BFOGiaoDichKhach
         Dim mObj As New BLFOGiaoDichKhach.BFOGiaoDichKhach With {.DBWork = Start.Program.DBWork, .ID = nID}
         mObj.Load()
@@ -32,12 +43,7 @@ Public Class Test_025
 
     <Test()> _
     Public Sub J025_1_TongTienTuCacChiTietVaXoaCaChiTiet()
-        Dim nID As Integer = GiaoDichMoi("GD251")
-        Test_024.Chay("INSERT INTO DMUC_FOPhong (So) VALUES (N'251')")
-        Start.Jobs.J026_1(New String() {nID.ToString(), "add", "251", "2026-12-10 14:00", "2026-12-12 12:00", "400000"})
-        Test_024.Chay("INSERT INTO DATA_FOGiaoDichNhaHang (Parent, DonGia, TongSoTien) VALUES (" & nID & ", 120000, 120000)")
-        Test_024.Chay("INSERT INTO DATA_GiaoDichHangHoaDichVu_KhachHang (Parent, SoLuong, TongSoTien) VALUES (" & nID & ", N'1', 30000)")
-        Test_024.Chay("INSERT INTO DATA_CHThongTinGiayTo (Parent, So) VALUES (" & nID & ", N'P251')")
+        Dim nID As Integer = GiaoDichDayDu("251")
         Start.Jobs.J025_1(New String() {nID.ToString()})
         Dim mObj As BLFOGiaoDichKhach.BFOGiaoDichKhach = Nap(nID)
         Assert.AreEqual("Công ty GD251 | 251 | 1", mObj.KhachHang.Ten & " | " & mObj.ChiTietPhong.DanhSachPhong & " | " & mObj.ChiTietGiayTo.Count)
@@ -50,12 +56,7 @@ Public Class Test_025
 
     <Test()> _
     Public Sub J025_1_BanSaoLaDoiTuongRiengVaGiuNguyenBanGoc()
-        Dim nID As Integer = GiaoDichMoi("GD254")
-        Test_024.Chay("INSERT INTO DMUC_FOPhong (So) VALUES (N'254')")
-        Start.Jobs.J026_1(New String() {nID.ToString(), "add", "254", "2026-12-10 14:00", "2026-12-12 12:00", "400000"})
-        Test_024.Chay("INSERT INTO DATA_FOGiaoDichNhaHang (Parent, DonGia, TongSoTien) VALUES (" & nID & ", 120000, 120000)")
-        Test_024.Chay("INSERT INTO DATA_GiaoDichHangHoaDichVu_KhachHang (Parent, SoLuong, TongSoTien) VALUES (" & nID & ", N'1', 30000)")
-        Test_024.Chay("INSERT INTO DATA_CHThongTinGiayTo (Parent, So) VALUES (" & nID & ", N'P254')")
+        Dim nID As Integer = GiaoDichDayDu("254")
         Dim mObj As BLFOGiaoDichKhach.BFOGiaoDichKhach = Nap(nID)
         Dim mCopy As BLFOGiaoDichKhach.BFOGiaoDichKhach = mObj.Copy(False, True)
         Assert.AreEqual(nID, mObj.ID)
