@@ -91,7 +91,7 @@ Partial Class DMUC_CHHotels_frm
         'cmdCancel
         '
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.cmdCancel.Location = New System.Drawing.Point(452, 147)
+        Me.cmdCancel.Location = New System.Drawing.Point(452, 475)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(80, 25)
         Me.cmdCancel.TabIndex = 5
@@ -99,7 +99,7 @@ Partial Class DMUC_CHHotels_frm
         '
         'cmdOk
         '
-        Me.cmdOk.Location = New System.Drawing.Point(373, 147)
+        Me.cmdOk.Location = New System.Drawing.Point(373, 475)
         Me.cmdOk.Name = "cmdOk"
         Me.cmdOk.Size = New System.Drawing.Size(80, 25)
         Me.cmdOk.TabIndex = 4
@@ -108,7 +108,7 @@ Partial Class DMUC_CHHotels_frm
         'cmdNone
         '
         Me.cmdNone.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdNone.Location = New System.Drawing.Point(294, 147)
+        Me.cmdNone.Location = New System.Drawing.Point(294, 475)
         Me.cmdNone.Name = "cmdNone"
         Me.cmdNone.Size = New System.Drawing.Size(80, 25)
         Me.cmdNone.Text = "&Done"
@@ -116,7 +116,7 @@ Partial Class DMUC_CHHotels_frm
         'cmdPrint
         '
         Me.cmdPrint.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdPrint.Location = New System.Drawing.Point(100, 147)
+        Me.cmdPrint.Location = New System.Drawing.Point(100, 475)
         Me.cmdPrint.Name = "cmdPrint"
         Me.cmdPrint.Size = New System.Drawing.Size(80, 25)
         Me.cmdPrint.Text = "&Print"
@@ -131,7 +131,7 @@ Partial Class DMUC_CHHotels_frm
         '
         'txtID
         '
-        Me.txtID.Location = New System.Drawing.Point(147, 40)
+        Me.txtID.Location = New System.Drawing.Point(190, 40)
         Me.txtID.MaxLength = 30
         Me.txtID.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtID.Name = "txtID"
@@ -142,14 +142,14 @@ Partial Class DMUC_CHHotels_frm
         'lblHotelGUID
         '
         Me.lblHotelGUID.AutoSize = True
-        Me.lblHotelGUID.Location = New System.Drawing.Point(37, 42)
+        Me.lblHotelGUID.Location = New System.Drawing.Point(37, 70)
         Me.lblHotelGUID.Name = "lblHotelGUID"
         Me.lblHotelGUID.Size = New System.Drawing.Size(87, 19)
         Me.lblHotelGUID.Text = "HotelGUID"
         '
         'txtHotelGUID
         '
-        Me.txtHotelGUID.Location = New System.Drawing.Point(147, 40)
+        Me.txtHotelGUID.Location = New System.Drawing.Point(190, 68)
         Me.txtHotelGUID.Name = "txtHotelGUID"
         Me.txtHotelGUID.Size = New System.Drawing.Size(116, 23)
         Me.txtHotelGUID.TabIndex = 1
@@ -158,14 +158,14 @@ Partial Class DMUC_CHHotels_frm
         'lblHotelCode
         '
         Me.lblHotelCode.AutoSize = True
-        Me.lblHotelCode.Location = New System.Drawing.Point(37, 42)
+        Me.lblHotelCode.Location = New System.Drawing.Point(37, 98)
         Me.lblHotelCode.Name = "lblHotelCode"
         Me.lblHotelCode.Size = New System.Drawing.Size(87, 19)
         Me.lblHotelCode.Text = "HotelCode"
         '
         'txtHotelCode
         '
-        Me.txtHotelCode.Location = New System.Drawing.Point(147, 40)
+        Me.txtHotelCode.Location = New System.Drawing.Point(190, 96)
         Me.txtHotelCode.MaxLength = 50
         Me.txtHotelCode.Name = "txtHotelCode"
         Me.txtHotelCode.Size = New System.Drawing.Size(116, 23)
@@ -175,14 +175,14 @@ Partial Class DMUC_CHHotels_frm
         'lblHotelName
         '
         Me.lblHotelName.AutoSize = True
-        Me.lblHotelName.Location = New System.Drawing.Point(37, 42)
+        Me.lblHotelName.Location = New System.Drawing.Point(37, 126)
         Me.lblHotelName.Name = "lblHotelName"
         Me.lblHotelName.Size = New System.Drawing.Size(87, 19)
         Me.lblHotelName.Text = "HotelName"
         '
         'txtHotelName
         '
-        Me.txtHotelName.Location = New System.Drawing.Point(147, 40)
+        Me.txtHotelName.Location = New System.Drawing.Point(190, 124)
         Me.txtHotelName.MaxLength = 250
         Me.txtHotelName.Name = "txtHotelName"
         Me.txtHotelName.Size = New System.Drawing.Size(116, 23)
@@ -192,14 +192,14 @@ Partial Class DMUC_CHHotels_frm
         'lblAddress
         '
         Me.lblAddress.AutoSize = True
-        Me.lblAddress.Location = New System.Drawing.Point(37, 42)
+        Me.lblAddress.Location = New System.Drawing.Point(37, 154)
         Me.lblAddress.Name = "lblAddress"
         Me.lblAddress.Size = New System.Drawing.Size(87, 19)
         Me.lblAddress.Text = "Address"
         '
         'txtAddress
         '
-        Me.txtAddress.Location = New System.Drawing.Point(147, 40)
+        Me.txtAddress.Location = New System.Drawing.Point(190, 152)
         Me.txtAddress.MaxLength = 50
         Me.txtAddress.Name = "txtAddress"
         Me.txtAddress.Size = New System.Drawing.Size(116, 23)
@@ -209,14 +209,14 @@ Partial Class DMUC_CHHotels_frm
         'lblAddressGUID
         '
         Me.lblAddressGUID.AutoSize = True
-        Me.lblAddressGUID.Location = New System.Drawing.Point(37, 42)
+        Me.lblAddressGUID.Location = New System.Drawing.Point(37, 182)
         Me.lblAddressGUID.Name = "lblAddressGUID"
         Me.lblAddressGUID.Size = New System.Drawing.Size(87, 19)
         Me.lblAddressGUID.Text = "AddressGUID"
         '
         'txtAddressGUID
         '
-        Me.txtAddressGUID.Location = New System.Drawing.Point(147, 40)
+        Me.txtAddressGUID.Location = New System.Drawing.Point(190, 180)
         Me.txtAddressGUID.Name = "txtAddressGUID"
         Me.txtAddressGUID.Size = New System.Drawing.Size(116, 23)
         Me.txtAddressGUID.TabIndex = 5
@@ -225,14 +225,14 @@ Partial Class DMUC_CHHotels_frm
         'lblDBName
         '
         Me.lblDBName.AutoSize = True
-        Me.lblDBName.Location = New System.Drawing.Point(37, 42)
+        Me.lblDBName.Location = New System.Drawing.Point(37, 210)
         Me.lblDBName.Name = "lblDBName"
         Me.lblDBName.Size = New System.Drawing.Size(87, 19)
         Me.lblDBName.Text = "DBName"
         '
         'txtDBName
         '
-        Me.txtDBName.Location = New System.Drawing.Point(147, 40)
+        Me.txtDBName.Location = New System.Drawing.Point(190, 208)
         Me.txtDBName.MaxLength = 50
         Me.txtDBName.Name = "txtDBName"
         Me.txtDBName.Size = New System.Drawing.Size(116, 23)
@@ -242,14 +242,14 @@ Partial Class DMUC_CHHotels_frm
         'lblIPAddress
         '
         Me.lblIPAddress.AutoSize = True
-        Me.lblIPAddress.Location = New System.Drawing.Point(37, 42)
+        Me.lblIPAddress.Location = New System.Drawing.Point(37, 238)
         Me.lblIPAddress.Name = "lblIPAddress"
         Me.lblIPAddress.Size = New System.Drawing.Size(87, 19)
         Me.lblIPAddress.Text = "IPAddress"
         '
         'txtIPAddress
         '
-        Me.txtIPAddress.Location = New System.Drawing.Point(147, 40)
+        Me.txtIPAddress.Location = New System.Drawing.Point(190, 236)
         Me.txtIPAddress.MaxLength = 50
         Me.txtIPAddress.Name = "txtIPAddress"
         Me.txtIPAddress.Size = New System.Drawing.Size(116, 23)
@@ -259,14 +259,14 @@ Partial Class DMUC_CHHotels_frm
         'lblDBNameMELREMEX
         '
         Me.lblDBNameMELREMEX.AutoSize = True
-        Me.lblDBNameMELREMEX.Location = New System.Drawing.Point(37, 42)
+        Me.lblDBNameMELREMEX.Location = New System.Drawing.Point(37, 266)
         Me.lblDBNameMELREMEX.Name = "lblDBNameMELREMEX"
         Me.lblDBNameMELREMEX.Size = New System.Drawing.Size(87, 19)
         Me.lblDBNameMELREMEX.Text = "DBNameMELREMEX"
         '
         'txtDBNameMELREMEX
         '
-        Me.txtDBNameMELREMEX.Location = New System.Drawing.Point(147, 40)
+        Me.txtDBNameMELREMEX.Location = New System.Drawing.Point(190, 264)
         Me.txtDBNameMELREMEX.MaxLength = 50
         Me.txtDBNameMELREMEX.Name = "txtDBNameMELREMEX"
         Me.txtDBNameMELREMEX.Size = New System.Drawing.Size(116, 23)
@@ -276,14 +276,14 @@ Partial Class DMUC_CHHotels_frm
         'lblIPAddressMELREMEX
         '
         Me.lblIPAddressMELREMEX.AutoSize = True
-        Me.lblIPAddressMELREMEX.Location = New System.Drawing.Point(37, 42)
+        Me.lblIPAddressMELREMEX.Location = New System.Drawing.Point(37, 294)
         Me.lblIPAddressMELREMEX.Name = "lblIPAddressMELREMEX"
         Me.lblIPAddressMELREMEX.Size = New System.Drawing.Size(87, 19)
         Me.lblIPAddressMELREMEX.Text = "IPAddressMELREMEX"
         '
         'txtIPAddressMELREMEX
         '
-        Me.txtIPAddressMELREMEX.Location = New System.Drawing.Point(147, 40)
+        Me.txtIPAddressMELREMEX.Location = New System.Drawing.Point(190, 292)
         Me.txtIPAddressMELREMEX.MaxLength = 50
         Me.txtIPAddressMELREMEX.Name = "txtIPAddressMELREMEX"
         Me.txtIPAddressMELREMEX.Size = New System.Drawing.Size(116, 23)
@@ -293,14 +293,14 @@ Partial Class DMUC_CHHotels_frm
         'lblHotelNotes
         '
         Me.lblHotelNotes.AutoSize = True
-        Me.lblHotelNotes.Location = New System.Drawing.Point(37, 42)
+        Me.lblHotelNotes.Location = New System.Drawing.Point(37, 322)
         Me.lblHotelNotes.Name = "lblHotelNotes"
         Me.lblHotelNotes.Size = New System.Drawing.Size(87, 19)
         Me.lblHotelNotes.Text = "HotelNotes"
         '
         'txtHotelNotes
         '
-        Me.txtHotelNotes.Location = New System.Drawing.Point(147, 40)
+        Me.txtHotelNotes.Location = New System.Drawing.Point(190, 320)
         Me.txtHotelNotes.MaxLength = 500
         Me.txtHotelNotes.Name = "txtHotelNotes"
         Me.txtHotelNotes.Size = New System.Drawing.Size(116, 23)
@@ -310,14 +310,14 @@ Partial Class DMUC_CHHotels_frm
         'lblPortNo
         '
         Me.lblPortNo.AutoSize = True
-        Me.lblPortNo.Location = New System.Drawing.Point(37, 42)
+        Me.lblPortNo.Location = New System.Drawing.Point(37, 350)
         Me.lblPortNo.Name = "lblPortNo"
         Me.lblPortNo.Size = New System.Drawing.Size(87, 19)
         Me.lblPortNo.Text = "PortNo"
         '
         'txtPortNo
         '
-        Me.txtPortNo.Location = New System.Drawing.Point(147, 40)
+        Me.txtPortNo.Location = New System.Drawing.Point(190, 348)
         Me.txtPortNo.MaxLength = 30
         Me.txtPortNo.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtPortNo.Name = "txtPortNo"
@@ -328,14 +328,14 @@ Partial Class DMUC_CHHotels_frm
         'lblHotelCode1
         '
         Me.lblHotelCode1.AutoSize = True
-        Me.lblHotelCode1.Location = New System.Drawing.Point(37, 42)
+        Me.lblHotelCode1.Location = New System.Drawing.Point(37, 378)
         Me.lblHotelCode1.Name = "lblHotelCode1"
         Me.lblHotelCode1.Size = New System.Drawing.Size(87, 19)
         Me.lblHotelCode1.Text = "HotelCode1"
         '
         'txtHotelCode1
         '
-        Me.txtHotelCode1.Location = New System.Drawing.Point(147, 40)
+        Me.txtHotelCode1.Location = New System.Drawing.Point(190, 376)
         Me.txtHotelCode1.MaxLength = 200
         Me.txtHotelCode1.Name = "txtHotelCode1"
         Me.txtHotelCode1.Size = New System.Drawing.Size(116, 23)
@@ -345,14 +345,14 @@ Partial Class DMUC_CHHotels_frm
         'lblHotelCode2
         '
         Me.lblHotelCode2.AutoSize = True
-        Me.lblHotelCode2.Location = New System.Drawing.Point(37, 42)
+        Me.lblHotelCode2.Location = New System.Drawing.Point(37, 406)
         Me.lblHotelCode2.Name = "lblHotelCode2"
         Me.lblHotelCode2.Size = New System.Drawing.Size(87, 19)
         Me.lblHotelCode2.Text = "HotelCode2"
         '
         'txtHotelCode2
         '
-        Me.txtHotelCode2.Location = New System.Drawing.Point(147, 40)
+        Me.txtHotelCode2.Location = New System.Drawing.Point(190, 404)
         Me.txtHotelCode2.MaxLength = 200
         Me.txtHotelCode2.Name = "txtHotelCode2"
         Me.txtHotelCode2.Size = New System.Drawing.Size(116, 23)
@@ -362,14 +362,14 @@ Partial Class DMUC_CHHotels_frm
         'lblHotelCode3
         '
         Me.lblHotelCode3.AutoSize = True
-        Me.lblHotelCode3.Location = New System.Drawing.Point(37, 42)
+        Me.lblHotelCode3.Location = New System.Drawing.Point(37, 434)
         Me.lblHotelCode3.Name = "lblHotelCode3"
         Me.lblHotelCode3.Size = New System.Drawing.Size(87, 19)
         Me.lblHotelCode3.Text = "HotelCode3"
         '
         'txtHotelCode3
         '
-        Me.txtHotelCode3.Location = New System.Drawing.Point(147, 40)
+        Me.txtHotelCode3.Location = New System.Drawing.Point(190, 432)
         Me.txtHotelCode3.MaxLength = 200
         Me.txtHotelCode3.Name = "txtHotelCode3"
         Me.txtHotelCode3.Size = New System.Drawing.Size(116, 23)
@@ -381,7 +381,7 @@ Partial Class DMUC_CHHotels_frm
         Me.AutoScaleBaseSize = New System.Drawing.Size(6, 16)
         Me.CancelButton = Me.cmdCancel
         Me.AcceptButton = Me.cmdOk
-        Me.ClientSize = New System.Drawing.Size(557, 194)
+        Me.ClientSize = New System.Drawing.Size(557, 522)
         Me.Controls.Add(Me.txtID)
         Me.Controls.Add(Me.lblID)
         Me.Controls.Add(Me.txtHotelGUID)
