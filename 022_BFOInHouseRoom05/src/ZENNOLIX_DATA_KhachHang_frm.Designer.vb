@@ -78,7 +78,7 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'cmdCancel
         '
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.cmdCancel.Location = New System.Drawing.Point(452, 147)
+        Me.cmdCancel.Location = New System.Drawing.Point(452, 410)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(80, 25)
         Me.cmdCancel.TabIndex = 5
@@ -86,7 +86,7 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         '
         'cmdOk
         '
-        Me.cmdOk.Location = New System.Drawing.Point(373, 147)
+        Me.cmdOk.Location = New System.Drawing.Point(373, 410)
         Me.cmdOk.Name = "cmdOk"
         Me.cmdOk.Size = New System.Drawing.Size(80, 25)
         Me.cmdOk.TabIndex = 4
@@ -95,7 +95,7 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'cmdNone
         '
         Me.cmdNone.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdNone.Location = New System.Drawing.Point(294, 147)
+        Me.cmdNone.Location = New System.Drawing.Point(294, 410)
         Me.cmdNone.Name = "cmdNone"
         Me.cmdNone.Size = New System.Drawing.Size(80, 25)
         Me.cmdNone.Text = "&Done"
@@ -103,7 +103,7 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'cmdPrint
         '
         Me.cmdPrint.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdPrint.Location = New System.Drawing.Point(100, 147)
+        Me.cmdPrint.Location = New System.Drawing.Point(100, 410)
         Me.cmdPrint.Name = "cmdPrint"
         Me.cmdPrint.Size = New System.Drawing.Size(80, 25)
         Me.cmdPrint.Text = "&Print"
@@ -129,14 +129,14 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'lblGUID
         '
         Me.lblGUID.AutoSize = True
-        Me.lblGUID.Location = New System.Drawing.Point(37, 42)
+        Me.lblGUID.Location = New System.Drawing.Point(37, 72)
         Me.lblGUID.Name = "lblGUID"
         Me.lblGUID.Size = New System.Drawing.Size(87, 19)
         Me.lblGUID.Text = "GUID"
         '
         'txtGUID
         '
-        Me.txtGUID.Location = New System.Drawing.Point(147, 40)
+        Me.txtGUID.Location = New System.Drawing.Point(147, 70)
         Me.txtGUID.Name = "txtGUID"
         Me.txtGUID.Size = New System.Drawing.Size(116, 23)
         Me.txtGUID.TabIndex = 1
@@ -145,14 +145,14 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'lblMa
         '
         Me.lblMa.AutoSize = True
-        Me.lblMa.Location = New System.Drawing.Point(37, 42)
+        Me.lblMa.Location = New System.Drawing.Point(37, 102)
         Me.lblMa.Name = "lblMa"
         Me.lblMa.Size = New System.Drawing.Size(87, 19)
         Me.lblMa.Text = "Ma"
         '
         'txtMa
         '
-        Me.txtMa.Location = New System.Drawing.Point(147, 40)
+        Me.txtMa.Location = New System.Drawing.Point(147, 100)
         Me.txtMa.MaxLength = 50
         Me.txtMa.Name = "txtMa"
         Me.txtMa.Size = New System.Drawing.Size(116, 23)
@@ -162,14 +162,14 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'lblTen
         '
         Me.lblTen.AutoSize = True
-        Me.lblTen.Location = New System.Drawing.Point(37, 42)
+        Me.lblTen.Location = New System.Drawing.Point(37, 132)
         Me.lblTen.Name = "lblTen"
         Me.lblTen.Size = New System.Drawing.Size(87, 19)
         Me.lblTen.Text = "Ten"
         '
         'txtTen
         '
-        Me.txtTen.Location = New System.Drawing.Point(147, 40)
+        Me.txtTen.Location = New System.Drawing.Point(147, 130)
         Me.txtTen.MaxLength = 250
         Me.txtTen.Name = "txtTen"
         Me.txtTen.Size = New System.Drawing.Size(116, 23)
@@ -179,14 +179,14 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'lblTenNN
         '
         Me.lblTenNN.AutoSize = True
-        Me.lblTenNN.Location = New System.Drawing.Point(37, 42)
+        Me.lblTenNN.Location = New System.Drawing.Point(37, 162)
         Me.lblTenNN.Name = "lblTenNN"
         Me.lblTenNN.Size = New System.Drawing.Size(87, 19)
         Me.lblTenNN.Text = "TenNN"
         '
         'txtTenNN
         '
-        Me.txtTenNN.Location = New System.Drawing.Point(147, 40)
+        Me.txtTenNN.Location = New System.Drawing.Point(147, 160)
         Me.txtTenNN.MaxLength = 250
         Me.txtTenNN.Name = "txtTenNN"
         Me.txtTenNN.Size = New System.Drawing.Size(116, 23)
@@ -196,14 +196,14 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'lblGhiChu
         '
         Me.lblGhiChu.AutoSize = True
-        Me.lblGhiChu.Location = New System.Drawing.Point(37, 42)
+        Me.lblGhiChu.Location = New System.Drawing.Point(37, 192)
         Me.lblGhiChu.Name = "lblGhiChu"
         Me.lblGhiChu.Size = New System.Drawing.Size(87, 19)
         Me.lblGhiChu.Text = "GhiChu"
         '
         'txtGhiChu
         '
-        Me.txtGhiChu.Location = New System.Drawing.Point(147, 40)
+        Me.txtGhiChu.Location = New System.Drawing.Point(147, 190)
         Me.txtGhiChu.MaxLength = 500
         Me.txtGhiChu.Name = "txtGhiChu"
         Me.txtGhiChu.Size = New System.Drawing.Size(116, 23)
@@ -214,14 +214,14 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'lblIsDeleted
         '
         Me.lblIsDeleted.AutoSize = True
-        Me.lblIsDeleted.Location = New System.Drawing.Point(37, 42)
+        Me.lblIsDeleted.Location = New System.Drawing.Point(37, 222)
         Me.lblIsDeleted.Name = "lblIsDeleted"
         Me.lblIsDeleted.Size = New System.Drawing.Size(87, 19)
         Me.lblIsDeleted.Text = "IsDeleted"
         '
         'txtIsDeleted
         '
-        Me.txtIsDeleted.Location = New System.Drawing.Point(147, 40)
+        Me.txtIsDeleted.Location = New System.Drawing.Point(147, 220)
         Me.txtIsDeleted.Name = "txtIsDeleted"
         Me.txtIsDeleted.Size = New System.Drawing.Size(116, 23)
         Me.txtIsDeleted.TabIndex = 6
@@ -230,14 +230,14 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'lblCreateDate
         '
         Me.lblCreateDate.AutoSize = True
-        Me.lblCreateDate.Location = New System.Drawing.Point(37, 42)
+        Me.lblCreateDate.Location = New System.Drawing.Point(37, 252)
         Me.lblCreateDate.Name = "lblCreateDate"
         Me.lblCreateDate.Size = New System.Drawing.Size(87, 19)
         Me.lblCreateDate.Text = "CreateDate"
         '
         'txtCreateDate
         '
-        Me.txtCreateDate.Location = New System.Drawing.Point(147, 40)
+        Me.txtCreateDate.Location = New System.Drawing.Point(147, 250)
         Me.txtCreateDate.MaxLength = 15
         Me.txtCreateDate.Name = "txtCreateDate"
         Me.txtCreateDate.Size = New System.Drawing.Size(116, 23)
@@ -247,14 +247,14 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'lblUserID
         '
         Me.lblUserID.AutoSize = True
-        Me.lblUserID.Location = New System.Drawing.Point(37, 42)
+        Me.lblUserID.Location = New System.Drawing.Point(37, 282)
         Me.lblUserID.Name = "lblUserID"
         Me.lblUserID.Size = New System.Drawing.Size(87, 19)
         Me.lblUserID.Text = "UserID"
         '
         'txtUserID
         '
-        Me.txtUserID.Location = New System.Drawing.Point(147, 40)
+        Me.txtUserID.Location = New System.Drawing.Point(147, 280)
         Me.txtUserID.Name = "txtUserID"
         Me.txtUserID.Size = New System.Drawing.Size(116, 23)
         Me.txtUserID.TabIndex = 8
@@ -263,14 +263,14 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'lblAutoID
         '
         Me.lblAutoID.AutoSize = True
-        Me.lblAutoID.Location = New System.Drawing.Point(37, 42)
+        Me.lblAutoID.Location = New System.Drawing.Point(37, 312)
         Me.lblAutoID.Name = "lblAutoID"
         Me.lblAutoID.Size = New System.Drawing.Size(87, 19)
         Me.lblAutoID.Text = "AutoID"
         '
         'txtAutoID
         '
-        Me.txtAutoID.Location = New System.Drawing.Point(147, 40)
+        Me.txtAutoID.Location = New System.Drawing.Point(147, 310)
         Me.txtAutoID.MaxLength = 30
         Me.txtAutoID.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.txtAutoID.Name = "txtAutoID"
@@ -281,14 +281,14 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'lblNgayBatDau
         '
         Me.lblNgayBatDau.AutoSize = True
-        Me.lblNgayBatDau.Location = New System.Drawing.Point(37, 42)
+        Me.lblNgayBatDau.Location = New System.Drawing.Point(37, 342)
         Me.lblNgayBatDau.Name = "lblNgayBatDau"
         Me.lblNgayBatDau.Size = New System.Drawing.Size(87, 19)
         Me.lblNgayBatDau.Text = "NgayBatDau"
         '
         'txtNgayBatDau
         '
-        Me.txtNgayBatDau.Location = New System.Drawing.Point(147, 40)
+        Me.txtNgayBatDau.Location = New System.Drawing.Point(147, 340)
         Me.txtNgayBatDau.MaxLength = 15
         Me.txtNgayBatDau.Name = "txtNgayBatDau"
         Me.txtNgayBatDau.Size = New System.Drawing.Size(116, 23)
@@ -298,14 +298,14 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         'lblNgayKetThuc
         '
         Me.lblNgayKetThuc.AutoSize = True
-        Me.lblNgayKetThuc.Location = New System.Drawing.Point(37, 42)
+        Me.lblNgayKetThuc.Location = New System.Drawing.Point(37, 372)
         Me.lblNgayKetThuc.Name = "lblNgayKetThuc"
         Me.lblNgayKetThuc.Size = New System.Drawing.Size(87, 19)
         Me.lblNgayKetThuc.Text = "NgayKetThuc"
         '
         'txtNgayKetThuc
         '
-        Me.txtNgayKetThuc.Location = New System.Drawing.Point(147, 40)
+        Me.txtNgayKetThuc.Location = New System.Drawing.Point(147, 370)
         Me.txtNgayKetThuc.MaxLength = 15
         Me.txtNgayKetThuc.Name = "txtNgayKetThuc"
         Me.txtNgayKetThuc.Size = New System.Drawing.Size(116, 23)
@@ -317,7 +317,7 @@ Partial Class ZENNOLIX_DATA_KhachHang_frm
         Me.AutoScaleBaseSize = New System.Drawing.Size(6, 16)
         Me.CancelButton = Me.cmdCancel
         Me.AcceptButton = Me.cmdOk
-        Me.ClientSize = New System.Drawing.Size(557, 194)
+        Me.ClientSize = New System.Drawing.Size(557, 457)
         Me.Controls.Add(Me.txtID)
         Me.Controls.Add(Me.lblID)
         Me.Controls.Add(Me.txtGUID)
