@@ -75,7 +75,7 @@ Partial Class View_TIEN_THU_DUOC_FRM_COLL
         'cmdClose
         '
         Me.cmdClose.DialogResult = System.Windows.Forms.DialogResult.None
-        Me.cmdClose.Location = New System.Drawing.Point(510, 147)
+        Me.cmdClose.Location = New System.Drawing.Point(531, 147)
         Me.cmdClose.Name = "cmdClose"
         Me.cmdClose.Size = New System.Drawing.Size(80, 25)
         Me.cmdClose.Text = "&Close"
@@ -407,7 +407,7 @@ Partial Class View_TIEN_THU_DUOC_FRM_COLL
         Me.AutoScaleBaseSize = New System.Drawing.Size(6, 16)
         Me.CancelButton = Me.cmdCancel
         Me.AcceptButton = Me.cmdOk
-        Me.ClientSize = New System.Drawing.Size(557, 194)
+        Me.ClientSize = New System.Drawing.Size(640, 606)
         Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.StatusStrip1)
         Me.Controls.Add(Me.txtSoPhong)
