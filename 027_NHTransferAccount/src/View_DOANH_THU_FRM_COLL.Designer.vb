@@ -395,6 +395,7 @@ Partial Class View_DOANH_THU_FRM_COLL
         Me.Name = "View_DOANH_THU_FRM"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "View_DOANH_THU_FRM"
+        Me.Panel1.ResumeLayout(false)
         Me.ResumeLayout(false)
         Me.MenuStrip.ResumeLayout(false)
         Me.MenuStrip.PerformLayout

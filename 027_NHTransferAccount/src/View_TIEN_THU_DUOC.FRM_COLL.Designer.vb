@@ -439,6 +439,7 @@ Partial Class View_TIEN_THU_DUOC_FRM_COLL
         Me.Name = "View_TIEN_THU_DUOC_FRM"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "View_TIEN_THU_DUOC_FRM"
+        Me.Panel1.ResumeLayout(False)
         Me.ResumeLayout(False)
         Me.MenuStrip.ResumeLayout(False)
         Me.MenuStrip.PerformLayout()
