@@ -67,4 +67,25 @@ Public Class Test_026
         Assert.AreEqual(New Double() {1500000, 100000, 1400000}, New Double() {mObj.ThanhTien, mObj.SoTienGiam, mObj.TongSoTien})
     End Sub
 
+    <Test()> _
+    Public Sub J026_2_PhongGoRoiDoiHoacBoDoKhongBiGiu()
+        For Each sSo As String In New String() {"204", "205", "206"}
+            Test_024.Chay("INSERT INTO DMUC_FOPhong (So) VALUES (N'" & sSo & "')")
+        Next
+        ' 204 is typed and then changed to 205, which is taken with OK; 206 is typed in the next
+        ' blank entry, which is left with Dừng.
+        Test_024.Khi("frmGiaoDichPhong", Sub(f)
+                                             For Each sSo As String In New String() {"204", "205"}
+                                                 Test_024.Go(f, "txtSoPhong", sSo)
+                                                 Test_024.SuKien(Test_024.O(f, "txtSoPhong"), "OnLeave")
+                                             Next
+                                             Test_024.Go(f, "txtNgayDat", "2026-12-10", "txtNgayTra", "2026-12-11", "txtDonGia", "300000", "cmdOk", "txtSoPhong", "206")
+                                             Test_024.SuKien(Test_024.O(f, "txtSoPhong"), "OnLeave")
+                                             Test_024.Go(f, "cmdNone")
+                                         End Sub)
+        Start.Jobs.J026_2(New String() {})
+        Dim aTrangThai = New String() {"204", "205", "206"}.Select(Function(s) CInt(Test_024.Chay("SELECT TrangThai FROM DMUC_FOPhong WHERE So = N'" & s & "'")))
+        CollectionAssert.AreEqual(New Integer() {0, 1, 0}, aTrangThai)
+    End Sub
+
 End Class

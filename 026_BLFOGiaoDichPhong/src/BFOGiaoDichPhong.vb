@@ -327,6 +327,9 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
                 ' properties as they were.
                 If .DialogResult = DialogResult.OK Then
                     TakeObject()
+                    ' A room typed in the dialog's number box is marked occupied now that the stay
+                    ' is taken.
+                    If mvarPhong.TrangThai = BLFOPhong05.BFOPhong.TypeTrangThaiPhong.Key Then mvarPhong.UpdateTrangThaiPhong(BLFOPhong05.BFOPhong.TypeTrangThaiPhong.Key)
                     Show = True
                 Else
                     Show = False

@@ -115,6 +115,8 @@ DataErr:
         ' to the form for the next entry.
         If mvarInputData Then
             mvarObjCurrent.TakeObject()
+            ' A room typed in the number box is marked occupied only now that its stay is taken.
+            If mvarObjCurrent.Phong.TrangThai = TypeTrangThaiPhong.Key Then mvarObjCurrent.Phong.UpdateTrangThaiPhong(TypeTrangThaiPhong.Key)
             mvarObjCurrent.DBWork = mvarCol.DBWork
             mvarObjCurrent.DataIOMethod = mvarCol.DataIOMethod
             mvarObjCurrent.TableName = mvarCol.TableName
@@ -310,11 +312,12 @@ DataErr:
                 sender.select()
                 Exit Sub
             End If
-            ' The room is attached and marked occupied both in memory and through
-            ' UpdateTrangThaiPhong as soon as the box is left, before OK is pressed.
+            ' The room is attached and marked occupied in memory as soon as the box is left. Only OK
+            ' (here in add mode, in BFOGiaoDichPhong.Show in edit mode) writes the mark through
+            ' UpdateTrangThaiPhong, so a room typed and then changed or cancelled is not marked in
+            ' the database.
             mvarObjCurrent.Phong = ObjItem
             mvarObjCurrent.Phong.TrangThai = TypeTrangThaiPhong.Key
-            ObjItem.UpdateTrangThaiPhong(TypeTrangThaiPhong.Key)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, mObject.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
