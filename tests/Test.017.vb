@@ -88,4 +88,25 @@ Public Class Test_017
         End Using
     End Sub
 
+    <Test()> _
+    Public Sub J017_1_PartOfACodeTypedStaysInTheCodeBox()
+        Using cn As SqlConnection = StandIn.Open()
+            Dim cmd As New SqlCommand("INSERT INTO DMUC_CHHangHoaDichVu (Ma, Ten) VALUES (N'K17B1', N'Bánh mì')", cn)
+            cmd.ExecuteNonQuery()
+            Start.Program.DBWork = cn
+            Dim aThay As String() = Nothing
+            UI.WhenShown(Of Form)(Sub(f)
+                                      ' Typed key by key at the caret, as the keyboard does.
+                                      Dim txtMa As TextBox = f.Controls("txtMa")
+                                      For Each c As Char In "k17b"
+                                          txtMa.SelectedText = c
+                                      Next
+                                      aThay = New String() {txtMa.Text, f.Controls("cboHangHoa").Text}
+                                      CType(f.Controls("cmdCancel"), Button).PerformClick()
+                                  End Sub)
+            Start.Jobs.J017_1(New String() {"DATA_GiaoDichHangHoaDichVuKhac", "704", "new"})
+            Assert.AreEqual(New String() {"k17b", "Bánh mì"}, aThay)
+        End Using
+    End Sub
+
 End Class

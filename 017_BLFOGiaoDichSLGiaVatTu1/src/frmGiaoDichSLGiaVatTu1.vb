@@ -145,13 +145,16 @@ ExitLine:
 				Case sender Is cboHangHoa
 					mvarObjCurrent.HangHoa = cboHangHoa.SelectedItem
 					' Writing the code raises txtMa_TextChanged, which skips its lookup here
-					' so the picked item is kept.
-					Try
-						mvarSettingMa = True
-						txtMa.Text = mvarObjCurrent.HangHoa.Ma
-					Finally
-						mvarSettingMa = False
-					End Try
+					' so the picked item is kept. An item found from the code box leaves the
+					' typed code as it is.
+					If Not mvarSettingMa Then
+						Try
+							mvarSettingMa = True
+							txtMa.Text = mvarObjCurrent.HangHoa.Ma
+						Finally
+							mvarSettingMa = False
+						End Try
+					End If
 			End Select
 			' OK stays disabled from Load until an item is picked.
 			cmdOk.Enabled = True
@@ -170,8 +173,13 @@ ExitLine:
 				' treats ?, # and [ in the input as wildcards, and empty text matches the first
 				' item.
 				If objHangHoa.Ma.ToUpper Like sender.Text.ToUpper & "*" Then
-					cboHangHoa.Text = objHangHoa.Ten
-					cboHangHoa.SelectedItem = objHangHoa
+					Try
+						mvarSettingMa = True
+						cboHangHoa.Text = objHangHoa.Ten
+						cboHangHoa.SelectedItem = objHangHoa
+					Finally
+						mvarSettingMa = False
+					End Try
 					Exit Sub
 				End If
 			Next
