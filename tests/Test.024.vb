@@ -8,12 +8,17 @@ Public Class Test_024
 
     Private Shared mLoi As New List(Of String)
     Private Shared mCanh As Timer
+    ''' <summary>
+    ''' A part of each message box a test expects, in order; any other fails the test.
+    ''' </summary>
+    Friend Shared mLoiCho As New List(Of String)
 
     <SetUp()> _
     Public Shared Sub MoKetNoi()
         Start.Program.DBWork = StandIn.Open()
         Start.Program.UserLogin = StandIn.User(Start.Program.DBWork)
         mLoi.Clear()
+        mLoiCho.Clear()
         ' A message box would wait for a user: it is noted and closed, and fails the test.
         mCanh = Khi("MessageBoxForm", Sub(f)
                                             mLoi.Add(f.Text & ": " & String.Join(" | ", f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) CStr(x.GetValue(f)))))
@@ -25,7 +30,10 @@ Public Class Test_024
     Public Shared Sub DongKetNoi()
         mCanh.Dispose()
         Start.Program.DBWork.Close()
-        Assert.IsEmpty(mLoi)
+        Assert.AreEqual(mLoiCho.Count, mLoi.Count, String.Join(" / ", mLoi))
+        For i As Integer = 0 To mLoiCho.Count - 1
+            StringAssert.Contains(mLoiCho(i), mLoi(i))
+        Next
     End Sub
 
     <Test()> _

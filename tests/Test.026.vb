@@ -88,4 +88,28 @@ Public Class Test_026
         CollectionAssert.AreEqual(New Integer() {0, 1, 0}, aTrangThai)
     End Sub
 
+    <Test()> _
+    Public Sub J026_2_NgayTraTrongThiKhongLuuGiaoDichMoi()
+        Test_024.Chay("INSERT INTO DMUC_FOPhong (So) VALUES (N'207')")
+        Test_024.mLoiCho.Add("Date")
+        Test_024.Khi("frmGiaoDichPhong", Sub(f)
+                                             Test_024.Go(f, "txtSoPhong", "207")
+                                             Test_024.SuKien(Test_024.O(f, "txtSoPhong"), "OnLeave")
+                                             Test_024.Go(f, "txtNgayDat", "2026-12-10", "txtNgayTra", "", "txtDonGia", "300000", "cmdOk", "cmdNone")
+                                         End Sub)
+        Dim sRa As String = Test_002.Run(AddressOf Start.Jobs.J026_2)
+        StringAssert.DoesNotContain("207", sRa)
+        Assert.AreEqual(0, CInt(Test_024.Chay("SELECT TrangThai FROM DMUC_FOPhong WHERE So = N'207'")))
+    End Sub
+
+    <Test()> _
+    Public Sub J026_2_SuaMaNgayTraTrongThiKhongLuu()
+        Test_024.Chay("INSERT INTO DMUC_FOPhong (So, TrangThai) VALUES (N'208', 1)")
+        Start.Jobs.J026_1(New String() {"79", "add", "208", "2026-12-10 14:00", "2026-12-12 12:00", "400000"})
+        Dim nID As Integer = Test_024.Chay("SELECT ID FROM DATA_FOGiaoDichPhong WHERE Parent = 79")
+        Test_024.mLoiCho.Add("Date")
+        Test_024.Khi("frmGiaoDichPhong", Sub(f) Test_024.Go(f, "txtNgayTra", "", "txtDonGia", "600000", "cmdOk"))
+        StringAssert.DoesNotContain("Saved: True", Test_002.Run(AddressOf Start.Jobs.J026_2, nID.ToString()))
+    End Sub
+
 End Class

@@ -299,8 +299,8 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
     End Property
 
     ''' <summary>
-    ''' Opens the stay dialog modally and returns True only when it is closed with OK. The room and
-    ''' goods collections are handed to the form before the controls are filled.
+    ''' Opens the stay dialog modally and returns True only when it is closed with OK and read back.
+    ''' The room and goods collections are handed to the form before the controls are filled.
     ''' </summary>
     Public Function Show(ByRef mColPhong As BLFOPhong05.BFOColPhong, ByRef mColHangHoa As BLKVatTu60.BLColVatTu1, ByRef mColDichVu As BLKVatTu60.BLColVatTu1, Optional ByVal mObjPhong As BLFOPhong05.BFOPhong = Nothing, Optional ByRef frmCaption As String = "") As Boolean
 
@@ -324,13 +324,12 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
                 ShowObject()
                 .ShowDialog()
                 ' Only OK copies the dialog back into the object. Any other result leaves the
-                ' properties as they were.
+                ' properties as they were; a dialog that cannot be read back returns False.
                 If .DialogResult = DialogResult.OK Then
-                    TakeObject()
+                    Show = TakeObject()
                     ' A room typed in the dialog's number box is marked occupied now that the stay
                     ' is taken.
-                    If mvarPhong.TrangThai = BLFOPhong05.BFOPhong.TypeTrangThaiPhong.Key Then mvarPhong.UpdateTrangThaiPhong(BLFOPhong05.BFOPhong.TypeTrangThaiPhong.Key)
-                    Show = True
+                    If Show AndAlso mvarPhong.TrangThai = BLFOPhong05.BFOPhong.TypeTrangThaiPhong.Key Then mvarPhong.UpdateTrangThaiPhong(BLFOPhong05.BFOPhong.TypeTrangThaiPhong.Key)
                 Else
                     Show = False
                 End If

@@ -112,9 +112,9 @@ DataErr:
         If Not CheckValid() Then Exit Sub
         ' In add mode, the object takes its settings from the collection, is saved only when
         ' IsSaveInput is set, and is added to the collection. A fresh blank object is then bound
-        ' to the form for the next entry.
+        ' to the form for the next entry. An entry that cannot be read back stays in the dialog.
         If mvarInputData Then
-            mvarObjCurrent.TakeObject()
+            If Not mvarObjCurrent.TakeObject() Then Exit Sub
             ' A room typed in the number box is marked occupied only now that its stay is taken.
             If mvarObjCurrent.Phong.TrangThai = TypeTrangThaiPhong.Key Then mvarObjCurrent.Phong.UpdateTrangThaiPhong(TypeTrangThaiPhong.Key)
             mvarObjCurrent.DBWork = mvarCol.DBWork
