@@ -43,7 +43,7 @@ Public Class BFOGiaoDichPhong
     Private mvarTableNameCacGiaoDichHHDVKhac As String
     ReadOnly Property ThoiGianLuuTru() As TimeSpan
         Get
-            Return mvarNgayDat.Subtract(mvarNgayTra)
+            Return mvarNgayTra.Subtract(mvarNgayDat)
         End Get
     End Property
     Property DonViTinh() As TimeSpan
