@@ -300,7 +300,7 @@ Public Class BARColDetails
             ' Rows are appended to whatever the collection already holds and keyed by each entry's
             ' Count. Call RemoveAll before reloading, or duplicate keys will be refused.
             For Each mRow In mList
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Me.Add(mObj)
                 If Not prg Is Nothing Then
                     prg.Value = prg.Value + 1
@@ -351,7 +351,7 @@ Public Class BARColDetails
             End If
 
             For Each mRow In mList
-                GetObjectImport(mObj, mRow)
+                If Not GetObjectImport(mObj, mRow) Then Return False
                 Me.Add(mObj)
                 If Not prg Is Nothing Then
                     prg.Value = prg.Value + 1
@@ -419,7 +419,7 @@ Public Class BARColDetails
             End If
 
             For Each mRow In mList
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Me.Add(mObj)
                 If Not prg Is Nothing Then
                     prg.Value = prg.Value + 1
@@ -467,7 +467,7 @@ Public Class BARColDetails
             End If
 
             For Each mRow In mList
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Me.Add(mObj)
                 If Not prg Is Nothing Then
                     prg.Value = prg.Value + 1
@@ -519,7 +519,7 @@ Public Class BARColDetails
             End If
 
             For Each mRow In mList
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Me.Add(mObj)
                 If Not prg Is Nothing Then
                     prg.Value = prg.Value + 1
@@ -566,7 +566,7 @@ Public Class BARColDetails
             End If
 
             For Each mRow In mList
-                GetObject(mObj, mRow)
+                If Not GetObject(mObj, mRow) Then Return False
                 Me.Add(mObj)
                 If Not prg Is Nothing Then
                     prg.Value = prg.Value + 1
