@@ -117,6 +117,9 @@ Public Class Test_027
             Assert.AreEqual("154B K2", Acc("SELECT tk_no + ' ' + ma_kho FROM ph1501 WHERE dien_giai LIKE '%B003%' AND ma_mon_an = 'MB'"))
             Assert.AreEqual("154C K2", Acc("SELECT tk_no + ' ' + ma_kho FROM ph1501 WHERE dien_giai LIKE '%B003%' AND ma_mon_an = 'MM'"))
             Assert.AreEqual(2, Acc("SELECT COUNT(*) FROM ph1500 WHERE dien_giai LIKE '%Outlet NH03%'"))
+            ' The bill stays linked to a voucher that was sent.
+            Dim sRec As String = CDbl(Sql(cn, "SELECT RecID_PH15 FROM DATA_FOGiaoDichNhaHang WHERE So = 'B003'")).ToString(Globalization.CultureInfo.InvariantCulture)
+            Assert.AreEqual(1, Acc("SELECT COUNT(*) FROM ph1500 WHERE RecID = " & sRec))
             ' One warehouse only: the lines still go to the food and beverage vouchers, both from it.
             Account(cn, "NH05", "154A;154B;154C;154D", "K1", "")
             Bill(cn, "B005", "NH05", "MF", "MB")

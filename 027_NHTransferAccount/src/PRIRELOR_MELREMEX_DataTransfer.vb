@@ -627,13 +627,15 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
                         If sTK_Vat_Tu Is Nothing Then sTK_Vat_Tu = sTaiKhoanMatHang
                         PhieuNhap_XuatInsertDetail(arrQuery2, RecID2, sCol_Ma_NVL, sTK_GVHB, dCol_So_Luong, sDienGiaiChiTiet, sTaiKhoan, sTK_Vat_Tu, , , , , "", sMaVuViec, sMaKhoanMuc, sCol_Ma_MonAn)
                     Next
+                    sqlClientQuery(arrQuery2, True, False, True)
+                    ' The one voucher of this mode is sent, then linked to the range's POS
+                    ' transactions; the split vouchers were linked above as they were sent.
+                    UpdateRecID_PH15(DBW, mOBjTKTK, dNgayDau, dNgayCuoi, RecID2)
 
                 End If
-                sqlClientQuery(arrQuery2, True, False, True)
 
-                ' Runs after the inserts are sent. It first links the range's POS transactions to
-                ' RecID2, then flags them as quantified.
-                UpdateRecID_PH15(DBW, mOBjTKTK, dNgayDau, dNgayCuoi, RecID2)
+                ' Runs after the inserts are sent and flags the range's POS transactions as
+                ' quantified.
                 UpdateDaDinhLuong(DBW, mOBjTKTK, dNgayDau, dNgayCuoi)
             Else
                 'Log
