@@ -90,8 +90,8 @@ Module mLib
         Return (e.KeyChar = Chr(Keys.Back) Or e.KeyChar = ControlChars.Lf Or e.KeyChar = Convert.ToChar(Keys.Escape)) OrElse (InStr("+-.,", CStr(e.KeyChar)) <> 0 Or (e.KeyChar >= "0") And (e.KeyChar <= "9"))
     End Function
     ''' <summary>
-    ''' With no rows the outer loop never runs, so the function returns Nothing rather than an empty
-    ''' DataSet, and callers must check for Nothing.
+    ''' With no rows the outer loop never runs, and the DataSet comes back with its one empty table,
+    ''' columns and all.
     ''' </summary>
     Public Function ConvertDataReaderToDataSet(ByVal reader As SqlDataReader) As DataSet
         Dim dataSet As New DataSet()
