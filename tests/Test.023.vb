@@ -45,6 +45,20 @@ Public Class Test_023
     End Sub
 
     <Test()> _
+    Public Sub VoucherWhoseSaveFailsStaysOnTheFormForAnotherOk()
+        Dim nHang As Integer = Hang("S239", 2)
+        Dim nStay As Integer = Khach("R239")
+        Test_024.mLoiCho.Add("SqlDateTime")
+        ' A year typed short (202) fails the save; the date put right, the second OK saves it.
+        Test_024.Khi("frmGiaoDichQAGL", Sub(f)
+                                            Dim sNgay As String = Test_024.O(f, "txtNgayThang").Text
+                                            O(f, "Laundry", nHang, 3, "txtSo", "L239", "txtNgayThang", "05/01/202", "cmdOk", "txtNgayThang", sNgay, "cmdOk", "cmdNone")
+                                        End Sub)
+        Start.Jobs.J023_2(New String() {nStay})
+        Assert.AreEqual(1, Test_024.Chay("SELECT COUNT(*) FROM DATA_GiaoDichQuanAoGiatLa WHERE So = N'L239' AND Parent = " & nStay))
+    End Sub
+
+    <Test()> _
     Public Sub J023_3_ListsAndAVoucherMovedToAnotherStay()
         Dim nStay As Integer = Khach("R233")
         Test_024.Chay("INSERT INTO DATA_GiaoDichQuanAoGiatLa (Parent, NgayThang, So, TongSoTien, FreeCharge) VALUES (" & nStay & ", '2031-03-05', N'L233', 12, 0)")

@@ -442,6 +442,9 @@ ErrHandler:
                             QuaveTec.BFOFolio.UpdateMaThanhTienByParentRootAndFlagParent(mvarObjCurrent.DBWork, mvarObjCurrent.So, mvarObjCurrent.TongSoTien, mvarObjCurrent.ID, IxdaLio.BHMDefineTypeObject.TypeFlagParent.DatabaseTable, mvarObjCurrent.NguoiDung.ID)
                         End If
                     End If
+                Else
+                    ' Save has shown its error: the voucher stays on the form, not added, for another OK.
+                    Exit Sub
                 End If
             End If
 
