@@ -124,6 +124,14 @@ Public Class Test_022
         StringAssert.Contains(nSharer & ": adults 1, rate 0, 2026/11/01 - 2026/11/03", out)
         Assert.AreNotEqual(s.Guest.ID, nGuest)
         Assert.AreEqual(s.GUID, Scalar("SELECT ParentMeGUID FROM DATA_FOTransactRooms WHERE ID = " & nSharer))
+        ' A sharer, a child or a moved copy, saved, leaves the stay its own guest.
+        Dim aGuest() As Object = {s.Guest.ID, s.Guest.GUID}
+        s.CloneShared(s.ID)
+        Assert.AreEqual(aGuest, New Object() {s.Guest.ID, s.Guest.GUID})
+        s.CloneSharedChild(s.ID, s.GUID)
+        Assert.AreEqual(aGuest, New Object() {s.Guest.ID, s.Guest.GUID})
+        s.CloneMove(s.RoomType, s.Room, Start.Program.UserLogin, s.CompanyAgentObj).Save()
+        Assert.AreEqual(aGuest, New Object() {s.Guest.ID, s.Guest.GUID})
         StringAssert.IsMatch("Saved: ID \d+, guest ID \d+, room , rate 0, sharer of " & s.ID, Run(AddressOf Start.Jobs.J022_2, s.ID.ToString, "shared"))
         StringAssert.IsMatch("Saved: ID \d+, guest ID " & s.Guest.ID & ", room , rate 80, sharer of 0", Run(AddressOf Start.Jobs.J022_2, s.ID.ToString, "copy"))
         Dim nRoom As Integer = Scalar("INSERT INTO DMUC_FOPhong (So, Floor) VALUES (N'M202', N'2'); SELECT SCOPE_IDENTITY()")

@@ -199,6 +199,10 @@ Partial Public Class BFOInHouseRoom
             objNewDeposit.FlagType = mvarFlagType
             objNewDeposit.FlightNo = mvarFlightNo
             objNewDeposit.GroupMaster = mvarGroupMaster
+            ' The source guest's ID is kept so this stay can take its own guest back after the
+            ' copy, which shares mvarGuest, is saved.
+            Dim mshiddGuestID As Integer
+            mshiddGuestID = mvarGuest.ID
             objNewDeposit.Guest = mvarGuest
             objNewDeposit.Guest.ID = 0
             objNewDeposit.HouseUse = mvarHouseUse
@@ -253,6 +257,8 @@ Partial Public Class BFOInHouseRoom
             objNewDeposit.ParentMe = nIDParent
             objNewDeposit.ParentMeGUID = mvarGUID
             If objNewDeposit.Save Then
+                mvarGuest = New BFOGuest With {.DBWork = DBWork, .ID = mshiddGuestID}
+                mvarGuest.Load()
                 Return objNewDeposit
             End If
         Catch ex As Exception
@@ -293,6 +299,9 @@ Partial Public Class BFOInHouseRoom
             objNewDeposit.FlightNo = mvarFlightNo
             objNewDeposit.GroupMaster = mvarGroupMaster
             objNewDeposit.Guest = mvarGuest
+            ' The moved stay takes this guest object; this stay keeps its own guest, loaded anew.
+            mvarGuest = New BFOGuest With {.DBWork = DBWork, .ID = objNewDeposit.Guest.ID}
+            mvarGuest.Load()
             objNewDeposit.Guest.ID = 0
             objNewDeposit.HouseUse = mvarHouseUse
             objNewDeposit.IsBlock = mvarIsBlock
@@ -492,7 +501,7 @@ Partial Public Class BFOInHouseRoom
             objNewDeposit.FlightNo = mvarFlightNo
             objNewDeposit.GroupMaster = mvarGroupMaster
             Dim mshiddGuestID As Integer
-            ' Kept so mvarGuest.ID can be written back after a successful save, as in
+            ' Kept so this stay can load its own guest back after a successful save, as in
             ' CloneSharedAdult.
             mshiddGuestID = mvarGuest.ID
             objNewDeposit.Guest = mvarGuest
@@ -538,7 +547,8 @@ Partial Public Class BFOInHouseRoom
             objNewDeposit.Guest.GUID = mshiddGuestGUID
             objNewDeposit.GuestGUID = mshiddGuestGUID
             If objNewDeposit.Save Then
-                mvarGuest.ID = mshiddGuestID
+                mvarGuest = New BFOGuest With {.DBWork = DBWork, .ID = mshiddGuestID}
+                mvarGuest.Load()
                 Return objNewDeposit
             End If
         Catch ex As Exception
