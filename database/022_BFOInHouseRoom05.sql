@@ -651,6 +651,9 @@ GO
 CREATE PROCEDURE [dbo].[DMUC_FOPackagesDetails_Delete_ByParent] @mvarGuid uniqueidentifier AS
     DELETE FROM [dbo].[DMUC_FOPackagesDetails] WHERE ParentGuid = @mvarGuid
 GO
+CREATE PROCEDURE [dbo].[DMUC_FOPackagesDetails_Delete_Guid] @mvarGuid uniqueidentifier AS
+    DELETE FROM [dbo].[DMUC_FOPackagesDetails] WHERE Guid = @mvarGuid
+GO
 -- Package lines (DMUC_FOPackageDetails_Cls): 0 ID, 1 Guid, 2 Parent, 3 ParentGuid, 4 MaTK, 5 SoLuong, 6 DonGia, 7 ThanhTien,
 -- 8 TypeCharge (1 one time, 2 every day), 9 GhiChu, 10 NguoiDung, 11 TGTN, 12 NguoiDung2, 13 TGTN2, 14 FlagType, 15 Status, 16 Active.
 CREATE TABLE [dbo].[DMUC_FOPackageDetails] (

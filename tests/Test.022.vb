@@ -276,6 +276,10 @@ Public Class Test_022
         StringAssert.IsMatch("GAR Guaranteed: ID [1-9][0-9]*, confirmed True", out)
         StringAssert.IsMatch("Package HB20 Half board \(ID [1-9][0-9]*\), lines entered: True", out)
         StringAssert.Contains("HB20: BKF20 Breakfast 20, 1 x 12 = 12" & vbLf & "HB20: DIN20 Dinner 20, 1 x 30 = 30", out)
+        ' A line deleted by its Guid goes; the other line of the package stays.
+        Dim l As New BFOInHouseRoom05.DMUC_FOPackagesDetails_Cls With {.DBWork = cn}
+        Assert.IsTrue(l.Delete(CType(Scalar("SELECT Guid FROM DMUC_FOPackagesDetails WHERE MaTK = N'BKF20'"), Guid)))
+        Assert.AreEqual(New Object() {0, 1}, New Object() {Scalar("SELECT COUNT(*) FROM DMUC_FOPackagesDetails WHERE MaTK = N'BKF20'"), Scalar("SELECT COUNT(*) FROM DMUC_FOPackagesDetails WHERE MaTK = N'DIN20'")})
         ' A second run adds to the package of that code.
         Test_024.Khi("DMUC_FOReservationType_Frm", Sub(f) Test_024.Go(f, "cmdNone"))
         Test_024.Khi("DMUC_FOPackagesDetails_Frm", Sub(f) Test_024.Go(f, "cmdNone"))

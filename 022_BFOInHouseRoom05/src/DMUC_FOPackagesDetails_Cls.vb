@@ -441,7 +441,7 @@ Public Class DMUC_FOPackagesDetails_Cls
         mySQLCommand = Nothing
     End Function
     ''' <summary>
-    ''' Uses a fixed procedure name that does not come from TableName, and sends the Guid as text.
+    ''' Deletes the row of that Guid through TableName & "_Delete_Guid", sending the Guid as text.
     ''' An empty Guid returns False without calling the database.
     ''' </summary>
     Overloads Function Delete(ByVal sGUID As System.Guid) As Boolean
@@ -452,7 +452,7 @@ Public Class DMUC_FOPackagesDetails_Cls
         End If
 
         mySQLCommand = New SqlClient.SqlCommand
-        mySQLCommand.CommandText = "DATA_FOOccupied_Delete_Guid"
+        mySQLCommand.CommandText = TableName & "_Delete_Guid"
         mySQLCommand.Connection = DBWork
         mySQLCommand.CommandType = CommandType.StoredProcedure
         mySQLCommand.Parameters.AddWithValue("@mvarGuid", sGUID.ToString)
