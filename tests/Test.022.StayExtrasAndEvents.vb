@@ -89,6 +89,10 @@ Public Class Test_022_3
         ' The combo box shows each allotment line by its room type's name.
         StringAssert.Contains("Allotment: Deluxe 15, 3 rooms at 95" & vbLf & "Allotment: Suite 15, 1 rooms at 200", out)
         Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DATA_FOFlyInformation WHERE Parent = 88"))
+        ' A line kept under its ID is read at its position.
+        Dim lines As New BFOInHouseRoom05.BFOColRoomAllotment, a As New BFOInHouseRoom05.BFORoomAllotment With {.ID = 7}
+        lines.Add(a, True)
+        Assert.AreSame(a, lines(0))
     End Sub
 
     <Test()> _

@@ -66,8 +66,9 @@ Public Class BFOColRoomAllotment
     Default Public ReadOnly Property Item(ByVal nPos As Integer) As BFORoomAllotment
         Get
             Try
-                ' The integer is looked up as a key, not as a position in the list.
-                Return CType(mCol.Item(nPos), BFORoomAllotment)
+                ' The integer is a position in key order; one out of range raises an error, which
+                ' is shown, and Nothing is returned.
+                Return CType(mCol.GetByIndex(nPos), BFORoomAllotment)
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try
