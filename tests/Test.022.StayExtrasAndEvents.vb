@@ -108,7 +108,11 @@ Public Class Test_022_3
         Dim nNhom As Integer = Scalar("INSERT INTO DMUC_CHNhomHang (Ma, Ten) VALUES (N'BQ22', N'Banquet drinks'); SELECT SCOPE_IDENTITY()")
         Scalar("INSERT INTO DMUC_CHVatTu (Ma, Ten, NhomHang) VALUES (N'JU22', N'Orange juice', " & nNhom & ")")
         Dim aThay As New List(Of String)
+        ' The tree opens in the language saved for the user.
+        Dim ci As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture, sNgonNgu As String = Nothing
+        BFOInHouseRoom05.mSubFunction.WriteRegistryKeyLangauge("vi-VN")
         Test_024.Khi("frmTreeList", Sub(f)
+                                        sNgonNgu = Threading.Thread.CurrentThread.CurrentUICulture.Name
                                         Dim tv As TreeView = Test_024.O(f, "tvTree")
                                         tv.SelectedNode = tv.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Banquet drinks")
                                         For Each itm As ListViewItem In CType(Test_024.O(f, "lvListview"), ListView).Items
@@ -116,8 +120,14 @@ Public Class Test_022_3
                                         Next
                                         Test_024.Go(f, "cmdClose")
                                     End Sub)
-        Start.Jobs.J022_22(New String() {})
+        Try
+            Start.Jobs.J022_22(New String() {})
+        Finally
+            Threading.Thread.CurrentThread.CurrentUICulture = ci
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKey("Software\ZennoLix\FOManagment\UILanguage")
+        End Try
         CollectionAssert.Contains(aThay, "JU22 Orange juice")
+        Assert.AreEqual("vi-VN", sNgonNgu)
     End Sub
 
     <Test()> _

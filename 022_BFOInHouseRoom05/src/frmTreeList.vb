@@ -13,6 +13,7 @@ Public Class frmTreeList
     Public sPreferredUICulture As String
     Public Sub New()
         mSubFunction.ReadRegistryKeyLangauge()
+        sPreferredUICulture = mLib.sPreferredUICulture
         Try
             ' If the saved name is not a valid culture, CultureInfo throws and the UI falls back
             ' to the invariant culture rather than failing to open.
