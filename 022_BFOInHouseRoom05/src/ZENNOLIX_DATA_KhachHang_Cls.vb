@@ -219,6 +219,7 @@ Public Class ZENNOLIX_DATA_KhachHang_Cls
         cmd.Parameters.AddWithValue("@mvarAutoID", mvarAutoID)
         cmd.Parameters.AddWithValue("@mvarNgayBatDau", mvarNgayBatDau)
         cmd.Parameters.AddWithValue("@mvarNgayKetThuc", mvarNgayKetThuc)
+        cmd.Parameters.AddWithValue("@mvarAdvanceFuntion", mvarAdvanceFuntion)
 
         Try
             cmd.ExecuteNonQuery()
