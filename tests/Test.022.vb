@@ -331,6 +331,13 @@ Public Class Test_022
     End Sub
 
     <Test()> _
+    Public Sub J022_6_AnAssignedStayInAnEmptyDirtyRoomShowsVD()
+        Scalar("INSERT INTO DMUC_FOPhong (So, Floor, Nhom) VALUES (N'606', N'6', 1)")
+        Dim m As New BFOInHouseRoom05.BFOInHouseMini With {.DBWork = cn, .Room = "606", .StatusAssign = BFOInHouseRoom05.BFOInHouseRoom.TypeStatusAssign.Assigned}
+        Assert.AreEqual("VD", m.StatusRoom)
+    End Sub
+
+    <Test()> _
     Public Sub J022_1_AMissingStayOrRoomIsNotLoaded()
         Dim s As New BFOInHouseRoom05.BFOInHouseRoom
         s.DBWork = cn

@@ -370,6 +370,7 @@ Partial Public Class BFOInHouseMini
                 Return "OCC"
             End If
             Dim objPhong As New BLFOPhong05.BFOPhongMini
+            objPhong.DBWork = DBWork
             objPhong.So = mvarRoom.Trim
             objPhong.LoadBySo()
             If objPhong.SachBan = BLFOPhong05.BFOPhongMini.TypePhongSachBan.VC Then Return "VC"
