@@ -367,6 +367,11 @@ CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_Load_LikeName] @mvarFistName nvarch
     FROM [dbo].[DATA_FOTransactRooms] AS TS INNER JOIN [dbo].[DATA_FOGuest] AS G ON TS.Guest = G.ID
     WHERE G.FistName LIKE @mvarFistName + N'%' AND G.GuestName LIKE @mvarGuestName + N'%' ORDER BY TS.ID
 GO
+CREATE PROCEDURE [dbo].[DATA_FOTransactRooms_Load_LikeName_Status] @mvarGuestName nvarchar(255), @mvarFistName nvarchar(255), @mvarStatus int AS
+    SELECT TS.[ID], TS.[Parent], TS.[Room], TS.[Guest], TS.[ArrivalDate], TS.[DepartureDate], TS.[Nights], TS.[Audults], TS.[Childs], TS.[Rate], TS.[RateCode], TS.[CurrencyUnit], TS.[RoomType], TS.[FixedRate], TS.[Discount], TS.[Amount], TS.[Deposit], TS.[Comments], TS.[FlightNo], TS.[PrintRate], TS.[HouseUse], TS.[NoPost], TS.[Comp], TS.[Status], TS.[FlagType], TS.[NguoiDung], TS.[CapDo], TS.[TGTN], TS.[GroupMaster], TS.[Balance], TS.[RoomTypeUgr], TS.[ParentMe], TS.[StatusAssign], TS.[LIN], TS.[RoomRevenue], TS.[FBRevenue], TS.[OtherRevenue], TS.[PaymentMethod], TS.[Specials], TS.[NguoiDung2], TS.[TGTN2], TS.[IsBlock], TS.[CutOfDate], TS.[Package], TS.[ArrivalPickUp], TS.[DeparturePickUp], TS.[Confirmed], TS.[ResType], TS.[ResSource], TS.[ResMarket], TS.[ResSpecial], TS.[PackageCodes], TS.[SpecialsCodes], TS.[IsNet], TS.[Origin], TS.[GUID], TS.[ParentGUID], TS.[RateRef], TS.[ExchangeRateRef], TS.[ResBookBy], TS.[ResBookTel], TS.[ResBookEmail], TS.[HotelID], TS.[HotelGUID], TS.[CurrRef], TS.[DockGuid], TS.[IsNoBKF], TS.[DoNotMove], TS.[SeriCall], TS.[Arrival], TS.[Departure], TS.[ParentMeGUID], TS.[ResChanel], TS.[FolioNum], TS.[CarPickup], TS.[CarPickupTime], TS.[CompanyAgent], TS.[CompanyAgentGUID], TS.[IsOTA], TS.[OTARoomTypeID], TS.[AllotmentId], TS.[AllotmentGuid]
+    FROM [dbo].[DATA_FOTransactRooms] AS TS INNER JOIN [dbo].[DATA_FOGuest] AS G ON TS.Guest = G.ID
+    WHERE G.FistName LIKE @mvarFistName + N'%' AND G.GuestName LIKE @mvarGuestName + N'%' AND TS.Status = @mvarStatus ORDER BY TS.ID
+GO
 -- Occupied rooms between two dates (BFOColInHouseCheckRoomVacant): 0 ID, 1 Room, 2 RoomType; reservations and checked-in stays.
 CREATE PROCEDURE [dbo].[DATA_FOTransactionRoomsLoadRoomOccupied] @mvarNgayDau datetime, @mvarNgayCuoi datetime AS
     SELECT ID, Room, RoomType FROM [dbo].[DATA_FOTransactRooms]

@@ -338,6 +338,15 @@ Public Class Test_022
     End Sub
 
     <Test()> _
+    Public Sub J022_7_StaysFoundByBothNamesOfTheStatusOnly()
+        Dim s As BFOInHouseRoom05.BFOInHouseRoom = NewStay("Vuong", #7/5/2026#, #7/6/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn)
+        NewStay("Vuong", #7/5/2026#, #7/6/2026#, BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.Reservation)
+        Dim col As New BFOInHouseRoom05.BFOColInHouseRooms With {.DBWork = cn}
+        Assert.IsTrue(col.LoadLikeNameAndStatus("Vuong", "Lan", BFOInHouseRoom05.BFOInHouseRoom.TypeStatusRoom.CheckIn))
+        Assert.AreEqual(New Integer() {s.ID}, col.Cast(Of BFOInHouseRoom05.BFOInHouseRoom)().Select(Function(x) x.ID).ToArray())
+    End Sub
+
+    <Test()> _
     Public Sub J022_1_AMissingStayOrRoomIsNotLoaded()
         Dim s As New BFOInHouseRoom05.BFOInHouseRoom
         s.DBWork = cn

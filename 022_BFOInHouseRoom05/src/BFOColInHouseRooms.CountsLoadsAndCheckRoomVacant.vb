@@ -110,7 +110,7 @@ Partial Public Class BFOColInHouseRooms
             Dim mSQLCommand As New SqlClient.SqlCommand
             mSQLCommand.CommandText = sSQL
             mSQLCommand.Connection = Me.DBWork
-            mSQLCommand.Parameters.AddWithValue("@mvarGuetsName", GuestName)
+            mSQLCommand.Parameters.AddWithValue("@mvarGuestName", GuestName)
             mSQLCommand.Parameters.AddWithValue("@mvarFistName", FistName)
             mSQLCommand.Parameters.AddWithValue("@mvarStatus", Status)
             mSQLCommand.CommandType = CommandType.StoredProcedure
