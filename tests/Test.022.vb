@@ -347,6 +347,15 @@ Public Class Test_022
     End Sub
 
     <Test()> _
+    Public Sub J022_1_AStayMadeForItsTableIsSavedAndLoadedBack()
+        Dim s As New BFOInHouseRoom05.BFOInHouseRoom("DATA_FOTransactRooms") With {.DBWork = cn, .NguoiDung = Start.Program.UserLogin, .NguoiDung2 = Start.Program.UserLogin, .Rate = 65}
+        Assert.IsTrue(s.Save())
+        Dim b As New BFOInHouseRoom05.BFOInHouseRoom("DATA_FOTransactRooms") With {.DBWork = cn, .ID = s.ID}
+        Assert.IsTrue(b.Load())
+        Assert.AreEqual(65.0, b.Rate)
+    End Sub
+
+    <Test()> _
     Public Sub J022_1_AMissingStayOrRoomIsNotLoaded()
         Dim s As New BFOInHouseRoom05.BFOInHouseRoom
         s.DBWork = cn

@@ -90,9 +90,8 @@ Partial Public Class BFOInHouseRoom
         MyBase.TableName = "DATA_FOTransactRooms"
     End Sub
     ''' <summary>
-    ''' Unlike the parameterless constructor, this one leaves ResMarket, ResType, ResSource,
-    ''' ResSpecial, ResGroupCode, OldValues and ParentMeGUID at their field defaults, and it uses
-    ''' the given table name for the delete procedures.
+    ''' As the parameterless constructor, but it uses the given table name for the delete
+    ''' procedures.
     ''' </summary>
     Public Sub New(Table As String)
         tmpCountAdults = 0
@@ -132,7 +131,13 @@ Partial Public Class BFOInHouseRoom
         mvarResContactPhone = ""
         mvarResContactEmail = ""
         mvarResContactFax = ""
+        mvarResMarket = New BLMaTenParent(TABLE_ReserMarket)
+        mvarResType = New DMUC_FOReservationType_Cls(TABLE_ReservType)
+        mvarResSource = New BLMaTenParent(TABLE_ReservSource)
         mvarResChanel = New BLMaTenParent(TABLE_ReservChanel)
+        mvarResGroupCode = ""
+        mvarResSpecial = New BLMaTenParent(TABLE_Special)
+        mvarOldValues = New BFOInHouseOldValue()
         mvarRoom = New BFOPhong()
         mvarGuest = New BFOGuest()
         mvarRateCode = New BFORateCode(TABLE_RateCode)
