@@ -280,6 +280,12 @@ Public Class Test_022
         Dim l As New BFOInHouseRoom05.DMUC_FOPackagesDetails_Cls With {.DBWork = cn}
         Assert.IsTrue(l.Delete(CType(Scalar("SELECT Guid FROM DMUC_FOPackagesDetails WHERE MaTK = N'BKF20'"), Guid)))
         Assert.AreEqual(New Object() {0, 1}, New Object() {Scalar("SELECT COUNT(*) FROM DMUC_FOPackagesDetails WHERE MaTK = N'BKF20'"), Scalar("SELECT COUNT(*) FROM DMUC_FOPackagesDetails WHERE MaTK = N'DIN20'")})
+        ' A saved copy is a line of its own: deleting the original by its Guid leaves the copy.
+        Dim d As New BFOInHouseRoom05.DMUC_FOPackagesDetails_Cls With {.DBWork = cn, .ID = CInt(Scalar("SELECT ID FROM DMUC_FOPackagesDetails WHERE MaTK = N'DIN20'"))}
+        d.Load()
+        d.Copy(False, True)
+        Assert.IsTrue(d.Delete(d.Guid))
+        Assert.AreEqual(1, Scalar("SELECT COUNT(*) FROM DMUC_FOPackagesDetails WHERE MaTK = N'DIN20'"))
         ' A second run adds to the package of that code.
         Test_024.Khi("DMUC_FOReservationType_Frm", Sub(f) Test_024.Go(f, "cmdNone"))
         Test_024.Khi("DMUC_FOPackagesDetails_Frm", Sub(f) Test_024.Go(f, "cmdNone"))

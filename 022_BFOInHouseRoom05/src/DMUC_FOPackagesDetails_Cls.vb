@@ -401,8 +401,10 @@ Public Class DMUC_FOPackagesDetails_Cls
             Copy = New DMUC_FOPackagesDetails_Cls
             Copy = CType(Me.MemberwiseClone(), DMUC_FOPackagesDetails_Cls)
             Copy.mvarCountMe = mvarCount
-            ' An ID of 0 makes the following Save an insert rather than an update.
+            ' An ID of 0 makes the following Save an insert rather than an update, and an empty
+            ' Guid gives the copy a Guid of its own there, so Delete(Guid) removes one line only.
             Copy.ID = 0
+            Copy.Guid = Guid.Empty
             If IsSave Then
                 If Not IsAccess Then
                     Copy.Save()
