@@ -61,6 +61,27 @@ Public Class Test_012
         Assert.IsTrue(RunUpdater(Function() File.ReadAllText(x) = "oldx", backup, Path.Combine(mApp, "main.sh")), "updater does not start again")
     End Sub
 
+    <Test()> _
+    Public Sub J012_1_DamagedEntryKeepsTheUpdateAndDoesNotStartTheProgram()
+        ' One entry's data no longer matches its checksum, as a damaged download gives.
+        Dim zipPath As String = Path.Combine(mApp, "update.zip")
+        Using zos As New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(File.Create(zipPath))
+            For Each entry As String In {"Main.txt", "sub/x.txt"}
+                zos.PutNextEntry(New ICSharpCode.SharpZipLib.Zip.ZipEntry(entry) With {.CompressionMethod = ICSharpCode.SharpZipLib.Zip.CompressionMethod.Stored})
+                Dim b() As Byte = Text.Encoding.UTF8.GetBytes("new " & entry)
+                zos.Write(b, 0, b.Length)
+            Next
+        End Using
+        Dim aZip() As Byte = File.ReadAllBytes(zipPath)
+        aZip(Text.Encoding.ASCII.GetString(aZip).IndexOf("new Main.txt")) = AscW("N"c)
+        File.WriteAllBytes(zipPath, aZip)
+        Dim started As String = Path.Combine(mApp, "started.txt")
+        Dim till As Date = Date.Now.AddSeconds(15)
+        RunUpdater(Function() File.Exists(started) OrElse Date.Now > till, "1.0.0", zipPath, Path.Combine(mApp, "main.sh"))
+        Assert.IsFalse(File.Exists(started), "main program started")
+        Assert.IsTrue(File.Exists(zipPath), "update deleted")
+    End Sub
+
     ''' <summary>A write-only stream that can't seek, as a download or pipe is.</summary>
     Private Class NoSeek
         Inherits Stream

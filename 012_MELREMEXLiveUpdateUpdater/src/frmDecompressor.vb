@@ -181,13 +181,15 @@ Public Class frmDecompressor
 
     ''' <summary>
     ''' Extracts into the current directory and overwrites existing files. A failing entry is logged
-    ''' and skipped, and the function still returns True.
+    ''' and skipped, and the function then returns False. The updater's own files are logged and
+    ''' skipped without failing.
     ''' </summary>
     Private Function ExtractAsm(ByVal compressedFile As String) As Boolean
         Try
             ' here the ZipInputStream object is created by passing
             ' the file received to it
             Dim unzippingFolder As String = Environment.CurrentDirectory
+            Dim allExtracted As Boolean = True
 
             Using zipInStream As New ZipInputStream(File.OpenRead(compressedFile))
 
@@ -206,12 +208,14 @@ Public Class frmDecompressor
                                 If Not Directory.Exists(targetPath) Then
                                     Directory.CreateDirectory(targetPath)
                                 End If
+                            ElseIf Array.Exists(AppDomain.CurrentDomain.GetAssemblies(), Function(a) Not a.IsDynamic AndAlso String.Equals(a.Location, targetPath, StringComparison.OrdinalIgnoreCase)) Then
+                                ' A file this updater has loaded (its exe, its assemblies) is logged and
+                                ' skipped: Windows locks them, Mono does not and would crash once they
+                                ' were rewritten. A backup always holds them.
+                                ShowMess("File: " + entry.Name + " bị lỗi không truy xuất được khi thực hiện update")
                             Else
                                 ' File.Create truncates an existing file. A file still locked by a
-                                ' running copy fails here and is logged.
-                                ' So does a file this updater has loaded (its exe, its assemblies): Windows
-                                ' locks them, Mono does not and would crash once they were rewritten.
-                                If Array.Exists(AppDomain.CurrentDomain.GetAssemblies(), Function(a) Not a.IsDynamic AndAlso String.Equals(a.Location, targetPath, StringComparison.OrdinalIgnoreCase)) Then Throw New IOException(targetPath)
+                                ' running copy fails here, is logged and fails the extraction.
                                 Directory.CreateDirectory(Path.GetDirectoryName(targetPath))
                                 Using unzippedFileStream As FileStream = File.Create(targetPath, 16384)
 
@@ -230,12 +234,13 @@ Public Class frmDecompressor
                         End If
                     Catch
                         ShowMess("File: " + entry.Name + " bị lỗi không truy xuất được khi thực hiện update")
+                        allExtracted = False
                     End Try
                     entry = zipInStream.GetNextEntry()
                 End While
             End Using
 
-            Return True
+            Return allExtracted
         Catch ex As Exception
             ShowMess(ex.Message)
             Return False
