@@ -95,6 +95,15 @@ Public Class Test_025
     End Sub
 
     <Test()> _
+    Public Sub J025_2_SuaMaNgayThangTrongThiKhongLuu()
+        Dim nID As Integer = GiaoDichMoi("GD255")
+        Test_024.mLoiCho.Add("Date")
+        Test_024.Khi("frmGiaoDichKhach", Sub(f) Test_024.Go(f, "txtMa", "GD255B", "txtNgayThang", "", "cboKhachHang", "Công ty GD255", "cmdOk"))
+        Start.Jobs.J025_2(New String() {nID.ToString()})
+        Assert.AreEqual("GD255", Nap(nID).Ma)
+    End Sub
+
+    <Test()> _
     Public Sub J025_3_HoaDonCoCacDongVaTongTienBangChu()
         Dim nID As Integer = GiaoDichMoi("GD253")
         Test_024.Chay("INSERT INTO DATA_FOGiaoDichNhaHang (Parent, DonGia, TongSoTien) VALUES (" & nID & ", 100000, 100000)")

@@ -362,7 +362,7 @@ Public Class BFOGiaoDichKhach
        ' Giao dich phong thue khong qua tong dai
        Public Function Show(ByRef mColNhaHang As GiaoDichNhaHang.BFOColNhaHang, ByRef mColHangHoa As BLKVatTu60.BLColVatTu1, ByRef mColDichVu As BLKVatTu60.BLColVatTu1, ByRef mColPhong As BFOColPhong, ByRef mColPhanLoaiGiayTo As BLColIndex, ByRef mColPhanLoai As BLColIndex, Optional ByRef mPhongNgamDinh As BFOPhong = Nothing, Optional ByRef frmCaption As String = "") As Boolean
            ' Opens the edit dialog for this stay. It returns True only when the user confirms
-           ' with OK, after the control values have been copied back into this object.
+           ' with OK and the control values have been copied back into this object.
            Dim frm As New frmGiaoDichKhach
            Try
                With frm
@@ -386,8 +386,7 @@ Public Class BFOGiaoDichKhach
                    ' Object fields are copied from the controls only on OK. On cancel, TakeObject
                    ' does not run and the scalar fields keep their values.
                    If .DialogResult = Windows.Forms.DialogResult.OK Then
-                       Me.TakeObject()
-                       Show = True
+                       Show = Me.TakeObject()
                    Else
                        Show = False
                    End If
@@ -426,8 +425,7 @@ Public Class BFOGiaoDichKhach
                    Me.ShowObject()
                    .ShowDialog()
                    If .DialogResult = Windows.Forms.DialogResult.OK Then
-                       Me.TakeObject()
-                       EndSession = True
+                       EndSession = Me.TakeObject()
                    Else
                        EndSession = False
                    End If

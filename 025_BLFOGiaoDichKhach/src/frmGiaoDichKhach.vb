@@ -177,9 +177,10 @@ Invalid:
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
         If Not CheckValid() Then Exit Sub
         ' In input mode the dialog stays open for entering several transactions into Col.
-        ' Otherwise it edits the single mObject and closes with OK.
+        ' Otherwise it edits the single mObject and closes with OK. An entry that cannot be read
+        ' back stays in the dialog.
         If mvarInputData Then
-            mvarObjCurrent.TakeObject()
+            If Not mvarObjCurrent.TakeObject() Then Exit Sub
 
             ' Connection and report settings come from the collection before saving, so the saved
             ' row goes where Col points.
