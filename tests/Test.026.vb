@@ -31,6 +31,12 @@ Public Class Test_026
     End Sub
 
     <Test()> _
+    Public Sub J026_1_LuuTruDuoiMotNgayTinhMotDonVi()
+        Dim mObj As New BLFOGiaoDichPhong.BFOGiaoDichPhong With {.NgayDat = #12/10/2026 8:00:00 AM#, .NgayTra = #12/10/2026 8:00:00 PM#, .DonGia = 300000, .DonViTinh = TimeSpan.FromHours(24)}
+        Assert.AreEqual(300000, mObj.TinhTienPhong())
+    End Sub
+
+    <Test()> _
     Public Sub J026_2_PhongMoiTinhTienVaGhiMiniBar()
         Test_024.Chay("INSERT INTO DMUC_FOPhong (So) VALUES (N'202')")
         Test_024.Chay("INSERT INTO DMUC_CHHangHoaDichVu (Ma, Ten, DonGia) VALUES (N'BI', N'Bia', 20000)")

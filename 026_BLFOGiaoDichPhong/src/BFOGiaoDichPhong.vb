@@ -1218,7 +1218,8 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
 
     End Function
     ''' <summary>
-    ''' Room charge is whole days between check-in and check-out times DonGia.
+    ''' Room charge is whole days between check-in and check-out times DonGia; a stay shorter than
+    ''' a day is charged as one unit (DonViTinh).
     ''' </summary>
     Function TinhTienPhong() As Double
         ' Any error is skipped and the function carries on with the next line.
@@ -1228,7 +1229,7 @@ Private WithEvents txtSoPhong As System.Windows.Forms.TextBox
         ' are dropped.
         Dim tsLuuTru As TimeSpan = mvarNgayTra.Subtract(mvarNgayDat)
         If tsLuuTru.Days = 0 Then
-            tsLuuTru = New TimeSpan(mvarDonViTinh.Hours, 0, 0, 0)
+            tsLuuTru = mvarDonViTinh
         End If
 
         Return tsLuuTru.Days * mvarDonGia
