@@ -102,6 +102,19 @@ Public Class Test_027
     End Sub
 
     <Test()> _
+    Public Sub J027_2_MaterialWithAnEmptyAccountTakesTheOutletsStockAccount()
+        Using cn As SqlConnection = StandIn.Open()
+            Start.Program.DBWork = cn
+            Start.Program.UserLogin = StandIn.User(cn)
+            Account(cn, "NH06", "6211", "K1", "")
+            Sql(cn, "INSERT INTO MELREMEX_VIEW_DM_NVL (ma_vt, ten_vt, dvt) VALUES ('VT06', N'Muối', 'kg')")
+            Sql(cn, "INSERT INTO DATA_FOChiTietDinhMucNhaHang (Parent, MaVT, SoLuong, MaMonAn) VALUES (" & Bill(cn, "B006", "NH06") & ", 'VT06', 1, 'MON1')")
+            Start.Jobs.J027_2(New String() {"NH06", "2026-01-05", "2026-01-05"})
+            Assert.AreEqual("1521", Acc("SELECT tk_co FROM ph1501 WHERE ma_vt = 'VT06'"))
+        End Using
+    End Sub
+
+    <Test()> _
     Public Sub SplitAccountsSendFoodAndBeverageLinesToTheirOwnAccounts()
         Using cn As SqlConnection = StandIn.Open()
             Start.Program.DBWork = cn

@@ -622,9 +622,9 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
                         'End
                         Dim sTK_Vat_Tu As String = ""
                         sTK_Vat_Tu = Get_TK_VT_FROM_MELREMEX(DBW, sCol_Ma_NVL)
-                        ' In this branch only a material with no row in MELREMEX_VIEW_DM_NVL falls back
-                        ' to MaTK8. A NULL tk_vt comes back as "" and is passed through unchanged.
-                        If sTK_Vat_Tu Is Nothing Then sTK_Vat_Tu = sTaiKhoanMatHang
+                        ' A material with no row in MELREMEX_VIEW_DM_NVL, or with a NULL or empty tk_vt,
+                        ' falls back to MaTK8.
+                        If sTK_Vat_Tu Is Nothing OrElse sTK_Vat_Tu.Trim = "" Then sTK_Vat_Tu = sTaiKhoanMatHang
                         PhieuNhap_XuatInsertDetail(arrQuery2, RecID2, sCol_Ma_NVL, sTK_GVHB, dCol_So_Luong, sDienGiaiChiTiet, sTaiKhoan, sTK_Vat_Tu, , , , , "", sMaVuViec, sMaKhoanMuc, sCol_Ma_MonAn)
                     Next
                     sqlClientQuery(arrQuery2, True, False, True)
