@@ -300,6 +300,40 @@ Public Class Test_027
     End Sub
 
     <Test()> _
+    Public Sub J027_6_ConsumableTheDatabaseRefusesToDeleteStaysListedAndUnlogged()
+        Using cn As SqlConnection = StandIn.Open()
+            Start.Program.DBWork = cn
+            Start.Program.UserLogin = StandIn.User(cn)
+            Material(cn)
+            Sql(cn, "INSERT INTO DMUC_FOLoaiPhong (Ma, Ten) VALUES ('SUP', 'Superior')")
+            Sql(cn, "INSERT INTO DMUC_FOPhong (So, Loai) VALUES ('602', " & Sql(cn, "SELECT MAX(ID) FROM DMUC_FOLoaiPhong") & ")")
+            Sql(cn, "INSERT INTO DMUC_CHDoTieuHaoPhong (Room, RoomNo, Ma_VT_MELREMEX, SoLuong) VALUES (" & Sql(cn, "SELECT MAX(ID) FROM DMUC_FOPhong") & ", '602', 'VT01', 2)")
+            Dim nItem As Integer = Sql(cn, "SELECT MAX(ID) FROM DMUC_CHDoTieuHaoPhong")
+            Dim nItems As Integer
+            ' The database refuses the deletion; OK confirms it, and the error is closed.
+            Sql(cn, "ALTER PROCEDURE [dbo].[DMUC_CHDoTieuHaoPhong_Delete] @mvarID int AS RAISERROR(N'Refused', 16, 1)")
+            Try
+                UI.WhenShown(Of NHTransferAccount.frmTreeDinhMucAmenities)(
+                    Sub(f)
+                        Dim tv As TreeView = Ctl(f, "tvTree"), lv As ListView = Ctl(f, "lvListview")
+                        tv.SelectedNode = tv.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "602 - SUP")
+                        lv.Items(1).Selected = True
+                        Dim tHoi As Timer = Test_024.Khi("MessageBoxForm", Sub(m) If m.Text = "Xoá đối tượng" Then m.Controls.OfType(Of Button)().First(Function(b) b.Text.Contains("OK")).PerformClick() Else m.Close(), True)
+                        f.mnuDeleteObject_Click(Nothing, EventArgs.Empty)
+                        tHoi.Dispose()
+                        nItems = lv.Items.Count
+                        f.Close()
+                    End Sub)
+                Start.Jobs.J027_6(New String() {})
+            Finally
+                Sql(cn, "ALTER PROCEDURE [dbo].[DMUC_CHDoTieuHaoPhong_Delete] @mvarID int AS DELETE FROM [dbo].[DMUC_CHDoTieuHaoPhong] WHERE ID = @mvarID")
+            End Try
+            Assert.AreEqual(2, nItems, "Add New row and the line kept")
+            Assert.AreEqual(0, Sql(cn, "SELECT COUNT(*) FROM BS_DATA_TheoDoiHoatDong WHERE TableID = 204 AND ObjectID = " & nItem))
+        End Using
+    End Sub
+
+    <Test()> _
     Public Sub J027_7_RevenueRowPickedInTheList()
         Using cn As SqlConnection = StandIn.Open()
             Start.Program.DBWork = cn

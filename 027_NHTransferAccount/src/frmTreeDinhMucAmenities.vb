@@ -221,28 +221,29 @@ Public Class frmTreeDinhMucAmenities
             bChoose = MessageBox.Show(str, "Xoá đối tượng", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             If bChoose = Windows.Forms.DialogResult.Cancel Then Exit Function
             For Each Item In mColDel
-                ' The log entry below is written for every item, whether or not Delete returned
-                ' True.
+                ' Only an item that Delete removed is logged and taken off the list.
                 If Item.Delete Then
                     If Not mColEffect Is Nothing Then
                         mColEffect.Remove(Item)
                     End If
-                End If
-                mLog = New BSTheoDoiHanhDong
-                mLog.DBWork = Me.DBW
-                mLog.DataIOMethod = BNHEnumData.BNHDatabeseIOMethod.ExecCommand
-                ' Each deletion is logged with action 5, the current user, the time, the table and
-                ' the item ID.
-                mLog.ActionID = 5
-                mLog.Parent = Me.UserLogin
-                mLog.NgayThang = Now
-                mLog.TableID = SystemTableID.DMUC_CHiDoTieuHaoTheoPhong
-                mLog.ObjectID = Item.ID
-                mLog.Save()
-                If Not lvShow Is Nothing Then
-                    ' Removing a selected row moves the next selected row to SelectedItems(0), so
-                    ' each pass removes the row for the current item.
-                    lvShow.Items.RemoveAt(lvShow.SelectedItems(0).Index)
+                    mLog = New BSTheoDoiHanhDong
+                    mLog.DBWork = Me.DBW
+                    mLog.DataIOMethod = BNHEnumData.BNHDatabeseIOMethod.ExecCommand
+                    ' Each deletion is logged with action 5, the current user, the time, the table and
+                    ' the item ID.
+                    mLog.ActionID = 5
+                    mLog.Parent = Me.UserLogin
+                    mLog.NgayThang = Now
+                    mLog.TableID = SystemTableID.DMUC_CHiDoTieuHaoTheoPhong
+                    mLog.ObjectID = Item.ID
+                    mLog.Save()
+                    If Not lvShow Is Nothing Then
+                        ' Removing a selected row moves the next selected row to SelectedItems(0), and a
+                        ' failed delete unselects its row, so each pass removes the row for the current item.
+                        lvShow.Items.RemoveAt(lvShow.SelectedItems(0).Index)
+                    End If
+                ElseIf Not lvShow Is Nothing Then
+                    lvShow.SelectedItems(0).Selected = False
                 End If
                 Item = Nothing
             Next
