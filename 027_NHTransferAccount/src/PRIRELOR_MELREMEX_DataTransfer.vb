@@ -815,7 +815,7 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
 
                 Dim arrResult As New ArrayList
                 Dim sSoHoaDonPOS As String = ""
-                Dim hasdataID As Boolean
+                Dim hasdataID As Boolean = False
                 Do While sqlReader.Read()
                     hasdataID = True
                     Dim outArr(sqlReader.FieldCount - 1) As Object
