@@ -228,6 +228,22 @@ Public Class Test_027
     End Sub
 
     <Test()> _
+    Public Sub J027_5_TreeDrawnFromTheGroupsPassedAsACodeNameList()
+        Using cn As SqlConnection = StandIn.Open()
+            Dim mColNhom As New BLData60.BLColMaTenParent("DMUC_CHNhomHang")
+            mColNhom.Add(New BLData60.BLMaTenParent("DMUC_CHNhomHang") With {.ID = 9001, .Ma = "G9", .Ten = "Passed group"})
+            Dim tDong As Timer = Test_024.Khi("MessageBoxForm", Sub(m) m.Close())
+            Call New NHTransferAccount.PRIRELOR_MELREMEX_DataTransfer().CreateInputDinhMucMELREMEX(cn, mColNhom, Nothing, StandIn.User(cn))
+            tDong.Dispose()
+            Dim f As Form = Application.OpenForms.OfType(Of NHTransferAccount.frmTreeDinhMucSanPhamMELREMEX)().FirstOrDefault()
+            Assert.IsNotNull(f)
+            Dim aNodes As String() = CType(Ctl(f, "tvTree"), TreeView).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray
+            f.Close()
+            Assert.AreEqual(New String() {"Passed group"}, aNodes)
+        End Using
+    End Sub
+
+    <Test()> _
     Public Sub ExcelSheetImportedFromRowThreeToTheFirstBlankCode()
         ' Mono's file dialog opens on the desktop folder and stops with a message where there is none.
         Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))

@@ -131,6 +131,10 @@ Public Class PRIRELOR_MELREMEX_DataTransfer
                 .SQLOpen = SQLOpen
                 .mObjUserLogin = mObjUser
                 .CreateHeaderListview()
+                mColAllNhomHang = New DMUC_CHNhomHang_Coll
+                For Each mNhom As BLMaTenParent In mColNhom
+                    mColAllNhomHang.Add(New DMUC_CHNhomHang_Cls With {.ID = mNhom.ID, .Parent = mNhom.Parent, .Ma = mNhom.Ma, .Ten = mNhom.Ten})
+                Next
                 DMUC_CHNhomHang_Ctrl.ShowFirstObjectToTreeview(mColAllNhomHang, .tvTree)
                 mColAllHangHoa = mColAllMonAn
 
