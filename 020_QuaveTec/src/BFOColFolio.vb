@@ -183,8 +183,8 @@ Public Class BFOColFolio
             'Old version
             Try
                 ' Any failure here is ignored and leaves HotelGUID as set above. When it succeeds,
-                ' the column 51 value replaces the column 50 value.
-                mObj.HotelGUID = IIf(IsDBNull(mRow(51)) = False, mRow(51), System.Guid.Empty)
+                ' a column 51 value replaces the column 50 value; a null there keeps it.
+                mObj.HotelGUID = IIf(IsDBNull(mRow(51)) = False, mRow(51), mObj.HotelGUID)
             Catch ex As Exception
 
             End Try
