@@ -525,12 +525,6 @@ Public Class BFORateCode
             Delete = True
             Exit Function
         End If
-        ' The loop body runs at most once: DeleteByParent is called on the first detail only, and
-        ' not at all when the collection is empty.
-        For Each ChildObj As BFORateCodeDetails In mvarRateCodeDetails
-            ChildObj.DeleteByParent()
-            Exit For
-        Next
         myCommand = New SqlCommand
         myCommand.CommandText = TableName & "_Delete"
         myCommand.Connection = DBWork
@@ -538,6 +532,13 @@ Public Class BFORateCode
         myCommand.Parameters.AddWithValue("@mvarID", mvarID)
         Try
             myCommand.ExecuteNonQuery()
+            ' The details go only once the rate code itself is deleted. The loop body runs at most
+            ' once: DeleteByParent is called on the first detail only, and not at all when the
+            ' collection is empty.
+            For Each ChildObj As BFORateCodeDetails In mvarRateCodeDetails
+                ChildObj.DeleteByParent()
+                Exit For
+            Next
             Delete = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -552,10 +553,6 @@ Public Class BFORateCode
             Delete = True
             Exit Function
         End If
-        For Each ChildObj As BFORateCodeDetails In mvarRateCodeDetails
-            ChildObj.DeleteByParent(True)
-            Exit For
-        Next
         myCommand = New OleDb.OleDbCommand
         myCommand.CommandText = TableName & "_Delete"
         myCommand.Connection = ACCWork
@@ -563,6 +560,10 @@ Public Class BFORateCode
         myCommand.Parameters.AddWithValue("@mvarID", mvarID)
         Try
             myCommand.ExecuteNonQuery()
+            For Each ChildObj As BFORateCodeDetails In mvarRateCodeDetails
+                ChildObj.DeleteByParent(True)
+                Exit For
+            Next
             Delete = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
