@@ -204,8 +204,8 @@ Partial Public Class BFOInHouseRoom
             objNewDeposit.FlagType = mvarFlagType
             objNewDeposit.FlightNo = mvarFlightNo
             objNewDeposit.GroupMaster = mvarGroupMaster
-            ' The source guest's ID is kept so this stay can take its own guest back after the
-            ' copy, which shares mvarGuest, is saved.
+            ' The source guest's ID is kept so this stay can take its own guest back once the
+            ' copy, which shares mvarGuest, has tried its Save.
             Dim mshiddGuestID As Integer
             mshiddGuestID = mvarGuest.ID
             objNewDeposit.Guest = mvarGuest
@@ -261,9 +261,10 @@ Partial Public Class BFOInHouseRoom
             objNewDeposit.GuestGUID = mshiddGuestGUID
             objNewDeposit.ParentMe = nIDParent
             objNewDeposit.ParentMeGUID = mvarGUID
-            If objNewDeposit.Save Then
-                mvarGuest = New BFOGuest With {.DBWork = DBWork, .ID = mshiddGuestID}
-                mvarGuest.Load()
+            Dim bSaved As Boolean = objNewDeposit.Save
+            mvarGuest = New BFOGuest With {.DBWork = DBWork, .ID = mshiddGuestID}
+            mvarGuest.Load()
+            If bSaved Then
                 Return objNewDeposit
             End If
         Catch ex As Exception
@@ -454,10 +455,11 @@ Partial Public Class BFOInHouseRoom
             objNewDeposit.ParentMeGUID = sParentGUID
             objNewDeposit.HotelID = mvarHotelID
             objNewDeposit.HotelGUID = mvarHotelGUID
-            ' The copy keeps the guest object it saved; this stay takes its own guest back only when Save returns True.
-            If objNewDeposit.Save Then
-                mvarGuest = New BFOGuest With {.DBWork = DBWork, .ID = mshiddGuestID}
-                mvarGuest.Load()
+            ' The copy keeps the guest object it saved; this stay takes its own guest back whether or not Save succeeds.
+            Dim bSaved As Boolean = objNewDeposit.Save
+            mvarGuest = New BFOGuest With {.DBWork = DBWork, .ID = mshiddGuestID}
+            mvarGuest.Load()
+            If bSaved Then
                 Return objNewDeposit
             End If
         Catch ex As Exception
@@ -506,8 +508,8 @@ Partial Public Class BFOInHouseRoom
             objNewDeposit.FlightNo = mvarFlightNo
             objNewDeposit.GroupMaster = mvarGroupMaster
             Dim mshiddGuestID As Integer
-            ' Kept so this stay can load its own guest back after a successful save, as in
-            ' CloneSharedAdult.
+            ' Kept so this stay can load its own guest back after the copy's Save, successful or
+            ' not, as in CloneSharedAdult.
             mshiddGuestID = mvarGuest.ID
             objNewDeposit.Guest = mvarGuest
             objNewDeposit.Guest.ID = 0
@@ -551,9 +553,10 @@ Partial Public Class BFOInHouseRoom
             mshiddGuestGUID = Guid.NewGuid()
             objNewDeposit.Guest.GUID = mshiddGuestGUID
             objNewDeposit.GuestGUID = mshiddGuestGUID
-            If objNewDeposit.Save Then
-                mvarGuest = New BFOGuest With {.DBWork = DBWork, .ID = mshiddGuestID}
-                mvarGuest.Load()
+            Dim bSaved As Boolean = objNewDeposit.Save
+            mvarGuest = New BFOGuest With {.DBWork = DBWork, .ID = mshiddGuestID}
+            mvarGuest.Load()
+            If bSaved Then
                 Return objNewDeposit
             End If
         Catch ex As Exception
