@@ -5,8 +5,7 @@ Module mLib
     Public sPreferredUICulture As String
     Public Const FORMAT_DATE As String = "MM/dd/yyyy"
     ''' <summary>
-    ''' hh is the 12-hour clock and there is no AM/PM marker, so morning and evening times with the
-    ''' same digits print alike.
+    ''' HH is the 24-hour clock, so morning and evening times print apart without an AM/PM marker.
     ''' </summary>
     Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy HH:mm"
     ''' <summary>
