@@ -26,4 +26,17 @@ Public Class Test_013
         End Using
     End Sub
 
+    <Test()> _
+    Public Sub CallsOfAStayDeletedByParentFromACallNotYetSaved()
+        Using cn As SqlConnection = StandIn.Open()
+            Dim mCall As New BLFOGiaoDichDienThoai.BFOGiaoDichDienThoai With {.DBWork = cn, .Parent = 503, .SoDuocGoi = "0903", .BatDau = #12/14/2026 10:00:00 AM#, .KetThuc = #12/14/2026 10:05:00 AM#}
+            Assert.IsTrue(mCall.Save())
+            Dim mMoi As New BLFOGiaoDichDienThoai.BFOGiaoDichDienThoai With {.DBWork = cn, .Parent = 503}
+            Assert.IsTrue(mMoi.DeleteByParent())
+            Dim mCol As New BLFOGiaoDichDienThoai.BFOColGiaoDichDienThoai With {.DBWork = cn}
+            Assert.IsTrue(mCol.LoadByParent(503))
+            Assert.AreEqual(0, mCol.Cast(Of BLFOGiaoDichDienThoai.BFOGiaoDichDienThoai)().Count())
+        End Using
+    End Sub
+
 End Class

@@ -720,7 +720,7 @@ Public Class BFOGiaoDichDienThoai
     ''' </summary>
     Public Function DeleteByParent() As Boolean
         Dim cmd As New SqlCommand
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         cmd = New SqlCommand
         cmd.CommandText = TableName & "_Delete_ByParent"
         cmd.Connection = DBWork
@@ -736,7 +736,7 @@ Public Class BFOGiaoDichDienThoai
     End Function
     Public Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim cmd As New OleDbCommand
-        If mvarID = 0 Then Return True
+        If mvarParent = 0 Then Return True
         cmd = New OleDbCommand
         cmd.CommandText = TableName & "_Delete_ByParent"
         cmd.Connection = ACCWork
