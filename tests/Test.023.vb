@@ -39,6 +39,7 @@ Public Class Test_023
         ' Edited, the voucher gets new lines and its folio line the new total.
         Test_024.Khi("frmGiaoDichQAGL", Sub(f) O(f, "Laundry", nHang, 4, "cmdOk"))
         StringAssert.Contains("Saved: True", Xuat(Sub() Start.Jobs.J023_2(New String() {nStay, nID})))
+        Assert.AreEqual(1, Test_024.Chay("SELECT COUNT(*) FROM DATA_FOChiTietGiaoDichLaundry WHERE Parent = " & nID))
         Assert.AreEqual(1, Test_024.Chay("SELECT COUNT(*) FROM DATA_FOChiTietGiaoDichLaundry WHERE SoLuong = 4 AND Parent = " & nID))
         Assert.Greater(Test_024.Chay("SELECT TongSoTien FROM DATA_GiaoDichQuanAoGiatLa WHERE ID = " & nID), nTong)
         Assert.AreEqual(Test_024.Chay("SELECT TongSoTien FROM DATA_GiaoDichQuanAoGiatLa WHERE ID = " & nID), Test_024.Chay("SELECT ThanhTien FROM DATA_FOFolio WHERE MaTK = N'203' AND ParentRoot = " & nID))
@@ -56,6 +57,18 @@ Public Class Test_023
                                         End Sub)
         Start.Jobs.J023_2(New String() {nStay})
         Assert.AreEqual(1, Test_024.Chay("SELECT COUNT(*) FROM DATA_GiaoDichQuanAoGiatLa WHERE So = N'L239' AND Parent = " & nStay))
+    End Sub
+
+    <Test()> _
+    Public Sub VoucherEditedWithItsGridEmptiedAndCancelledKeepsItsLines()
+        Dim nHang As Integer = Hang("S242", 2)
+        Dim nStay As Integer = Khach("R242")
+        Dim nID As Integer = Test_024.Chay("INSERT INTO DATA_GiaoDichQuanAoGiatLa (Parent, So, ThanhTien, TongSoTien) VALUES (" & nStay & ", N'E242', 6, 6); SELECT SCOPE_IDENTITY()")
+        Test_024.Chay("INSERT INTO DATA_FOChiTietGiaoDichLaundry (Parent, HangHoa, SoLuong, DonGia, ThanhTien, FlagType) VALUES (" & nID & ", " & nHang & ", 3, 2, 6, 0)")
+        Test_024.mLoiCho.Add("must input details")
+        Test_024.Khi("frmGiaoDichQAGL", Sub(f) O(f, "Laundry", nHang, 0, "cmdOk", "cmdCancel"))
+        Start.Jobs.J023_2(New String() {nStay, nID})
+        Assert.AreEqual(1, Test_024.Chay("SELECT COUNT(*) FROM DATA_FOChiTietGiaoDichLaundry WHERE Parent = " & nID))
     End Sub
 
     <Test()> _

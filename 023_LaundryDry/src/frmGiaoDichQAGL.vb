@@ -349,19 +349,6 @@ ErrHandler:
             Exit Sub
         End If
 
-        'Xoá chi tiết của voucher cũ
-        Dim objChitiet As BFOChiTietGiaoDichQAGL
-        ' Only the first detail is used. It calls DeleteByParent, then the loop exits. If the
-        ' voucher has no details, nothing is deleted from the database.
-        For Each objChitiet In mvarObjCurrent.ColChiTiet
-            If mvarInputData Then
-                objChitiet.DBWork = mvarCol.DBWork
-            Else
-                objChitiet.DBWork = mvarObjCurrent.DBWork
-            End If
-            objChitiet.DeleteByParent()
-            Exit For
-        Next
         ' The in-memory details are emptied before the grid is read again. GetDataOnGrid only
         ' appends, so without this every line would be added twice.
         mvarObjCurrent.ColChiTiet.RemoveAll()
@@ -380,6 +367,18 @@ ErrHandler:
         End If
 
         If mvarObjCurrent.TakeObject() = False Then Exit Sub
+
+        'Xoá chi tiết của voucher cũ
+        ' Only once the new details and the voucher are taken are its stored details deleted, all
+        ' of them by the voucher's ID. A voucher not yet saved (ID 0) has none.
+        Dim objChitiet As New BFOChiTietGiaoDichQAGL
+        If mvarInputData Then
+            objChitiet.DBWork = mvarCol.DBWork
+        Else
+            objChitiet.DBWork = mvarObjCurrent.DBWork
+        End If
+        objChitiet.Parent = mvarObjCurrent.ID
+        If objChitiet.Parent <> 0 Then objChitiet.DeleteByParent()
 
         If mvarInputData Then
             mvarObjCurrent.DBWork = mvarCol.DBWork
