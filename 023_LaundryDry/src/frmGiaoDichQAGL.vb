@@ -493,7 +493,8 @@ ErrHandler:
                     idLast = GetMaxID(TABLE_GiaoDichGiatLa, mvarObjCurrent.DBWork)
                     mvarObjCurrent.So = (idLast + 1)
                 End If
-                mvarObjCurrent.Save()
+                ' Save has shown its error: the voucher stays on the form, its folio untouched, for another OK.
+                If mvarObjCurrent.Save() = False Then Exit Sub
             End If
             Dim objFolio As New QuaveTec.BFOFolio
             objFolio.ParentRoot = mvarObjCurrent.ID
