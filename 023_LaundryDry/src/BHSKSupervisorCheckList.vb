@@ -779,6 +779,7 @@ Public Class BHSKSupervisorCheckList
         myCommand.Parameters.Add("@mvarNguoiDung", mvarNguoiDung.ID)
         myCommand.Parameters.Add("@mvarCapDo", mvarCapDo)
         myCommand.Parameters.Add("@mvarTGTN", mvarTGTN)
+        myCommand.Parameters.Add("@mvarPMSupervisor", mvarPMSupervisor)
         myCommand.Parameters.Add("@mvarRemark", mvarRemark)
         Try
             myCommand.ExecuteNonQuery()
