@@ -600,6 +600,9 @@ GO
 CREATE PROCEDURE [dbo].[DMUC_FORateCodeDetails_Delete] @mvarID int AS
     DELETE FROM [dbo].[DMUC_FORateCodeDetails] WHERE ID = @mvarID
 GO
+CREATE PROCEDURE [dbo].[DMUC_FORateCodeDetails_Delete_ByParent] @mvarParent int AS
+    DELETE FROM [dbo].[DMUC_FORateCodeDetails] WHERE Parent = @mvarParent
+GO
 -- Reservation types: 0 ID, 1 Ten, 2 IsConfirm, 3 Ma.
 CREATE TABLE [dbo].[DMUC_FOReservationType] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,

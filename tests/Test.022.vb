@@ -8,7 +8,7 @@
 ''' </summary>
 Public MustInherit Class Test_022_Stand
 
-    Private mLoi As New List(Of String)
+    Protected mLoi As New List(Of String)
     Private mCanh As Timer
     Protected cn As SqlConnection
     Protected mHoi As String
@@ -460,6 +460,28 @@ Public Class Test_022
         Dim d As BFOInHouseRoom05.BFORateCodeDetails = r.RateCodeDetails.Cast(Of BFOInHouseRoom05.BFORateCodeDetails)().Single()
         Assert.AreEqual(New Integer() {nID, nDetail}, New Integer() {d.Parent, d.ID})
         Assert.AreEqual(70.0, Scalar("SELECT Rate FROM DMUC_FORateCodeDetails WHERE Parent = " & c.ID))
+    End Sub
+
+    <Test()> _
+    Public Sub RateCodeWhoseDeleteIsRefusedKeepsItsDetails()
+        Dim nID As Integer = Scalar("INSERT INTO DMUC_FORateCode (Ma, Ten, NguoiDung, NguoiDung2) VALUES (N'RC15', N'Short stay', 1, 1); SELECT SCOPE_IDENTITY()")
+        Scalar("INSERT INTO DMUC_FORateCodeDetails (Parent, Rate) VALUES (" & nID & ", 60)")
+        Dim r As New BFOInHouseRoom05.BFORateCode
+        r.DBWork = cn
+        r.ID = nID
+        Assert.IsTrue(r.Load())
+        Scalar("ALTER PROCEDURE [dbo].[DMUC_FORateCode_Delete] @mvarID int AS RAISERROR(N'Refused', 16, 1)")
+        Try
+            Assert.IsFalse(r.Delete())
+        Finally
+            Scalar("ALTER PROCEDURE [dbo].[DMUC_FORateCode_Delete] @mvarID int AS BEGIN DELETE FROM [dbo].[DMUC_FORateCodeDetails] WHERE Parent = @mvarID; DELETE FROM [dbo].[DMUC_FORateCode] WHERE ID = @mvarID END")
+        End Try
+        Assert.AreEqual(1, mLoi.Count, "the refusal shown")
+        mLoi.Clear()
+        Assert.AreEqual(1, Scalar("SELECT COUNT(*) FROM DMUC_FORateCodeDetails WHERE Parent = " & nID))
+        ' Allowed, the code goes with its details, and no error box.
+        Assert.IsTrue(r.Delete())
+        Assert.AreEqual(0, Scalar("SELECT COUNT(*) FROM DMUC_FORateCodeDetails WHERE Parent = " & nID))
     End Sub
 
 End Class
